@@ -1,0 +1,63 @@
+using System;
+
+namespace Priderex.TelteVex.Config
+{
+  /// <summary>
+  /// Grammatical forms of one domain term, filled by Config.Localization and overridable per field
+  /// from the settings file.
+  /// </summary>
+  public class Token
+  {
+    private bool m_Visible = true;
+
+    public string SingularNominative;
+    public string SingularDative;
+    public string SingularAccusative;
+    public string PluralNominative;
+    public string ArticleNominative;
+    public string ArticleDative;
+    public string ArticleAccusative;
+    public string IndefiniteNominative;
+    public string IndefiniteAccusative;
+    public string EndingNominative;
+    public string EndingAccusative;
+    public string MenuText;
+
+    public Token(string singularNominative, string singularDative, string singularAccusative, string pluralNominative, 
+      string articleNominative, string articleDative, string articleAccusative, string indefiniteNominative, string indefiniteAccusative, 
+      string endingNominative, string endingAccusative, string menuText)
+    {
+      SingularNominative = singularNominative;
+      SingularDative = singularDative;
+      SingularAccusative = singularAccusative;
+      PluralNominative = pluralNominative;
+      ArticleNominative = articleNominative;
+      ArticleDative = articleDative;
+      ArticleAccusative = articleAccusative;
+      IndefiniteNominative = indefiniteNominative;
+      IndefiniteAccusative = indefiniteAccusative;
+      EndingNominative = endingNominative;
+      EndingAccusative = endingAccusative;
+      MenuText = menuText;
+    }
+
+    /// <summary>
+    /// Builds "K" plus the indefinite article, so "ein"/"eine" becomes "kein"/"keine"; an empty
+    /// IndefiniteNominative would leave a bare "K".
+    /// </summary>
+    public string EmptyText { get { return "K" + IndefiniteNominative + " " + SingularNominative + " vorhanden."; } }
+
+    /// <summary>
+    /// Capitalises the first letter of the article, e.g. "der" + "Patient" gives "Der Patient"; an
+    /// empty ArticleNominative makes Substring throw.
+    /// </summary>
+    public string Full1 { get { return ArticleNominative.Substring(0, 1).ToUpper() + ArticleNominative.Substring(1) + " " + SingularNominative; } }
+
+    /// <summary>
+    /// Uses the accusative forms, e.g. "einen Patienten" for the patient token.
+    /// </summary>
+    public string NullText { get { return "Bitte wählen Sie " + IndefiniteAccusative + " " + SingularAccusative + " aus"; } }
+
+    public bool Visible { get => m_Visible; set => m_Visible = value; }
+  }
+}

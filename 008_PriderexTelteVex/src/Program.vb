@@ -1,0 +1,28 @@
+Imports StarkePraxis
+
+Module Main
+
+    Dim importClass As IImport
+
+    Public XmlDll As StarkePraxis.IXmlDll = Nothing
+
+    <STAThread>
+    Public Sub Main()
+
+        If Environment.GetCommandLineArgs.Length < 3 Then
+            MsgBox("Es wurden nicht genügend Kommandozeilenparameter übergeben.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+
+        importClass = New SPImportHandler
+
+        Dim iniName As String = Environment.GetCommandLineArgs(1)
+        Dim fileName As String = Environment.GetCommandLineArgs(2)
+
+        XmlDll = StarkePraxis.XmlDllFactory.GetDll("dll", False, "")
+        importClass.SetIniFileName(iniName)
+        importClass.ImportFile(fileName)
+
+    End Sub
+
+End Module

@@ -1,0 +1,73 @@
+Imports Priderex.Common
+Partial Public Class PatientTerminSearchDialog
+    Inherits Priderex.Control.DialogBase
+
+    Friend WithEvents dbpInsertTerminGruppeManId As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertParameterBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertParameterAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertParameterBereich As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertParameterFolge As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertParameterName As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertParameterWert As Priderex.Common.DbParameter
+    Friend WithEvents dbpDeleteParameterBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents dbpDeleteParameterAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents dbpDeleteParameterBereich As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertSerieTyp As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertSerieHausbesuch As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertSerieText As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertSerieWegegeld As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertSerieStatus As Priderex.Common.DbParameter
+    Friend WithEvents dbpCheckAuftragGruppeHausbesuch As Priderex.Common.DbParameter
+    Friend WithEvents dbpCheckRessourceBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents dbpCheckRessourceAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents dbpCheckRessourceMitId As Priderex.Common.DbParameter
+    Friend WithEvents dbpCheckRessourceRauId As Priderex.Common.DbParameter
+    Friend WithEvents dbpCheckRessourceGerId As Priderex.Common.DbParameter
+    Friend WithEvents dbpCheckRessourceHausbesuch As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBookAll As Priderex.Common.DbParameter
+    Friend WithEvents dbpLeistungId As Priderex.Common.DbParameter
+    Friend WithEvents dbpBesprechungBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents dbpBesprechungAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents dbpBesprechungTerId As Priderex.Common.DbParameter
+    Friend WithEvents dbpBesprechungDeleted As Priderex.Common.DbParameter
+    Friend WithEvents menAddTeilnehmerAlle As System.Windows.Forms.MenuItem
+    Friend WithEvents menAddTeilnehmer As System.Windows.Forms.MenuItem
+    Friend WithEvents dbpInsertBesprechungBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungRauId As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungMitId As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungGerId As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungGuid As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungBeginn As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungEnde As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungDauer As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungSerId As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungText As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungStatus As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertBesprechungInit As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertSerieForce As Priderex.Common.DbParameter
+    Friend WithEvents dbpKategorieBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents dbpKategorieAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents dbpKategorieDeleted As Priderex.Common.DbParameter
+    Friend WithEvents dbpKategorieIK As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertKatId As Priderex.Common.DbParameter
+    Friend WithEvents dbcFillAuftragLeistung As Priderex.Common.DbCommand
+    Friend WithEvents dbpFillAuftragLeistungBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents dbpFillAuftragLeistungAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents dbpFillAuftragLeistungAufId As Priderex.Common.DbParameter
+    Friend WithEvents dbpUpdateTerminTextTerId As Priderex.Common.DbParameter
+    Friend WithEvents dbpUpdateTerminTextText As Priderex.Common.DbParameter
+    Friend WithEvents dbpInsertSerieBetreff As Priderex.Common.DbParameter
+
+    Friend WithEvents DbpInsertSerieDefinitionBenKurz As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionAnmZeit As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionTyp As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionMuster As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionBeginn As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionDauer As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionEnde As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionStatus As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionHausbesuch As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionWegegeld As Priderex.Common.DbParameter
+    Friend WithEvents DbpInsertSerieDefinitionBetreff As Priderex.Common.DbParameter
+End Class

@@ -1,0 +1,11 @@
+using System;
+
+namespace TelteVex.Exceptions
+{
+    public class SyncStoppedException : Exception
+    {
+        public SyncStoppedException()
+        {
+        }
+    }
+}
