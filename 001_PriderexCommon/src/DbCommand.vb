@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+﻿Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Imports System.ComponentModel
 Imports System.ComponentModel.Design
@@ -247,10 +247,14 @@ Public NotInheritable Class DbCommand
 
     <TypeConverter(GetType(DbConnectionConverter)), _
     DefaultValue(GetType(DbConnection), "")> _
-    Public ReadOnly Property Connection() As DbConnection
+    Public Property Connection() As DbConnection
         Get
             Return m_Connection
         End Get
+        Set(ByVal Value As DbConnection)
+            m_Connection = Value
+            Connection1 = Value
+        End Set
     End Property
 
     <Browsable(False), _

@@ -1,4 +1,4 @@
-Imports System.ComponentModel
+﻿Imports System.ComponentModel
 Imports System.Text
 Imports System.Data
 Imports System.Data.SqlClient
@@ -263,6 +263,13 @@ Public NotInheritable Class DbConnection
       BuildConnectionString()
     End Set
   End Property
+
+  ''' <summary>
+  ''' WebSyncActive from this value on syncs with the external web service.
+  ''' </summary>
+  Public Enum WebSyncMode
+    Extern = WebSyncStatus.IsMaster
+  End Enum
 
   <DefaultValue(0)>
   Public Shared Property WebSyncActive() As WebSyncStatus

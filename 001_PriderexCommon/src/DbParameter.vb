@@ -168,7 +168,7 @@ Public NotInheritable Class DbParameter
     ''' text setter does neither.
     ''' </summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), DefaultValue(GetType(Object), "")> _
-    Private Property IDbDataParameter_Value() As Object Implements IDataParameter.Value
+    Public Property ValueObject() As Object Implements IDataParameter.Value
         Get
             ' A stored Nothing, such as an emptied date, is reported as DBNull.
             If m_Value IsNot Nothing Then

@@ -4,6 +4,7 @@ using System.Windows.Forms;
 
 namespace Priderex.TelteVex.Config
 {
+  [Microsoft.VisualBasic.CompilerServices.StandardModule]
   public static class Config
   {
     public static bool IsReadOnly = false;

@@ -59,5 +59,19 @@ namespace Priderex.TelteVex.Config
     public string NullText { get { return "Bitte wählen Sie " + IndefiniteAccusative + " " + SingularAccusative + " aus"; } }
 
     public bool Visible { get => m_Visible; set => m_Visible = value; }
+
+    // The short names the callers use: the config.ini keys of each form (A3 has no key).
+    public string S1 { get => SingularNominative; set => SingularNominative = value; }
+    public string S3 { get => SingularDative; set => SingularDative = value; }
+    public string S4 { get => SingularAccusative; set => SingularAccusative = value; }
+    public string P1 { get => PluralNominative; set => PluralNominative = value; }
+    public string A1 { get => ArticleNominative; set => ArticleNominative = value; }
+    public string A3 { get => ArticleDative; set => ArticleDative = value; }
+    public string A4 { get => ArticleAccusative; set => ArticleAccusative = value; }
+    public string U1 { get => IndefiniteNominative; set => IndefiniteNominative = value; }
+    public string U4 { get => IndefiniteAccusative; set => IndefiniteAccusative = value; }
+    public string E1 { get => EndingNominative; set => EndingNominative = value; }
+    public string E4 { get => EndingAccusative; set => EndingAccusative = value; }
+    public string M1 { get => MenuText; set => MenuText = value; }
   }
 }
