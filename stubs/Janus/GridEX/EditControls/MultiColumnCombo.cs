@@ -1,0 +1,259 @@
+// Stand-in for Janus GridEX MultiColumnCombo (Janus.Windows.GridEX.EditControls): a text box
+// with a drop-down button whose list is a GridEX bound to the combo's DataSource/DataMember.
+// Value is the ValueMember of the chosen row, Text its DisplayMember.
+using System;
+using System.ComponentModel;
+using System.Data;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Janus.Windows.GridEX.EditControls
+{
+    public class MultiColumnCombo : EditControlBase
+    {
+        private readonly TextBox box = new TextBox { Dock = DockStyle.Fill };
+        private readonly Button button = new Button { Dock = DockStyle.Right, Width = 18, Text = "▾", TabStop = false, FlatStyle = FlatStyle.Flat };
+        private readonly GridEXDropDown list = new GridEXDropDown();
+        private readonly ToolStripDropDown popup = new ToolStripDropDown { AutoSize = false, Padding = Padding.Empty };
+        private object dataSource;
+        private string dataMember = "";
+        private string displayMember;
+        private string valueMember;
+        private object value;
+        private int selectedIndex = -1;
+        private ComboStyle comboStyle;
+        private TextAlignment alignment;
+        private bool settingText;
+
+        public MultiColumnCombo()
+        {
+            Controls.Add(box);
+            Controls.Add(button);
+            list.AllowEdit = InheritableBoolean.False;
+            ToolStripControlHost host = new ToolStripControlHost(list) { AutoSize = false, Margin = Padding.Empty, Padding = Padding.Empty };
+            popup.Items.Add(host);
+            popup.Closed += (s, e) => button.Invalidate();
+            button.Click += (s, e) => DroppedDown = !DroppedDown;
+            list.RowDoubleClick += (s, e) => PickCurrent();
+            list.KeyDown += (s, e) =>
+            {
+                if (e.KeyCode == Keys.Enter) { PickCurrent(); e.Handled = true; }
+                else if (e.KeyCode == Keys.Escape) { DroppedDown = false; e.Handled = true; }
+            };
+            box.Click += (s, e) => OnClick(e);
+            box.KeyDown += (s, e) =>
+            {
+                if (e.KeyCode == Keys.Down && e.Alt || e.KeyCode == Keys.F4) DroppedDown = true;
+                OnKeyDown(e);
+            };
+            box.KeyPress += (s, e) => OnKeyPress(e);
+            box.TextChanged += (s, e) => { if (!settingText) OnTextChanged(e); };
+            box.Leave += (s, e) => { if (comboStyle == ComboStyle.Combo) MatchText(); OnLeave(e); };
+        }
+
+        /// <summary>The grid shown when the combo drops down.</summary>
+        [DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+        public GridEXDropDown DropDownList { get { return list; } }
+
+        [DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+        public GridEXControlStyle ControlStyle { get; } = new GridEXControlStyle();
+
+        public GridEXLayout DesignTimeLayout
+        {
+            get { return list.DesignTimeLayout; }
+            set { list.DesignTimeLayout = value; }
+        }
+
+        public bool AutoComplete { get; set; }
+
+        public ComboStyle ComboStyle
+        {
+            get { return comboStyle; }
+            set { comboStyle = value; box.ReadOnly = value == ComboStyle.DropDownList; box.BackColor = BackColor; }
+        }
+
+        public TextAlignment TextAlignment { get { return alignment; } set { alignment = value; box.TextAlign = Align(value); } }
+
+        public override Color BackColor { get { return box.BackColor; } set { box.BackColor = value; base.BackColor = value; } }
+
+        public object DataSource
+        {
+            get { return dataSource; }
+            set
+            {
+                dataSource = value;
+                list.DataMember = dataMember;
+                list.DataSource = value;
+                Reselect();
+            }
+        }
+
+        public string DataMember
+        {
+            get { return dataMember; }
+            set { dataMember = value ?? ""; list.DataMember = dataMember; Reselect(); }
+        }
+
+        public string DisplayMember { get { return displayMember; } set { displayMember = value; Reselect(); } }
+        public string ValueMember { get { return valueMember; } set { valueMember = value; Reselect(); } }
+
+        /// <summary>Index of the chosen row in the list, -1 for none.</summary>
+        [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+        public int SelectedIndex
+        {
+            get { return selectedIndex; }
+            set
+            {
+                GridEXRow row = list.GetRow(value);
+                if (row == null || row.RowType != RowType.Record) { selectedIndex = -1; SetText(""); SetValue(null); return; }
+                Choose(value);
+            }
+        }
+
+        /// <summary>The bound item of the chosen row (a DataRowView for tables).</summary>
+        [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+        public object SelectedItem
+        {
+            get
+            {
+                GridEXRow row = list.GetRow(selectedIndex);
+                return row == null ? null : row.DataRow;
+            }
+            set
+            {
+                if (value == null) { SelectedIndex = -1; return; }
+                for (int i = 0; i < list.RowCount; i++)
+                    if (Equals(list.GetRow(i).DataRow, value)) { SelectedIndex = i; return; }
+            }
+        }
+
+        [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+        public object Value
+        {
+            get { return value; }
+            set
+            {
+                int index = IndexOfValue(value);
+                if (index >= 0) { Choose(index); return; }
+                selectedIndex = -1;
+                SetText(value == null || value is DBNull || comboStyle == ComboStyle.DropDownList ? "" : Convert.ToString(value));
+                SetValue(value);
+            }
+        }
+
+        [Browsable(true), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)]
+        public override string Text { get { return box.Text; } set { box.Text = value; } }
+
+        [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+        public bool DroppedDown
+        {
+            get { return popup.Visible; }
+            set
+            {
+                if (value == popup.Visible) return;
+                if (!value) { popup.Close(); return; }
+                int height = Math.Min(220, 24 + Math.Max(list.RowCount, 3) * (list.RootTable.RowHeight + 2));
+                int width = Math.Max(Width, 40 + TotalWidth());
+                list.Size = new Size(width, height);
+                popup.Items[0].Size = list.Size;
+                popup.Size = list.Size;
+                if (selectedIndex >= 0) list.Row = selectedIndex;
+                popup.Show(this, new Point(0, Height));
+                list.Focus();
+            }
+        }
+
+        public event EventHandler ValueChanged;
+
+        protected virtual void OnValueChanged(EventArgs e) { if (ValueChanged != null) ValueChanged(this, e); }
+
+        private int TotalWidth()
+        {
+            int width = 0;
+            foreach (GridEXColumn c in list.RootTable.Columns) if (c.Visible) width += c.Width;
+            return width;
+        }
+
+        private object RowValue(GridEXRow row, string member)
+        {
+            if (row == null || row.DataRow == null) return null;
+            GridEXColumn column = !string.IsNullOrEmpty(member) ? list.RootTable.Columns[member] : (list.RootTable.Columns.Count > 0 ? list.RootTable.Columns[0] : null);
+            if (column != null) return row.ValueOf(column);
+            DataRowView item = row.DataRow as DataRowView;
+            return item != null && member != null && item.Row.Table.Columns.Contains(member) ? item[member] : null;
+        }
+
+        private int IndexOfValue(object v)
+        {
+            if (v == null) return -1;
+            for (int i = 0; i < list.RowCount; i++)
+            {
+                GridEXRow row = list.GetRow(i);
+                if (row.RowType != RowType.Record) continue;
+                object candidate = RowValue(row, valueMember);
+                if (GridEXFilterCondition.Compare(candidate, v) == 0 && (candidate is DBNull) == (v is DBNull)) return i;
+            }
+            return -1;
+        }
+
+        private void Choose(int index)
+        {
+            GridEXRow row = list.GetRow(index);
+            selectedIndex = index;
+            object display = RowValue(row, string.IsNullOrEmpty(displayMember) ? valueMember : displayMember);
+            SetText(display == null || display is DBNull ? "" : Convert.ToString(display));
+            SetValue(RowValue(row, valueMember));
+        }
+
+        private void PickCurrent()
+        {
+            GridEXRow row = list.GetRow();
+            if (row != null && row.RowType == RowType.Record) Choose(list.Row);
+            DroppedDown = false;
+            box.Focus();
+        }
+
+        /// <summary>In Combo style a typed text chooses the row whose display text it is.</summary>
+        private void MatchText()
+        {
+            for (int i = 0; i < list.RowCount; i++)
+            {
+                object display = RowValue(list.GetRow(i), string.IsNullOrEmpty(displayMember) ? valueMember : displayMember);
+                if (display != null && string.Equals(Convert.ToString(display), box.Text, StringComparison.CurrentCultureIgnoreCase))
+                {
+                    if (i != selectedIndex) Choose(i);
+                    return;
+                }
+            }
+            if (selectedIndex >= 0 && box.Text == "") { selectedIndex = -1; SetValue(null); }
+        }
+
+        /// <summary>After the list or members change, the value chooses its row again.</summary>
+        private void Reselect()
+        {
+            if (value == null) return;
+            int index = IndexOfValue(value);
+            if (index >= 0) Choose(index); else selectedIndex = -1;
+        }
+
+        private void SetText(string text)
+        {
+            settingText = true;
+            try { box.Text = text; } finally { settingText = false; }
+            OnTextChanged(EventArgs.Empty);
+        }
+
+        private void SetValue(object v)
+        {
+            bool changed = !Equals(value, v);
+            value = v;
+            if (changed) OnValueChanged(EventArgs.Empty);
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) popup.Dispose();
+            base.Dispose(disposing);
+        }
+    }
+}
