@@ -57,5 +57,14 @@ namespace SmsDb.Helpers
             // At least 11 digits starting with 01, e.g. "01711234567".
             return number.StartsWith("01") && number.Length >= 11;
         }
+
+        /// <summary>
+        /// Compares two rowversions as numbers; in a query EF turns Compare(a, b) &gt; 0 into a
+        /// &gt; b.
+        /// </summary>
+        public static int Compare(this byte[] a, byte[] b)
+        {
+            return ((ulong)(Timestamp)a).CompareTo((ulong)(Timestamp)b);
+        }
     }
 }

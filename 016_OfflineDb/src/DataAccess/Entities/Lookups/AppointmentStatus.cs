@@ -1,0 +1,6 @@
+namespace OfflineDb.DataAccess.Entities.Lookups
+{
+    public class AppointmentStatus : DbLookup
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace OfflineDb.Models
+{
+    public class PatientModel : ContactModel
+    {
+    }
+}

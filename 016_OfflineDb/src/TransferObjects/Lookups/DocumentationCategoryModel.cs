@@ -1,0 +1,6 @@
+namespace OfflineDb.TransferObjects.Lookups
+{
+    public class DocumentationCategoryModel : LookupBaseModel
+    {
+    }
+}
