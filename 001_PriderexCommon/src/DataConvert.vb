@@ -44,7 +44,7 @@ Public Class DataConvert
 				image.Save(temp)
 
 				Dim fs As New IO.FileStream(temp, IO.FileMode.Open)
-				Dim bytes(CInt(fs.Length)) As Byte
+				Dim bytes(CInt(fs.Length) - 1) As Byte
 				fs.Read(bytes, 0, CInt(fs.Length))
 				fs.Close()
 
@@ -300,10 +300,10 @@ Public Class DataConvert
 		If value = Nothing Then
 			result = "null"
 		Else
-			' "o" gives a seven-digit fraction, and cutting four characters keeps milliseconds
-			' for style 126. Example: 10:30:15.1234567 becomes 10:30:15.123.
-			Dim s As String = String.Format("{0:o}", value)
-			If s.IndexOf("+"c) >= 0 Then s = s.Substring(0, s.IndexOf("+"c))
+			' "o" gives a seven-digit fraction (and no offset or "Z" once the kind is dropped), and
+			' cutting four characters keeps milliseconds for style 126. Example: 10:30:15.1234567
+			' becomes 10:30:15.123.
+			Dim s As String = String.Format("{0:o}", DateTime.SpecifyKind(value, DateTimeKind.Unspecified))
 			s = s.Substring(0, s.Length - 4)
 			result = "CONVERT(datetime, '" & s & "', 126)"
 		End If

@@ -30,10 +30,11 @@ Public NotInheritable Class DbConnection
   Private m_Connection As IDbConnection
 
   ''' <summary>
-  ''' Both native connections exist per instance. The one that matches Provider is also
+  ''' One native connection of each kind per instance; the OleDb one is made on first use (Mono
+  ''' has no OleDb and throws on creating it). The one that matches Provider is also
   ''' m_Connection, so it receives every string built by BuildConnectionString.
   ''' </summary>
-  Private m_OleDbConnection As New OleDbConnection
+  Private m_OleDbConnection As OleDbConnection
   Private m_SqlConnection As New SqlConnection
 
   ''' <summary>
@@ -44,6 +45,7 @@ Public NotInheritable Class DbConnection
   Public Sub New()
     Select Case Provider
       Case DataProvider.OleDb
+        m_OleDbConnection = New OleDbConnection
         m_Connection = m_OleDbConnection
       Case DataProvider.SqlClient
         m_Connection = m_SqlConnection
@@ -762,6 +764,7 @@ Public NotInheritable Class DbConnection
     ' When Provider is OleDb this object is m_Connection and already holds a string, so it is
     ' returned unchanged. Otherwise the string is copied once, and later property changes do not
     ' reach it.
+    If m_OleDbConnection Is Nothing Then m_OleDbConnection = New OleDbConnection
     If m_OleDbConnection.ConnectionString = "" Then
       Dim s As String = ConnectionString
       If s.ToUpper.IndexOf("PROVIDER=""SQLOLEDB"";") < 0 Then

@@ -103,8 +103,8 @@ namespace Priderex.TelteVex.Config
       // them while the defaults above stay in place.
       try
       {
-        // Always reads config.ini from the startup folder, ignoring ConfigFileName.
-        IniReader iniread = new IniReader(Application.StartupPath.TrimEnd('\\') + @"\config.ini");
+        // The same file as Initialize: ConfigFileName, or config.ini in the startup folder.
+        IniReader iniread = new IniReader(ConfigFileName != "" ? ConfigFileName : Application.StartupPath.TrimEnd('\\') + @"\config.ini");
         while (iniread.Read())
         {
           if (iniread.Section != null)

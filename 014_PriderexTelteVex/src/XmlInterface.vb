@@ -13,8 +13,7 @@ Imports System.Windows.Forms
 ''' COM-visible class. ClassId, InterfaceId and EventsId must stay fixed, or registered COM
 ''' clients can no longer create it.
 ''' </summary>
-<ComClass(ClassId, InterfaceId, EventsId), _
-Guid("618FEE16-55BD-44CE-9D44-952EB5860588")> _
+<ComClass(XmlInterface.ClassId, XmlInterface.InterfaceId, XmlInterface.EventsId)> _
 Public Class XmlInterface
 
   Public Const ClassId As String = "618FEE16-55BD-44CE-9D44-952EB5860588"
