@@ -6,20 +6,20 @@ Imports System.Runtime.InteropServices
 ''' </summary>
 Public Class CardTerminal
 
-    Private ModuleHandle As Int32
+    Private ModuleHandle As IntPtr
 
-    Private Declare Auto Function LoadLibrary Lib "kernel32" (ByVal LibFilePath As String) As Int32
+    Private Declare Auto Function LoadLibrary Lib "kernel32" (ByVal LibFilePath As String) As IntPtr
 
-    Private Declare Function GetProcAddress Lib "kernel32" (ByVal ModuleHandle As Int32, ByVal ProcName As String) As IntPtr
+    Private Declare Function GetProcAddress Lib "kernel32" (ByVal ModuleHandle As IntPtr, ByVal ProcName As String) As IntPtr
 
     <DllImport("kernel32", charset:=CharSet.Ansi, exactspelling:=True, SetLastError:=True)> _
-    Private Shared Function FreeLibrary(ByVal ModuleHandle As Int32) As Int32
+    Private Shared Function FreeLibrary(ByVal ModuleHandle As IntPtr) As Int32
     End Function
 
 
     Private Delegate Function Init(ByVal ctn As Int32, ByVal port As Int32) As Byte
     Private Delegate Function [Close](ByVal ctn As Int32) As Byte
-    Private Delegate Function Data(ByVal ctn As Int32, ByRef dad As Int32, ByRef sad As Int32, ByVal lenc As Int32, ByVal cmd As Int32, ByRef lenr As Int32, ByVal resp As Int32) As Byte
+    Private Delegate Function Data(ByVal ctn As Int32, ByRef dad As Int32, ByRef sad As Int32, ByVal lenc As Int32, ByVal cmd As Byte(), ByRef lenr As Int32, ByVal resp As Byte()) As Byte
 
     Enum enMode
         Mobil = 0
@@ -84,7 +84,7 @@ Public Class CardTerminal
 
     Private Function CT_data(ByVal ctn As Int32, ByRef dad As Int32, ByRef sad As Int32, ByVal lenc As Int32, ByRef cmd() As Byte, ByRef lenr As Int32, ByRef resp() As Byte) As Byte
         Dim lpProcAdress As IntPtr = GetProcAddress(ModuleHandle, "CT_data")
-        Dim params() As Object = {ctn, dad, sad, lenc, VarPtr(cmd), lenr, VarPtr(resp)}
+        Dim params() As Object = {ctn, dad, sad, lenc, cmd, lenr, resp}
         Dim result As Object
         result = Marshal.GetDelegateForFunctionPointer(lpProcAdress, GetType(Data)).DynamicInvoke(params)
         ' DynamicInvoke writes ByRef results back into the params array, so the reply length set

@@ -91,12 +91,12 @@ Friend Class EGKTools
         Next
         gzData.Position = 0
         Dim gzInput As New GZipInputStream(gzData)
-        Dim gzLength As Int64 = gzInput.Length
         Dim sbResults As New StringBuilder()
         While gzInput.Available > 0
             Try
                 sbResults.Append(Chr(gzInput.ReadByte()))
             Catch
+                Exit While
             End Try
         End While
         gzInput.Close()
