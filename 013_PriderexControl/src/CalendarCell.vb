@@ -1381,6 +1381,19 @@ Public Class CalendarCell
 	End Get
 	End Property
 
+	''' <summary>Values of Typ (TER_TYP) that the calendar's callers tell apart.</summary>
+	Public Enum EnumZeitart
+		Termin = 1
+		Gruppe = 4
+		Besprechung = 5
+	End Enum
+
+	''' <summary>The same values of Typ under the names the calendar form uses.</summary>
+	Public Enum CellTypes
+		Appointment = 1
+		GroupAppointment = 4
+	End Enum
+
 	Public Property Typ() As Integer
 		Get
 			Return m_Typ

@@ -72,7 +72,7 @@ Public Class CalendarComboBase
     End Property
 
     <DefaultValue(CType(Nothing, String))> _
-    Public Overridable Property Name() As String Implements IValidate.Name
+    Public Overridable Property ValidateName() As String Implements IValidate.Name
         Get
             ' Without an explicit name, the leading lowercase prefix of the control name is
             ' dropped for messages, so "dtpStartDate" becomes "StartDate".
@@ -115,19 +115,19 @@ Public Class CalendarComboBase
         If Me.Required Then
             If Me.Text = "" Then
                 If showMessage Then
-                    MessageBox.Show("Bitte geben Sie ein Datum im Feld """ & Me.Name & """ ein.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("Bitte geben Sie ein Datum im Feld """ & Me.ValidateName & """ ein.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Me.Focus()
                 End If
                 Return (False)
             ElseIf Me.MinValue > Date.MinValue AndAlso Me.Value < Me.MinValue Then
                 If showMessage Then
-                    MessageBox.Show("Bitte geben Sie ein Datum nach dem " & Me.MinValue.ToShortDateString & " im Feld """ & Me.Name & """ ein.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("Bitte geben Sie ein Datum nach dem " & Me.MinValue.ToShortDateString & " im Feld """ & Me.ValidateName & """ ein.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Me.Focus()
                 End If
                 Return (False)
             ElseIf Me.MaxValue > Date.MinValue AndAlso Me.Value > Me.MaxValue Then
                 If showMessage Then
-                    MessageBox.Show("Bitte geben Sie ein Datum vor dem " & Me.MaxValue.ToShortDateString & " im Feld """ & Me.Name & """ ein.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("Bitte geben Sie ein Datum vor dem " & Me.MaxValue.ToShortDateString & " im Feld """ & Me.ValidateName & """ ein.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Me.Focus()
                 End If
                 Return (False)
@@ -292,7 +292,7 @@ Public Class CalendarComboBase
                 If Char.IsDigit(s(i)) = False Then bDots = False
                 If CType(s(i), String) <> "." AndAlso Char.IsDigit(s(i)) = False Then Return (Nothing)
                 ' Two dots in a row mean an empty part, which is rejected.
-                If i > 0 AndAlso CType(s(i), String) = "." And CType(s(i - 1), String) = "." Then Return (Nothing)
+                If i > 0 AndAlso CType(s(i), String) = "." AndAlso CType(s(i - 1), String) = "." Then Return (Nothing)
             Next
             ' bDots stays true only for all-digit input, which is split by position: 4 digits
             ' as DDMM, 6 as DDMMYY and 8 as DDMMYYYY. For example, "010324" becomes

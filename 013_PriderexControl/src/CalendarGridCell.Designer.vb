@@ -1,4 +1,4 @@
-<System.ComponentModel.DesignerGenerated()> _
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class CalendarGridCell
     Inherits CalendarCell
 

@@ -1368,7 +1368,7 @@ Public Class CalendarPrinter
 
         Dim printDlg As PrintDialog
         printDlg = New PrintDialog
-        printDlg.PrinterSettings = Priderex.Common.PrintSettings.PrinterSettings
+        printDlg.PrinterSettings = PrintSettings.PrinterSettings
 
         If printDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.PPC1.Document.DocumentName = Me.CalendarName
@@ -1399,7 +1399,7 @@ Public Class CalendarPrinter
         ' Makes sure that calendar is formatted correctly before previewing.
         'Perform last-minute configuration of document
         PD1.DocumentName = CalendarName
-        PD1.PrinterSettings = Priderex.Common.PrintSettings.PrinterSettings
+        PD1.PrinterSettings = PrintSettings.PrinterSettings
         PD1.DefaultPageSettings = PageSettings
 
         SetStatusToSkip()

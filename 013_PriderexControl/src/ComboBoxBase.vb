@@ -37,7 +37,7 @@ Public Class ComboBoxBase
 
     Private m_ValidateName As String
     <DefaultValue(CType(Nothing, String))> _
-    Public Overridable Shadows Property Name() As String Implements IValidate.Name
+    Public Overridable Property ValidateName() As String Implements IValidate.Name
         Get
             ' A non-empty value set through the setter takes precedence over the derived name.
             If m_ValidateName > "" Then Return m_ValidateName
@@ -69,7 +69,7 @@ Public Class ComboBoxBase
         If Hidden Then Return True
         If Required AndAlso SelectedIndex < 0 Then
             If showMessage Then
-                MessageBox.Show("Bitte wählen Sie einen Eintrag im Feld """ & Name & """ aus.", FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Bitte wählen Sie einen Eintrag im Feld """ & ValidateName & """ aus.", FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' Uses the shadowed Focus, which brings the tab page forward first.
                 Focus()
             End If

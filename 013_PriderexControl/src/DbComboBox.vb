@@ -375,7 +375,7 @@ Public Class DbComboBox : Inherits ComboBoxBase
       ' With Nullable, the empty row reads back as DBNull, so choosing it counts as no choice.
       If SelectedValue Is Nothing OrElse (Nullable AndAlso SelectedValue Is DBNull.Value) Then
         If showMessage Then
-          MessageBox.Show("Bitte wählen Sie einen Eintrag im Feld """ & Name & """ aus.", FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+          MessageBox.Show("Bitte wählen Sie einen Eintrag im Feld """ & ValidateName & """ aus.", FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
           Focus()
         End If
         Return False

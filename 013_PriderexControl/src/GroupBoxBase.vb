@@ -58,7 +58,7 @@ Public Class GroupBoxBase
     ''' prefix is used, e.g. "grpAdresse" gives "Adresse".
     ''' </summary>
     <ComponentModel.DefaultValue(CStr(Nothing))>
-    Public Overridable Shadows Property Name() As String Implements IValidate.Name
+    Public Overridable Property ValidateName() As String Implements IValidate.Name
         Get
             If m_ValidateName > "" Then
                 Return m_ValidateName

@@ -48,7 +48,7 @@ Public Class IntegerUpDownBase
     Private m_ValidateName As String
 
     <DefaultValue(CStr(Nothing))> _
-    Public Overridable Property Name() As String Implements IValidate.Name
+    Public Overridable Property ValidateName() As String Implements IValidate.Name
         Get
             If Me.m_ValidateName > "" Then
                 Return m_ValidateName
@@ -108,7 +108,7 @@ Public Class IntegerUpDownBase
 
         If Me.Required AndAlso Me.Value <= 0 Then
             If showMessage Then
-                MessageBox.Show("Bitte geben Sie eine Zahl im Feld """ & Me.Name & """ ein.", _
+                MessageBox.Show("Bitte geben Sie eine Zahl im Feld """ & Me.ValidateName & """ ein.", _
                 Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Focus()
             End If

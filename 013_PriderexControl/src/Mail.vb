@@ -23,11 +23,13 @@ Public Class Mail
     Private m_Passwort As String = ""
 
     ''' <summary>
-    ''' SMTP is the only mode. Mode starts at 0, which is not SMTP, so SendMail returns False until
-    ''' Mode is set.
+    ''' SMTP is the only mode; Normal and Email are other names for it. Mode starts at 0, which is
+    ''' not SMTP, so SendMail returns False until Mode is set.
     ''' </summary>
     Public Enum MailMode
         SMTP = 2
+        Normal = SMTP
+        Email = SMTP
     End Enum
 
     Public Property Bcc() As String

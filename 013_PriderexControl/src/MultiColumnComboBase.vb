@@ -20,7 +20,7 @@ Public Class MultiColumnComboBase
 
     Private m_Hidden As Boolean
     <DefaultValue(GetType(Boolean), "False")> _
-    Public Overridable Property Hidden() As Boolean
+    Public Overridable Property Hidden() As Boolean Implements IValidate.Hidden
         Get
             Return Me.m_Hidden
         End Get
@@ -31,7 +31,7 @@ Public Class MultiColumnComboBase
 
     Private m_Required As Boolean
     <DefaultValue(GetType(Boolean), "False")> _
-    Public Overridable Property Required() As Boolean
+    Public Overridable Property Required() As Boolean Implements IValidate.Required
         Get
             Return Me.m_Required
         End Get
@@ -53,7 +53,7 @@ Public Class MultiColumnComboBase
 
     Private m_ValidateName As String
     <DefaultValue(CStr(Nothing))> _
-    Public Overridable Property Name() As String Implements IValidate.Name
+    Public Overridable Property ValidateName() As String Implements IValidate.Name
         Get
             ' Without an explicit name, leading lowercase letters of the control name are dropped,
             ' e.g. "cboKunde" gives "Kunde". An all-lowercase name gives an empty string.
@@ -159,7 +159,7 @@ Public Class MultiColumnComboBase
     End Property
 
     <Browsable(False)> _
- Public Overridable ReadOnly Property Count() As Integer Implements Priderex.Control.IValidate.Count
+ Public Overridable ReadOnly Property Count() As Integer
         Get
             Try
                 ' Any exception while reading RowCount counts as an empty list.
@@ -202,12 +202,12 @@ Public Overridable Shadows Property Value() As Object
     End Sub
 
 #End Region
-    Public Function Focus() As Boolean Implements IValidate.Focus
+    Public Shadows Function Focus() As Boolean
         ControlBase.ActivateTabPage(Me)
         Return MyBase.Focus()
     End Function
 
-    Public Overridable Function IsIncomplete() As Boolean Implements IValidate.IsIncomplete
+    Public Overridable Function IsIncomplete() As Boolean
         ' The base version never reports incomplete input. Subclasses override it.
         Return False
     End Function
@@ -244,7 +244,7 @@ Public Overridable Shadows Property Value() As Object
 
     Public Overridable Sub ShowValidateMessage()
         ' The combo must sit on a form, since the form's text is used as the caption.
-        MessageBox.Show("Bitte wählen Sie einen Eintrag im Feld """ & Me.Name & """ aus.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show("Bitte wählen Sie einen Eintrag im Feld """ & Me.ValidateName & """ aus.", Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Me.Focus()
     End Sub
 

@@ -9,7 +9,7 @@ Public Class PanelBase
 
     Private m_Hidden As Boolean
     <DefaultValue(GetType(Boolean), "False")> _
-    Public Overridable Property Hidden() As Boolean
+    Public Overridable Property Hidden() As Boolean Implements IValidate.Hidden
         Get
             Return Me.m_Hidden
         End Get
@@ -24,7 +24,7 @@ Public Class PanelBase
     ''' </summary>
     Private m_Required As Boolean = True
     <DefaultValue(GetType(Boolean), "True")> _
-    Public Overridable Property Required() As Boolean
+    Public Overridable Property Required() As Boolean Implements IValidate.Required
         Get
             Return Me.m_Required
         End Get
@@ -42,7 +42,7 @@ Public Class PanelBase
 
     Private m_ValidateName As String
     <DefaultValue(CStr(Nothing))> _
-    Public Overridable Property Name() As String Implements IValidate.Name
+    Public Overridable Property ValidateName() As String Implements IValidate.Name
         Get
             Dim erg As String
             If Me.m_ValidateName > "" Then

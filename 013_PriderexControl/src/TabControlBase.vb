@@ -45,7 +45,7 @@ Public Class TabControlBase
     ''' control's own Name unchanged.
     ''' </summary>
     <DefaultValue(CType(Nothing, String))>
-    Public Overridable Overloads Property Name As String Implements IValidate.Name
+    Public Overridable Property ValidateName As String Implements IValidate.Name
         Get
             If m_ValidateName > "" Then
                 Return m_ValidateName

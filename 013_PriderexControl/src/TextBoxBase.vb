@@ -51,7 +51,7 @@ Public Class TextBoxBase
     End Property
 
     <System.ComponentModel.DefaultValue(CType(Nothing, String))> _
-    Public Overridable Shadows Property Name() As String Implements IValidate.Name
+    Public Overridable Property ValidateName() As String Implements IValidate.Name
         Get
             ' In Visual Basic, Nothing compares equal to "", so an unset validate name falls
             ' through to the derived name.
@@ -99,7 +99,7 @@ Public Class TextBoxBase
             If showMessage Then
                 ' The form's caption titles the message, so the control must sit on a form
                 ' when showMessage is True.
-                MessageBox.Show("Bitte geben Sie einen Wert im Feld """ + Name + """ ein.", FindForm().Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Bitte geben Sie einen Wert im Feld """ + ValidateName + """ ein.", FindForm().Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Focus()
             End If
             Return False

@@ -1,6 +1,14 @@
 Imports Priderex.Common
 
 ''' <summary>
+''' One plan status of the calendar's time rows: its value, label and colour, held as an
+''' appointment status holds them.
+''' </summary>
+Public Class TimeStatus
+    Inherits AppointmentStatus
+End Class
+
+''' <summary>
 ''' Represents a collection of TimeStatus objects.
 ''' </summary>
 ''' <seealso cref="TimeStatus">TimeStatus</seealso>

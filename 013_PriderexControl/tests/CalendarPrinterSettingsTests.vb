@@ -1,0 +1,33 @@
+Imports Xunit
+
+Public Class CalendarPrinterSettingsTests
+
+    <Fact>
+    Public Sub StoredSettingsLoadBackUnchanged()
+        Dim saved As New CalendarPrinterSettings
+        saved.StartHour = 8 : saved.EndHour = 20 : saved.MaxColumns = 3 : saved.Rows = 6
+        saved.PrintList = True : saved.ShowFirstName = True : saved.ShowColors = True
+        saved.ShowName = False : saved.ShowText = True
+        saved.Home = "<Haus & ""Hof"">" : saved.Preparation = "V"
+        saved.ItemFont = PrintSettings.ParseFont("11 pt " & saved.ItemFont.Name)
+
+        Dim loaded As New CalendarPrinterSettings
+        loaded.Load(saved.ToString)
+
+        Assert.Equal(saved.ToString, loaded.ToString)
+        Assert.Equal(3, loaded.Columns)
+        Assert.Equal("<Haus & ""Hof"">", loaded.Home)
+        Assert.Equal(11.0F, loaded.ItemFont.SizeInPoints)
+    End Sub
+
+    <Fact>
+    Public Sub BadValueKeepsDefaultAndLaterAttributesStillLoad()
+        Dim loaded As New CalendarPrinterSettings
+        loaded.Load("<CalendarPrinterSettings StartHour=""x"" EndHour=""16"" ShowTime=""True"" />")
+
+        Assert.Equal(7, loaded.StartHour)
+        Assert.Equal(16, loaded.EndHour)
+        Assert.True(loaded.ShowTime)
+    End Sub
+
+End Class
