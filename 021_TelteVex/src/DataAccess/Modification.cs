@@ -12,7 +12,20 @@ namespace TelteVex.DataAccess
         None = 0,
         Create = 1,
         Update = 2,
-        Delete = 3
+        Delete = 3,
+
+        // Names the services and the sync client use for the same states: New, Add and Modified
+        // pick every row that is to be sent (>= Create), Reload sends a row again, All lists
+        // every row, Committed and SkipForReplication mark a row as in step with the web service,
+        // Resolved clears a conflict.
+        New = Create,
+        Add = Create,
+        Modified = Create,
+        Reload = Update,
+        All = SetError,
+        Committed = SetNone,
+        SkipForReplication = SetNone,
+        Resolved = SetError
     }
 
     /// <summary>

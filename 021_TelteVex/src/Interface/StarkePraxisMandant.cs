@@ -383,8 +383,8 @@ namespace TelteVex.Interface
                     leistungST.Add(nummer);
                     leistungST.Anzahl = auftragLeistung.Anzahl;
                     // A missing frequency is sent as 0.
-                    leistungST.FrequenzVon = auftragLeistung.FrequenzVon ?? (decimal)0;
-                    leistungST.FrequenzBis = auftragLeistung.FrequenzBis ?? (decimal)0;
+                    leistungST.FrequenzVon = auftragLeistung.FrequenzVon ?? 0;
+                    leistungST.FrequenzBis = auftragLeistung.FrequenzBis ?? 0;
                     if (auftragLeistung.Vorrangig != null && auftragLeistung.Vorrangig.Value)
                     {
                         leistungST.Vorrangig = 1;

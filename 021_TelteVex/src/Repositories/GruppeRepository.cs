@@ -4,7 +4,6 @@ using System.Linq;
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
 using TelteVex.Exceptions;
-using Priderex.TelteVex.Contracts;
 using System.Data.Entity;
 
 namespace TelteVex.Repositories

@@ -1,6 +1,5 @@
 using System;
 using System.Linq;
-using Priderex.TelteVex.Contracts;
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
 

@@ -1,10 +1,7 @@
 using EntityFramework.Extensions;
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
-using TelteVex.Modules;
 using MoreLinq;
-using Praxis.Core.Extensions;
-using Praxis.Core.Logging;
 using System;
 using System.Collections.Generic;
 using System.Data.Entity;

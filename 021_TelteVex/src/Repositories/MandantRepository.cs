@@ -1,10 +1,8 @@
 #region using
 
 using MoreLinq;
-using Praxis.Core.Interfaces;
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
-using TelteVex.Modules;
 using System.Collections.Generic;
 using System.Data.Entity;
 using System.Linq;

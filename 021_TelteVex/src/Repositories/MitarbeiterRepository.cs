@@ -3,7 +3,6 @@ using System.Data.Entity;
 using System.Linq;
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
-using TelteVex.Repositories.Base;
 using EntityFramework.Extensions;
 using System.Collections.Generic;
 

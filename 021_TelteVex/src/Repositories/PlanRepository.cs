@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using System.Linq;
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
-using TelteVex.Repositories.Base;
 
 namespace TelteVex.Repositories
 {
