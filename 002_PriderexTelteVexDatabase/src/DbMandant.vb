@@ -82,7 +82,7 @@ Public Class DbMandant
                                         XmlMandant.FormatKey(_ik)
                                     ' The mandant counts as found, and the last load is reset,
                                     ' only when both reading and writing succeed.
-                                    If (XmlInterface.XmlDll.ReadXml(tab, buffer, buffer.Capacity) > 0) AndAlso XmlMandant.WriteXml(tab, buffer.ToString, tab) > 0 Then
+                                    If (XmlInterface.XmlDll.ReadXml(tab, buffer, buffer.Capacity) > 0) AndAlso XmlMandant.WriteXml(tab, buffer.ToString, tab, 0) > 0 Then
                                         atLeastOneMandantFound = True
 
                                         'if we're importing a mandant we might want to start from scratch

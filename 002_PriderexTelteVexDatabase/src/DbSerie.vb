@@ -1076,4 +1076,11 @@ Public Class DbSerie
         ZuVieleTermine = 1
     End Enum
 
+    ''' <summary>
+    ''' DauerTyp values as CalendarForm compares them; Anzahl is the interval series.
+    ''' </summary>
+    Public Enum DauerTypEnum
+        Anzahl = ETelteVexSerienDauerTyp.INTERVALL
+    End Enum
+
 End Class

@@ -1336,7 +1336,7 @@ Public Class DbTermin
     ''' <summary>
     ''' Returns False when the procedure reports an error.
     ''' </summary>
-    Public Shared Function UpdateTerminMailed(ByVal id, ByVal mailed As Boolean) As Boolean
+    Public Shared Function UpdateTerminMailed(ByVal id As Object, ByVal mailed As Boolean) As Boolean
         UpdateTerminMailedCommand.GetParameter("@ben_kurz").Value = DbConnection.UserName
         UpdateTerminMailedCommand.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
         UpdateTerminMailedCommand.GetParameter("@id").ValueObject = id
@@ -1413,10 +1413,10 @@ Public Class DbTermin
 
 #Region " InsertProtokoll "
 
-    Public Shared Sub InsertProtokoll(ByVal dts As DbDataSet, ByVal id, ByVal man_id, ByVal status As String, _
-                                      ByVal typ As Int32, ByVal beginn, ByVal dauer, ByVal auf_id, ByVal pat_id, _
-                                      ByVal gru_id, ByVal lgr_id, ByVal lei_id, ByVal mit_id, ByVal rau_id, _
-                                      ByVal ger_id, ByVal ser_id, ByVal hausbesuch As Boolean)
+    Public Shared Sub InsertProtokoll(ByVal dts As DbDataSet, ByVal id As Object, ByVal man_id As Object, ByVal status As String, _
+                                      ByVal typ As Int32, ByVal beginn As Object, ByVal dauer As Object, ByVal auf_id As Object, ByVal pat_id As Object, _
+                                      ByVal gru_id As Object, ByVal lgr_id As Object, ByVal lei_id As Object, ByVal mit_id As Object, ByVal rau_id As Object, _
+                                      ByVal ger_id As Object, ByVal ser_id As Object, ByVal hausbesuch As Boolean)
         Dim flag As Integer = 0
         If dts.GetString("TER_STATUS") <> status Then _
             flag = flag Or 2
@@ -1481,8 +1481,8 @@ Public Class DbTermin
     ''' Uses the same bits as InsertProtokoll, limited to what a move can change: day 8, time
     ''' 16, TER_MIT_ID 64, TER_RAU_ID 128, TER_GER_ID 256.
     ''' </summary>
-    Public Shared Sub InsertProtokollMove(ByVal dts As DbDataSet, ByVal id, ByVal beginn, _
-                                          ByVal mit_id, ByVal rau_id, ByVal ger_id)
+    Public Shared Sub InsertProtokollMove(ByVal dts As DbDataSet, ByVal id As Object, ByVal beginn As Object, _
+                                          ByVal mit_id As Object, ByVal rau_id As Object, ByVal ger_id As Object)
         Dim flag As Integer = 0
         Dim beginn1 As DateTime = dts.GetDateTime("TER_BEGINN")
         Dim beginn2 As DateTime = DataConvert.ReadDateTime(beginn)
@@ -1515,7 +1515,7 @@ Public Class DbTermin
 
 #Region " InsertProtokollStatus "
 
-    Public Shared Sub InsertProtokollStatus(ByVal id, ByVal status As String)
+    Public Shared Sub InsertProtokollStatus(ByVal id As Object, ByVal status As String)
         InsertTerminProtokollStatusCommand.GetParameter("@ben_kurz").Value = DbConnection.UserName
         InsertTerminProtokollStatusCommand.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
         InsertTerminProtokollStatusCommand.GetParameter("@id").ValueObject = id

@@ -109,3 +109,20 @@ Public Enum KonfliktTyp
     RAUMZEIT = 8
     GERAETZEIT = 9
 End Enum
+
+''' <summary>
+''' DAUER_TYP of a series (UDF_SERIE_INFO). INTERVALL is the series with a number of dates, the
+''' one CalendarForm and SerieDialog offer to complete when some of its dates are missing (2).
+''' </summary>
+Public Enum ETelteVexSerienDauerTyp
+    INTERVALL = 2
+End Enum
+
+''' <summary>
+''' SER_TYP values of the series whose appointments carry a text of their own, after the
+''' TerminTyp values that SER_TYP otherwise holds.
+''' </summary>
+Public Enum ETelteVexSerienTyp
+    GEBURTSTAG = 8
+    TERMINZUSATZ = 9
+End Enum

@@ -5,7 +5,7 @@ using System.Windows.Forms;
 using System.Threading;
 using TelteVex.DataAccess;
 using TelteVex.Services;
-using TelteVex.Helper;
+using TelteVex.Helpers;
 using TelteVex.DataAccess.Entities;
 using System.Web;
 

@@ -12,7 +12,6 @@ using OfflineDb.Services;
 using OfflineDb.TransferObjects.Lookups;
 using TelteVex.Exceptions;
 using OfflineDb.DataAccess.Entities;
-using OfflineDb.Controllers;
 using PatientModel = OfflineDb.Models.PatientModel;
 
 namespace WebApiSyncClient

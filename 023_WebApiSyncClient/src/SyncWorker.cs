@@ -673,7 +673,7 @@ namespace WebApiSyncClient
             while (!_completed)
             {
                 Console.Write("TelteVex anmelden...");
-                _anmeldung = anmeldungService.Login("XML");
+                _anmeldung = anmeldungService.Login("XML", "");
                 if (_anmeldung != null)
                 {
                     Console.WriteLine("Ok.");
@@ -917,14 +917,14 @@ namespace WebApiSyncClient
                     XmlDllArgs xmlDllArgs = _xmlDllQueue.Dequeue();
                     switch (xmlDllArgs.Command)
                     {
-                        case XmlDllCommand.DELETE:
+                        case XmlDllCommand.Delete:
                             _dll.DeleteXml(xmlDllArgs.Key);
                             break;
-                        // SAVE and UPDATE perform the same call.
-                        case XmlDllCommand.SAVE:
+                        // Insert and Update perform the same call.
+                        case XmlDllCommand.Insert:
                             _dll.UpdateXmlSilent(xmlDllArgs.Key, xmlDllArgs.Data, xmlDllArgs.NewKey, xmlDllArgs.Len);
                             break;
-                        case XmlDllCommand.UPDATE:
+                        case XmlDllCommand.Update:
                             _dll.UpdateXmlSilent(xmlDllArgs.Key, xmlDllArgs.Data, xmlDllArgs.NewKey, xmlDllArgs.Len);
                             break;
                         default:
