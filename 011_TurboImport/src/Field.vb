@@ -45,5 +45,20 @@ Public Class Field
         NONE = 0
         REC_TYPE = 8000
         REC_LEN = 8100
+        PAT_NR = 3000
+        PAT_ZUSATZ = 3100
+        PAT_FAMILIENNAME = 3101
+        PAT_VORNAME = 3102
+        PAT_GEBURTSTAG = 3103
+        PAT_TITEL = 3104
+        PAT_VNR = 3105
+        PAT_ORT = 3106
+        PAT_ADRESSE = 3107
+        PAT_GESCHLECHT = 3110
+        TERM_VON_DATUM = 6200
+        TERM_VON_ZEIT = 6201
+        TERM_BIS_DATUM = 6202
+        TERM_BIS_ZEIT = 6203
+        RES_TEXT = 6228
     End Enum
 End Class
