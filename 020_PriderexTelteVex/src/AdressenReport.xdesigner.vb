@@ -1,6 +1,6 @@
 Imports ActiveReports
 Partial Class AdressenReport
-  Inherits ActiveReport
+  Inherits DataDynamics.ActiveReports.ActiveReport
 
   ''' <summary>
   ''' WithEvents lets methods of this class handle the data source's events through Handles clauses.

@@ -16,8 +16,6 @@ Partial Public Class AuftragDialog
     Private Shared m_RecalcAuftragCommand As DbCommand = Nothing
     Private Shared m_UpdateTerminAuftragCommand As DbCommand = Nothing
 
-    Friend btnPatientSuche As New PatientLink
-
     Private m_AnzahlTermine As Integer = 0
     Private m_CheckHausbesuch As Boolean = False ' kann beim Laden zurück gesetzt werden. 
     Private m_Extern As Integer = 0
@@ -128,14 +126,14 @@ Partial Public Class AuftragDialog
 
 
         '
-        'AusgefallenTermin
+        'Angemeldet
         '
-        m = TerminStatus.AusgefallenTermin.ToString
+        m = TerminStatus.ANGEMELDET.ToString
         ' Fore and back colour are the same, so a status cell shows only a block of colour and
         ' hides its text. The style table is keyed by the enum name, and Hashtable.Add throws on a
-        ' duplicate key, so each status may be added only once. This status, UserBlock and
-        ' Resourcenblock use fixed colours; the others take theirs from settings.
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.AusgefallenTermin, m, Color.Gainsboro))
+        ' duplicate key, so each status may be added only once. This status, KOPIERT and
+        ' GEBLOCKT use fixed colours; the others take theirs from settings.
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.ANGEMELDET, m, Color.Gainsboro))
         s = New GridEXFormatStyle
         s.ForeColor = Color.Gainsboro
         s.BackColor = Color.Gainsboro
@@ -145,11 +143,11 @@ Partial Public Class AuftragDialog
         'Termin frei
         '
 
-        m = TerminStatus.TerminFrei.ToString()
+        m = TerminStatus.FREI.ToString()
         ' Read is called before GetColor so that the status list and the grid style get the stored
         ' colour.
         setTerminFrei.Read()
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.TerminFrei, m, setTerminFrei.GetColor))
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.FREI, m, setTerminFrei.GetColor))
         s = New GridEXFormatStyle
         s.ForeColor = setTerminFrei.GetColor
         s.BackColor = setTerminFrei.GetColor
@@ -158,10 +156,10 @@ Partial Public Class AuftragDialog
         '
         'TerminReserviert
         '
-        m = TerminStatus.TerminReserviert.ToString
+        m = TerminStatus.RESERVIERT.ToString
 
         setTerminReserviert.Read()
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.TerminReserviert, m, setTerminReserviert.GetColor))
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.RESERVIERT, m, setTerminReserviert.GetColor))
 
         s = New GridEXFormatStyle
         s.ForeColor = setTerminReserviert.GetColor
@@ -172,9 +170,9 @@ Partial Public Class AuftragDialog
         '
         'TerminTerminiert
         '
-        m = TerminStatus.TerminTerminiert.ToString
+        m = TerminStatus.TERMINIERT.ToString
         setTerminTerminiert.Read()
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.TerminTerminiert, m, setTerminTerminiert.GetColor))
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.TERMINIERT, m, setTerminTerminiert.GetColor))
 
         s = New GridEXFormatStyle
         s.ForeColor = setTerminTerminiert.GetColor
@@ -184,12 +182,12 @@ Partial Public Class AuftragDialog
         '
         'TerminAbgesagt
         '
-        m = TerminStatus.TerminAbgesagt.ToString
+        m = TerminStatus.ABGESAGT.ToString
 
 
         setTerminAbgesagt.Read()
 
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.TerminAbgesagt, m, setTerminAbgesagt.GetColor))
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.ABGESAGT, m, setTerminAbgesagt.GetColor))
         s = New GridEXFormatStyle
         s.ForeColor = setTerminAbgesagt.GetColor
         s.BackColor = setTerminAbgesagt.GetColor
@@ -199,11 +197,11 @@ Partial Public Class AuftragDialog
         '
         'TerminWahrgenommen
         '
-        m = TerminStatus.TerminWahrgenommen.ToString
+        m = TerminStatus.WAHRGENOMMEN.ToString
 
         setTerminWahrgenommen.Read()
 
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.TerminWahrgenommen, m, setTerminWahrgenommen.GetColor))
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.WAHRGENOMMEN, m, setTerminWahrgenommen.GetColor))
         s = New GridEXFormatStyle
         s.ForeColor = setTerminWahrgenommen.GetColor
         s.BackColor = setTerminWahrgenommen.GetColor
@@ -212,29 +210,29 @@ Partial Public Class AuftragDialog
         '
         'TerminAusgefallen
         '
-        m = TerminStatus.TerminAusgefallen.ToString
+        m = TerminStatus.AUSGEFALLEN.ToString
         setTerminAusgefallen.Read()
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.TerminAusgefallen, m, setTerminAusgefallen.GetColor()))
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.AUSGEFALLEN, m, setTerminAusgefallen.GetColor()))
         s = New GridEXFormatStyle
         s.ForeColor = setTerminAusgefallen.GetColor
         s.BackColor = setTerminAusgefallen.GetColor
         Me.m_AppointmentStyles.Add(m, s)
 
         '
-        'UserBlock
+        'Kopiert
         '
-        m = TerminStatus.UserBlock.ToString
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.UserBlock, m, Color.DarkOrchid))
+        m = TerminStatus.KOPIERT.ToString
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.KOPIERT, m, Color.DarkOrchid))
         s = New GridEXFormatStyle
         s.ForeColor = Color.DarkOrchid
         s.BackColor = Color.DarkOrchid
         Me.m_AppointmentStyles.Add(m, s)
 
         '
-        'Resourcenblock
+        'Geblockt
         '
-        m = TerminStatus.Resourcenblock.ToString
-        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.Resourcenblock, m, Color.DarkGray))
+        m = TerminStatus.GEBLOCKT.ToString
+        Me.AppointmentStati.Add(New AppointmentStatus(TerminStatus.GEBLOCKT, m, Color.DarkGray))
         s = New GridEXFormatStyle
         s.ForeColor = Color.DarkGray
         s.BackColor = Color.DarkGray

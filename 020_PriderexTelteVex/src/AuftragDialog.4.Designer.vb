@@ -1849,7 +1849,7 @@ Partial Class AuftragDialog
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.ESetting.Boolean
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Boolean
         '
         'dbcCheckAuftragLeistung
         '

@@ -45,18 +45,18 @@ Partial Public Class AuftragDialog
 
         dbcInsert.GetParameter("@nummer").Value = txtNummer.Text
         ' A card order ignores cboTyp. Otherwise 2, 3 and 5 map to their own types, and every
-        ' other value, including 1 and 4, is stored as Rezept.
+        ' other value, including 1 and 4, is stored as KASSE.
         If chkKarte.Checked Then
             dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.Karte
         Else
             If CInt(cboTyp.Value) = 2 Then
-                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.Vorberatung
+                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.PRIVAT
             ElseIf CInt(cboTyp.Value) = 3 Then
-                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.Versorgung
+                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.BARVERKAUF
             ElseIf CInt(cboTyp.Value) = 5 Then
-                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.KallKostenvoranschlag
+                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.BG
             Else
-                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.Rezept
+                dbcInsert.GetParameter("@typ").ValueObject = Database.AuftragTyp.KASSE
             End If
         End If
         dbcInsert.GetParameter("@pat_id").ValueObject = cboPatient.Value
@@ -474,7 +474,7 @@ Partial Public Class AuftragDialog
 
     End Sub
 
-    Protected Overrides Function Save() As DialogBaseResult
+    Protected Overrides Function Save() As Control.DialogBaseResult
 
         If Not chkKarte.Checked Then 'Karte verlangt keinen Tarif
             If cboTarif.Required Then

@@ -86,19 +86,19 @@ Partial Public Class AuftragDialog
 		dbcUpdate.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
 
 		dbcUpdate.GetParameter("@id").ValueObject = IndexValue
-		' The card checkbox overrides cboTyp. Combo values 2, 3 and 5 map to Akut, Privat and PFS,
-		' and every other value maps to Regulär.
+		' The card checkbox overrides cboTyp. Combo values 2, 3 and 5 map to PRIVAT, Privat and BG,
+		' and every other value maps to KASSE.
 		If chkKarte.Checked Then
-			dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.AnamneseKarte
+			dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.KARTE
 		Else
 			If CInt(cboTyp.Value) = 2 Then
-				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.Akut
+				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.PRIVAT
 			ElseIf CInt(cboTyp.Value) = 3 Then
 				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.Privat
 			ElseIf CInt(cboTyp.Value) = 5 Then
-				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.PFS
+				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.BG
 			Else
-				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.Regulär
+				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.KASSE
 			End If
 		End If
 		' @status, @bisher, @frequenzvon, @frequenzbis and @wegezeit are assigned only under their
@@ -532,7 +532,7 @@ Partial Public Class AuftragDialog
 		If cboTarif.Value.ToString <> m_SaveTarif.ToString Then
 			' Typ anpassen, wenn Privat-Tarif
 			If Not chkKarte.Checked AndAlso CInt(cboTyp.Value) <> 3 AndAlso DataConvert.ReadBoolean(cboTarif.GetValue("TAR_PRIVAT")) Then
-				cboTyp.Value = CStr(AuftragTyp.Akut)
+				cboTyp.Value = CStr(AuftragTyp.PRIVAT)
 			End If
 
 			m_SaveTarif = cboTarif.Value
@@ -541,7 +541,7 @@ Partial Public Class AuftragDialog
 
 	Private Sub TypChangedHandler(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTyp.ValueChanged
 		' Dringlich and Entlass apply only to Regulär orders.
-		Dim bolEnable As Boolean = (CInt(cboTyp.Value) = AuftragTyp.Regulär)
+		Dim bolEnable As Boolean = (CInt(cboTyp.Value) = AuftragTyp.KASSE)
 		chkDringlich.Visible = bolEnable
 		chkDringlich.Enabled = bolEnable
 		chkEntlass.Visible = bolEnable

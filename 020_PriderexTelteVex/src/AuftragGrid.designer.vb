@@ -176,7 +176,7 @@ Partial Class AuftragGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingTypes.SystemInt
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.SystemInt
         '
         'AuftragGrid
         '

@@ -202,7 +202,7 @@ Partial Public Class CalendarForm
         If lSelectedCells.Count > 0 Then
             SelectedCell = lSelectedCells(0)
             ' A blocked cell disables change and delete whatever value is passed.
-            If SelectedCell.Typ = CalendarCellTyp.Blocked Then
+            If SelectedCell.Typ = TerminTyp.Blocker Then
                 MainWindow.ToolBarForm.ChangeEnabled = False
                 MainWindow.ToolBarForm.DeleteEnabled = False
                 Exit Sub
@@ -239,7 +239,7 @@ Partial Public Class CalendarForm
 
             ' Cancelled appointments are neither checked nor saved, and the grid is not refreshed
             ' here. The same holds when loading the appointment fails.
-            If lDataSet.GetString("TER_STATUS") <> TerminStatus.Cancelled.ToString() Then
+            If lDataSet.GetString("TER_STATUS") <> TerminStatus.ABGESAGT.ToString() Then
                 lMitarbeiterId = lDataSet.GetValue("TER_MIT_ID")
                 lRaumId = lDataSet.GetValue("TER_RAU_ID")
                 lGeraetId = lDataSet.GetValue("TER_GER_ID")

@@ -358,17 +358,17 @@ Partial Public Class CalendarForm
     ' written in full.
     If bFirstDate <> bLastDate Then
       If bFirstDate.Year <> bLastDate.Year Then
-        Return Format(bFirstDate, "dd. MMMM yyyy") & " - " & Format(bLastDate, "dd. MMMM yyyy")
+        Return Strings.Format(bFirstDate, "dd. MMMM yyyy") & " - " & Strings.Format(bLastDate, "dd. MMMM yyyy")
 
       Else
         If bFirstDate.Month <> bLastDate.Month Then
-          Return Format(bFirstDate, "dd. MMMM") & " - " & Format(bLastDate, "dd. MMMM yyyy")
+          Return Strings.Format(bFirstDate, "dd. MMMM") & " - " & Strings.Format(bLastDate, "dd. MMMM yyyy")
         Else
-          Return Format(bFirstDate, "dd.") & " - " & Format(bLastDate, "dd. MMMM yyyy")
+          Return Strings.Format(bFirstDate, "dd.") & " - " & Strings.Format(bLastDate, "dd. MMMM yyyy")
         End If
       End If
     Else
-      Return Format(bFirstDate, "dd. MMMM yyyy")
+      Return Strings.Format(bFirstDate, "dd. MMMM yyyy")
     End If
   End Function
 

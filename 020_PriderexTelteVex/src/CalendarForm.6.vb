@@ -187,12 +187,12 @@ Partial Public Class CalendarForm
                     dlg.NeueZeit = beginn
                     If dlg.ShowDialog() = DialogResult.OK Then
                         ' The SMS reminder is updated only when AzureFlag is 1, SMS is active,
-                        ' TER_SMS > 0 and the status is T. All values come from dts, read
+                        ' TER_SMS > 0 and the status is TERMINIERT. All values come from dts, read
                         ' before the move.
                         If Database.Database.AzureFlag = 1 Then
                             If Database.DbSms.IsActive Then
                                 If dts.GetInteger("TER_SMS") > 0 Then
-                                    If dts.GetString("TER_STATUS") = Database.TerminStatus.T.ToString() Then
+                                    If dts.GetString("TER_STATUS") = Database.TerminStatus.TERMINIERT.ToString() Then
                                         Database.DbSms.UpdateTerminAsync(dts.GetInteger("TER_TYP"), dts.GetInteger("TER_ID"), dts.GetGuid("TER_GUID"))
                                     End If
                                 End If
@@ -411,7 +411,7 @@ Partial Public Class CalendarForm
         If Database.Database.AzureFlag = 1 Then
             If Database.DbSms.IsActive Then
                 If dts.GetInteger("TER_SMS") > 0 Then
-                    If dts.GetString("TER_STATUS") = Database.TerminStatus.T.ToString() Then
+                    If dts.GetString("TER_STATUS") = Database.TerminStatus.TERMINIERT.ToString() Then
                         Database.DbSms.UpdateTerminAsync(dts.GetInteger("TER_TYP"), dts.GetInteger("TER_ID"), dts.GetGuid("TER_GUID"))
                     End If
                 End If

@@ -318,12 +318,12 @@ Partial Public Class CalendarForm
 				tertyp = cell.Typ 'v3.1.12551
 			End If
 
-			' SMS reminders are touched only when AzureFlag is 1 and SMS is active. "Neutermin"
+			' SMS reminders are touched only when AzureFlag is 1 and SMS is active. TERMINIERT
 			' updates the reminder, and every other status deletes it.
 			If Database.Database.AzureFlag = 1 AndAlso DbSms.IsActive Then
 				'v2.5.7254
 				'nur im Neuzustand aktualisieren
-				If status = TerminStatus.Neutermin.ToString Then
+				If status = TerminStatus.TERMINIERT.ToString Then
 					DbSms.UpdateTerminAsync(tertyp, ter_id, terGuid) 'v2.5.7556
 				Else
 					DbSms.DeleteTerminAsync(tertyp, ter_id, terGuid) 'v2.7.8672
@@ -364,7 +364,7 @@ Partial Public Class CalendarForm
 		If status <> TerminStatus.Abgesagt.ToString And status <> TerminStatus.Ausgefallen.ToString AndAlso DataConvert.ReadInteger(ser_id) > 0 Then
 			Dim serie As New DbSerie
 			serie.Id = DataConvert.ReadInteger(ser_id)
-			If serie.HatFehler = DbSerie.SerienFehlerEnum.TerminZuviel Then
+			If serie.HatFehler = DbSerie.SerienFehlerEnum.ZuVieleTermine Then
 				If MessageBox.Show("Durch die Änderung hat die Serie zu viele Termine. Möchten Sie den letzten Termin absagen?", "Serie prüfen", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
 					serie.CancelAppointments()
 				End If

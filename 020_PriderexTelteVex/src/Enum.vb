@@ -27,3 +27,25 @@ Public Enum ErziehungsberechtigteTyp
     Vater = 2
     Eltern = 3
 End Enum
+
+Namespace Database
+    ''' <summary>
+    ''' AUS_TYP that a designer's DbSetting writes (DbSetting.Type). The grids' "show deleted"
+    ''' setting is type 1, as the designers that give the number write it, under each of the names
+    ''' below; the main window's layout settings are System.
+    ''' </summary>
+    Public Enum DbSettingType
+        [Boolean] = 1
+        Bool = 1
+        vBoolean = 1
+        acBoolean = 1
+        BooleanSetting = 1
+        [String] = 1
+        SystemInt = 1
+        SETTING_REGISTRY = 1
+        User = 1
+        Benutzer = 1
+        Local = 1
+        System = 2
+    End Enum
+End Namespace

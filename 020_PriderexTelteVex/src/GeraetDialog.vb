@@ -42,8 +42,8 @@ Public Class GeraetDialog
         ' Plan cells start as available. Practice-closed times are shown with the closed value
         ' and their own colour from setGeschlossenColor.
         grdPlan.DefaultValue = GeraetPlanStatus.Verfuegbar
-        grdPlan.BlockedValue = PraxisPlanStatus.Geschlossen
-        grdPlan.AddValue(PraxisPlanStatus.Geschlossen, setGeschlossenColor.GetColor(), "Geschlossen")
+        grdPlan.BlockedValue = MandantPlanStatus.Geschlossen
+        grdPlan.AddValue(MandantPlanStatus.Geschlossen, setGeschlossenColor.GetColor(), "Geschlossen")
         grdPlan.AddValue(GeraetPlanStatus.Verfuegbar, btnVerfuegbar.BackColor, radVerfuegbar.Text)
         grdPlan.AddValue(GeraetPlanStatus.NichtVerfuegbar, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
 
@@ -322,7 +322,7 @@ Public Class GeraetDialog
         If Not dbcMandantPlan.HasErrors Then
             grdPlan.SetBlockedTimes(datSet)
 
-            grdPlan.ReplaceNotValues(PraxisPlanStatus.Geschlossen, GeraetPlanStatus.Verfuegbar)
+            grdPlan.ReplaceNotValues(MandantPlanStatus.Geschlossen, GeraetPlanStatus.Verfuegbar)
 
             ' A custom device start time is applied only when it is not 00:00.
             If calBeginn.Value.Hour > 0 OrElse calBeginn.Value.Minute > 0 Then

@@ -159,7 +159,7 @@ Partial Class GeraetGrid
     Me.setShowDeleted.DefaultValue = ""
     Me.setShowDeleted.Group = "Global"
     Me.setShowDeleted.SettingName = "ShowDeleted"
-    Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSetting.SettingTypes.Bool
+    Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Bool
     '
     'dbcGeraetegruppe
     '

@@ -139,7 +139,7 @@ Partial Class GeraetegruppeGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSetting.Types.[String]
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.[String]
         '
         'GeraetegruppeGrid
         '

@@ -1056,7 +1056,7 @@ Partial Public Class GruppeDialog
     Me.setShowDeleted.DefaultValue = ""
     Me.setShowDeleted.Group = "Global"
     Me.setShowDeleted.SettingName = "ShowDeleted"
-    Me.setShowDeleted.Type = Priderex.TelteVex.Database.SettingTypeConstants.SETTING_REGISTRY
+    Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.SETTING_REGISTRY
     '
     'dbcUpdateGruppeTermin
     '

@@ -210,7 +210,7 @@ Partial Class GruppeGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSetting.enuValueType.vBoolean
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.vBoolean
         '
         'GruppeGrid
         '

@@ -184,7 +184,7 @@ Partial Class GruppeTask
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.SettingType.acBoolean
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.acBoolean
         '
         'btnTermin
         '

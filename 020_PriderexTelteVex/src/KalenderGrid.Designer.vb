@@ -171,7 +171,7 @@ Partial Class KalenderGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Database.DbSetting.Types.Bool
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Bool
         '
         'KalenderGrid
         '

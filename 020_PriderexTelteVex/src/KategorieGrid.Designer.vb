@@ -154,7 +154,7 @@ Partial Class KategorieGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSetting.SettingType.Boolean
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Boolean
         '
         'KategorieGrid
         '

@@ -129,7 +129,7 @@ Public Class LeistungGrid
     Public Overrides Sub Print(Optional ByVal reportName As String = "")
         ' An empty name falls back to the standard list report.
         If reportName = "" Then reportName = "leistungen.rpx"
-        Dim Viewer As New Priderex.Common.ReportViewer
+        Dim Viewer As New ReportViewer
         With Viewer
             .Text &= " - Leistungen"
             .ReportName = reportName

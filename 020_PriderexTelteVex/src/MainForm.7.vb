@@ -470,7 +470,7 @@ Partial Public Class MainForm
   Private Sub MouseDownHandler(ByVal sender As Object, ByVal e As MouseEventArgs) _
       Handles Me.MouseDown
     ' The mouse position is kept in screen coordinates, not client coordinates.
-    m_MouseLocation = CType(sender, Control).PointToScreen(New Point(e.X, e.Y))
+    m_MouseLocation = CType(sender, System.Windows.Forms.Control).PointToScreen(New Point(e.X, e.Y))
   End Sub
 
   Private Sub CalendarClickHandler(ByVal sender As Object, ByVal e As EventArgs)

@@ -158,7 +158,7 @@ Partial Class MitarbeiterGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.SettingType.[Boolean]
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.[Boolean]
         '
         'dbcBerufsgruppe
         '

@@ -6,7 +6,7 @@ Imports Priderex.TelteVex.Interface
 Partial Public Class PatientDialog
   Inherits DialogBase
 
-  Public Property GroupByBoxVisible As Boolean
+  Public Property GroupByBoxVisible As Boolean = True
 
   Public ReadOnly Property Mandant() As String
     Get

@@ -2505,7 +2505,7 @@ Partial Public Class PatientDialog
 		Me.setShowDeleted.DefaultValue = ""
 		Me.setShowDeleted.Group = "Global"
 		Me.setShowDeleted.SettingName = "ShowDeleted"
-		Me.setShowDeleted.Type = Priderex.TelteVex.Database.SettingType.Local
+		Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Local
 		'
 		'setTerminWahrgenommen
 		'

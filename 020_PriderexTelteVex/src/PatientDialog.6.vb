@@ -103,7 +103,7 @@ Partial Public Class PatientDialog
                         If selected.RowType = RowType.Record Then
                             iId = CType(selected.GetRow.DataRow, DataRowView)("TER_ID")
                             fSerie = (DataConvert.ReadInteger(CType(selected.GetRow.DataRow, DataRowView)("TER_TYP")) =
-                                TerminType.Serie)
+                                TerminTyp.SERIENTERMIN)
                             If Not DeleteTermin(False, fSerie, iId) Then
                                 Exit For
                             Else
@@ -113,7 +113,7 @@ Partial Public Class PatientDialog
                     Next
                 End If
             Else
-                fSerie = (DataConvert.ReadInteger(grdTermin.GetValue("TER_TYP")) = TerminType.Serie)
+                fSerie = (DataConvert.ReadInteger(grdTermin.GetValue("TER_TYP")) = TerminTyp.SERIENTERMIN)
                 If DeleteTermin(True, fSerie, grdTermin.SelectedIndex) Then
                     fUpdate = True
                 Else

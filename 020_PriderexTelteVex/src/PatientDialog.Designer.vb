@@ -34,7 +34,6 @@ Partial Class PatientDialog
 
   Private m_AppointmentStati As Priderex.Control.AppointmentStatusCollection = New Priderex.Control.AppointmentStatusCollection
   Private m_AppointmentStyles As Hashtable = New Hashtable
-  Private GroupByBoxVisible As Boolean = True
   Private m_PatientMandanten As Dictionary(Of Integer, Boolean) = New Dictionary(Of Integer, Boolean)
   Private m_SaveKategorie As Integer = 0
   Private m_SaveKey As String = ""
@@ -135,21 +134,21 @@ Partial Class PatientDialog
 
     Dim Key As String
     Dim Style As Janus.Windows.GridEX.GridEXFormatStyle
-    ' Termin Frei
-    Key = Database.TerminStatus.TerminFrei.ToString
+    ' Angemeldet
+    Key = Database.TerminStatus.ANGEMELDET.ToString
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminFrei, _
+      Database.TerminStatus.ANGEMELDET, _
       Key, _
       Color.Gainsboro))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
     Style.ForeColor = Color.Gainsboro
     Style.BackColor = Color.Gainsboro
     m_AppointmentStyles.Add(Key, Style)
-    ' Leere_Termin_Zelle
-    Key = Database.TerminStatus.LeereTerminzelle.ToString
+    ' Termin Frei
+    Key = Database.TerminStatus.FREI.ToString
     setTerminFrei.Read()
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.LeereTerminzelle, _
+      Database.TerminStatus.FREI, _
       Key, _
       setTerminFrei.GetColor))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
@@ -157,10 +156,10 @@ Partial Class PatientDialog
     Style.BackColor = setTerminFrei.GetColor
     m_AppointmentStyles.Add(Key, Style)
     ' Termin Reserviert
-    Key = Database.TerminStatus.TerminReserviert.ToString
+    Key = Database.TerminStatus.RESERVIERT.ToString
     setTerminReserviert.Read()
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminReserviert, _
+      Database.TerminStatus.RESERVIERT, _
       Key, _
       setTerminReserviert.GetColor))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
@@ -168,10 +167,10 @@ Partial Class PatientDialog
     Style.BackColor = setTerminReserviert.GetColor
     m_AppointmentStyles.Add(Key, Style)
     ' Termin Terminiert
-    Key = Database.TerminStatus.TerminTerminiert.ToString
+    Key = Database.TerminStatus.TERMINIERT.ToString
     setTerminTerminiert.Read()
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminTerminiert, _
+      Database.TerminStatus.TERMINIERT, _
       Key, _
       setTerminTerminiert.GetColor))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
@@ -179,10 +178,10 @@ Partial Class PatientDialog
     Style.BackColor = setTerminTerminiert.GetColor
     m_AppointmentStyles.Add(Key, Style)
     ' Termin Abgesagt
-    Key = Database.TerminStatus.TerminAbgesagt.ToString
+    Key = Database.TerminStatus.ABGESAGT.ToString
     setTerminAbgesagt.Read()
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminAbgesagt, _
+      Database.TerminStatus.ABGESAGT, _
       Key, _
       setTerminAbgesagt.GetColor))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
@@ -190,10 +189,10 @@ Partial Class PatientDialog
     Style.BackColor = setTerminAbgesagt.GetColor
     m_AppointmentStyles.Add(Key, Style)
     ' Termin Wahrgenommen
-    Key = Database.TerminStatus.TerminWahrgenommen.ToString
+    Key = Database.TerminStatus.WAHRGENOMMEN.ToString
     setTerminWahrgenommen.Read()
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminWahrgenommen, _
+      Database.TerminStatus.WAHRGENOMMEN, _
       Key, _
       setTerminWahrgenommen.GetColor))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
@@ -201,30 +200,30 @@ Partial Class PatientDialog
     Style.BackColor = setTerminWahrgenommen.GetColor
     m_AppointmentStyles.Add(Key, Style)
     ' Termin Ausgefallen
-    Key = Database.TerminStatus.TerminAusgefallen.ToString
+    Key = Database.TerminStatus.AUSGEFALLEN.ToString
     setTerminAusgefallen.Read()
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminAusgefallen, _
+      Database.TerminStatus.AUSGEFALLEN, _
       Key, _
       setTerminAusgefallen.GetColor))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
     Style.ForeColor = setTerminAusgefallen.GetColor
     Style.BackColor = setTerminAusgefallen.GetColor
     m_AppointmentStyles.Add(Key, Style)
-    ' Termin Rezept
-    Key = Database.TerminStatus.TerminRezept.ToString
+    ' Kopiert
+    Key = Database.TerminStatus.KOPIERT.ToString
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminRezept, _
+      Database.TerminStatus.KOPIERT, _
       Key, _
       Color.DarkOrchid))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle
     Style.ForeColor = Color.DarkOrchid
     Style.BackColor = Color.DarkOrchid
     m_AppointmentStyles.Add(Key, Style)
-    ' Termin ToDo
-    Key = Database.TerminStatus.TerminToDo.ToString
+    ' Geblockt
+    Key = Database.TerminStatus.GEBLOCKT.ToString
     m_AppointmentStati.Add(New Priderex.Control.AppointmentStatus( _
-      Database.TerminStatus.TerminToDo, _
+      Database.TerminStatus.GEBLOCKT, _
       Key, _
       Color.DarkGray))
     Style = New Janus.Windows.GridEX.GridEXFormatStyle

@@ -183,7 +183,7 @@ Partial Class PatientGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSetting.SettingType.User
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.User
         '
         'dbcGruppe
         '

@@ -67,11 +67,11 @@ Partial Public Class PatientTerminSearchDialog
 		' before Saturday.
 		Select Case maxWochenTag
 			Case 6
-				DayTimeSelector.ShowWeekend = DayTimeSelector.WeekendDisplay.Saturday
+				DayTimeSelector.ShowWeekend = DayTimeSelector.WeekendDisplay.ShowSaturday
 			Case 7
-				DayTimeSelector.ShowWeekend = DayTimeSelector.WeekendDisplay.Show
+				DayTimeSelector.ShowWeekend = DayTimeSelector.WeekendDisplay.ShowSaturdayAndSunday
 			Case Else
-				DayTimeSelector.ShowWeekend = DayTimeSelector.WeekendDisplay.Hide
+				DayTimeSelector.ShowWeekend = DayTimeSelector.WeekendDisplay.DontShowWeekend
 		End Select
 
 	End Sub

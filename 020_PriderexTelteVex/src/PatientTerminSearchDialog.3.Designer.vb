@@ -479,10 +479,10 @@ Partial Public Class PatientTerminSearchDialog
         'DayTimeSelector
         '
         Me.DayTimeSelector.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.DayTimeSelector.LabelDock = Control.DayTimeSelector.HorizontalDocking.Top
+        Me.DayTimeSelector.LabelDock = Control.DayTimeSelector.HorizontalDocking.DockLeft
         Me.DayTimeSelector.Location = New System.Drawing.Point(77, 23)
         Me.DayTimeSelector.Name = "DayTimeSelector"
-        Me.DayTimeSelector.ShowWeekend = Control.DayTimeSelector.WeekendDisplay.auto
+        Me.DayTimeSelector.ShowWeekend = Control.DayTimeSelector.WeekendDisplay.DontShowWeekend
         Me.DayTimeSelector.Size = New System.Drawing.Size(456, 168)
         Me.DayTimeSelector.TabIndex = 3
         '

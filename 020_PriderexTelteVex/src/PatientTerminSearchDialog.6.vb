@@ -52,7 +52,7 @@ Partial Public Class PatientTerminSearchDialog
                 dbcInsert.GetParameter("@auf_id").ValueObject = cboAuftrag.Value
                 dbcInsert.GetParameter("@typ").ValueObject = TerminTyp.Auftrag
             Else
-                dbcInsert.GetParameter("@typ").ValueObject = TerminTyp.Standard
+                dbcInsert.GetParameter("@typ").ValueObject = TerminTyp.PATIENT
             End If
             dbcInsert.GetParameter("@pat_id").ValueObject = cboPatient.Value
             dbcInsert.GetParameter("@kat_id").ValueObject = cboPatient.GetValue("PAT_KAT_ID")
@@ -139,10 +139,10 @@ Partial Public Class PatientTerminSearchDialog
                         End If
 
                         dbcInsert.GetParameter("@auf_id").ValueObject = DBNull.Value
-                        dbcInsert.GetParameter("@typ").ValueObject = TerminTyp.Standard
+                        dbcInsert.GetParameter("@typ").ValueObject = TerminTyp.PATIENT
                     End If
                 Else
-                    dbcInsert.GetParameter("@typ").ValueObject = TerminTyp.Standard
+                    dbcInsert.GetParameter("@typ").ValueObject = TerminTyp.PATIENT
                 End If
 
                 Dim blnFristueberschreitung As Boolean = False

@@ -38,7 +38,7 @@ Partial Public Class PatientValnotiaDialog
         ' Termin eintragen
         dbcInsertTermin.GetParameter("@ben_kurz").Value = DbConnection.UserName
         dbcInsertTermin.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-        dbcInsertTermin.GetParameter("@typ").ValueObject = TerminTyp.Normal
+        dbcInsertTermin.GetParameter("@typ").ValueObject = TerminTyp.PATIENT
         dbcInsertTermin.GetParameter("@beginn").ValueObject = beginn
         ' The end is beginn plus dauer minutes. For example, 14:00 with 120 gives 16:00. Total
         ' duration is set equal to dauer.

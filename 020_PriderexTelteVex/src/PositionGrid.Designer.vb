@@ -119,7 +119,7 @@ Partial Class PositionGrid
 		Me.setShowDeleted.DefaultValue = ""
 		Me.setShowDeleted.Group = "Global"
 		Me.setShowDeleted.SettingName = "ShowDeleted"
-		Me.setShowDeleted.Type = Priderex.TelteVex.Database.SettingType.BooleanSetting
+		Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.BooleanSetting
 		'
 		'PositionGrid
 		'

@@ -157,7 +157,7 @@ Partial Class QualifikationGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSetting.SettingType.User
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.User
         '
         'dbcBerufsgruppe
         '

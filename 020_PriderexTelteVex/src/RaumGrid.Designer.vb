@@ -184,7 +184,7 @@ Partial Class RaumGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.Common.DbDataType.BOOLEAN
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Boolean
         '
         'dbcRaumgruppe
         '

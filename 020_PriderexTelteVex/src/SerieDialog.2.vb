@@ -11,7 +11,6 @@ Partial Public Class SerieDialog
 	Private m_Qualifikation As Integer = 0
 	Private m_Raumgruppe As Integer = 0
 	Private m_TextChanged As Boolean = False
-	Private Sms As Boolean? = Nothing
 
 	Public Sub New()
 		InitializeComponent()

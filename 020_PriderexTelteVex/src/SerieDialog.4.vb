@@ -8,8 +8,6 @@ Partial Public Class SerieDialog
 
 #Region "Properties"
 
-    Public Property Sms As Boolean?
-
 #End Region
 
 #Region "Fill-Methods"
@@ -264,12 +262,12 @@ Partial Public Class SerieDialog
     Private Function InsertSerieLeistungen() As Object
 
         Select Case Typ
-            Case TerminTyp.DirekteTherapie
+            Case TerminTyp.AUFTRAG
                 If Not InsertSerieParameter(0, "@auf_id", dtsSerie.GetInteger("SER_AUF_ID")) Then Return Nothing
                 If Not InsertSerieParameter(0, "@pat_id", dtsSerie.GetInteger("SER_PAT_ID")) Then Return Nothing
-            Case TerminTyp.Einzeltherapie
+            Case TerminTyp.PATIENT
                 If Not InsertSerieParameter(0, "@pat_id", dtsSerie.GetInteger("SER_PAT_ID")) Then Return Nothing
-            Case TerminTyp.Gruppentherapie
+            Case TerminTyp.GRUPPE
                 If Not InsertSerieParameter(0, "@gru_id", dtsSerie.GetInteger("SER_GRU_ID")) Then Return Nothing
                 If Not InsertSerieParameter(0, "@gru_minimum", dtsSerie.GetInteger("SER_GRU_MINIMUM")) Then Return Nothing
                 If Not InsertSerieParameter(0, "@gru_maximum", dtsSerie.GetInteger("SER_GRU_MAXIMUM")) Then Return Nothing

@@ -830,7 +830,7 @@ Partial Class SerieGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.SettingType.Boolean
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Boolean
         '
         'dtsSerie
         '
@@ -850,7 +850,7 @@ Partial Class SerieGrid
         Me.setHorizont.DefaultValue = "42"
         Me.setHorizont.Group = "Global"
         Me.setHorizont.SettingName = "TerminHorizont"
-        Me.setHorizont.Type = Priderex.TelteVex.Database.SettingType.Boolean
+        Me.setHorizont.Type = Priderex.TelteVex.Database.DbSettingType.Boolean
         '
         'SerieGrid
         '

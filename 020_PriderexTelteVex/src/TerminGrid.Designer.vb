@@ -904,7 +904,7 @@ Partial Class TerminGrid
         Me.setShowDeleted.DefaultValue = ""
         Me.setShowDeleted.Group = "Global"
         Me.setShowDeleted.SettingName = "ShowDeleted"
-        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingsTyp.Benutzer
+        Me.setShowDeleted.Type = Priderex.TelteVex.Database.DbSettingType.Benutzer
         '
         'dbcCheckAuftrag
         '

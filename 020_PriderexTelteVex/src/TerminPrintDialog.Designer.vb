@@ -96,13 +96,13 @@ Partial Class TerminPrintDialog
         '
         Me.setWidth.Group = "TerminPrintDialog"
         Me.setWidth.SettingName = "Width"
-        Me.setWidth.Type = Priderex.TelteVex.Database.SettingType.User
+        Me.setWidth.Type = Priderex.TelteVex.Database.DbSettingType.User
         '
         'setHeight
         '
         Me.setHeight.Group = "TerminPrintDialog"
         Me.setHeight.SettingName = "Height"
-        Me.setHeight.Type = Priderex.TelteVex.Database.SettingType.User
+        Me.setHeight.Type = Priderex.TelteVex.Database.DbSettingType.User
         '
         'TerminPrintDialog
         '

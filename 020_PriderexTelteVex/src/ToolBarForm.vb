@@ -200,7 +200,7 @@ Public Class ToolBarForm
         Me.SearchFunc = searchFunc
     End Sub
 
-    Public Sub SetHandlers(ByVal form As Forms.CalendarForm)
+    Public Sub SetHandlers(ByVal form As CalendarForm)
         SetHandlers(AddressOf form.Insert, AddressOf form.Change, AddressOf form.Delete, AddressOf form.Print, AddressOf form.SearchTermin)
     End Sub
 
