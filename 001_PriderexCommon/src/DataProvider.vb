@@ -42,3 +42,18 @@ Public Structure DbError
     Public Title As String
     Public Fatal As Boolean
 End Structure
+
+''' <summary>
+''' Weekday of a calendar column (KSP_WOCHENTAG) and a plan row (PLA_WOCHENTAG): Montag is 1,
+''' Sonntag 7, and 0 a column of no particular day.
+''' </summary>
+Public Enum Wochentag
+    Keiner = 0
+    Montag = 1
+    Dienstag = 2
+    Mittwoch = 3
+    Donnerstag = 4
+    Freitag = 5
+    Samstag = 6
+    Sonntag = 7
+End Enum

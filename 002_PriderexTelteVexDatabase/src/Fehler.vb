@@ -72,5 +72,30 @@ Public Enum Fehler
 
     AppointmentUrgentBeginTooLateWarning = 132
 
+    ' booking by drag and drop
+    KeinVerfuegbaresGAP = 140
+    BedarfEntsprichtKeinerZeit = 141
+    KeinGeeignetesGeraetSteht = 142
+    SpeicherungFehlgeschlagen = 143
+    AbsolutFruehsterErInnerhalbReservierung = 144
+    KeinGeeignetesGeraetIsBelegt = 145
+    ''' <summary>
+    ''' The three warnings a user may overrule (124, 132 and 125), as the other insert dialogs
+    ''' handle them.
+    ''' </summary>
+    FehlerFrist = AppointmentBeginTooLateWarning
+    FehlerHausbesuchFrist = AppointmentUrgentBeginTooLateWarning
+    WarningTermin = AppointmentBeginAfterDateWarning
+    KeinQualifizierterMitarbeiterVerfuegbar = 146
+    KeinRaumVefuegbar = 147
+    KeinGeraetVerfuegbar = 148
+    TerminNichtMehrVerfuegbar = 149
+    NichtVollstaendig = 150
+    EsIstKeinMitarbeiterEingeplant = 151
+
+    ' database
+    SQL_ERROR = 900
+    SQL_OBJECT_LOCKED = 901
+    SQL_SESSION_KILLED = 902
 
 End Enum

@@ -14,6 +14,29 @@ Public Enum TerminTyp
     BESPRECHUNG = 5
     URLAUB = 6
     FEIERTAG = 7
+    ' Types only the calendar, series and list code tell apart; they follow the SER_TYP values 8
+    ' and 9 of ETelteVexSerienTyp.
+    Abwesenheit = 10
+    Privat = 11
+    HausbesuchVorher = 12
+    HausbesuchNachher = 13
+    Raum = 14
+    Geraet = 15
+    Mitarbeiter = 16
+    Meeting = 17
+    Programmhinweis = 18
+    Memo = 19
+    SERIENTERMIN = 20
+    WARTETERMIN = 21
+    Blocker = 22
+    GeraeteBlocker = 23
+    RaumBlocker = 24
+    MitarbeiterBlocker = 25
+    Anwesenheit = 26
+    Pause = 27
+    VERHINDERUNG = 28
+    HINWEIS = 29
+    AUFGABE = 30
 
 End Enum
 
@@ -33,6 +56,12 @@ Public Enum TerminStatus
     GELOESCHT = 707
     ARCHIVIERBAR = 708
     FREI = 709
+    ANGEMELDET = 710
+    KOPIERT = 711
+    GEBLOCKT = 712
+    O = 713
+    Kostenvoranschlag41 = 714
+    Verfügbar = 715
 End Enum
 
 

@@ -13,10 +13,10 @@ Public Class ATPImport
 	Private ActiveFlag As Boolean
 	Private PersonReader As ATPPersonReader = Nothing
 	Private ImportTimer As Timers.Timer
-	Private Log As Control = Nothing
+	Private Log As Windows.Forms.Control = Nothing
 	Private LoginKey As Integer = 0
 	Private LoginTime As DateTime
-	Private Status As Control = Nothing
+	Private Status As Windows.Forms.Control = Nothing
 	Private WaitTimer As Timers.Timer
 	Private UserName As String = "XML"
 	Private Password As String = ""
@@ -30,7 +30,7 @@ Public Class ATPImport
 		Dim storedProc As New DbCommand(CommandType.StoredProcedure, "PRC_INSERT_ANMELDUNG")
 		storedProc.ShowErrors = False
 		storedProc.HasResult = False
-		storedProc.Parameters.Add(New DbParameter("@ben_kurz", GetType(String), userName))
+		storedProc.Parameters.Add(New DbParameter("@kurz", GetType(String), userName))
 		storedProc.Parameters.Add(New DbParameter("@passwort", GetType(String), password))
 		storedProc.Parameters.Add(New DbParameter("@id", GetType(Integer), ParameterDirection.Output))
 		storedProc.Parameters.Add(New DbParameter("@ben_id", GetType(Integer), ParameterDirection.Output))
@@ -128,7 +128,7 @@ Public Class ATPImport
 		End If
 	End Sub
 
-	Sub Start(Optional status As Control = Nothing, Optional log As Control = Nothing)
+	Sub Start(Optional status As Windows.Forms.Control = Nothing, Optional log As Windows.Forms.Control = Nothing)
 		Me.Status = status
 		Me.Log = log
 		OnStart()

@@ -5,7 +5,7 @@ Partial Public Class SmsTestForm
     Private Watcher As SmsWatcher
     Private LoginKey As Integer = 0
     Private LoginTime As Date
-    Private Password As String = "<password>"
+    Private Password As String = "SMS"
     Private UserName As String = "SMS"
 
     Public Sub New()

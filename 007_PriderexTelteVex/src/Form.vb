@@ -17,6 +17,8 @@ Public Module S3ReadMain
 
     <STAThread()>
     Friend Sub Main()
+        ' config.ini names no provider, and the TelteVex database is reached through SqlClient.
+        DbConnection.Provider = DataProvider.SqlClient
         AddHandler ExceptionDialog.LogException, AddressOf LogExceptionHandler
 
         AddHandler Application.ThreadException, AddressOf GlobalExceptionHandler
@@ -30,7 +32,6 @@ Public Module S3ReadMain
                 End
             End If
         End Try
-        AddHandler Application.ThreadException, AddressOf GlobalExceptionHandler
         Application.Run(MainWindow)
     End Sub
 

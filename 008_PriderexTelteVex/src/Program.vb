@@ -14,6 +14,8 @@ Module Main
             Exit Sub
         End If
 
+        ' The ini's Provider is read only after the first connection is made, and Mono has no OleDb.
+        Common.DbConnection.Provider = Common.DataProvider.SqlClient
         importClass = New SPImportHandler
 
         Dim iniName As String = Environment.GetCommandLineArgs(1)

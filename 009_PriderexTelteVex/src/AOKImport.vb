@@ -30,7 +30,7 @@ Public Class AOKImport
     ' Errors are not shown; callers must check HasErrors or the returned key.
     cmd.ShowErrors = False
     cmd.HasResult = False
-    cmd.Parameters.Add(New DbParameter("@ben_kurz", GetType(String), userName))
+    cmd.Parameters.Add(New DbParameter("@kurz", GetType(String), userName))
     cmd.Parameters.Add(New DbParameter("@passwort", GetType(String), password))
     cmd.Parameters.Add(New DbParameter("@id", GetType(Integer), ParameterDirection.Output))
     cmd.Parameters.Add(New DbParameter("@ben_id", GetType(Integer), ParameterDirection.Output))

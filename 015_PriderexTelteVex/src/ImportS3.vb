@@ -116,10 +116,10 @@ Public Class S3Import
     Private ActiveFlag As Boolean
     Private PersonReader As S3PersonReader = Nothing
     Private ImportTimer As System.Timers.Timer
-    Private LogControl As Control = Nothing
+    Private LogControl As Windows.Forms.Control = Nothing
     Private CurrentLoginKey As Integer = 0
     Private CurrentLoginTime As DateTime
-    Private StatusControl As Control = Nothing
+    Private StatusControl As Windows.Forms.Control = Nothing
     Private WaitTimer As System.Timers.Timer
 
     Private LoginUserName As String = "XML"
@@ -132,7 +132,7 @@ Public Class S3Import
         cmd = New DbCommand(CommandType.StoredProcedure, "PRC_INSERT_ANMELDUNG")
         cmd.ShowErrors = False
         cmd.HasResult = False
-        cmd.Parameters.Add(New DbParameter("@ben_kurz", GetType(String), userName))
+        cmd.Parameters.Add(New DbParameter("@kurz", GetType(String), userName))
         cmd.Parameters.Add(New DbParameter("@passwort", GetType(String), Priderex.Common.Password.Encrypt(password)))
         cmd.Parameters.Add(New DbParameter("@id", GetType(Integer), ParameterDirection.Output))
         cmd.Parameters.Add(New DbParameter("@ben_id", GetType(Integer), ParameterDirection.Output))
@@ -239,7 +239,7 @@ Public Class S3Import
         End If
     End Sub
 
-    Public Sub Start(Optional ByVal status As Control = Nothing, Optional ByVal log As Control = Nothing)
+    Public Sub Start(Optional ByVal status As Windows.Forms.Control = Nothing, Optional ByVal log As Windows.Forms.Control = Nothing)
         StatusControl = status
         LogControl = log
         OnStart()

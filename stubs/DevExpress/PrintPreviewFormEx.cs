@@ -1,7 +1,10 @@
 // Stand-in for DevExpress.XtraPrinting.Preview (PrintPreviewFormEx, PrintBarManager): a preview
-// window on WinForms' PrintPreviewControl with a tool bar of the printing system's visible
-// commands, its texts taken from the active PreviewLocalizer and BarLocalizer.
+// window that shows the link's pages (drawn with System.Drawing, so it needs no printer) with a
+// tool bar of the printing system's visible commands, its texts taken from the active
+// PreviewLocalizer and BarLocalizer.
 using System;
+using System.Collections.Generic;
+using System.Drawing;
 using System.Drawing.Printing;
 using System.Windows.Forms;
 using DevExpress.XtraBars.Localization;
@@ -41,10 +44,14 @@ namespace DevExpress.XtraPrinting.Preview
     {
         private readonly PrintingSystem m_PrintingSystem;
         private readonly ToolStrip m_Bar = new ToolStrip();
-        private readonly PrintPreviewControl m_Preview = new PrintPreviewControl();
+        private readonly Panel m_View = new Panel();
+        private readonly PictureBox m_Picture = new PictureBox();
         private readonly ToolStripLabel m_PageLabel = new ToolStripLabel();
+        private PrintableComponentLink m_Link;
         private PrintDocument m_Document;
-        private int m_PageCount;
+        private List<Bitmap> m_Pages = new List<Bitmap>();
+        private int m_Page;
+        private float m_Zoom = 1f;
 
         internal PrintPreviewFormEx(PrintingSystem printingSystem)
         {
@@ -53,31 +60,48 @@ namespace DevExpress.XtraPrinting.Preview
             Width = 800;
             Height = 700;
             StartPosition = FormStartPosition.CenterScreen;
-            m_Preview.Dock = DockStyle.Fill;
-            m_Preview.UseAntiAlias = true;
-            m_Preview.StartPageChanged += (s, e) => ShowPageNumber();
-            Controls.Add(m_Preview);
+            m_View.Dock = DockStyle.Fill;
+            m_View.AutoScroll = true;
+            m_View.BackColor = SystemColors.AppWorkspace;
+            m_Picture.SizeMode = PictureBoxSizeMode.Zoom;
+            m_Picture.Location = new Point(10, 10);
+            m_View.Controls.Add(m_Picture);
+            Controls.Add(m_View);
             Controls.Add(m_Bar);
         }
 
         public PrintBarManager PrintBarManager { get; }
 
-        /// <summary>The pages shown; set by the link before the window opens.</summary>
-        internal PrintDocument Document
+        /// <summary>The link shown; set by the link before the window opens.</summary>
+        internal PrintableComponentLink Link
         {
-            get { return m_Document; }
+            get { return m_Link; }
             set
             {
-                m_Document = value;
-                m_Document.BeginPrint += (s, e) => m_Printed = 0;
-                m_Document.PrintPage += (s, e) => m_Printed++;
-                m_Document.EndPrint += (s, e) => { m_PageCount = m_Printed; ShowPageNumber(); };
-                m_Preview.Document = value;
+                m_Link = value;
+                m_Document = value.CreateDocument();
+                LayoutPages();
             }
         }
 
-        /// <summary>Pages laid out by the running printout.</summary>
-        private int m_Printed;
+        private void LayoutPages()
+        {
+            foreach (var page in m_Pages) page.Dispose();
+            m_Pages = m_Link.RenderPages(m_Document);
+            ShowPage(0);
+        }
+
+        private void ShowPage(int page)
+        {
+            m_Page = Math.Max(0, Math.Min(m_Pages.Count - 1, page));
+            if (m_Pages.Count == 0) return;
+            var bmp = m_Pages[m_Page];
+            m_Picture.Image = bmp;
+            // The pages are drawn at 100 dpi; zoom 1 shows them at actual size on a 96 dpi screen.
+            m_Picture.Size = new Size((int)(bmp.Width * 0.96f * m_Zoom), (int)(bmp.Height * 0.96f * m_Zoom));
+            m_PageLabel.Text = Loc(PreviewStringId.PageOfPages_PageLabel) + " " + (m_Page + 1)
+                             + " " + Loc(PreviewStringId.PageOfPages_PagesLabel) + " " + m_Pages.Count;
+        }
 
         private static string Loc(PreviewStringId id)
         {
@@ -96,22 +120,38 @@ namespace DevExpress.XtraPrinting.Preview
             AddCommand(PrintingSystemCommand.PrintDirect, Loc(PreviewStringId.Menu_QuickPrint), Loc(PreviewStringId.Menu_File_QuickPrintToolTip), Print);
             AddCommand(PrintingSystemCommand.PageSetup, Loc(PreviewStringId.Menu_PageSetup), Loc(PreviewStringId.Menu_File_PageSetup_Ellipsis), () =>
             {
-                using (var dialog = new PageSetupDialog { Document = m_Document })
-                    if (dialog.ShowDialog(this) == DialogResult.OK) m_Preview.InvalidatePreview();
+                try
+                {
+                    using (var dialog = new PageSetupDialog { Document = m_Document })
+                        if (dialog.ShowDialog(this) == DialogResult.OK) LayoutPages();
+                }
+                catch (InvalidPrinterException)
+                {
+                    MessageBox.Show(this, Loc(PreviewStringId.Msg_InvalidPrinterName), Text, MessageBoxButtons.OK, MessageBoxIcon.Information);
+                }
             });
             m_Bar.Items.Add(new ToolStripSeparator());
-            AddCommand(PrintingSystemCommand.ZoomIn, "+", Loc(PreviewStringId.Menu_File_ZoomInToolTip), () => Zoom(1.25));
-            AddCommand(PrintingSystemCommand.ZoomOut, "-", Loc(PreviewStringId.Menu_File_ZoomOutToolTip), () => Zoom(0.8));
+            AddCommand(PrintingSystemCommand.ZoomIn, "+", Loc(PreviewStringId.Menu_File_ZoomInToolTip), () => Zoom(1.25f));
+            AddCommand(PrintingSystemCommand.ZoomOut, "-", Loc(PreviewStringId.Menu_File_ZoomOutToolTip), () => Zoom(0.8f));
             m_Bar.Items.Add(new ToolStripSeparator());
-            AddCommand(PrintingSystemCommand.ShowFirstPage, "|<", Loc(PreviewStringId.Menu_File_FirstPageToolTip), () => m_Preview.StartPage = 0);
-            AddCommand(PrintingSystemCommand.ShowPrevPage, "<", Loc(PreviewStringId.Menu_File_GoToPrevPageToolTip), () => m_Preview.StartPage = Math.Max(0, m_Preview.StartPage - 1));
-            AddCommand(PrintingSystemCommand.ShowNextPage, ">", Loc(PreviewStringId.Menu_File_GoToNextPageToolTip), () => m_Preview.StartPage = Math.Min(Math.Max(m_PageCount - 1, 0), m_Preview.StartPage + 1));
-            AddCommand(PrintingSystemCommand.ShowLastPage, ">|", Loc(PreviewStringId.Menu_File_LastPageToolTip), () => m_Preview.StartPage = Math.Max(m_PageCount - 1, 0));
+            AddCommand(PrintingSystemCommand.ShowFirstPage, "|<", Loc(PreviewStringId.Menu_File_FirstPageToolTip), () => ShowPage(0));
+            AddCommand(PrintingSystemCommand.ShowPrevPage, "<", Loc(PreviewStringId.Menu_File_GoToPrevPageToolTip), () => ShowPage(m_Page - 1));
+            AddCommand(PrintingSystemCommand.ShowNextPage, ">", Loc(PreviewStringId.Menu_File_GoToNextPageToolTip), () => ShowPage(m_Page + 1));
+            AddCommand(PrintingSystemCommand.ShowLastPage, ">|", Loc(PreviewStringId.Menu_File_LastPageToolTip), () => ShowPage(m_Pages.Count - 1));
             m_Bar.Items.Add(m_PageLabel);
             m_Bar.Items.Add(new ToolStripSeparator());
             AddCommand(PrintingSystemCommand.ClosePreview, Loc(PreviewStringId.Menu_Close), Loc(PreviewStringId.Menu_File_CloseToolTip), Close);
+            ShowPage(m_Page);
             // Load handlers (the caller's bar settings) run after the bar is filled.
             base.OnLoad(e);
+        }
+
+        protected override void OnFormClosed(FormClosedEventArgs e)
+        {
+            base.OnFormClosed(e);
+            m_Picture.Image = null;
+            foreach (var page in m_Pages) page.Dispose();
+            m_Pages.Clear();
         }
 
         private void AddCommand(PrintingSystemCommand command, string text, string toolTip, Action action)
@@ -134,16 +174,10 @@ namespace DevExpress.XtraPrinting.Preview
             }
         }
 
-        private void Zoom(double factor)
+        private void Zoom(float factor)
         {
-            m_Preview.AutoZoom = false;
-            m_Preview.Zoom = Math.Max(0.1, Math.Min(5.0, m_Preview.Zoom * factor));
-        }
-
-        private void ShowPageNumber()
-        {
-            m_PageLabel.Text = Loc(PreviewStringId.PageOfPages_PageLabel) + " " + (m_Preview.StartPage + 1)
-                             + " " + Loc(PreviewStringId.PageOfPages_PagesLabel) + " " + m_PageCount;
+            m_Zoom = Math.Max(0.1f, Math.Min(5f, m_Zoom * factor));
+            ShowPage(m_Page);
         }
     }
 }

@@ -45,7 +45,7 @@ namespace DotNetWidgets
         internal sealed class GroupSeparator : ToolStripSeparator { }
     }
 
-    /// <summary>The toolbar's Buttons: adds each item to the ToolStrip's Items.</summary>
+    /// <summary>The toolbar's Buttons: adds each item to the ToolStrip's Items and takes it out again.</summary>
     public class DotNetToolbarItemCollection : IEnumerable
     {
         private readonly DotNetToolbar m_Owner;
@@ -64,6 +64,15 @@ namespace DotNetWidgets
             item.Click += m_Owner.OnButtonClick;
             if (item is IDotNetToolbarItem grouped && grouped.BeginGroup)
                 DotNetToolbar.SetGroupSeparator(item, true);
+        }
+
+        public void Remove(ToolStripItem item)
+        {
+            if (item is IDotNetToolbarItem grouped && grouped.BeginGroup)
+                DotNetToolbar.SetGroupSeparator(item, false);
+            m_Items.Remove(item);
+            m_Owner.Items.Remove(item);
+            item.Click -= m_Owner.OnButtonClick;
         }
 
         public IEnumerator GetEnumerator() { return m_Items.GetEnumerator(); }

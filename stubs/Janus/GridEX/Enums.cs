@@ -19,7 +19,7 @@ namespace Janus.Windows.GridEX
     public enum NumericEditNullBehavior { Zero, ZeroOnEmpty }
     public enum FocusStyle { Solid, Alternate, Cell, CellBorders, Dotted, DottedCellBorder, HighlightCell, ItemFocus, ItemText, Line, Office2003, Row, RowFull }
     public enum HideSelection { Highlight, DoNotHighlightWithoutFocus, HighlightInactive, HighlightUnfocused, InactiveNoHighlight, KeepUnfocused, None, WithoutFocus }
-    public enum TabKeyBehavior { ControlNavigation, CellNavigation, ColumnNavigation, MoveToNextControl, NextCell, NextCellOrControl, NextControl, NextControlOnLastCell }
+    public enum TabKeyBehavior { ControlNavigation, CellNavigation, ColumnNavigation, MoveToNextControl, NextCell, NextCellOrControl, NextControl, NextControlOnLastCell, Default, Next }
     public enum EnterKeyBehavior
     {
         None, ColumnRight, ControlCurrentCell, ControlEnter, CurrentCellOrCommand, CurrentColumn, Default,

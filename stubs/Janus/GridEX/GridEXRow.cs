@@ -30,7 +30,7 @@ namespace Janus.Windows.GridEX
         public RowType RowType { get; private set; }
         public object DataRow { get; private set; }
         public GridEXTable Table { get; private set; }
-        public string GroupCaption { get; internal set; }
+        public string GroupCaption { get; set; }
         /// <summary>For a group header: the group and the value its records share.</summary>
         public GridEXGroup Group { get; internal set; }
         public object GroupValue { get; internal set; }
