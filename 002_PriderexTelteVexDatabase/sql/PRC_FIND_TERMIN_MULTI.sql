@@ -1,0 +1,27 @@
+-- PRC_FIND_TERMIN_MULTI (PostgreSQL, for the SQL Server stand-in): 020 PatientTerminSearchDialog
+-- searches free times (table SUCHE) for the services and service groups whose GUIDs the list
+-- @guid holds, one after the other, from @beginn within @horizont days, with employee @mit_id
+-- when given (HLP_FIND_TERMIN). @anzahl, @hausbesuch and @wegezeit as the caller passes them.
+drop function if exists PRC_FIND_TERMIN_MULTI;
+create function PRC_FIND_TERMIN_MULTI(
+    ben_kurz varchar default null, anm_zeit varchar default null, guid varchar default null,
+    beginn timestamp default null, dauer int default null, anzahl int default null,
+    hausbesuch boolean default null, wegezeit int default null, horizont int default null,
+    mit_id int default null)
+returns setof refcursor
+language plpgsql as $$
+#variable_conflict use_variable
+declare
+    c refcursor;
+    v_leis int[];
+begin
+    v_leis := array(select x.id from (
+        select l.LEI_ID as id, strpos(lower(guid), l.LEI_GUID::text) as pos, 0 as folge from ST_LEISTUNG l
+        where strpos(lower(guid), l.LEI_GUID::text) > 0
+        union all
+        select x.LGL_LEI_ID, strpos(lower(guid), g.LGR_GUID::text), x.LGL_FOLGE
+        from ST_LEISTUNGSGRUPPE g join ST_LEISTUNGSGRUPPE_LEISTUNG x on x.LGL_LGR_ID = g.LGR_ID
+        where strpos(lower(guid), g.LGR_GUID::text) > 0) x order by x.pos, x.folge);
+    open c for select * from HLP_FIND_TERMIN(v_leis, beginn, dauer, horizont, mit_id, 20) f;
+    return next c;
+end $$;
