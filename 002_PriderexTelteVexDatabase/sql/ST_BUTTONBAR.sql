@@ -8,8 +8,9 @@ create table if not exists ST_BUTTONBAR (
     BAR_ID serial primary key,
     BAR_BEN_ID int,
     BAR_GROUP varchar(255),
-    BAR_KEY int,
+    BAR_KEY varchar(255),
     BAR_TAG varchar(255),
     BAR_TEXT varchar(255),
-    BAR_IMAGE bytea
+    BAR_IMAGE int,
+    BAR_FOLGE int
 );

@@ -1,0 +1,20 @@
+-- PRC_FILL_BENUTZER (PostgreSQL, for the SQL Server stand-in): the users for 020 BenutzerGrid, with the
+-- short name of their employee (MIT_KURZ) and calendar (KAL_NAME); deleted ones (status D) only with
+-- @deleted.
+drop function if exists PRC_FILL_BENUTZER;
+create function PRC_FILL_BENUTZER(
+    ben_kurz varchar default null,
+    anm_zeit timestamp default null,
+    deleted boolean default false) returns setof refcursor
+language plpgsql as $$
+#variable_conflict use_variable
+declare
+    c refcursor;
+begin
+    open c for select b.*, m.MIT_KURZ, k.KAL_NAME from ST_BENUTZER b
+               left join ST_MITARBEITER m on m.MIT_ID = b.BEN_MIT_ID
+               left join ST_KALENDER k on k.KAL_ID = b.BEN_KAL_ID
+               where coalesce(deleted, false) or coalesce(b.BEN_STATUS, 'A') <> 'D'
+               order by b.BEN_KURZ, b.BEN_ID;
+    return next c;
+end $$;
