@@ -1579,12 +1579,12 @@ Public NotInheritable Class DbCommand
                         If CType(cmd, OleDbCommand).Parameters(i).Direction = ParameterDirection.Input Then
                             Continue For
                         End If
-                        Parameters(i).Value = CType(cmd, OleDbCommand).Parameters(i).Value
+                        Parameters(i).ValueObject = CType(cmd, OleDbCommand).Parameters(i).Value
                     Case DataProvider.SqlClient
                         If CType(cmd, SqlCommand).Parameters(i).Direction = ParameterDirection.Input Then
                             Continue For
                         End If
-                        Parameters(i).Value = CType(cmd, SqlCommand).Parameters(i).Value
+                        Parameters(i).ValueObject = CType(cmd, SqlCommand).Parameters(i).Value
                     Case Else
                         Continue For
                 End Select

@@ -14,6 +14,7 @@ create or replace function month(timestamp) returns int language sql immutable a
 create or replace function day(timestamp) returns int language sql immutable as $$ select extract(day from $1)::int $$;
 create or replace function isnumeric(text) returns int language sql immutable as $$ select case when $1 ~ '^\s*[-+]?[0-9]*\.?[0-9]+([eE][-+]?[0-9]+)?\s*$' then 1 else 0 end $$;
 create or replace function db_name() returns text language sql stable as $$ select current_database()::text $$;
+create or replace function db_id(text) returns int language sql stable as $$ select oid::int from pg_database where lower(datname) = lower($1) $$;
 create or replace function serverproperty(text) returns text language sql stable as
 $$ select case lower($1) when 'productversion' then '15.0.2000.5' when 'edition' then 'Express Edition'
    when 'engineedition' then '4' when 'servername' then 'TELTEVEX' when 'collation' then 'SQL_Latin1_General_CP1_CI_AS' end $$;
@@ -111,6 +112,9 @@ create or replace view sys.databases as
   select datname::text as name, oid::int as database_id, now()::timestamp(3) as create_date, 150 as compatibility_level,
          0 as state, 'ONLINE'::text as state_desc, 0 as user_access, 'MULTI_USER'::text as user_access_desc
   from pg_database where datname not in ('template0', 'template1', 'postgres');
+create or replace view tsql_tables as
+  select table_catalog::text, case table_schema when 'public' then 'dbo' else table_schema::text end as table_schema,
+         upper(table_name) as table_name, table_type::text from information_schema.tables;
 create or replace view sysservers as
   select 0 as srvid, 'TELTEVEX'::text as srvname, 'SQLOLEDB'::text as providername, 'TELTEVEX'::text as datasource,
          to_timestamp((select system_identifier >> 32 from pg_control_system()))::timestamp(3) as schemadate;

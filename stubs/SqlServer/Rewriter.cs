@@ -87,7 +87,7 @@ namespace SqlServer
           }
           list.Add(new Tok(TokKind.String, sql.Substring(s, i - s)));
         }
-        else if (c == '[')
+        else if (c == '[' && !(i + 1 < n && sql[i + 1] == ']'))  // "[]" is PostgreSQL's array suffix, no name
         {
           var sb = new StringBuilder();
           i++;
@@ -288,6 +288,11 @@ namespace SqlServer
       }
       string cond = string.Join(" ", s.Skip(1).Take(i - 1).Select(t => t.Text));
       string body = string.Join(" ", s.Skip(i).Select(t => t.Text));
+      // "IF cond SELECT a ELSE SELECT b" (EF's database check) gives its one value from a CASE.
+      int e = s.FindIndex(i, t => t.Is("ELSE"));
+      if (i < s.Count && s[i].Is("SELECT") && e > i && s.Skip(i).Count(t => t.Is("CASE")) == 0)
+        return "SELECT CASE WHEN " + cond + " THEN (" + string.Join(" ", s.Skip(i).Take(e - i).Select(t => t.Text)) +
+               ") ELSE (" + string.Join(" ", s.Skip(e + 1).Select(t => t.Text)) + ") END";
       return "DO $tsql$ BEGIN IF " + cond + " THEN " + body + "; END IF; END $tsql$";
     }
 
@@ -356,6 +361,8 @@ namespace SqlServer
           bool dot1 = i + 1 < input.Count && input[i + 1].IsSym(".");
           bool IsDbo(Tok x) => (x.Kind == TokKind.Word || x.Kind == TokKind.Ident) && string.Equals(x.Text, "dbo", StringComparison.OrdinalIgnoreCase);
           if (dot1 && IsDbo(k)) { i++; continue; }
+          // INFORMATION_SCHEMA.TABLES (EF's table check) names the tables as SQL Server does: dbo.ST_X.
+          if (dot1 && k.Is("INFORMATION_SCHEMA") && i + 2 < input.Count && input[i + 2].Is("TABLES")) { t.Add(new Tok(TokKind.Word, "tsql_tables")); i += 2; continue; }
           if (dot1 && i + 2 < input.Count && input[i + 2].IsSym(".")) { i += 2; continue; }
           if (dot1 && i + 3 < input.Count && IsDbo(input[i + 2]) && input[i + 3].IsSym(".")) { i += 3; continue; }
         }

@@ -133,7 +133,7 @@ namespace SqlServer
         case 0x29: case 0x2A: case 0x2B: t.Scale = r.Byte(); break;
         case 0xA5: case 0xAD: t.MaxLength = r.UShort(); break;
         case 0xA7: case 0xAF: case 0xE7: case 0xEF: t.MaxLength = r.UShort(); t.Collation = r.Bytes(5); break;
-        case 0x22: t.MaxLength = r.Int(); break;
+        case 0x22: case 0x62: t.MaxLength = r.Int(); break;
         case 0x23: case 0x63: t.MaxLength = r.Int(); t.Collation = r.Bytes(5); break;
         case 0xF1: if (r.Byte() != 0) { r.BVarchar(); r.BVarchar(); r.UsVarchar(); } break;
         default: throw new NotSupportedException("TDS type 0x" + t.Type.ToString("X2") + " is not supported.");
@@ -252,6 +252,26 @@ namespace SqlServer
     /// <summary>Reads a value, completing the types whose layout needs the type info (decimal, time).</summary>
     public object ReadFullValue(TdsReader r)
     {
+      if (Type == 0x62)
+      {
+        // sql_variant (DbType.Object): length, base type, property bytes, then the value as that type
+        int len = r.Int();
+        if (len == 0) return DBNull.Value;
+        int end = r.Pos + len;
+        var inner = new TdsType { Type = r.Byte() };
+        int props = r.Byte();
+        if (inner.Type == 0x6A || inner.Type == 0x6C) { inner.Precision = r.Byte(); inner.Scale = r.Byte(); }
+        else if (inner.Type == 0x29 || inner.Type == 0x2A || inner.Type == 0x2B) inner.Scale = r.Byte();
+        r.Pos = end - len + 2 + props;
+        var data = r.Bytes(end - r.Pos);
+        switch (inner.Type)
+        {
+          case 0xA5: case 0xAD: case 0xA7: case 0xAF: case 0xE7: case 0xEF: return inner.Decode(data);
+          case 0x24: case 0x28: case 0x6A: case 0x6C: case 0x29: case 0x2A: case 0x2B:
+            return inner.ReadFullValue(new TdsReader(Concat(new[] { (byte)data.Length }, data)));
+          default: return inner.ReadValue(new TdsReader(data));
+        }
+      }
       if (Type == 0x6A || Type == 0x6C)
       {
         int len = r.Byte();

@@ -1,0 +1,80 @@
+Imports System.IO
+Imports Priderex.Common
+Imports Xunit
+
+''' <summary>
+''' Runs against the SQL Server stand-in (stubs/SqlServer) on 127.0.0.1,1433, which CI starts
+''' before the tests.
+''' </summary>
+Public Class DatabaseCreateTests
+
+    <Fact>
+    Public Sub CheckCreatesTheDatabaseAndTheUserLogsIn()
+        ' A new catalog on each run, named in a connection file as the program keeps it. The
+        ' scripts go to "database\" beside that file (MONO_IOMAP maps the backslashes).
+        Dim catalog As String = "teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim folder As String = Path.Combine(Path.GetTempPath(), catalog)
+        Directory.CreateDirectory(folder)
+        File.WriteAllLines(Path.Combine(folder, "connect.ini"), {
+            "[Connection]", "Provider=sql", "DataSource=127.0.0.1,1433", "InitialCatalog=" & catalog, "UserId=sa", "Password=test"})
+        Database.ConnectionFileName = folder & "\connect.ini"
+        ' Create reads Database.zip from the current folder; 002's build puts it beside its assembly.
+        Dim current As String = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(DatabaseCreateTests).Assembly.Location), "..", "..", "..", "src", "bin", "Debug"))
+
+        ' Every message box stands for a failure: it is closed and its text is reported.
+        Dim messages As New List(Of String)
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        Dim text = form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(form)
+                                        messages.Add(form.Text & ": " & CStr(text))
+                                        form.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            Assert.True(Database.Check("TelteVex", "TelteVex"))
+            Assert.Equal("", String.Join(vbLf, messages))
+            Assert.Equal(0, CInt(DbCommand.ExecuteScalar("select count(*) from ST_VERSION where VER_ERLEDIGT = 0", False)))
+            Assert.True(Database.Exists("ST_TERMIN"))
+
+            ' The login as 020's MainModule.Login makes it: SUPER with an empty password.
+            Dim login As DbCommand = InsertAnmeldung("SUPER", "")
+            Assert.False(login.HasErrors, login.GetLastError().Text)
+            Dim anmeldung As Integer = DataConvert.ReadInteger(login.GetParameter("@id").ValueObject)
+            Assert.True(anmeldung > 0)
+
+            DbConnection.UserName = login.GetParameter("@ben_kurz").Value
+            Assert.Equal("SUPER", DbConnection.UserName)
+            DbConnection.LoginTime = DataConvert.ReadDateTime(login.GetParameter("@anm_zeit").ValueObject)
+            Assert.Equal(anmeldung, DataConvert.ReadInteger(DbConnection.LoginKey))
+            Assert.Equal("", String.Join(vbLf, messages))
+
+            ' A wrong password is refused with error 1 (InvalidLoginError) and no outputs.
+            Dim refused As DbCommand = InsertAnmeldung("SUPER", "falsch")
+            Assert.True(refused.HasErrors)
+            Assert.Equal(1, refused.GetLastError().Error)
+            Assert.Null(refused.GetParameter("@ben_kurz").Value)
+        Finally
+            closer.Stop()
+            Directory.SetCurrentDirectory(current)
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    Private Shared Function InsertAnmeldung(kurz As String, passwort As String) As DbCommand
+        Dim login As New DbCommand(CommandType.StoredProcedure, "PRC_INSERT_ANMELDUNG")
+        login.HasResult = False
+        login.ShowErrors = False
+        login.Parameters.Add(New DbParameter("@kurz", kurz))
+        login.Parameters.Add(New DbParameter("@passwort", passwort))
+        login.Parameters.Add(New DbParameter("@id", GetType(Integer), ParameterDirection.Output))
+        login.Parameters.Add(New DbParameter("@ben_id", GetType(Integer), ParameterDirection.Output))
+        login.Parameters.Add(New DbParameter("@ben_kurz", GetType(String), ParameterDirection.Output, 20))
+        login.Parameters.Add(New DbParameter("@anm_zeit", GetType(Date), ParameterDirection.Output))
+        login.Execute()
+        Return login
+    End Function
+
+End Class
