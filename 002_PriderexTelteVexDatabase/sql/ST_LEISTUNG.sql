@@ -17,7 +17,7 @@ create table if not exists ST_LEISTUNG (
     LEI_HAUSBESUCH boolean,
     LEI_BLANKO boolean,
     LEI_INTERNET boolean,
-    LEI_LEERZEICHEN boolean,
+    LEI_LEERZEICHEN varchar(1),
     LEI_FARBE int,
     LEI_FARBNAME varchar(255),
     LEI_FARBE_KOPIEREN boolean,

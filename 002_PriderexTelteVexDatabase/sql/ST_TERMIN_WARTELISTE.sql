@@ -9,6 +9,7 @@ create table if not exists ST_TERMIN_WARTELISTE (
     TER_PAT_ID int,
     TER_GRU_ID int,
     TER_FOLGE int,
+    TER_MOBIL varchar(50),
     TER_MAN_ID int,
     TER_SMSID varchar(255),
     TER_SMSDATUM timestamp(3),

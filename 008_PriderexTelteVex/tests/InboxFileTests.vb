@@ -2,6 +2,7 @@ Imports System.IO
 Imports Priderex.Common
 Imports Xunit
 
+<Collection("XmlInterface.IniFileName")>
 Public Class InboxFileTests
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "spimport_" & Guid.NewGuid.ToString("N"))

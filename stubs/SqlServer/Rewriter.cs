@@ -179,8 +179,22 @@ namespace SqlServer
     public static List<Statement> Rewrite(string sql)
     {
       var statements = new List<Statement>();
+      // Local variables of the batch (DECLARE @x type [= expr]; SET @x = expr): each later use
+      // becomes the expression last assigned to it.
+      var vars = new Dictionary<string, List<Tok>>(StringComparer.OrdinalIgnoreCase);
       foreach (var raw in Split(Tokenize(sql)))
-        statements.Add(RewriteStatement(raw));
+      {
+        var s = Solid(raw);
+        if (s.Count > 1 && s[1].Kind == TokKind.Param && (s[0].Is("DECLARE") || s[0].Is("SET") && s.Count > 3 && s[2].IsSym("=")))
+        {
+          int eq = raw.FindIndex(t => t.IsSym("="));
+          vars[s[1].Text] = eq < 0 ? null : raw.Skip(eq + 1).ToList();
+          statements.Add(new Statement { Kind = StmtKind.Skip });
+          continue;
+        }
+        statements.Add(RewriteStatement(raw.SelectMany(t => t.Kind == TokKind.Param && vars.TryGetValue(t.Text, out var e) && e != null
+          ? new[] { new Tok(TokKind.Symbol, "(") }.Concat(e).Concat(new[] { new Tok(TokKind.Symbol, ")") }) : new[] { t }).ToList()));
+      }
       return statements;
     }
 
@@ -230,10 +244,12 @@ namespace SqlServer
       if ((w0 == "COMMIT" || w0 == "ROLLBACK") && (s.Count == 1 || w1 == "TRAN" || w1 == "TRANSACTION" || w1 == "WORK"))
       { st.Kind = w0 == "COMMIT" ? StmtKind.Commit : StmtKind.Rollback; return st; }
 
-      if (w0 == "EXEC" || w0 == "EXECUTE")
+      // A procedure named first in a batch runs as with EXEC (010: "PRC_UPDATE_SMSSTATE 3,7,2").
+      bool bare = w0.StartsWith("PRC_");
+      if (w0 == "EXEC" || w0 == "EXECUTE" || bare)
       {
         // EXEC proc [@a =] v, ... -> select * from proc(a => v, ...); the return value is dropped
-        var rest = Solid(Transform(toks.SkipWhile(x => x.Kind == TokKind.Space).Skip(1).ToList()));
+        var rest = Solid(Transform(toks.SkipWhile(x => x.Kind == TokKind.Space).Skip(bare ? 0 : 1).ToList()));
         var args = new List<string>();
         var cur = new List<Tok>();
         int depth = 0;
