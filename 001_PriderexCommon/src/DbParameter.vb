@@ -333,8 +333,9 @@ Public NotInheritable Class DbParameter
         p.SourceColumn = SourceColumn
         p.SourceVersion = SourceVersion
         ' This is the text Value, so the native parameter receives the string form, or Nothing
-        ' when the value is empty or unconvertible.
-        p.Value = Value
+        ' when the value is empty or unconvertible; a Guid goes as itself, as SqlClient converts
+        ' no text to a Guid.
+        p.Value = If(DbType = DbType.Guid, ValueObject, Value)
         p.Precision = Precision
         p.Scale = Scale
         p.Size = Size

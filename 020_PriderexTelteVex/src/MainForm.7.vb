@@ -244,7 +244,7 @@ Partial Public Class MainForm
     cmd.HasResult = False
     cmd.ShowErrors = False
     cmd.Execute()
-    Application.Exit()
+    Application.ExitThread()
   End Sub
 
   Private Sub DateChangedHandler(ByVal sender As Object, ByVal e As EventArgs) _

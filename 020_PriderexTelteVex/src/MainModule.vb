@@ -1178,7 +1178,7 @@ Public Module MainModule
         cmdPlan.Parameters.Add(New DbParameter("@pat_id", GetType(Integer)))
         cmdPlan.Parameters.Add(New DbParameter("@wert", 101))
         cmdPlan.Parameters.Add(New DbParameter("@status", "GEOEFFNET"))
-        cmdPlan.Parameters.Add(New DbParameter("@guid", System.Guid.NewGuid()))
+        cmdPlan.Parameters.Add(New DbParameter("@guid", System.Guid.NewGuid().ToString()))
         ' The timestamp is the first day of the current year at midnight.
         cmdPlan.Parameters.Add(New DbParameter("@timestamp", New DateTime(Today.Year, 1, 1, 0, 0, 0)))
 

@@ -8,6 +8,7 @@ using System.IO;
 using System.Linq;
 using System.Net.Sockets;
 using System.Text;
+using System.Text.RegularExpressions;
 using Npgsql;
 using NpgsqlTypes;
 
@@ -317,11 +318,16 @@ namespace SqlServer
       w.EnvChangeBytes((byte)(commit ? 9 : 10), new byte[0], BitConverter.GetBytes(m_TranId));
     }
 
+    static readonly Regex GermanDate = new Regex(@"^(\d{1,2})\.(\d{1,2})\.(\d{4})((?: \d{1,2}:\d{2}(?::\d{2})?)?)$");
+
     static string ParamText(object v)
     {
       switch (v)
       {
         case null: case DBNull _: return null;
+        // A German client (de-DE, as SQL Server with language Deutsch reads it) sends dates as text
+        // dd.MM.yyyy [HH:mm[:ss]]; PostgreSQL reads them day first only when written as ISO.
+        case string s when GermanDate.IsMatch(s): return GermanDate.Replace(s, "$3-$2-$1$4");
         case string s: return s;
         case DateTime dt: return dt.ToString("yyyy-MM-dd HH:mm:ss.fffffff", CultureInfo.InvariantCulture);
         case DateTimeOffset dto: return dto.ToString("yyyy-MM-dd HH:mm:ss.fffffffzzz", CultureInfo.InvariantCulture);
