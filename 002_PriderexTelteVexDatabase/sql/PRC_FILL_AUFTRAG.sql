@@ -25,7 +25,8 @@ begin
       and (coalesce(a.AUF_STATUS, 'A') not in ('D', 'V') or (coalesce(closed, false) and a.AUF_STATUS = 'V')
            or (coalesce(deleted, false) and a.AUF_STATUS = 'D'));
     open c1 for select a.*, m.MAN_ID, m.MAN_IK, m.MAN_KURZ,
-                       coalesce(a.AUF_PAT_NACHNAME, '') || case when coalesce(a.AUF_PAT_VORNAME, '') <> '' then ', ' || a.AUF_PAT_VORNAME else '' end as AUF_PAT_NAME
+                       coalesce(a.AUF_PAT_NACHNAME, '') || case when coalesce(a.AUF_PAT_VORNAME, '') <> '' then ', ' || a.AUF_PAT_VORNAME else '' end as AUF_PAT_NAME,
+                       a.AUF_NUMMER as DisplayMember
                 from ST_AUFTRAG a join hlp_fill_auftrag f on f.auf_id = a.AUF_ID
                 left join ST_MANDANT m on m.MAN_ID = a.AUF_MAN_ID
                 order by a.AUF_DATUM desc, a.AUF_ID desc;

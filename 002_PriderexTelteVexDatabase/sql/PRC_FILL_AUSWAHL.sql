@@ -11,6 +11,6 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_AUSWAHL a where a.AUS_GRUPPE = gruppe order by a.AUS_FOLGE, a.AUS_ID;
+    open c for select a.*, a.AUS_NAME as DisplayMember from ST_AUSWAHL a where a.AUS_GRUPPE = gruppe order by a.AUS_FOLGE, a.AUS_ID;
     return next c;
 end $$;

@@ -10,7 +10,7 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_BERUFSGRUPPE g
+    open c for select g.*, g.BER_NAME as DisplayMember from ST_BERUFSGRUPPE g
                where coalesce(deleted, false) or coalesce(g.BER_STATUS, 'A') <> 'D'
                order by g.BER_KURZ, g.BER_ID;
     return next c;

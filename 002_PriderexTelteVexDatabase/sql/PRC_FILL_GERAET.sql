@@ -12,7 +12,7 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_GERAET r
+    open c for select r.*, concat_ws(' - ', r.GER_KURZ, r.GER_NAME) as DisplayMember from ST_GERAET r
                where (coalesce(deleted, false) or coalesce(r.GER_STATUS, 'A') <> 'D')
                  and (coalesce(ggr_id, 0) <= 0 or exists (select 1 from ST_GERAET_GERAETEGRUPPE x where x.GGG_GER_ID = r.GER_ID and x.GGG_GGR_ID = ggr_id))
                order by r.GER_KURZ, r.GER_ID;

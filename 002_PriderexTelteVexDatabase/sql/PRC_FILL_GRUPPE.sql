@@ -6,14 +6,20 @@ drop function if exists PRC_FILL_GRUPPE;
 create function PRC_FILL_GRUPPE(
     ben_kurz varchar default null, anm_zeit varchar default null, deleted boolean default null,
     closed boolean default null, gru_id int default null)
-returns setof ST_GRUPPE
-language sql stable as $$
+returns setof refcursor
+language plpgsql as $$
+#variable_conflict use_variable
+declare
+    c refcursor;
+begin
+    open c for
     select g.GRU_ID, g.GRU_NAME, g.GRU_TEXT,
-           (select count(*)::int from ST_GRUPPE_PATIENT p where p.GRP_GRU_ID = g.GRU_ID),
-           g.GRU_MINIMUM, g.GRU_MAXIMUM, g.GRU_TERMINE, g.GRU_WARTELISTE, g.GRU_PAT_ID, g.GRU_STATUS
+           (select count(*)::int from ST_GRUPPE_PATIENT p where p.GRP_GRU_ID = g.GRU_ID) as GRU_ANZAHL,
+           g.GRU_MINIMUM, g.GRU_MAXIMUM, g.GRU_TERMINE, g.GRU_WARTELISTE, g.GRU_PAT_ID, g.GRU_STATUS, g.GRU_NAME as DisplayMember
     from ST_GRUPPE g
     where (nullif(gru_id, 0) is null or g.GRU_ID = gru_id)
       and (coalesce(deleted, false) or coalesce(g.GRU_STATUS, '') <> 'D')
       and (coalesce(closed, false) or coalesce(g.GRU_STATUS, '') <> 'C')
-    order by g.GRU_NAME, g.GRU_ID
-$$;
+    order by g.GRU_NAME, g.GRU_ID;
+    return next c;
+end $$;

@@ -10,7 +10,7 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_LEISTUNG l
+    open c for select l.*, concat_ws(' - ', l.LEI_KURZ, l.LEI_NAME) as DisplayMember from ST_LEISTUNG l
                where coalesce(deleted, false) or coalesce(l.LEI_STATUS, 'A') <> 'D'
                order by l.LEI_KURZ, l.LEI_ID;
     return next c;

@@ -13,7 +13,7 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_MANDANT m
+    open c for select m.*, concat_ws(' - ', m.MAN_KURZ, m.MAN_NAME) as DisplayMember from ST_MANDANT m
                where (coalesce(m.MAN_STATUS, 'A') not in ('D', 'I'))
                   or (coalesce(deleted, false) and m.MAN_STATUS = 'D')
                   or (coalesce(inactive, false) and m.MAN_STATUS = 'I')

@@ -13,7 +13,7 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select m.*, r.RAU_KURZ
+    open c for select m.*, r.RAU_KURZ, concat_ws(' - ', m.MIT_KURZ, m.MIT_NAME) as DisplayMember
                from ST_MITARBEITER m left join ST_RAUM r on r.RAU_ID = m.MIT_RAU_ID
                where (coalesce(deleted, false) or coalesce(m.MIT_STATUS, 'A') <> 'D')
                  and (coalesce(ber_id, 0) <= 0 or exists (select 1 from ST_MITARBEITER_BERUFSGRUPPE x where x.MBE_MIT_ID = m.MIT_ID and x.MBE_BER_ID = ber_id))

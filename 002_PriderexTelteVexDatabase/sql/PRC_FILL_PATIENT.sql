@@ -21,7 +21,8 @@ begin
     open c for
         select p.*, m.MAN_ID, m.MAN_IK, m.MAN_KURZ, m.MAN_NAME,
                a.ADR_ID, a.ADR_ANREDEKURZ, a.ADR_ANREDELANG, a.ADR_NAME, a.ADR_ZUSATZ, a.ADR_STRASSE, a.ADR_LAND,
-               a.ADR_PLZ, a.ADR_ORT, a.ADR_TELEFON, a.ADR_FIRMA, a.ADR_MOBIL, a.ADR_FAX, a.ADR_EMAIL, a.ADR_WEB, a.ADR_TEXT
+               a.ADR_PLZ, a.ADR_ORT, a.ADR_TELEFON, a.ADR_FIRMA, a.ADR_MOBIL, a.ADR_FAX, a.ADR_EMAIL, a.ADR_WEB, a.ADR_TEXT,
+               concat_ws(', ', p.PAT_NACHNAME, nullif(p.PAT_VORNAME, '')) as DisplayMember
         from ST_PATIENT p
         left join lateral (select x.* from ST_PATIENT_MANDANT pm join ST_MANDANT x on x.MAN_ID = pm.PMA_MAN_ID
                            where pm.PMA_PAT_ID = p.PAT_ID

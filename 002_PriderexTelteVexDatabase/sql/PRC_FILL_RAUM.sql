@@ -12,7 +12,7 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_RAUM r
+    open c for select r.*, concat_ws(' - ', r.RAU_KURZ, r.RAU_NAME) as DisplayMember from ST_RAUM r
                where (coalesce(deleted, false) or coalesce(r.RAU_STATUS, 'A') <> 'D')
                  and (coalesce(rgr_id, 0) <= 0 or exists (select 1 from ST_RAUM_RAUMGRUPPE x where x.RRG_RAU_ID = r.RAU_ID and x.RRG_RGR_ID = rgr_id))
                order by r.RAU_KURZ, r.RAU_ID;

@@ -13,7 +13,7 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select t.*, m.MAN_IK, m.MAN_KURZ from ST_TARIF t left join ST_MANDANT m on m.MAN_ID = t.TAR_MAN_ID
+    open c for select t.*, m.MAN_IK, m.MAN_KURZ, concat_ws(' - ', t.TAR_KURZ, t.TAR_NAME) as DisplayMember from ST_TARIF t left join ST_MANDANT m on m.MAN_ID = t.TAR_MAN_ID
                where (coalesce(deleted, false) or coalesce(t.TAR_STATUS, 'A') <> 'D')
                  and (coalesce(ik, '') = '' or t.TAR_MAN_ID is null or m.MAN_IK = ik)
                order by t.TAR_KURZ, t.TAR_ID;

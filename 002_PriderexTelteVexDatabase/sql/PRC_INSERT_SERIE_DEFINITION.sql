@@ -4,7 +4,8 @@
 -- service or meeting participant folge 1, 2, ... with @lei_id, @lgr_id, @dauer, @mit_id,
 -- @rau_id, @ger_id) give one ST_SERIE row per part, all with one SER_GUID (a single row when
 -- there are no parts). The first SER_ID comes back as the negative return value; PRC_INIT_SERIE
--- books the appointments. @force and @wegegeld are accepted as passed.
+-- books the appointments. An @ende before @beginn (the empty end date of a series without end or
+-- ending after a count) stores no end. @force and @wegegeld are accepted as passed.
 drop function if exists PRC_INSERT_SERIE_DEFINITION;
 create function PRC_INSERT_SERIE_DEFINITION(
     ben_kurz varchar default null, anm_zeit varchar default null, typ int default null,
@@ -37,7 +38,7 @@ begin
             SER_STARTDATUM, SER_BEGINN, SER_ENDE, SER_DAUER, SER_SORT, SER_ABGESETZT, SER_HAUSBESUCH,
             SER_SMS, SER_LEI_FARBE, SER_PAT_ID, SER_AUF_ID, SER_GRU_ID, SER_GRU_MINIMUM, SER_GRU_MAXIMUM,
             SER_LEI_ID, SER_LGR_ID, SER_MIT_ID, SER_RAU_ID, SER_GER_ID, SER_ANM_ID, SER_TIMESTAMP)
-        select v_guid, typ, status, betreff, text, muster, beginn, beginn, ende,
+        select v_guid, typ, status, betreff, text, muster, beginn, beginn, case when ende >= beginn then ende end,
             coalesce(x.dauer, dauer), v_folge, false, hausbesuch, sms, farbe,
             x.pat_id, x.auf_id, x.gru_id, x.gru_minimum, x.gru_maximum, x.lei_id, x.lgr_id,
             x.mit_id, x.rau_id, x.ger_id, HLP_ANM_ID(ben_kurz, anm_zeit), localtimestamp

@@ -13,5 +13,6 @@ create table if not exists ST_AUSWAHL (
     AUS_WERT varchar(1000),
     AUS_TEXT text,
     AUS_ANM_ID int,
+    AUS_BEN_ID int,
     AUS_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -19,6 +19,7 @@ create table if not exists ST_PLAN (
     PLA_RAU_KURZ varchar(255),
     PLA_GER_ID int,
     PLA_GER_KURZ varchar(255),
+    PLA_PAT_ID int,
     PLA_ANM_ID int,
     PLA_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -1,7 +1,7 @@
 -- Tabelle ST_TERMIN (PostgreSQL, for the SQL Server stand-in in stubs/SqlServer).
 -- The part before the table runs only as the ST_VERSION step "Delete" (DbCommand.ExecuteScriptHeader):
 -- it drops the table and marks its "Create" step unfinished, so the next pass builds it again.
-drop table if exists ST_TERMIN;
+drop table if exists ST_TERMIN cascade;
 update ST_VERSION set VER_ERLEDIGT = 0 where VER_AKTION = 'Create' and VER_DATEI = 'ST_TERMIN';
 
 create table if not exists ST_TERMIN (
@@ -76,3 +76,8 @@ create table if not exists ST_TERMIN (
     TER_SYNC_RECEIVED timestamp(3),
     Modified int
 );
+
+-- The holidays (appointments of type 7) as the holiday grid of 020 EinstellungenDialog reads them.
+create or replace view ST_TERMIN_FEIERTAG as
+    select TER_ID as TFE_ID, TER_BEGINN as TFE_DATUM, TER_TEXT as TFE_TEXT from ST_TERMIN
+    where TER_TYP = 7 and coalesce(TER_DELETED, 0) <> 1;

@@ -2,9 +2,9 @@
 -- reads the series to extend at the start (SER_ID, SER_MAXBEGINN, SER_SMS): series that are not
 -- deleted or discontinued, have no end before their last appointment, and whose last appointment
 -- (SER_MAXBEGINN) lies less than the appointment horizon (ST_AUSWAHL Global/TerminHorizont, 42
--- days) after @datum. Each is then passed to PRC_INIT_SERIE.
+-- days) after @datum (text, as MainModule passes it: dd.MM.yyyy or ISO). Each is then passed to PRC_INIT_SERIE.
 drop function if exists UDF_FILL_SERIE_INIT;
-create function UDF_FILL_SERIE_INIT(p_datum timestamp)
+create function UDF_FILL_SERIE_INIT(p_datum varchar)
 returns table (SER_ID int, SER_MAXBEGINN timestamp, SER_SMS int)
 language plpgsql stable as $$
 begin
@@ -15,7 +15,7 @@ begin
       and not coalesce(s.SER_ABGESETZT, false)
       and s.SER_MAXBEGINN is not null
       and (s.SER_ENDE is null or s.SER_ENDE > s.SER_MAXBEGINN)
-      and s.SER_MAXBEGINN < p_datum + make_interval(days => coalesce(
+      and s.SER_MAXBEGINN < tsql_todate(p_datum, case when p_datum like '%.%.%' then 104 end) + make_interval(days => coalesce(
             (select nullif(a.AUS_WERT, '')::int from ST_AUSWAHL a
              where a.AUS_GRUPPE = 'Global' and a.AUS_NAME = 'TerminHorizont' limit 1), 42))
     order by s.SER_ID;

@@ -281,10 +281,10 @@ Public Class DbComboBox : Inherits ComboBoxBase
 
     'Datentabelle einfügen
     data.Tables.Add(Table)
-    Me.DataSource = data
+    Me.DataSource = Table
 
-    ' The base members are rebuilt after the new DataSet is assigned, so they carry the table
-    ' prefix that a DataSet source needs.
+    ' The base members are rebuilt after the table is assigned, so they lose the table prefix
+    ' that only a DataSet source needs.
     CheckDataBindings()
   End Sub
 
@@ -336,7 +336,7 @@ Public Class DbComboBox : Inherits ComboBoxBase
       End If
 
       'Tabelle zufügen
-      Me.DataSource = data
+      Me.DataSource = DataTable
 
       CheckDataBindings()
     End If
@@ -346,8 +346,9 @@ Public Class DbComboBox : Inherits ComboBoxBase
   ''' Keys ggf. um Tabellennamen erweitern
   ''' </summary>
   Protected Overridable Sub CheckDataBindings()
-    ' For example, DataMember "Orders" and ValueMember "Id" give the base path "Orders.Id".
-    If DataMember > "" Then
+    ' For example, DataMember "Orders" and ValueMember "Id" give the base path "Orders.Id" on a
+    ' DataSet source.
+    If DataMember > "" AndAlso TypeOf DataSource Is DataSet Then
       MyBase.ValueMember = DataMember & "." & ValueMember
       MyBase.DisplayMember = DataMember & "." & DisplayMember
     Else

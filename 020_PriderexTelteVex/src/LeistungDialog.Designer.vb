@@ -290,6 +290,7 @@ Partial Class LeistungDialog
         '
         Me.dbcInsert.CommandText = "PRC_INSERT_LEISTUNG"
         Me.dbcInsert.CommandType = System.Data.CommandType.StoredProcedure
+        Me.dbcInsert.HasResult = False
         Me.dbcInsert.Name = "dbcInsert"
         Me.dbcInsert.Parameters.Add(Me.dbpInsertBenKurz)
         Me.dbcInsert.Parameters.Add(Me.dbpInsertAnmZeit)
@@ -441,6 +442,7 @@ Partial Class LeistungDialog
         '
         Me.dbcCheck.CommandText = "PRC_CHECK_LEISTUNG"
         Me.dbcCheck.CommandType = System.Data.CommandType.StoredProcedure
+        Me.dbcCheck.HasResult = False
         Me.dbcCheck.ShowErrors = False
         Me.dbcCheck.Name = "dbcCheck"
         Me.dbcCheck.Parameters.Add(Me.dbpCheckBenKurz)
@@ -506,7 +508,6 @@ Partial Class LeistungDialog
         'dtsLeistung
         '
         Me.dtsLeistung.DataMember = "ST_LEISTUNG"
-        Me.dtsLeistung.IndexMember = "LEI_ID"
         '
         'LeistungDialog
         '

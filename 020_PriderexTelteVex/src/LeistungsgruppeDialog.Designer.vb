@@ -304,6 +304,7 @@ Partial Class LeistungsgruppeDialog
         '
         Me.dbcInsert.CommandText = "PRC_INSERT_LEISTUNGSGRUPPE"
         Me.dbcInsert.CommandType = System.Data.CommandType.StoredProcedure
+        Me.dbcInsert.HasResult = False
         Me.dbcInsert.Name = "dbcInsert"
         Me.dbcInsert.Parameters.Add(Me.dbpInsertBenKurz)
         Me.dbcInsert.Parameters.Add(Me.dbpInsertAnmZeit)
@@ -568,7 +569,6 @@ Partial Class LeistungsgruppeDialog
         'dtsLeistungsgruppe
         '
         Me.dtsLeistungsgruppe.DataMember = "ST_LEISTUNGSGRUPPE"
-        Me.dtsLeistungsgruppe.IndexMember = "LGR_ID"
         '
         'dtsLeistung
         '

@@ -707,7 +707,6 @@ Partial Class TerminDialog
         'dtsTermin
         '
         Me.dtsTermin.DataMember = "ST_TERMIN"
-        Me.dtsTermin.IndexMember = "TER_ID"
         '
         'TerminDialog
         '

@@ -58,6 +58,7 @@ Partial Class TerminGruppeWahrnehmenDialog
         tblTeilnehmer.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_PAT_NACHNAME") With {.Caption = "Nachname", .EditType = Janus.Windows.GridEX.EditType.NoEdit, .Width = 150})
         tblTeilnehmer.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_PAT_VORNAME") With {.Caption = "Vorname", .EditType = Janus.Windows.GridEX.EditType.NoEdit, .Width = 120})
         tblTeilnehmer.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_STATUS") With {.Caption = "Status", .EditType = Janus.Windows.GridEX.EditType.NoEdit, .Width = 120})
+        tblTeilnehmer.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_PAT_ID") With {.Visible = False})
         Me.grdTeilnehmer.RootTable = tblTeilnehmer
         Me.grdTeilnehmer.AllowAddNew = Janus.Windows.GridEX.InheritableBoolean.[False]
         Me.grdTeilnehmer.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[True]

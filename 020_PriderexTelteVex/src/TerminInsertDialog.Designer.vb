@@ -507,6 +507,7 @@ Partial Class TerminInsertDialog
         '
         Me.dbcInsert.CommandText = "PRC_INSERT_TERMIN"
         Me.dbcInsert.CommandType = System.Data.CommandType.StoredProcedure
+        Me.dbcInsert.HasResult = False
         Me.dbcInsert.ShowErrors = False
         Me.dbcInsert.Name = "dbcInsert"
         Me.dbcInsert.Parameters.Add(Me.dbpInsertBenKurz)
@@ -768,6 +769,7 @@ Partial Class TerminInsertDialog
         '
         Me.dbcInsertSerieDefinition.CommandText = "PRC_INSERT_SERIE_DEFINITION"
         Me.dbcInsertSerieDefinition.CommandType = System.Data.CommandType.StoredProcedure
+        Me.dbcInsertSerieDefinition.HasResult = False
         Me.dbcInsertSerieDefinition.Name = "dbcInsertSerieDefinition"
         Me.dbcInsertSerieDefinition.Parameters.Add(Me.dbpInsertSerieDefinitionBenKurz)
         Me.dbcInsertSerieDefinition.Parameters.Add(Me.dbpInsertSerieDefinitionAnmZeit)
