@@ -504,6 +504,7 @@ Partial Class LeistungsgruppeDialog
         '
         Me.dbcCheck.CommandText = "PRC_CHECK_LEISTUNGSGRUPPE"
         Me.dbcCheck.CommandType = System.Data.CommandType.StoredProcedure
+        Me.dbcCheck.HasResult = False
         Me.dbcCheck.ShowErrors = False
         Me.dbcCheck.Name = "dbcCheck"
         Me.dbcCheck.Parameters.Add(Me.dbpCheckBenKurz)

@@ -1,0 +1,52 @@
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Priderex.TelteVex.Database
+Imports Xunit
+
+<Collection("Database")>
+Public Class LeistungDialogTests
+
+    <Fact>
+    Public Sub NewServiceIsStoredAndLoadedAgain()
+        Using boxes As New MessageBoxes
+            Dim id As Object = Neu("MT", "Manuelle Therapie", 25)
+            Using dialog As New LeistungDialog With {.IndexValue = id}
+                dialog.Show(False)
+                Assert.Equal("MT", Control(Of TextBoxBase)(dialog, "txtKurzname").Text)
+                Assert.Equal("Manuelle Therapie", Control(Of TextBoxBase)(dialog, "txtName").Text)
+                Assert.Equal(25D, Control(Of NumericUpDown)(dialog, "numDauer").Value)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>A service booked in a coming appointment stays; the user is told where it is used.</summary>
+    <Fact>
+    Public Sub ServiceInUseIsNotDeleted()
+        Using boxes As New MessageBoxes
+            Dim id As Object = Neu("KG", "Krankengymnastik", 20)
+            Dim beginn As New Date(2030, 5, 6, 8, 0, 0)
+            Assert.True(Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.VERWALTUNG), "@beginn", beginn, "@ende", beginn.AddMinutes(20),
+                                         "@dauer", 20, "@lei_id", CInt(id), "@checkpast", False) < 0)
+            ' As LeistungGrid.Delete does: a new dialog for the selected service, not shown.
+            Using dialog As New LeistungDialog With {.IndexValue = id}
+                Assert.False(dialog.Delete())
+            End Using
+            Assert.Equal("A", CStr(DbCommand.ExecuteScalar("select LEI_STATUS from ST_LEISTUNG where LEI_ID = " & CInt(id), False)))
+            Assert.Equal("KG löschen: Die Leistung ""Krankengymnastik"" wird noch in Terminen verwendet und kann daher nicht gelöscht werden.", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>A service entered in the dialog and confirmed with OK, as LeistungGrid's New does.</summary>
+    Private Shared Function Neu(kurz As String, name As String, dauer As Integer) As Object
+        Using dialog As New LeistungDialog With {.InsertMode = True}
+            dialog.Show(False)
+            Control(Of TextBoxBase)(dialog, "txtKurzname").Text = kurz
+            Control(Of TextBoxBase)(dialog, "txtName").Text = name
+            Control(Of NumericUpDown)(dialog, "numDauer").Value = dauer
+            Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+            Return dialog.IndexValue
+        End Using
+    End Function
+
+End Class

@@ -1,0 +1,51 @@
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Priderex.TelteVex.Database
+Imports Xunit
+
+<Collection("Database")>
+Public Class LeistungsgruppeDialogTests
+
+    <Fact>
+    Public Sub NewServiceGroupIsStoredAndLoadedAgain()
+        Using boxes As New MessageBoxes
+            Dim id As Object = Neu("KG6", "Krankengymnastik 6er", 6)
+            Using dialog As New LeistungsgruppeDialog With {.IndexValue = id}
+                dialog.Show(False)
+                Assert.Equal("Krankengymnastik 6er", Control(Of TextBoxBase)(dialog, "txtName").Text)
+                Assert.Equal(6D, Control(Of NumericUpDown)(dialog, "numAnzahl").Value)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>A service group booked in a coming appointment stays; the user is told where it is used.</summary>
+    <Fact>
+    Public Sub ServiceGroupInUseIsNotDeleted()
+        Using boxes As New MessageBoxes
+            Dim id As Object = Neu("MT10", "Manuelle Therapie 10er", 10)
+            Dim beginn As New Date(2030, 5, 7, 8, 0, 0)
+            Assert.True(Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.VERWALTUNG), "@beginn", beginn, "@ende", beginn.AddMinutes(20),
+                                         "@dauer", 20, "@lgr_id", CInt(id), "@checkpast", False) < 0)
+            Using dialog As New LeistungsgruppeDialog With {.IndexValue = id}
+                Assert.False(dialog.Delete())
+            End Using
+            Assert.Equal("A", CStr(DbCommand.ExecuteScalar("select LGR_STATUS from ST_LEISTUNGSGRUPPE where LGR_ID = " & CInt(id), False)))
+            Assert.Equal("MT10 löschen: Die Leistungsgruppe ""Manuelle Therapie 10er"" wird noch in Terminen verwendet und kann daher nicht gelöscht werden.", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>A service group entered in the dialog and confirmed with OK.</summary>
+    Private Shared Function Neu(kurz As String, name As String, anzahl As Integer) As Object
+        Using dialog As New LeistungsgruppeDialog With {.InsertMode = True}
+            dialog.Show(False)
+            Control(Of TextBoxBase)(dialog, "txtKurzname").Text = kurz
+            Control(Of TextBoxBase)(dialog, "txtName").Text = name
+            Control(Of NumericUpDown)(dialog, "numAnzahl").Value = anzahl
+            dialog.Dirty = True
+            Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+            Return dialog.IndexValue
+        End Using
+    End Function
+
+End Class

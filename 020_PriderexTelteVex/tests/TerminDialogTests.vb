@@ -1,0 +1,79 @@
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Xunit
+
+<Collection("Database")>
+Public Class TerminDialogTests
+
+    ''' <summary>
+    ''' Unset, the type follows the group, else the order, else the patient the caller hands over.
+    ''' </summary>
+    <Fact>
+    Public Sub TypeFollowsGroupOrderOrPatient()
+        Using boxes As New MessageBoxes
+            Assert.Equal(TerminTyp.GRUPPE, TypOf(New TerminInsertDialog With {.Gruppe = 1, .Auftrag = 1}))
+            Assert.Equal(TerminTyp.AUFTRAG, TypOf(New TerminInsertDialog With {.Auftrag = 1}))
+            Assert.Equal(TerminTyp.PATIENT, TypOf(New TerminInsertDialog))
+            Assert.Equal(TerminTyp.VERWALTUNG, TypOf(New TerminInsertDialog With {.Gruppe = 1, .Typ = TerminTyp.VERWALTUNG}))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    Private Shared Function TypOf(dialog As TerminInsertDialog) As TerminTyp
+        Using dialog
+            dialog.Show(False)
+            Return dialog.Typ
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub BookedAppointmentIsStored()
+        Using boxes As New MessageBoxes
+            Dim id As Integer = Book("Teambesprechung")
+            Assert.True(id > 0, boxes.ToString())
+            Dim row As DataRow = Stored(id)
+            Assert.Equal(CInt(TerminTyp.VERWALTUNG), CInt(row("TER_TYP")))
+            Assert.Equal(New Date(2030, 3, 5, 9, 30, 0), CDate(row("TER_BEGINN")))
+            Assert.Equal(45, CInt(row("TER_DAUER")))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangedAppointmentIsSavedAndDeletedOneIsMarked()
+        Using boxes As New MessageBoxes
+            Dim id As Integer = Book("Besprechung")
+            Using dialog As New TerminDialog With {.IndexValue = id, .PromptOnDelete = False}
+                dialog.Show(False)
+                Control(Of TextBoxBase)(dialog, "txtText").Text = "Besprechung verschoben"
+                Control(Of NumericUpDown)(dialog, "numDauer").Value = 60
+                Assert.True(dialog.Update())
+                Assert.True(dialog.Delete())
+            End Using
+            Dim row As DataRow = Stored(id)
+            Assert.Equal("Besprechung verschoben", CStr(row("TER_TEXT")))
+            Assert.Equal(60, CInt(row("TER_DAUER")))
+            Assert.Equal(TerminStatus.GELOESCHT.ToString, CStr(row("TER_STATUS")))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>An administrative entry on 5 March 2030, 9:30, 45 minutes, booked as OK books it.</summary>
+    Private Shared Function Book(text As String) As Integer
+        Using dialog As New TerminInsertDialog With {.Typ = TerminTyp.VERWALTUNG, .Datum = New Date(2030, 3, 5), .Beginn = New Date(2030, 3, 5, 9, 30, 0)}
+            dialog.Show(False)
+            Control(Of NumericUpDown)(dialog, "numDauer").Value = 45
+            Control(Of TextBoxBase)(dialog, "txtText").Text = text
+            dialog.Dirty = True
+            dialog.Accept()
+            Return DataConvert.ReadInteger(dialog.IndexValue)
+        End Using
+    End Function
+
+    Private Shared Function Stored(id As Integer) As DataRow
+        Dim result As New DataSet
+        DbCommand.Fill(result, "select TER_TYP, TER_BEGINN, TER_DAUER, TER_TEXT, TER_STATUS from ST_TERMIN where TER_ID = " & id, False)
+        Return result.Tables(0).Rows(0)
+    End Function
+
+End Class
