@@ -228,12 +228,19 @@ namespace Janus.Windows.GridEX.EditControls
             if (selectedIndex >= 0 && box.Text == "") { selectedIndex = -1; SetValue(null); }
         }
 
-        /// <summary>After the list or members change, the value chooses its row again.</summary>
+        /// <summary>After the list or members change, the value chooses its row again. A drop-down
+        /// list without a matching value shows its first row, as a bound WinForms ComboBox does.</summary>
         private void Reselect()
         {
-            if (value == null) return;
             int index = IndexOfValue(value);
-            if (index >= 0) Choose(index); else selectedIndex = -1;
+            if (index < 0 && comboStyle == ComboStyle.DropDownList) index = FirstRecord();
+            if (index >= 0) Choose(index); else if (value != null) selectedIndex = -1;
+        }
+
+        private int FirstRecord()
+        {
+            for (int i = 0; i < list.RowCount; i++) if (list.GetRow(i).RowType == RowType.Record) return i;
+            return -1;
         }
 
         private void SetText(string text)
@@ -243,11 +250,14 @@ namespace Janus.Windows.GridEX.EditControls
             OnTextChanged(EventArgs.Empty);
         }
 
+        /// <summary>Like WinForms controls that report changes from their window (TabControl),
+        /// ValueChanged comes only once the handle exists: values set while the form is
+        /// still being built raise none.</summary>
         private void SetValue(object v)
         {
             bool changed = !Equals(value, v);
             value = v;
-            if (changed) OnValueChanged(EventArgs.Empty);
+            if (changed && IsHandleCreated) OnValueChanged(EventArgs.Empty);
         }
 
         protected override void Dispose(bool disposing)
