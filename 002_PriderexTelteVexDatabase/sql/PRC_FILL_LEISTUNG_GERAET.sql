@@ -1,5 +1,6 @@
 -- PRC_FILL_LEISTUNG_GERAET (PostgreSQL, for the SQL Server stand-in): 020 LeistungPrioDialog lists the
--- devices of the service @lei_id in priority order.
+-- devices of the service @lei_id in priority order, with SORT,
+-- the key that orders its list.
 drop function if exists PRC_FILL_LEISTUNG_GERAET;
 create function PRC_FILL_LEISTUNG_GERAET(
     ben_kurz varchar default null,
@@ -10,6 +11,8 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_LEISTUNG_GERAET x where x.LGE_LEI_ID = lei_id order by x.LGE_PRIO, x.LGE_ID;
+    -- SORT as the dialog's UpdateSort writes it: 9999 less the rank, at least two digits, then the short name.
+    open c for select x.*, case when x.LGE_PRIO > 9989 then '0' else '' end || (9999 - coalesce(x.LGE_PRIO, 0)) || coalesce(x.LGE_GER_KURZ, '') as SORT
+        from ST_LEISTUNG_GERAET x where x.LGE_LEI_ID = lei_id order by x.LGE_PRIO, x.LGE_ID;
     return next c;
 end $$;

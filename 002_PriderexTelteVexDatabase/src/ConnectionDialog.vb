@@ -8,7 +8,7 @@ Imports Priderex.Control
 ''' [Connection] Provider (oledb or sql), DataSource, InitialCatalog, UserId, Password;
 ''' [Options] Debug, ForceUpdate, Console (1 or true for on), Inbox, Interface, Mandant;
 ''' [Starke Praxis] Spxml (exe or dll). Keys missing from the file keep the values set on the
-''' dialog. Check and OK set DbConnection's provider and DbCommand.DefaultConnection.
+''' dialog. Check and OK set DbConnection's provider and, when it connects, DbCommand.DefaultConnection.
 ''' </summary>
 Public Class ConnectionDialog
 
@@ -95,31 +95,33 @@ Public Class ConnectionDialog
     End Function
 
     ''' <summary>
-    ''' Sets the provider (DbConnection reads it when an instance is made) and the default
-    ''' connection, then checks the database and creates it when it is missing and AutoCreate is
-    ''' set.
+    ''' Sets the provider (DbConnection reads it when an instance is made), then checks the
+    ''' database and creates it when it is missing and AutoCreate is set. Only a connection that
+    ''' passes becomes the default connection; a refused one leaves the working one in place.
     ''' </summary>
     Private Function Connect() As Boolean
         DbConnection.DefaultProvider = m_Provider
         DbConnection.Provider = m_Provider
-        DbCommand.DefaultConnection = New DbConnection() With {
+        Dim connection As New DbConnection() With {
             .DataSource = Server,
             .InitialCatalog = Datenbank,
             .UserId = Benutzer,
             .Password = Passwort
         }
-        If DbCommand.DefaultConnection.Exists() Then
-            Return DbCommand.DefaultConnection.Check()
+        If connection.Exists() Then
+            If connection.Check() Then DbCommand.DefaultConnection = connection
+            Return DbCommand.DefaultConnection Is connection
         End If
-        If Not AutoCreate OrElse Not DbCommand.DefaultConnection.CheckServer() Then
+        If Not AutoCreate OrElse Not connection.CheckServer() Then
             Return False
         End If
         If Splash IsNot Nothing Then
             Splash.StatusText = "Datenbank anlegen..."
         End If
-        If Not DbCommand.DefaultConnection.Create() Then
+        If Not connection.Create() Then
             Return False
         End If
+        DbCommand.DefaultConnection = connection
         RaiseEvent CreateDatabase()
         Return True
     End Function

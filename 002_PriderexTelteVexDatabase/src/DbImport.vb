@@ -619,7 +619,7 @@ Public Class DbImport
 #Region "Private Methods"
     ''' <summary>
     ''' Reads the file line by line. Staff header lines set the staff member for the rows that
-    ''' follow, and rows starting with "200" become appointments. Errors are reported per line and
+    ''' follow, and rows starting with a year "20.." become appointments. Errors are reported per line and
     ''' reading continues.
     ''' </summary>
     Private Function ImportOSP(ByVal path As String) As Boolean
@@ -664,9 +664,9 @@ Public Class DbImport
             End Try
 
             If line <= "" Then GoTo LoopStart
-            ' Only lines whose first three characters are "200" are read as appointment rows. All
-            ' other lines, including headers, are skipped.
-            If line.Length < 3 OrElse line.Substring(0, 3) <> "200" Then GoTo LoopStart
+            ' Only lines that begin with a year of this century ("20") are read as appointment
+            ' rows. All other lines, including headers, are skipped.
+            If line.Length < 2 OrElse line.Substring(0, 2) <> "20" Then GoTo LoopStart
 
             Try
                 Dim parts As String() = line.Split(";"c)

@@ -25,13 +25,16 @@ Public Class ConnectionDialogTests
             "[Options]", "Debug=1", "Inbox=/tmp/inbox",
             "[Starke Praxis]", "Spxml=exe",
             "[sms]", "User=praxis"})
+        ' The connection the program works on stays when the one in the file is refused.
+        Dim working As DbConnection = DbCommand.DefaultConnection
         Try
             Using dialog As New ConnectionDialog With {.Path = path}
                 Assert.False(dialog.Check())
                 Assert.Equal(DataProvider.SqlClient, DbConnection.DefaultProvider)
                 Assert.Equal(DataProvider.SqlClient, DbConnection.Provider)
-                Assert.Equal(dataSource, DbCommand.DefaultConnection.DataSource)
-                Assert.Equal("PRAXIS", DbCommand.DefaultConnection.InitialCatalog)
+                Assert.Same(working, DbCommand.DefaultConnection)
+                Assert.Equal(dataSource, dialog.Server)
+                Assert.Equal("PRAXIS", dialog.Datenbank)
                 Assert.True(dialog.Debug)
                 Assert.False(dialog.ForceUpdate)
                 Assert.Equal("/tmp/inbox", dialog.Inbox)

@@ -554,8 +554,12 @@ Public Class TimeStatusGrid
         Dim table As DataTable
         If Not m_DataTable Is Nothing Then
             ' Clone copies the loaded table's schema without its rows, so the result keeps the
-            ' source column names and types.
+            ' source column names and types. The loaded rows' key (PLA_ID) is not one of the new
+            ' segments' values: it is dropped, and its columns may stay empty.
             table = m_DataTable.Clone
+            Dim keys As DataColumn() = table.PrimaryKey
+            table.PrimaryKey = Nothing
+            For Each key As DataColumn In keys : key.AllowDBNull = True : Next
         Else
             table = New DataTable
             If WeekDayMember > "" Then

@@ -484,6 +484,7 @@ Partial Public Class EinstellungenDialog
     Private Sub btnTerminzettel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTerminzettel.Click
         Dim Dia As New ReportGrid
         Dia.ReportBereich = "Terminzettel"
+        Dia.Caller = Me
         If Dia.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso Dia.ReportName > "" Then
             txtTerminzettel.Text = Dia.ReportName
             radDruckvorlage.Checked = True
@@ -494,6 +495,7 @@ Partial Public Class EinstellungenDialog
     Private Sub btnTerminliste_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTerminliste.Click
         Dim Dia As New ReportGrid
         Dia.ReportBereich = "Termine"
+        Dia.Caller = Me
         If Dia.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso Dia.ReportName > "" Then
             txtTerminliste.Text = Dia.ReportName
             Dirty = True

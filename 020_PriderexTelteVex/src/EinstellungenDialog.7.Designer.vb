@@ -1636,6 +1636,7 @@ Partial Class EinstellungenDialog
         Me.grdFeiertage.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.ControlNavigation
         Me.grdFeiertage.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.grdFeiertage.DataMember = "ST_TERMIN_FEIERTAG"
+        Me.grdFeiertage.DesignTimeLayout = New Janus.Windows.GridEX.GridEXLayout With {.LayoutString = "<GridEXLayoutData><RootTable><Columns Collection=""true""><Column0 ID=""TFE_ID""><DataMember>TFE_ID</DataMember><Key>TFE_ID</Key><Position>0</Position><Visible>False</Visible></Column0><Column1 ID=""TFE_DATUM""><Caption>Datum</Caption><DataMember>TFE_DATUM</DataMember><FormatString>d</FormatString><Key>TFE_DATUM</Key><Position>1</Position><Width>80</Width></Column1><Column2 ID=""TFE_TEXT""><Caption>Feiertag</Caption><DataMember>TFE_TEXT</DataMember><Key>TFE_TEXT</Key><Position>2</Position><Width>200</Width></Column2></Columns><SortKeys Collection=""true""><SortKey0 ID=""SortKey0""><ColIndex>1</ColIndex></SortKey0></SortKeys></RootTable></GridEXLayoutData>"}
         Me.grdFeiertage.Location = New System.Drawing.Point(4, 4)
         Me.grdFeiertage.Size = New System.Drawing.Size(472, 410)
         Me.grdFeiertage.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
@@ -1825,6 +1826,7 @@ Partial Class EinstellungenDialog
         Me.grdReport.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.ControlNavigation
         Me.grdReport.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.grdReport.DataMember = "ST_REPORT"
+        Me.grdReport.DesignTimeLayout = New Janus.Windows.GridEX.GridEXLayout With {.LayoutString = "<GridEXLayoutData><RootTable><Columns Collection=""true""><Column0 ID=""REP_ID""><DataMember>REP_ID</DataMember><Key>REP_ID</Key><Position>0</Position><Visible>False</Visible></Column0><Column1 ID=""REP_NAME""><Caption>Vorlage</Caption><DataMember>REP_NAME</DataMember><Key>REP_NAME</Key><Position>1</Position><Width>180</Width></Column1><Column2 ID=""REP_BEREICH""><Caption>Bereich</Caption><DataMember>REP_BEREICH</DataMember><Key>REP_BEREICH</Key><Position>2</Position><Width>100</Width></Column2><Column3 ID=""REP_KOMMENTAR""><Caption>Kommentar</Caption><DataMember>REP_KOMMENTAR</DataMember><Key>REP_KOMMENTAR</Key><Position>3</Position><Width>150</Width></Column3><Column4 ID=""REP_STATUS""><DataMember>REP_STATUS</DataMember><Key>REP_STATUS</Key><Position>4</Position><Visible>False</Visible></Column4></Columns><SortKeys Collection=""true""><SortKey0 ID=""SortKey0""><ColIndex>1</ColIndex></SortKey0></SortKeys></RootTable></GridEXLayoutData>"}
         Me.grdReport.Location = New System.Drawing.Point(4, 130)
         Me.grdReport.Size = New System.Drawing.Size(472, 284)
         Me.grdReport.Name = "grdReport"
@@ -2340,6 +2342,7 @@ Partial Class EinstellungenDialog
         Me.grdMandant.TabKeyBehavior = Janus.Windows.GridEX.TabKeyBehavior.ControlNavigation
         Me.grdMandant.Dock = System.Windows.Forms.DockStyle.Fill
         Me.grdMandant.DataMember = "ST_MANDANT"
+        Me.grdMandant.DesignTimeLayout = New Janus.Windows.GridEX.GridEXLayout With {.LayoutString = "<GridEXLayoutData><RootTable><Columns Collection=""true""><Column0 ID=""MAN_ID""><DataMember>MAN_ID</DataMember><Key>MAN_ID</Key><Position>0</Position><Visible>False</Visible></Column0><Column1 ID=""MAN_IK""><Caption>IK</Caption><DataMember>MAN_IK</DataMember><Key>MAN_IK</Key><Position>1</Position><Width>90</Width></Column1><Column2 ID=""MAN_NAME""><Caption>Name</Caption><DataMember>MAN_NAME</DataMember><Key>MAN_NAME</Key><Position>2</Position><Width>180</Width></Column2><Column3 ID=""MAN_ORDNER""><DataMember>MAN_ORDNER</DataMember><Key>MAN_ORDNER</Key><Position>3</Position><Visible>False</Visible></Column3></Columns><SortKeys Collection=""true""><SortKey0 ID=""SortKey0""><ColIndex>1</ColIndex></SortKey0></SortKeys></RootTable></GridEXLayoutData>"}
         Me.grdMandant.Location = New System.Drawing.Point(0, 0)
         Me.grdMandant.Size = New System.Drawing.Size(300, 420)
         Me.grdMandant.Name = "grdMandant"

@@ -75,6 +75,7 @@ Partial Class LeistungDialog
         Me.dbpDeleteId = New Priderex.Common.DbParameter()
         Me.dtsLeistung = New Priderex.Common.DbDataSet()
         Me.panData = New Priderex.Control.PanelBase()
+        Me.btnPrio = New System.Windows.Forms.Button()
         CType(Me.numDauer, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.panData.SuspendLayout()
         Me.SuspendLayout()
@@ -96,6 +97,7 @@ Partial Class LeistungDialog
         Me.panData.Controls.Add(Me.cboBerufsgruppe)
         Me.panData.Controls.Add(Me.cboRaumgruppe)
         Me.panData.Controls.Add(Me.cboGeraetegruppe)
+        Me.panData.Controls.Add(Me.btnPrio)
         Me.panData.Dock = System.Windows.Forms.DockStyle.Fill
         Me.panData.Location = New System.Drawing.Point(0, 26)
         Me.panData.Name = "panData"
@@ -247,6 +249,15 @@ Partial Class LeistungDialog
         Me.cboGeraetegruppe.TabIndex = 18
         Me.cboGeraetegruppe.ValueMember = "GGR_ID"
         Me.cboGeraetegruppe.Name = "cboGeraetegruppe"
+        '
+        'btnPrio
+        '
+        Me.btnPrio.Enabled = False
+        Me.btnPrio.Location = New System.Drawing.Point(330, 158)
+        Me.btnPrio.Size = New System.Drawing.Size(120, 24)
+        Me.btnPrio.TabIndex = 19
+        Me.btnPrio.Text = "&Reihenfolge..."
+        Me.btnPrio.Name = "btnPrio"
         '
         'dbcBerufsgruppe
         '
@@ -527,6 +538,7 @@ Partial Class LeistungDialog
     End Sub
 
     Friend WithEvents panData As Priderex.Control.PanelBase
+    Friend WithEvents btnPrio As System.Windows.Forms.Button
     Friend WithEvents dtsLeistung As Priderex.Common.DbDataSet
     Friend WithEvents lblKurzname As System.Windows.Forms.Label
     Friend WithEvents lblName As System.Windows.Forms.Label

@@ -4,7 +4,8 @@ Imports Priderex.TelteVex.Database
 
 ''' <summary>
 ''' Edits a service (ST_LEISTUNG): short name, name, duration, preparation or follow-up, home
-''' visit and the profession, room group and device group it needs. LeistungGrid opens it.
+''' visit and the profession, room group and device group it needs; Reihenfolge ranks who gives
+''' it. LeistungGrid opens it.
 ''' </summary>
 Public Class LeistungDialog
     Inherits DialogBase
@@ -42,6 +43,7 @@ Public Class LeistungDialog
         cboRaumgruppe.SelectedValue = dtsLeistung.GetValue("LEI_RGR_ID")
         cboGeraetegruppe.SelectedValue = dtsLeistung.GetValue("LEI_GGR_ID")
         KurzChangedHandler(txtKurzname, Nothing)
+        btnPrio.Enabled = True
     End Sub
 
     Private Sub SetParameters(ByVal cmd As DbCommand)
@@ -121,6 +123,16 @@ Public Class LeistungDialog
         Else
             Me.Text = "Unbenannt - Leistung"
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Ranks the staff, rooms and devices that give this saved service (LeistungPrioDialog).
+    ''' </summary>
+    Private Sub PrioHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrio.Click
+        Dim dlg As New LeistungPrioDialog
+        dlg.IndexValue = IndexValue
+        dlg.TopMost = TopMost
+        dlg.ShowDialog()
     End Sub
 
     Private Sub ValueChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtName.TextChanged, numDauer.ValueChanged, chkVorbereitung.CheckedChanged, chkNachbereitung.CheckedChanged, chkHausbesuch.CheckedChanged

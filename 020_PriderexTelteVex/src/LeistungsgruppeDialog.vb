@@ -167,7 +167,7 @@ Public Class LeistungsgruppeDialog
         ' LGL_ID is only the list's key until the rows are written; new rows count downwards so
         ' they never meet a stored id.
         row("LGL_ID") = Math.Min(0, DataConvert.ReadInteger(dtsLeistung.DataTable.Compute("min(LGL_ID)", ""))) - 1
-        row("LGL_LGR_ID") = IndexValue
+        row("LGL_LGR_ID") = If(IndexValue, DBNull.Value)
         row("LGL_LEI_ID") = dtsNeu.GetValue("LEI_ID")
         row("LGL_LEI_KURZ") = dtsNeu.GetValue("LEI_KURZ")
         row("LGL_LEI_NAME") = dtsNeu.GetValue("LEI_NAME")

@@ -508,23 +508,23 @@ Partial Public Class MainForm
 
 
   ' Menüeinträge Import
+  ''' <summary>
+  ''' Offene Verordnungen imports the orders that are new here or have no services yet; Alle
+  ''' Verordnungen processes every order the interface lists.
+  ''' </summary>
   Private Sub menImportAuftrag_Click(ByVal sender As Object, ByVal e As EventArgs) _
-      Handles menImportAuftrag.Click
+      Handles menImportAuftrag.Click, menImportAuftragAlle.Click
     Dim frm As New ImportForm
     frm.Show()
     frm.StatusText = Config.Config.Auftrag.P1 & " importieren..."
     frm.InfoText = ""
     ' Splash points at the import form only for the duration of the run.
     Database.Database.Splash = frm
-    DbAuftrag.Import(False)
+    DbAuftrag.Import(sender Is menImportAuftragAlle)
     Database.Database.Splash = Nothing
     frm.Close()
     AuftragGrid.Refresh()
     FolderForm.SelectNode("Verordnungen", Nothing)
-  End Sub
-
-  Private Sub menImportAuftragAlle_Click(ByVal sender As Object, ByVal e As EventArgs) _
-      Handles menImportAuftragAlle.Click
   End Sub
 
   Private Sub menImportAuftragCheck_Click(ByVal sender As Object, ByVal e As EventArgs) _

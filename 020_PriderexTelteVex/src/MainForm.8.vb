@@ -335,7 +335,7 @@ Partial Public Class MainForm
 
         Else
 
-            Process.Start("https://handbuch.hersteller.example/termine/")
+            OpenUrl("https://handbuch.hersteller.example/termine/")
 
         End If
 
@@ -377,10 +377,18 @@ Partial Public Class MainForm
 
         Else
 
-            Process.Start("https://support.hersteller.example/")
+            OpenUrl("https://support.hersteller.example/")
 
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Opens the address in the system's browser. Mono hands an address to no opener, so on Linux
+    ''' the desktop's xdg-open gets it.
+    ''' </summary>
+    Private Shared Sub OpenUrl(url As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", url) Else Process.Start(url)
     End Sub
 
     Private Sub menInfo_Click(sender As Object, e As System.EventArgs) Handles menInfo.Click

@@ -89,6 +89,7 @@ Partial Class SerieBuchenDialog
         '
         'grdTermin
         '
+        tblTermin.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_ID") With {.Visible = False})
         tblTermin.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_BEGINN") With {.Caption = "Beginn", .FormatString = "ddd dd.MM.yyyy HH:mm", .Width = 140})
         tblTermin.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_STATUS") With {.Caption = "Status", .Width = 100})
         tblTermin.Columns.Add(New Janus.Windows.GridEX.GridEXColumn("TER_MIT_KURZ") With {.Caption = "Mitarbeiter", .Width = 70})

@@ -1,4 +1,4 @@
-Imports System.ComponentModel
+﻿Imports System.ComponentModel
 Imports System.Data
 Imports Priderex.Common
 Imports Priderex.Control
@@ -363,11 +363,11 @@ Public Class SerieGrid
 
 #Region "Lokale Funktionen"
     ''' <summary>
-    ''' The result starts at None. Cancel is set when a check fails. The checks run only for single
-    ''' appointments, meaning those with an empty Serienmuster.
+    ''' The result starts at OK, so the dialog closes. Cancel is set when a check fails. The checks
+    ''' run only for single appointments, meaning those with an empty Serienmuster.
     ''' </summary>
     Private Sub RefreshAfterInsertHandler(form As DialogBase, ByRef result As DialogBaseResult)
-        result = DialogBaseResult.None
+        result = DialogBaseResult.OK
         If TypeOf form Is TerminInsertDialog Then
             If CType(form, TerminInsertDialog).Serienmuster <= "" Then
                 If Not Database.DbTermin.CheckHausbesuchAfterInsert(form.IdValue, True) Then
@@ -376,7 +376,7 @@ Public Class SerieGrid
                 End If
 
                 result = Database.DbTermin.CheckKonfliktAfterInsert(form.IdValue, True)
-                If result <> DialogBaseResult.None Then Return
+                If result <> DialogBaseResult.OK Then Return
 
                 ' Group, attendance and pause appointments skip the working-time check.
                 Select Case CType(form, TerminInsertDialog).Typ

@@ -85,9 +85,9 @@ Public Class UrlaubTimeLineForm
             dlgInput.InsertMode = False
             dlgInput.Beschreibung = beschreibung
             dlgInput.TerminId = termin
-            dlgInput.ShowDialog()
-            ' The timeline is reloaded whatever the dialog result is, because ShowDialog's return
-            ' value is not checked.
+            ' The remaining leave follows a saved change; the timeline is reloaded whatever the
+            ' dialog result is.
+            If dlgInput.ShowDialog() = Windows.Forms.DialogResult.OK Then Call (New Database.DbUrlaub() With {.Id = mitarbeiter}).RecalcResturlaub()
             RefreshTimeline()
         End If
     End Sub
@@ -120,7 +120,7 @@ Public Class UrlaubTimeLineForm
                         ' deleted.
                         If MessageBox.Show(question, "Urlaub löschen", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                             Dim urlaubId As Integer = DataConvert.ReadInteger(item.GetValue("URT_TER_ID"))
-                            Dim d As New Database.DbUrlaub()
+                            Dim d As New Database.DbUrlaub() With {.Id = DataConvert.ReadInteger(item.GetValue("MIT_ID"))}
                             d.DeleteUrlaub(urlaubId)
                             ' The remaining holiday is recalculated after the delete. The view is
                             ' reloaded before the error check, so it shows the database state even
@@ -156,7 +156,7 @@ Public Class UrlaubTimeLineForm
                         dlgInput.Bis = DataConvert.ReadDateTime(item.GetValue("URT_BIS"))
                         dlgInput.InsertMode = False
                         dlgInput.IdValue = DataConvert.ReadInteger(item.GetValue("MIT_ID"))
-                        dlgInput.ShowDialog()
+                        If dlgInput.ShowDialog() = Windows.Forms.DialogResult.OK Then Call (New Database.DbUrlaub() With {.Id = DataConvert.ReadInteger(dlgInput.IdValue)}).RecalcResturlaub()
                         RefreshTimeline()
                     End If
                 End If

@@ -37,8 +37,39 @@ Public Class LeistungDialogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Reihenfolge of a saved service lists the staff of its profession, the higher rank first
+    ''' (EB, then EA); EA moved up and OK ranks it first (PRC_UPDATE_LEISTUNG_MITARBEITER).
+    ''' </summary>
+    <Fact>
+    Public Sub StaffMovedUpInTheRankingComesFirst()
+        Using boxes As New MessageBoxes
+            DbCommand.ExecuteNonQuery("insert into ST_BERUFSGRUPPE (BER_KURZ, BER_NAME, BER_STATUS) values ('ERG', 'Ergotherapie', 'A')", False)
+            Dim ber As Integer = CInt(DbCommand.ExecuteScalar("select max(BER_ID) from ST_BERUFSGRUPPE", False))
+            For Each kurz As String In {"EA", "EB"}
+                DbCommand.ExecuteNonQuery("insert into ST_MITARBEITER (MIT_KURZ, MIT_NAME, MIT_STATUS) values ('" & kurz & "', '" & kurz & "', 'A')", False)
+                DbCommand.ExecuteNonQuery("insert into ST_MITARBEITER_BERUFSGRUPPE (MBE_MIT_ID, MBE_BER_ID) select max(MIT_ID), " & ber & " from ST_MITARBEITER", False)
+            Next
+            Dim id As Object = Neu("ET", "Ergotherapie", 45)
+            Using dialog As New LeistungDialog With {.IndexValue = id}
+                dialog.Show(False)
+                Control(Of ComboBox)(dialog, "cboBerufsgruppe").SelectedValue = ber
+                Assert.True(dialog.Update())
+                Using Modal.Answer(Of LeistungPrioDialog)(Sub(prio)
+                                                              Control(Of GridExBase)(prio, "grdMitarbeiter").MoveLast()
+                                                              Control(Of Button)(prio, "btnUpMitarbeiter").PerformClick()
+                                                              Control(Of Button)(prio, "btnOK").PerformClick()
+                                                          End Sub)
+                    Control(Of Button)(dialog, "btnPrio").PerformClick()
+                End Using
+            End Using
+            Assert.Equal("EA", CStr(DbCommand.ExecuteScalar("select LMI_MIT_KURZ from ST_LEISTUNG_MITARBEITER where LMI_LEI_ID = " & CInt(id) & " order by LMI_PRIO desc", False)))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
     ''' <summary>A service entered in the dialog and confirmed with OK, as LeistungGrid's New does.</summary>
-    Private Shared Function Neu(kurz As String, name As String, dauer As Integer) As Object
+    Friend Shared Function Neu(kurz As String, name As String, dauer As Integer) As Object
         Using dialog As New LeistungDialog With {.InsertMode = True}
             dialog.Show(False)
             Control(Of TextBoxBase)(dialog, "txtKurzname").Text = kurz

@@ -35,6 +35,33 @@ Public Class LeistungsgruppeDialogTests
         End Using
     End Sub
 
+    ''' <summary>A service chosen in the list (Hinzufügen, Auswählen) for a group not yet saved is stored with it.</summary>
+    <Fact>
+    Public Sub ServiceAddedToANewGroupIsStoredWithIt()
+        Using boxes As New MessageBoxes
+            ' A service of a profession (one without is offered for editing instead).
+            Dim leistung As Object = LeistungDialogTests.Neu("LD", "Lymphdrainage", 45)
+            DbCommand.ExecuteNonQuery("insert into ST_BERUFSGRUPPE (BER_KURZ, BER_NAME, BER_STATUS) values ('PT', 'Physiotherapie', 'A')", False)
+            DbCommand.ExecuteNonQuery("update ST_LEISTUNG set LEI_BER_ID = (select max(BER_ID) from ST_BERUFSGRUPPE) where LEI_ID = " & CInt(leistung), False)
+            Dim id As Object
+            Using dialog As New LeistungsgruppeDialog With {.InsertMode = True}
+                dialog.Show(False)
+                Control(Of TextBoxBase)(dialog, "txtKurzname").Text = "LD10"
+                Control(Of TextBoxBase)(dialog, "txtName").Text = "Lymphdrainage 10er"
+                Using Modal.Answer(Of LeistungGrid)(Sub(list)
+                                                        list.SelectedIndex = leistung
+                                                        list.btnSelect.PerformClick()
+                                                    End Sub)
+                    Control(Of Button)(dialog, "btnAddLeistung").PerformClick()
+                End Using
+                Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+                id = dialog.IndexValue
+            End Using
+            Assert.Equal(CInt(leistung), CInt(DbCommand.ExecuteScalar("select LGL_LEI_ID from ST_LEISTUNGSGRUPPE_LEISTUNG where LGL_LGR_ID = " & CInt(id), False)))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
     ''' <summary>A service group entered in the dialog and confirmed with OK.</summary>
     Private Shared Function Neu(kurz As String, name As String, anzahl As Integer) As Object
         Using dialog As New LeistungsgruppeDialog With {.InsertMode = True}

@@ -27,6 +27,7 @@ namespace Janus.Windows.GridEX
             GridEXTable table = new GridEXTable();
             table.DataMember = Text(node, "DataMember");
             table.Key = Text(node, "Key");
+            table.AllowEdit = Enum<InheritableBoolean>(Text(node, "AllowEdit"));
             int rowHeight;
             if (int.TryParse(Text(node, "RowHeight"), out rowHeight)) table.RowHeight = rowHeight;
             if (Text(node, "ColumnHeaders") == "False") table.ColumnHeaders = false;

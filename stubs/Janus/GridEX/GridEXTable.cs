@@ -29,6 +29,8 @@ namespace Janus.Windows.GridEX
         public GridEXSortKeyCollection SortKeys { get; private set; }
         public string DataMember { get; set; }
         public string Key { get; set; }
+        /// <summary>The layout's own edit setting; Default takes the grid's AllowEdit.</summary>
+        internal InheritableBoolean AllowEdit;
         internal GridEXFilterCondition FilterCondition;
 
         /// <summary>Shows only the records matching the condition; Nothing shows all again.</summary>

@@ -1,0 +1,30 @@
+Imports System.IO
+Imports System.Reflection
+Imports Priderex.Common
+Imports Xunit
+
+Public Class DbImportTests
+
+    ''' <summary>
+    ''' Datei → Daten übernehmen, format OSP: the appointments of the staff member named in the
+    ''' header are taken over, those of 2010 and later as those before.
+    ''' </summary>
+    <Fact>
+    Public Sub OspAppointmentsOfEveryYearAreTakenOver()
+        TelteVexDatabase.Open()
+        Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "OS", "@nachname", "Osp", "@vorname", "Olga")
+        Dim path As String = IO.Path.GetTempFileName()
+        File.WriteAllLines(path, {"KURZNAME=OS", "2009-03-02;0830;0915;Team Besprechung Praxis,Jahresplanung;", "2015-03-02;1000;1030;Team Besprechung Praxis,Quartal;"})
+        Try
+            Using import As New DbImport(DbImport.ImportFormat.OSP)
+                GetType(DbImport).GetMethod("ImportOSP", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(import, {path})
+            End Using
+        Finally
+            File.Delete(path)
+        End Try
+        Dim termine As New DataSet
+        DbCommand.Fill(termine, "select TER_BEGINN from ST_TERMIN where TER_MIT_ID = " & mitId & " order by TER_BEGINN", False)
+        Assert.Equal({#3/2/2009 8:30:00 AM#, #3/2/2015 10:00:00 AM#}, termine.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CDate(r(0))))
+    End Sub
+
+End Class

@@ -1,0 +1,47 @@
+Imports Janus.Windows.TimeLine
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Priderex.TelteVex.Database
+Imports Xunit
+
+<Collection("Database")>
+Public Class LeaveTimelineTests
+
+    ''' <summary>
+    ''' Extras → Urlaub, Bearbeiten on a week of leave lengthened to two weeks: the employee's
+    ''' remaining leave follows (30 days less 10).
+    ''' </summary>
+    <Fact>
+    Public Sub RemainingLeaveFollowsAnEditedLeave()
+        Using boxes As New MessageBoxes
+            Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "UT", "@nachname", "Urlaub", "@vorname", "Ute")
+            For tag As Integer = 1 To 5
+                TelteVexDatabase.Insert("PRC_INSERT_PLAN", "@typ", 1, "@wochentag", tag, "@beginn", #1/1/1900 8:00:00 AM#, "@ende", #1/1/1900 12:00:00 PM#,
+                                        "@mit_id", mitId, "@wert", 201, "@status", "ARBEITSZEIT", "@timestamp", #1/1/2030#)
+            Next
+            DbCommand.ExecuteNonQuery("insert into ST_MITARBEITER_URLAUB (MUR_MIT_ID, MUR_JAHR, MUR_ANZAHL, MUR_REST) values (" & mitId & ", 2030, 30, 30)", False)
+            Dim urlaub As New DbUrlaub With {.Id = mitId, .Jahr = 2030, .Text = "Urlaub"}
+            urlaub.Insert(#3/4/2030#, #3/8/2030#)
+            Assert.Equal(25, Rest(mitId))
+            Using form As New UrlaubTimeLineForm
+                form.Show()
+                Dim timeline As TimelineBase = Control(Of TimelineBase)(form, "timUrlaub")
+                timeline.SelectedItems.Add(timeline.Items.Cast(Of TimeLineItem).First(Function(i) DataConvert.ReadInteger(i.GetValue("MIT_ID")) = mitId))
+                Using Modal.Answer(Of UrlaubsterminDialog)(Sub(dialog)
+                                                               Control(Of CalendarComboBase)(dialog, "calBis").Value = #3/15/2030#
+                                                               dialog.Dirty = True
+                                                               dialog.Accept()
+                                                           End Sub)
+                    Control(Of MenuItem)(form, "menEdit").PerformClick()
+                End Using
+            End Using
+            Assert.Equal(20, Rest(mitId))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    Private Shared Function Rest(mitId As Integer) As Integer
+        Return CInt(DbCommand.ExecuteScalar("select MUR_REST from ST_MITARBEITER_URLAUB where MUR_JAHR = 2030 and MUR_MIT_ID = " & mitId, False))
+    End Function
+
+End Class
