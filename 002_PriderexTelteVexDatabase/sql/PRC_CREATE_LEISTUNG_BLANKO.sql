@@ -20,8 +20,9 @@ begin
              where v.aktiv
     loop
         if not exists (select 1 from ST_LEISTUNG l where l.LEI_KURZ = f.kurz) then
-            insert into ST_LEISTUNG (LEI_GUID, LEI_KURZ, LEI_NAME, LEI_DAUER, LEI_BLANKO, LEI_EINMALIG, LEI_STATUS, LEI_ANM_ID, LEI_TIMESTAMP, Modified)
-            values (gen_random_uuid(), f.kurz, f.name, 30, true, 0, 'A', v_anm, localtimestamp, 0);
+            insert into ST_LEISTUNG (LEI_GUID, LEI_KURZ, LEI_NAME, LEI_DAUER, LEI_BLANKO, LEI_EINMALIG, LEI_HAUSBESUCH,
+                LEI_VORBEREITUNG, LEI_NACHBEREITUNG, LEI_STATUS, LEI_ANM_ID, LEI_TIMESTAMP, Modified)
+            values (gen_random_uuid(), f.kurz, f.name, 30, true, 0, false, false, false, 'A', v_anm, localtimestamp, 0);
         end if;
     end loop;
     return 0;

@@ -4,7 +4,9 @@
 -- outputs @id (ANM_ID), @ben_id, @ben_kurz and @anm_zeit (whole seconds, so that PRC_GET_LOGIN
 -- finds the login again from the time the client sends back). A user with BEN_EINDEUTIG set
 -- always gets a new login and the earlier ones are removed; any other user gets the last login
--- back. Wrong user or password: error 1 (InvalidLoginError).
+-- back. Wrong user or password: no error and no login (the outputs stay empty), so that 020's start
+-- shows AnmeldungDialog for a LoginTime of Date.MinValue; error 1 is DbCommand.LoginError, a login
+-- taken over at another computer, which ends the program.
 drop function if exists PRC_INSERT_ANMELDUNG;
 create function PRC_INSERT_ANMELDUNG(
     kurz varchar default null,
@@ -24,7 +26,8 @@ begin
       and coalesce(b.BEN_PASSWORT, '') = coalesce(passwort, '')
     order by b.BEN_ID limit 1;
     if v_ben.BEN_ID is null then
-        retvalue := HLP_ERROR(1, 'PRC_INSERT_ANMELDUNG');
+        id := null; ben_id := null; ben_kurz := null; anm_zeit := null;
+        retvalue := 0;
         return;
     end if;
 

@@ -1,8 +1,8 @@
 -- PRC_INSERT_AUFTRAG_TERMIN_LEISTUNG (PostgreSQL, for the SQL Server stand-in): 020 CalendarForm
 -- books an appointment at @beginn for the service line @ale_id of a prescription (its service,
 -- ALE_DAUER, patient and prescription) with the given resources. Error 19 when the line has no
--- open appointments left (ALE_OFFEN 0), else as PRC_INSERT_TERMIN; the line's ALE_OFFEN goes
--- down by one. @temp marks it as not yet confirmed; @recalc as passed. The new TER_ID comes back
+-- open appointments left (ALE_OFFEN 0), else as PRC_INSERT_TERMIN; TRG_ST_TERMIN_AUFTRAG recounts
+-- the line's ALE_OFFEN. @temp marks it as not yet confirmed; @recalc as passed. The new TER_ID comes back
 -- as the negative return value.
 drop function if exists PRC_INSERT_AUFTRAG_TERMIN_LEISTUNG;
 create function PRC_INSERT_AUFTRAG_TERMIN_LEISTUNG(
@@ -30,6 +30,5 @@ begin
     if retvalue < 0 then
         update ST_TERMIN t set TER_TEMP = coalesce(temp, false), TER_MAN_ID = v_auf.AUF_MAN_ID, TER_NOTRIGGER = 1
         where t.TER_ID = -retvalue;
-        update ST_AUFTRAG_LEISTUNG a set ALE_OFFEN = a.ALE_OFFEN - 1 where a.ALE_ID = ale_id and a.ALE_OFFEN > 0;
     end if;
 end $$;

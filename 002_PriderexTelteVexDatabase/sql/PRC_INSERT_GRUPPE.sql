@@ -10,7 +10,7 @@ language plpgsql as $$
 declare
     v_id int;
 begin
-    insert into ST_GRUPPE (GRU_NAME, GRU_TEXT, GRU_MINIMUM, GRU_MAXIMUM, GRU_WARTELISTE, GRU_STATUS)
-    values (name, text, minimum, maximum, warteliste, 'A') returning GRU_ID into v_id;
+    insert into ST_GRUPPE (GRU_NAME, GRU_TEXT, GRU_MINIMUM, GRU_MAXIMUM, GRU_WARTELISTE, GRU_STATUS, GRU_ANM_ID, GRU_TIMESTAMP)
+    values (name, text, minimum, maximum, warteliste, 'A', HLP_ANM_ID(ben_kurz, anm_zeit), localtimestamp) returning GRU_ID into v_id;
     retvalue := -v_id;
 end $$;

@@ -7,7 +7,7 @@ create function PRC_INSERT_KATEGORIE(
     anm_zeit timestamp default null,
     name varchar default null,
     text varchar default null,
-    icon bytea default null,
+    icon text default null,
     ik varchar default null) returns int
 language plpgsql as $$
 #variable_conflict use_variable
@@ -19,8 +19,8 @@ begin
                and k.KAT_MAN_ID is not distinct from v_man_id) then
         return HLP_ERROR(61, 'PRC_INSERT_KATEGORIE');
     end if;
-    insert into ST_KATEGORIE (KAT_MAN_ID, KAT_NAME, KAT_ICON, KAT_TEXT, KAT_STATUS)
-    values (v_man_id, name, icon, text, 'A')
+    insert into ST_KATEGORIE (KAT_MAN_ID, KAT_NAME, KAT_ICON, KAT_TEXT, KAT_STATUS, KAT_ANM_ID, KAT_TIMESTAMP)
+    values (v_man_id, name, icon, text, 'A', HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning KAT_ID into v_id;
     return -v_id;
 end $$;

@@ -8,7 +8,7 @@ language plpgsql as $$
 #variable_conflict use_variable
 begin
     update ST_GRUPPE g set GRU_NAME = name, GRU_TEXT = text, GRU_MINIMUM = minimum, GRU_MAXIMUM = maximum,
-        GRU_WARTELISTE = warteliste
+        GRU_WARTELISTE = warteliste, GRU_ANM_ID = HLP_ANM_ID(ben_kurz, anm_zeit), GRU_TIMESTAMP = localtimestamp
     where g.GRU_ID = id;
     retvalue := 0;
 end $$;

@@ -9,7 +9,7 @@ create function PRC_UPDATE_KATEGORIE(
     name varchar default null,
     text varchar default null,
     updateicon boolean default false,
-    icon bytea default null) returns int
+    icon text default null) returns int
 language plpgsql as $$
 #variable_conflict use_variable
 begin
@@ -19,7 +19,8 @@ begin
         return HLP_ERROR(61, 'PRC_UPDATE_KATEGORIE');
     end if;
     update ST_KATEGORIE k set KAT_NAME = name, KAT_TEXT = text,
-        KAT_ICON = case when coalesce(updateicon, false) then icon else k.KAT_ICON end
+        KAT_ICON = case when coalesce(updateicon, false) then icon else k.KAT_ICON end,
+        KAT_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), KAT_TIMESTAMP = localtimestamp
     where k.KAT_ID = id;
     update ST_PATIENT p set PAT_KAT_NAME = name where p.PAT_KAT_ID = id;
     update ST_TERMIN t set TER_KAT_NAME = name where t.TER_KAT_ID = id;

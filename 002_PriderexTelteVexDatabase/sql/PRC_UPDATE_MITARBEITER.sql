@@ -1,5 +1,7 @@
 -- PRC_UPDATE_MITARBEITER (PostgreSQL, for the SQL Server stand-in): 020 MitarbeiterDialog.Update.
--- Stores the employee @id; @status is 'A' (active) or 'I' (deactivated).
+-- Stores the employee @id; @status is 'A' (active) or 'I' (deactivated). Deactivating an employee who
+-- still has appointments from today on is error 85, one with running series error 86: the dialog then
+-- offers MitarbeiterDeactivateDialog, which deletes them, and the user saves again.
 drop function if exists PRC_UPDATE_MITARBEITER;
 create function PRC_UPDATE_MITARBEITER(
     ben_kurz varchar default null,
@@ -24,6 +26,13 @@ language plpgsql as $$
 declare
     v_name varchar := concat_ws(', ', nullif(nachname, ''), nullif(vorname, ''));
 begin
+    if status = 'I' and exists (select 1 from ST_TERMIN t where t.TER_MIT_ID = id and coalesce(t.TER_TYP, 0) <> 7
+                                and coalesce(t.TER_DELETED, 0) <> 1 and t.TER_BEGINN >= current_date) then
+        return HLP_ERROR(85, 'PRC_UPDATE_MITARBEITER');
+    elsif status = 'I' and exists (select 1 from ST_SERIE s where s.SER_MIT_ID = id and coalesce(s.SER_STATUS, '') <> 'GELOESCHT'
+                                   and (s.SER_ENDE is null or s.SER_ENDE >= current_date)) then
+        return HLP_ERROR(86, 'PRC_UPDATE_MITARBEITER');
+    end if;
     update ST_MITARBEITER m
     set MIT_KURZ = kurz, MIT_NAME = v_name, MIT_NACHNAME = nachname, MIT_VORNAME = vorname, MIT_TITEL = titel,
         MIT_NAMENSZUSATZ = namenszusatz, MIT_GEBURTSDATUM = geburtsdatum, MIT_GESCHLECHT = nullif(geschlecht, ''),

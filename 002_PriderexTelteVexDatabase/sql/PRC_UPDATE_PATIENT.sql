@@ -52,7 +52,7 @@ begin
         where pm.PMA_PAT_ID = id and pm.PMA_MAN_ID = v_man_id;
         if not found then
             insert into ST_PATIENT_MANDANT (PMA_MAN_ID, PMA_PAT_ID, PMA_NUMMER, PMA_KAT_ID, PMA_TAR_ID)
-            values (v_man_id, id, v_nummer, kat_id, tar_id);
+            values (v_man_id, id, coalesce(v_nummer, (select p.PAT_NUMMER from ST_PATIENT p where p.PAT_ID = id)), kat_id, tar_id);
         end if;
     end if;
 

@@ -152,6 +152,7 @@ from (values
     (1406, 2, 'Create', 'UDF_PARSE_SERIE_MUSTER', 'Funktion UDF_PARSE_SERIE_MUSTER', 0),
     (1406, 2, 'Create', 'TRG_ST_TERMIN_HISTORIE', 'Trigger TRG_ST_TERMIN_HISTORIE', 0),
     (1406, 2, 'Create', 'TRG_ST_TERMIN_PROTOKOLL', 'Trigger TRG_ST_TERMIN_PROTOKOLL', 0),
+    (1406, 2, 'Create', 'TRG_ST_TERMIN_AUFTRAG', 'Trigger TRG_ST_TERMIN_AUFTRAG', 0),
     (1406, 3, 'Create', 'PRC_CHECK_AUFTRAG_GRUPPE', 'Prozedur PRC_CHECK_AUFTRAG_GRUPPE', 0),
     (1406, 3, 'Create', 'PRC_CHECK_FREQUENZ', 'Prozedur PRC_CHECK_FREQUENZ', 0),
     (1406, 3, 'Create', 'PRC_CHECK_GRUPPE', 'Prozedur PRC_CHECK_GRUPPE', 0),

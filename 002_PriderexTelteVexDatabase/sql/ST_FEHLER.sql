@@ -51,6 +51,8 @@ insert into ST_FEHLER (FEH_ID, FEH_TYP, FEH_TITEL, FEH_TEXT) values
     (61, 2, 'Kategorie speichern', 'Es ist bereits eine Kategorie mit diesem Namen vorhanden.'),
     (69, 2, 'Patient speichern', 'Es ist bereits ein Patient mit diesem Namen und Telefon vorhanden.'),
     (80, 2, 'Warteliste', 'Die Warteliste des Gruppentermins ist voll.'),
+    (85, 1, 'Mitarbeiter deaktivieren', 'Der Mitarbeiter hat noch Termine in der Zukunft.'),
+    (86, 1, 'Mitarbeiter deaktivieren', 'Der Mitarbeiter hat noch laufende Serien.'),
     (88, 2, 'Termin speichern', 'Die Frequenz der Verordnung wird nicht eingehalten.'),
     (89, 2, 'Termin speichern', 'Der Termin überschneidet sich und die Frequenz der Verordnung wird nicht eingehalten.'),
     (101, 2, 'Termin speichern', 'Der Patient hat im angegebenen Zeitraum bereits einen Termin.'),

@@ -14,5 +14,7 @@ create table if not exists ST_GRUPPE (
     GRU_TERMINE int,
     GRU_WARTELISTE int,
     GRU_PAT_ID int,
-    GRU_STATUS varchar(20)
+    GRU_STATUS varchar(20),
+    GRU_ANM_ID int,
+    GRU_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -8,7 +8,9 @@ create table if not exists ST_KATEGORIE (
     KAT_ID serial primary key,
     KAT_MAN_ID int,
     KAT_NAME varchar(255),
-    KAT_ICON bytea,
+    KAT_ICON text,
     KAT_TEXT text,
-    KAT_STATUS varchar(20)
+    KAT_STATUS varchar(20),
+    KAT_ANM_ID int,
+    KAT_TIMESTAMP timestamp(3) default localtimestamp
 );

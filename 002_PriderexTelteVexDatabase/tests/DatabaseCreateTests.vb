@@ -51,11 +51,12 @@ Public Class DatabaseCreateTests
             Assert.Equal(anmeldung, DataConvert.ReadInteger(DbConnection.LoginKey))
             Assert.Equal("", String.Join(vbLf, messages))
 
-            ' A wrong password is refused with error 1 (InvalidLoginError) and no outputs.
+            ' A wrong password gets no login and no outputs, but no error: error 1 is
+            ' DbCommand.LoginError, a login taken over at another computer.
             Dim refused As DbCommand = InsertAnmeldung("SUPER", "falsch")
-            Assert.True(refused.HasErrors)
-            Assert.Equal(1, refused.GetLastError().Error)
+            Assert.False(refused.HasErrors)
             Assert.Null(refused.GetParameter("@ben_kurz").Value)
+            Assert.Equal(Date.MinValue, DataConvert.ReadDateTime(refused.GetParameter("@anm_zeit").ValueObject))
         Finally
             closer.Stop()
             Directory.SetCurrentDirectory(current)
