@@ -126,8 +126,11 @@ namespace SqlServer
         }
         else if (char.IsDigit(c) || (c == '.' && i + 1 < n && char.IsDigit(sql[i + 1])))
         {
-          while (i < n && (char.IsLetterOrDigit(sql[i]) || sql[i] == '.')) i++;
+          // A number ends at a letter, as T-SQL reads "1AND" as 1 AND (but for a hex literal 0x..).
+          bool hex = c == '0' && i + 1 < n && (sql[i + 1] == 'x' || sql[i + 1] == 'X');
+          while (i < n && (char.IsDigit(sql[i]) || sql[i] == '.' || (hex && char.IsLetter(sql[i])))) i++;
           list.Add(new Tok(TokKind.Number, sql.Substring(start, i - start)));
+          if (i < n && char.IsLetter(sql[i])) list.Add(new Tok(TokKind.Space, " "));
         }
         else
         {

@@ -1,0 +1,72 @@
+Imports System.Reflection
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Xunit
+
+<Collection("Database")>
+Public Class BlankoLeistungTests
+
+    ''' <summary>
+    ''' The standard service "BLANKO ER" that the start creates (PRC_CREATE_LEISTUNG_BLANKO) is
+    ''' picked in the service list of a new prescription and becomes its service line.
+    ''' </summary>
+    <Fact>
+    Public Sub BlankoServiceIsAddedToAPrescription()
+        Using boxes As New MessageBoxes
+            ' As MainModule creates the blanko services of ergotherapy once.
+            Dim ergo As New DbCommand("PRC_CREATE_LEISTUNG_BLANKO") With {.CommandType = CommandType.StoredProcedure, .ShowErrors = False}
+            ergo.Parameters.Add(New DbParameter("@ben_kurz", DbConnection.UserName))
+            ergo.Parameters.Add(New DbParameter("@anmzeit", DbConnection.LoginTime))
+            ergo.Parameters.Add(New DbParameter("@physio", False))
+            ergo.Parameters.Add(New DbParameter("@logo", False))
+            ergo.Parameters.Add(New DbParameter("@ergo", True))
+            ergo.ExecuteNonQuery()
+            Dim blanko As Integer = CInt(DbCommand.ExecuteScalar("select LEI_ID from ST_LEISTUNG where LEI_KURZ = 'BLANKO ER'", False))
+
+            Using dialog As New AuftragDialog With {.InsertMode = True},
+                  picked As New DialogAnswer(Of LeistungGrid)(Sub(grid)
+                                                                   grid.IndexValue = blanko
+                                                                   grid.DialogResult = DialogResult.OK
+                                                               End Sub)
+                dialog.Show(False)
+                Try
+                    GetType(AuftragDialog).GetMethod("AddLeistung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, Nothing)
+                Catch ex As TargetInvocationException When TypeOf ex.InnerException Is NullReferenceException AndAlso
+                                                           ex.InnerException.StackTrace.Contains("GridExBase.SelectRow")
+                    ' Selecting the new line needs the key column ALE_FOLGE in the grid's layout (issue 28).
+                End Try
+                Assert.Equal(1, picked.Count)
+                Dim line As DataRow = Control(Of DbDataSet)(dialog, "dtsAuftragLeistung").Rows(0)
+                Assert.Equal("BLANKO ER", line("ALE_REF_KURZ"))
+                Assert.Equal(False, line("ALE_LEI_HAUSBESUCH"))
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+End Class
+
+''' <summary>
+''' Answers each window of type T that the code under test opens modally, as a user would, and
+''' counts them.
+''' </summary>
+Public Class DialogAnswer(Of T As Form)
+    Implements IDisposable
+
+    Public Count As Integer
+    Private ReadOnly m_Timer As New Timer With {.Interval = 200}
+
+    Public Sub New(answer As Action(Of T))
+        AddHandler m_Timer.Tick, Sub()
+                                     For Each window As T In Application.OpenForms.OfType(Of T).Where(Function(f) f.Visible).ToArray()
+                                         Count += 1
+                                         answer(window)
+                                     Next
+                                 End Sub
+        m_Timer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Dispose()
+    End Sub
+End Class

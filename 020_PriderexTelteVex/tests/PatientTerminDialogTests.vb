@@ -1,0 +1,58 @@
+Imports Priderex.Common
+Imports Xunit
+
+<Collection("Database")>
+Public Class PatientTerminDialogTests
+
+    ''' <summary>
+    ''' An appointment of the patient taken into a new prescription (Übernehmen) becomes one of its
+    ''' appointments (type 2) and is counted: 5 of 6 open. The count follows when it is unlinked again
+    ''' (as AuftragDialog unlinks on delete), when the calendar books one from the prescription, and
+    ''' when that one is deleted.
+    ''' </summary>
+    <Fact>
+    Public Sub TakenAppointmentIsCountedByThePrescription()
+        Using boxes As New MessageBoxes
+            Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Termin", "@vorname", "Toni")
+            Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KGV", "@name", "KG Verordnung", "@dauer", 20)
+            Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@pat_id", patient, "@anzahl", 6, "@datum", Today, "@typ", 1)
+            Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", leistung, "@anzahl", 6, "@folge", 1, "@dauer", 20)
+            Dim beginn As New Date(2030, 4, 8, 10, 0, 0)
+            Dim termin As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT), "@beginn", beginn, "@dauer", 20,
+                                                      "@pat_id", patient, "@lei_id", leistung, "@checkpast", False)
+            Assert.Equal({6, 1}, Counts(auftrag, termin))
+
+            Using dialog As New PatientTerminDialog With {.Auftrag = auftrag}
+                dialog.Show(False)
+                dialog.Fill()
+                Control(Of Button)(dialog, "btnCopy").PerformClick()
+                Assert.Equal("1", Control(Of Janus.Windows.GridEX.EditControls.EditBox)(dialog, "txtCount").Text)
+            End Using
+            Assert.Equal({5, CInt(TerminTyp.AUFTRAG)}, Counts(auftrag, termin))
+
+            ' Unlinked as AuftragDialog.Delete unlinks its appointments: an empty @auf_id.
+            Dim unlink As DbCommand = CType(GetType(AuftragDialog).GetProperty("UpdateTerminAuftragCommand", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), DbCommand)
+            unlink.GetParameter("@ben_kurz").Value = DbConnection.UserName
+            unlink.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
+            unlink.GetParameter("@auf_id").Value = ""
+            unlink.GetParameter("@id").ValueObject = termin
+            unlink.GetParameter("@pat_id").ValueObject = patient
+            unlink.Execute()
+            Assert.Equal({6, CInt(TerminTyp.PATIENT)}, Counts(auftrag, termin))
+
+            ' CalendarForm books from the prescription, and deletes through the status.
+            Dim gebucht As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG_TERMIN", "@auf_id", auftrag, "@beginn", beginn.AddDays(1))
+            Assert.Equal({5, CInt(TerminTyp.AUFTRAG)}, Counts(auftrag, gebucht))
+            Serien.Procedure("PRC_UPDATE_TERMIN_STATUS", "@id", gebucht, "@status", "GELOESCHT")
+            Assert.Equal(6, Counts(auftrag, gebucht)(0))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>The prescription's open count and the appointment's type.</summary>
+    Private Shared Function Counts(auftrag As Integer, termin As Integer) As Integer()
+        Return {CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False)),
+                CInt(DbCommand.ExecuteScalar("select TER_TYP from ST_TERMIN where TER_ID = " & termin, False))}
+    End Function
+
+End Class
