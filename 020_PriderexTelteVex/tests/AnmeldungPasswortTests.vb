@@ -13,6 +13,8 @@ Public Class AnmeldungPasswortTests
     <Fact>
     Public Sub StartAsksForThePasswordOfSuper()
         Dim saved As Object() = {DbConnection.LoginKey, DbConnection.UserName, DbConnection.LoginTime, DbConnection.UserRights, DbConnection.UserAuto}
+        ' As Main sets it before the login.
+        DbCommand.LoginError = 1
         DbCommand.ExecuteNonQuery("update ST_BENUTZER set BEN_PASSWORT = '" & Password.Encrypt("geheim") & "' where BEN_KURZ = 'SUPER'", False)
         Try
             Using boxes As New MessageBoxes, asked As New DialogAnswer(Of AnmeldungDialog)(Sub(d) d.DialogResult = DialogResult.Cancel)
@@ -29,6 +31,7 @@ Public Class AnmeldungPasswortTests
             DbConnection.LoginTime = CDate(saved(2))
             DbConnection.UserRights = CStr(saved(3))
             DbConnection.UserAuto = CBool(saved(4))
+            DbCommand.LoginError = 0
         End Try
     End Sub
 
