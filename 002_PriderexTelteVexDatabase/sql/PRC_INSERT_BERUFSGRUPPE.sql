@@ -12,8 +12,8 @@ language plpgsql as $$
 declare
     v_id int;
 begin
-    insert into ST_BERUFSGRUPPE (BER_KURZ, BER_NAME, BER_TEXT, BER_STATUS)
-    values (kurz, name, text, 'A')
+    insert into ST_BERUFSGRUPPE (BER_KURZ, BER_NAME, BER_TEXT, BER_STATUS, BER_ANM_ID, BER_TIMESTAMP)
+    values (kurz, name, text, 'A', HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning BER_ID into v_id;
     return -v_id;
 end $$;

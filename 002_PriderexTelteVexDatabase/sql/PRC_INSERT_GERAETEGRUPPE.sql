@@ -12,8 +12,8 @@ language plpgsql as $$
 declare
     v_id int;
 begin
-    insert into ST_GERAETEGRUPPE (GGR_KURZ, GGR_NAME, GGR_TEXT, GGR_STATUS)
-    values (kurz, name, text, 'A')
+    insert into ST_GERAETEGRUPPE (GGR_KURZ, GGR_NAME, GGR_TEXT, GGR_STATUS, GGR_ANM_ID, GGR_TIMESTAMP)
+    values (kurz, name, text, 'A', HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning GGR_ID into v_id;
     return -v_id;
 end $$;

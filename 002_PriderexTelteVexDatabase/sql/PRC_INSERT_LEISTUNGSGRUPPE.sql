@@ -20,8 +20,8 @@ begin
     if exists (select 1 from ST_LEISTUNGSGRUPPE g where upper(g.LGR_KURZ) = upper(kurz) and coalesce(g.LGR_STATUS, 'A') <> 'D') then
         return HLP_ERROR(26, 'PRC_INSERT_LEISTUNGSGRUPPE');
     end if;
-    insert into ST_LEISTUNGSGRUPPE (LGR_GUID, LGR_KURZ, LGR_NAME, LGR_ANZAHL, LGR_PREIS, LGR_INTERNET, LGR_UNZIP, LGR_VARIABEL, LGR_STATUS)
-    values (gen_random_uuid(), kurz, name, anzahl, preis, coalesce(internet, false), coalesce(unzip, false), coalesce(variabel, false), 'A')
+    insert into ST_LEISTUNGSGRUPPE (LGR_GUID, LGR_KURZ, LGR_NAME, LGR_ANZAHL, LGR_PREIS, LGR_INTERNET, LGR_UNZIP, LGR_VARIABEL, LGR_STATUS, LGR_ANM_ID, LGR_TIMESTAMP)
+    values (gen_random_uuid(), kurz, name, anzahl, preis, coalesce(internet, false), coalesce(unzip, false), coalesce(variabel, false), 'A', HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning LGR_ID into v_id;
     return -v_id;
 end $$;

@@ -26,10 +26,10 @@ declare
     v_gruppe boolean := lower(coalesce(gruppe, '')) in ('1', 'true', 'j', 'ja', 'yes');
 begin
     insert into ST_POSITION (POS_NUMMER, POS_KURZ, POS_NAME, POS_TEXT, POS_STATUS, POS_BEFUND, POS_BLANKO, POS_BLANKO_INTERVALLE,
-        POS_EINMALIG, POS_GRUPPE, POS_HAUSBESUCH, POS_KILOMETERGELD, POS_WEGEPAUSCHALE, POS_ZUZAHLUNG)
+        POS_EINMALIG, POS_GRUPPE, POS_HAUSBESUCH, POS_KILOMETERGELD, POS_WEGEPAUSCHALE, POS_ZUZAHLUNG, POS_ANM_ID, POS_TIMESTAMP)
     values (nummer, kurz, name, text, 'A', coalesce(befund, false), coalesce(blanko, false), blanko_intervalle,
         coalesce(einmalig, false)::int, v_gruppe, coalesce(hausbesuch, false), coalesce(kilometergeld, false),
-        coalesce(wegepauschale, false), coalesce(zuzahlung, false))
+        coalesce(wegepauschale, false), coalesce(zuzahlung, false), HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning POS_ID into v_id;
     return -v_id;
 end $$;

@@ -13,8 +13,8 @@ language plpgsql as $$
 declare
     v_id int;
 begin
-    insert into ST_QUALIFIKATION (QUA_BER_ID, QUA_KURZ, QUA_NAME, QUA_TEXT, QUA_STATUS)
-    values (ber_id, kurz, name, text, 'A')
+    insert into ST_QUALIFIKATION (QUA_BER_ID, QUA_KURZ, QUA_NAME, QUA_TEXT, QUA_STATUS, QUA_ANM_ID, QUA_TIMESTAMP)
+    values (ber_id, kurz, name, text, 'A', HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning QUA_ID into v_id;
     return -v_id;
 end $$;

@@ -12,8 +12,8 @@ language plpgsql as $$
 declare
     v_id int;
 begin
-    insert into ST_RAUMGRUPPE (RGR_KURZ, RGR_NAME, RGR_TEXT, RGR_STATUS)
-    values (kurz, name, text, 'A')
+    insert into ST_RAUMGRUPPE (RGR_KURZ, RGR_NAME, RGR_TEXT, RGR_STATUS, RGR_ANM_ID, RGR_TIMESTAMP)
+    values (kurz, name, text, 'A', HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning RGR_ID into v_id;
     return -v_id;
 end $$;

@@ -14,8 +14,8 @@ language plpgsql as $$
 declare
     v_id int;
 begin
-    insert into ST_TARIF (TAR_MAN_ID, TAR_KURZ, TAR_NAME, TAR_TEXT, TAR_STATUS, TAR_PRIVAT)
-    values (HLP_MANDANT_IK(ik), kurz, name, text, 'A', coalesce(privat, false))
+    insert into ST_TARIF (TAR_MAN_ID, TAR_KURZ, TAR_NAME, TAR_TEXT, TAR_STATUS, TAR_PRIVAT, TAR_ANM_ID, TAR_TIMESTAMP)
+    values (HLP_MANDANT_IK(ik), kurz, name, text, 'A', coalesce(privat, false), HLP_ANMELDUNG(ben_kurz, anm_zeit), localtimestamp)
     returning TAR_ID into v_id;
     return -v_id;
 end $$;

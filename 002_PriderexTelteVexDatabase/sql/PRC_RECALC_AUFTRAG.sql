@@ -1,7 +1,7 @@
 -- PRC_RECALC_AUFTRAG (PostgreSQL, for the SQL Server stand-in): 002 DbTermin and DbAuftrag, 014
 -- XmlAuftrag, 020 AuftragDialog, MitarbeiterDialog and CalendarForm, 021 DataContext. Recounts the
 -- prescription @id from its appointments (not deleted, not cancelled; single appointments in ST_TERMIN
--- and group places in ST_TERMIN_GRUPPE): the appointments are numbered in time order after AUF_BISHER
+-- and group places in ST_TERMIN_GRUPPE): both are numbered in time order after AUF_BISHER
 -- (TER_NUMMER, with TER_AUF_ANZAHL/TER_AUF_NUMMER/TER_AUF_COUNT), each service's ALE_OFFEN and the
 -- prescription's AUF_OFFEN become what is still to plan, AUF_LEISTUNGEN lists the services, and an
 -- active prescription with nothing left open becomes complete (status V), a complete one with
@@ -29,10 +29,15 @@ begin
     select g.TER_ID, g.TER_LEI_ID, null, g.TER_BEGINN, false from ST_TERMIN_GRUPPE g
     where g.TER_AUF_ID = id and coalesce(g.TER_STATUS, '') not in ('ABGESAGT', 'GELOESCHT');
 
+    create temp table if not exists hlp_recalc_nummer (ter_id int, einzel boolean, nr int) on commit drop;
+    delete from hlp_recalc_nummer;
+    insert into hlp_recalc_nummer select h.ter_id, h.einzel, row_number() over (order by h.beginn, h.ter_id) from hlp_recalc_termin h;
     update ST_TERMIN t set TER_NUMMER = coalesce(a.AUF_BISHER, 0) + n.nr, TER_AUF_ANZAHL = a.AUF_ANZAHL,
         TER_AUF_NUMMER = a.AUF_NUMMER, TER_AUF_COUNT = '1'
-    from (select h.ter_id, row_number() over (order by h.beginn, h.ter_id) as nr from hlp_recalc_termin h where h.einzel) n
-    where t.TER_ID = n.ter_id;
+    from hlp_recalc_nummer n where n.einzel and t.TER_ID = n.ter_id;
+    update ST_TERMIN_GRUPPE g set TER_NUMMER = coalesce(a.AUF_BISHER, 0) + n.nr, TER_AUF_ANZAHL = a.AUF_ANZAHL,
+        TER_AUF_NUMMER = a.AUF_NUMMER, TER_AUF_COUNT = '1'
+    from hlp_recalc_nummer n where not n.einzel and g.TER_ID = n.ter_id and g.TER_AUF_ID = id;
 
     update ST_AUFTRAG_LEISTUNG l set ALE_OFFEN = greatest(coalesce(l.ALE_ANZAHL, 0) - (select count(*) from hlp_recalc_termin h
         where (l.ALE_LGR_ID is not null and h.lgr_id = l.ALE_LGR_ID) or (l.ALE_LGR_ID is null and h.lei_id = l.ALE_LEI_ID)), 0)

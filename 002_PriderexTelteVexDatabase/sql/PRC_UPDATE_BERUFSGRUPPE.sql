@@ -11,7 +11,8 @@ create function PRC_UPDATE_BERUFSGRUPPE(
 language plpgsql as $$
 #variable_conflict use_variable
 begin
-    update ST_BERUFSGRUPPE g set BER_KURZ = kurz, BER_NAME = name, BER_TEXT = text
+    update ST_BERUFSGRUPPE g set BER_KURZ = kurz, BER_NAME = name, BER_TEXT = text,
+        BER_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), BER_TIMESTAMP = localtimestamp
     where g.BER_ID = id;
     return 0;
 end $$;

@@ -11,7 +11,8 @@ create function PRC_UPDATE_GERAETEGRUPPE(
 language plpgsql as $$
 #variable_conflict use_variable
 begin
-    update ST_GERAETEGRUPPE g set GGR_KURZ = kurz, GGR_NAME = name, GGR_TEXT = text
+    update ST_GERAETEGRUPPE g set GGR_KURZ = kurz, GGR_NAME = name, GGR_TEXT = text,
+        GGR_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), GGR_TIMESTAMP = localtimestamp
     where g.GGR_ID = id;
     return 0;
 end $$;

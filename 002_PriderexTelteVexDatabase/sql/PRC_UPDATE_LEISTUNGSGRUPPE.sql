@@ -20,7 +20,8 @@ begin
         return HLP_ERROR(26, 'PRC_UPDATE_LEISTUNGSGRUPPE');
     end if;
     update ST_LEISTUNGSGRUPPE g set LGR_KURZ = kurz, LGR_NAME = name, LGR_ANZAHL = anzahl, LGR_PREIS = preis,
-        LGR_VARIABEL = coalesce(variabel, false), LGR_UNZIP = coalesce(unzip, false), LGR_INTERNET = coalesce(internet, false)
+        LGR_VARIABEL = coalesce(variabel, false), LGR_UNZIP = coalesce(unzip, false), LGR_INTERNET = coalesce(internet, false),
+        LGR_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), LGR_TIMESTAMP = localtimestamp
     where g.LGR_ID = id;
     update ST_LEISTUNGSGRUPPE_LEISTUNG x set LGL_LGR_KURZ = kurz where x.LGL_LGR_ID = id;
     return 0;

@@ -29,7 +29,8 @@ begin
         POS_BEFUND = coalesce(befund, false), POS_BLANKO = coalesce(blanko, false), POS_BLANKO_INTERVALLE = blanko_intervalle,
         POS_EINMALIG = coalesce(einmalig, false)::int, POS_GRUPPE = v_gruppe, POS_HAUSBESUCH = coalesce(hausbesuch, false),
         POS_KILOMETERGELD = coalesce(kilometergeld, false), POS_WEGEPAUSCHALE = coalesce(wegepauschale, false),
-        POS_ZUZAHLUNG = coalesce(zuzahlung, false)
+        POS_ZUZAHLUNG = coalesce(zuzahlung, false),
+        POS_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), POS_TIMESTAMP = localtimestamp
     where p.POS_ID = id;
     return 0;
 end $$;

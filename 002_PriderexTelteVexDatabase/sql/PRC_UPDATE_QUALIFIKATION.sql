@@ -11,7 +11,8 @@ create function PRC_UPDATE_QUALIFIKATION(
 language plpgsql as $$
 #variable_conflict use_variable
 begin
-    update ST_QUALIFIKATION q set QUA_KURZ = kurz, QUA_NAME = name, QUA_TEXT = text
+    update ST_QUALIFIKATION q set QUA_KURZ = kurz, QUA_NAME = name, QUA_TEXT = text,
+        QUA_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), QUA_TIMESTAMP = localtimestamp
     where q.QUA_ID = id;
     return 0;
 end $$;

@@ -11,7 +11,8 @@ create function PRC_UPDATE_RAUMGRUPPE(
 language plpgsql as $$
 #variable_conflict use_variable
 begin
-    update ST_RAUMGRUPPE g set RGR_KURZ = kurz, RGR_NAME = name, RGR_TEXT = text
+    update ST_RAUMGRUPPE g set RGR_KURZ = kurz, RGR_NAME = name, RGR_TEXT = text,
+        RGR_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), RGR_TIMESTAMP = localtimestamp
     where g.RGR_ID = id;
     return 0;
 end $$;

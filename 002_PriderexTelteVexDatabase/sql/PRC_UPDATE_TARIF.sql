@@ -12,7 +12,8 @@ create function PRC_UPDATE_TARIF(
 language plpgsql as $$
 #variable_conflict use_variable
 begin
-    update ST_TARIF t set TAR_KURZ = kurz, TAR_NAME = name, TAR_PRIVAT = coalesce(privat, false), TAR_TEXT = text
+    update ST_TARIF t set TAR_KURZ = kurz, TAR_NAME = name, TAR_PRIVAT = coalesce(privat, false), TAR_TEXT = text,
+        TAR_ANM_ID = HLP_ANMELDUNG(ben_kurz, anm_zeit), TAR_TIMESTAMP = localtimestamp
     where t.TAR_ID = id;
     update ST_PATIENT p set PAT_TAR_KURZ = kurz where p.PAT_TAR_ID = id;
     update ST_AUFTRAG a set AUF_TAR_KURZ = kurz where a.AUF_TAR_ID = id;

@@ -9,5 +9,7 @@ create table if not exists ST_BERUFSGRUPPE (
     BER_KURZ varchar(255),
     BER_NAME varchar(255),
     BER_TEXT text,
-    BER_STATUS varchar(20)
+    BER_STATUS varchar(20),
+    BER_ANM_ID int,
+    BER_TIMESTAMP timestamp(3) default localtimestamp
 );

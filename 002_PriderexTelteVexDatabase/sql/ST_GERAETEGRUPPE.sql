@@ -9,5 +9,7 @@ create table if not exists ST_GERAETEGRUPPE (
     GGR_KURZ varchar(255),
     GGR_NAME varchar(255),
     GGR_TEXT text,
-    GGR_STATUS varchar(20)
+    GGR_STATUS varchar(20),
+    GGR_ANM_ID int,
+    GGR_TIMESTAMP timestamp(3) default localtimestamp
 );

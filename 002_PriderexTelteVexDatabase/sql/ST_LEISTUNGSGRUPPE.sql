@@ -14,5 +14,7 @@ create table if not exists ST_LEISTUNGSGRUPPE (
     LGR_INTERNET boolean,
     LGR_UNZIP boolean,
     LGR_VARIABEL boolean,
-    LGR_STATUS varchar(20)
+    LGR_STATUS varchar(20),
+    LGR_ANM_ID int,
+    LGR_TIMESTAMP timestamp(3) default localtimestamp
 );

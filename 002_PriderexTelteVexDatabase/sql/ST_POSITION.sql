@@ -19,5 +19,7 @@ create table if not exists ST_POSITION (
     POS_HAUSBESUCH boolean,
     POS_KILOMETERGELD boolean,
     POS_WEGEPAUSCHALE boolean,
-    POS_ZUZAHLUNG boolean
+    POS_ZUZAHLUNG boolean,
+    POS_ANM_ID int,
+    POS_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -10,5 +10,7 @@ create table if not exists ST_QUALIFIKATION (
     QUA_KURZ varchar(255),
     QUA_NAME varchar(255),
     QUA_TEXT text,
-    QUA_STATUS varchar(20)
+    QUA_STATUS varchar(20),
+    QUA_ANM_ID int,
+    QUA_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -9,5 +9,7 @@ create table if not exists ST_RAUMGRUPPE (
     RGR_KURZ varchar(255),
     RGR_NAME varchar(255),
     RGR_TEXT text,
-    RGR_STATUS varchar(20)
+    RGR_STATUS varchar(20),
+    RGR_ANM_ID int,
+    RGR_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -11,5 +11,7 @@ create table if not exists ST_TARIF (
     TAR_NAME varchar(255),
     TAR_TEXT text,
     TAR_STATUS varchar(20),
-    TAR_PRIVAT boolean
+    TAR_PRIVAT boolean,
+    TAR_ANM_ID int,
+    TAR_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -30,5 +30,9 @@ create table if not exists ST_TERMIN_GRUPPE (
     TER_DELETED int,
     TER_ANM_ID int,
     TER_TIMESTAMP timestamp(3) default localtimestamp,
-    Modified int
+    Modified int,
+    TER_AUF_NUMMER varchar(50),
+    TER_AUF_ANZAHL int,
+    TER_AUF_COUNT varchar(255),
+    TER_NUMMER int
 );
