@@ -1,4 +1,5 @@
 Imports Priderex.Common
+Imports Priderex.Control
 Imports Xunit
 
 <Collection("Database")>
@@ -45,6 +46,34 @@ Public Class PatientTerminDialogTests
             Assert.Equal({5, CInt(TerminTyp.AUFTRAG)}, Counts(auftrag, gebucht))
             Serien.Procedure("PRC_UPDATE_TERMIN_STATUS", "@id", gebucht, "@status", "GELOESCHT")
             Assert.Equal(6, Counts(auftrag, gebucht)(0))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A new prescription whose planning is cancelled after an appointment was taken into it is
+    ''' rolled back (AuftragDialog.Insert): the appointment is the patient's again, the prescription gone.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelledPlanningGivesTheAppointmentBack()
+        Using boxes As New MessageBoxes
+            Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Zurueck", "@vorname", "Zora")
+            Dim termin As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT), "@beginn", New Date(2030, 4, 15, 10, 0, 0),
+                                                      "@dauer", 20, "@pat_id", patient, "@checkpast", False)
+            Using dialog As New AuftragDialog With {.InsertMode = True},
+                  planning As New DialogAnswer(Of PatientTerminDialog)(Sub(d)
+                                                                           Control(Of Button)(d, "btnCopy").PerformClick()
+                                                                           d.DialogResult = DialogResult.Cancel
+                                                                       End Sub)
+                dialog.Show(False)
+                Control(Of DbMultiColumnCombo)(dialog, "cboPatient").Value = patient
+                Control(Of CalendarComboBase)(dialog, "calDatum").Value = Today
+                Control(Of IntegerUpDownBase)(dialog, "numAnzahl").Value = 6
+                dialog.Accept()
+                Assert.Equal(1, planning.Count)
+            End Using
+            Assert.Equal({0, CInt(TerminTyp.PATIENT)}, {CInt(DbCommand.ExecuteScalar("select count(*) from ST_AUFTRAG where AUF_PAT_ID = " & patient, False)),
+                                                        CInt(DbCommand.ExecuteScalar("select TER_TYP from ST_TERMIN where TER_ID = " & termin & " and TER_AUF_ID is null", False))})
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub

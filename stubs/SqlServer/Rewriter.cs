@@ -286,6 +286,16 @@ namespace SqlServer
         if (next.Kind != TokKind.Word || next.Is("INTO") || next.Is("FROM") || next.Is("ON") || next.Is("OR")) continue;
         os[i].Text = os[i].Is("INSERT") ? "INSERT INTO" : "DELETE FROM";
       }
+      // UPDATE t SET .. FROM t [INNER] JOIN u ON c [WHERE w] -> UPDATE t SET .. FROM u WHERE (c) [AND w]
+      int from = w0 == "UPDATE" ? os.FindIndex(t => t.Is("FROM")) : -1;
+      if (from > 0 && from + 3 < os.Count && os[from + 1].Text.Equals(os[1].Text, StringComparison.OrdinalIgnoreCase) &&
+          (os[from + 2].Is("JOIN") || os[from + 2].Is("INNER") && os[from + 3].Is("JOIN")))
+      {
+        int on = os.FindIndex(from, t => t.Is("ON")), where = os.FindIndex(from, t => t.Is("WHERE")), join = os.FindIndex(from, t => t.Is("JOIN"));
+        for (int i = from + 1; i <= join; i++) os[i].Text = "";
+        os[on].Text = "WHERE (";
+        if (where > on) os[where].Text = ") AND"; else os[os.Count - 1].Text += ")";
+      }
       string text = Join(outToks);
       if (w0 == "IF")
         text = IfToDo(Solid(outToks));
