@@ -15,7 +15,10 @@ language plpgsql as $$
 declare
     c refcursor;
 begin
-    open c for select * from ST_PATIENT p
+    -- With the patient's first address (ADR_*), which DbPatient.UpdateCard writes the card's into.
+    open c for select p.*, a.* from ST_PATIENT p
+               left join lateral (select x.* from ST_PATIENT_ADRESSE pa join ST_ADRESSE x on x.ADR_ID = pa.PAD_ADR_ID
+                                  where pa.PAD_PAT_ID = p.PAT_ID order by pa.PAD_FOLGE, pa.PAD_ID limit 1) a on true
                where upper(coalesce(p.PAT_NACHNAME, '')) = upper(coalesce(nachname, ''))
                  and upper(coalesce(p.PAT_VORNAME, '')) = upper(coalesce(vorname, ''))
                  and date_trunc('day', p.PAT_GEBURTSDATUM) is not distinct from date_trunc('day', geburtsdatum)

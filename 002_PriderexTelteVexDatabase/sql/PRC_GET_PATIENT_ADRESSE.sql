@@ -5,7 +5,7 @@ drop function if exists PRC_GET_PATIENT_ADRESSE;
 create function PRC_GET_PATIENT_ADRESSE(
     ben_kurz varchar default null,
     anm_zeit timestamp default null,
-    pat_id int default null) returns setof refcursor
+    pat_id int default null) returns table(c refcursor, retvalue int)
 language plpgsql as $$
 #variable_conflict use_variable
 declare
@@ -21,5 +21,6 @@ begin
                from ST_PATIENT_ADRESSE pa join ST_ADRESSE a on a.ADR_ID = pa.PAD_ADR_ID
                where pa.PAD_PAT_ID = pat_id
                order by pa.PAD_FOLGE, pa.PAD_ID;
-    return next c;
+    -- The return value is the first address's id, negated (DbPatient.InsertCard).
+    return query select c, -(select pa.PAD_ADR_ID from ST_PATIENT_ADRESSE pa where pa.PAD_PAT_ID = pat_id order by pa.PAD_FOLGE, pa.PAD_ID limit 1);
 end $$;

@@ -112,7 +112,7 @@ Partial Public Class MainForm
             Return
         End If
 
-        Dim _exe As String = Application.StartupPath.TrimEnd("\"c) & "\CardRead.exe"
+        Dim _exe As String = Path.Combine(Application.StartupPath, "CardRead.exe")
         Dim _updateProcess As New Process()
         With _updateProcess.StartInfo
             .FileName = _exe

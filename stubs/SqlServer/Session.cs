@@ -642,7 +642,8 @@ namespace SqlServer
     /// <summary>
     /// select * from proc(name => @name, ...). Columns named "retvalue" (or the function's own
     /// name, for a function returning an integer) give the return value; columns named like a
-    /// byref parameter give its output value; refcursor columns are fetched as result sets;
+    /// byref parameter give its output value; refcursor columns are fetched as result sets (a
+    /// "retvalue" column beside them gives the return value);
     /// anything else is a result set.
     /// </summary>
     int CallFunction(TdsWriter w, string proc, List<RpcParam> prms, Dictionary<string, object> outputs, bool passByRef)
@@ -659,10 +660,14 @@ namespace SqlServer
         var colNames = Enumerable.Range(0, reader.FieldCount).Select(i => reader.GetName(i).ToLowerInvariant()).ToList();
         var colTypes = Enumerable.Range(0, reader.FieldCount).Select(i => reader.GetDataTypeName(i)).ToList();
         if (colNames.Count == 1 && colTypes[0] == "void") { }
-        else if (colTypes.All(t => t == "refcursor"))
+        else if (colTypes.Where((t, i) => colNames[i] != "retvalue").All(t => t == "refcursor"))
         {
           var cursors = new List<string>();
-          while (reader.Read()) for (int i = 0; i < reader.FieldCount; i++) if (!reader.IsDBNull(i)) cursors.Add(reader.GetString(i));
+          while (reader.Read())
+            for (int i = 0; i < reader.FieldCount; i++)
+              if (reader.IsDBNull(i)) { }
+              else if (colNames[i] == "retvalue") retValue = Convert.ToInt32(reader.GetValue(i));
+              else cursors.Add(reader.GetString(i));
           reader.Close();
           foreach (var cur in cursors)
             using (var fetch = new NpgsqlCommand("FETCH ALL FROM \"" + cur.Replace("\"", "\"\"") + "\"", m_Pg))
