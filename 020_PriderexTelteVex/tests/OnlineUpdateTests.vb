@@ -48,11 +48,9 @@ Public Class OnlineUpdateTests
             End Using
             Assert.Equal({"Neue TelteVex Version (99.1.0)", "Neue TelteVex Version (99.1.0)"}, shown)
 
-            ' As UpdateInfoDialog's Download does, away from this thread, which pumps the progress.
-            Dim percent As Integer = 0
-            Dim progress As New Progress(Of Integer)(Sub(p) percent = p)
-            Dim setup As SetupFile = Task.Run(Function() New Updater().DownloadSetup("https://download.updates.example/TelteVex/TelteVexSetup.exe", progress)).Result
-            Application.DoEvents()
+            ' As UpdateInfoDialog's Download does, with its progress bar's values kept.
+            Dim percent As New Percent
+            Dim setup As SetupFile = Task.Run(Function() New Updater().DownloadSetup("https://download.updates.example/TelteVex/TelteVexSetup.exe", percent)).Result
             Assert.Equal("TelteVexSetup.exe", setup.FileName)
             Assert.Equal(File.ReadAllBytes(Path.Combine(folder, "TelteVexSetup.exe")), setup.Content)
 
@@ -62,11 +60,19 @@ Public Class OnlineUpdateTests
 
             serve(version)
             Assert.False(New Updater(True).NewVersionAvailable(version))
-            Assert.Equal(100, percent)
+            Assert.Equal(100, percent.Value)
         Finally
             Process.Start("nginx", "-c /var/tmp/teltevex-update/nginx.conf -p /var/tmp/teltevex-update -s stop").WaitForExit()
             Directory.Delete(root, True)
         End Try
     End Sub
+
+    Private Class Percent
+        Implements IProgress(Of Integer)
+        Public Value As Integer
+        Public Sub Report(value As Integer) Implements IProgress(Of Integer).Report
+            Me.Value = value
+        End Sub
+    End Class
 
 End Class
