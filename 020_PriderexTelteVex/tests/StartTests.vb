@@ -106,6 +106,11 @@ Public Class StartTests
                 window.FolderForm.StandardName = Find(Of TreeView)(window.FolderForm).Nodes(0).Text}), Object())
             Assert.Equal(New Object() {Date.Today, True, True, True}, seen)
 
+            ' A day clicked in the navigator, the month calendar at the top right, moves the calendar to it.
+            Dim picked As Date = CDate(window.Invoke(Function() Click(Find(Of Janus.Windows.Schedule.Calendar)(window))))
+            Assert.NotEqual(Date.MinValue, picked)
+            Assert.Equal(picked, CDate(window.Invoke(Function() calendar.Datum)))
+
             Dim datei As MenuItem = window.Menu.MenuItems(0)
             window.BeginInvoke(Sub() datei.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "&Beenden").PerformClick())
             Assert.True(program.Join(60000), "Datei → Beenden did not end the program")
@@ -134,6 +139,21 @@ Public Class StartTests
             If found IsNot Nothing Then Return found
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Clicks the month calendar at the middle day of its last week (the pointer is put there, as a
+    ''' user's hand puts it) and returns the day under the pointer, as the calendar names it.
+    ''' </summary>
+    Private Shared Function Click(ByVal navigator As Janus.Windows.Schedule.Calendar) As Date
+        Dim point As New Point(navigator.Width \ 2, navigator.Height - 3)
+        Cursor.Position = navigator.PointToScreen(point)
+        Dim day As Date = navigator.GetDateAt()
+        For Each code As Integer In {&H201, &H202}   ' WM_LBUTTONDOWN, WM_LBUTTONUP
+            Dim m As Message = Message.Create(navigator.Handle, code, New IntPtr(If(code = &H201, 1, 0)), New IntPtr(point.Y << 16 Or point.X))
+            GetType(System.Windows.Forms.Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(navigator, New Object() {m})
+        Next
+        Return day
     End Function
 
     Private Shared Function Texts(ByVal c As System.Windows.Forms.Control) As String

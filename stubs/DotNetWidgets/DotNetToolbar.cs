@@ -14,6 +14,9 @@ namespace DotNetWidgets
         {
             m_Buttons = new DotNetToolbarItemCollection(this);
             GripStyle = ToolStripGripStyle.Hidden;
+            // In the font of the other controls: Mono's tool strips take a larger one, in which a
+            // toolbar's items no longer fit its window.
+            Font = Control.DefaultFont;
         }
 
         public DotNetToolbarItemCollection Buttons { get { return m_Buttons; } }

@@ -1,5 +1,6 @@
 // Stand-in for the DotNetWidgets toolbar items (button, label, text box, combo box), built on
 // WinForms' ToolStrip items.
+using System.Drawing;
 using System.Windows.Forms;
 
 namespace DotNetWidgets
@@ -42,16 +43,27 @@ namespace DotNetWidgets
 
     public class DotNetToolbarTextBoxItem : ToolStripTextBox
     {
+        private int m_ControlWidth = 100;
+
         public int ControlWidth
         {
-            get { return Width; }
-            set { Width = value; }
+            get { return m_ControlWidth; }
+            set { m_ControlWidth = value; Width = value; }
         }
 
+        /// <summary>The box keeps its ControlWidth: Mono sizes a text box item to its text, none
+        /// for an empty one, when it is laid out again after being hidden.</summary>
+        public override Size GetPreferredSize(Size constrainingSize)
+        {
+            return new Size(m_ControlWidth, base.GetPreferredSize(constrainingSize).Height);
+        }
+
+        /// <summary>The visibility set. Mono lays the toolbar out again only for its buttons, so a
+        /// text box shown again would stay off it.</summary>
         public new bool Visible
         {
             get { return Available; }
-            set { Available = value; }
+            set { Available = value; Owner?.PerformLayout(); }
         }
     }
 

@@ -1,7 +1,8 @@
 /*
  * Stand-in for the Windows ini-file functions of kernel32 (GetPrivateProfileString and
- * WritePrivateProfileString, plain, A and W), for the Declare and DllImport calls of TelteVex
- * under Mono, where there is no kernel32. Kernel32.targets builds it as libkernel32stub.so and
+ * WritePrivateProfileString, plain, A and W) and for its console window (GetConsoleWindow,
+ * AllocConsole), for the Declare and DllImport calls of TelteVex under Mono, where there is no
+ * kernel32. Kernel32.targets builds it as libkernel32stub.so and
  * maps "kernel32" and "kernel32.dll" to it in each assembly's dllmap (<assembly>.config).
  *
  * Mono passes Ansi and Auto strings as UTF-8 and finds the plain name first (then the A name);
@@ -387,4 +388,19 @@ EXPORT int WritePrivateProfileStringW(const uint16_t *lpAppName, const uint16_t 
 	int r = write_value(sec, key, val, file);
 	free(sec); free(key); free(val); free(file);
 	return r;
+}
+
+/*
+ * 020 shows and hides the console of its sync worker. Under Mono the program writes to the
+ * terminal it was started from, which is no window of its own: there is no console window
+ * (NULL), and none is made (FALSE, as Windows answers a process that has its console already).
+ */
+EXPORT void *GetConsoleWindow(void)
+{
+	return NULL;
+}
+
+EXPORT int AllocConsole(void)
+{
+	return 0;
 }

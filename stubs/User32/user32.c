@@ -1,9 +1,11 @@
 /*
- * Stand-in for user32's GetAsyncKeyState under Mono, where there is no user32: 001's Maus
+ * Stand-in for user32's GetAsyncKeyState and ShowWindow under Mono, where there is no user32: 001's Maus
  * declares it, and 020's calendar timer asks it whether the left mouse button is held before it
  * refreshes. The mouse buttons (VK_LBUTTON 1, VK_RBUTTON 2, VK_MBUTTON 4) are answered from the
  * X server's pointer state (XQueryPointer on $DISPLAY; libX11 is loaded at run time): 0x8000
- * while the button is down, else 0. Other keys answer 0. User32.targets builds it as
+ * while the button is down, else 0. Other keys answer 0. ShowWindow is given only the console
+ * window of 020's sync worker, which under Mono does not exist (the kernel32 stand-in answers
+ * NULL): it answers 0, "was not visible", and shows or hides nothing. User32.targets builds it as
  * libuser32stub.so and maps "user32" and "user32.dll" to it in the assembly's dllmap.
  */
 #include <dlfcn.h>
@@ -42,5 +44,12 @@ EXPORT int GetAsyncKeyState(int vKey)
 	case 2: return mask & (1 << 10) ? 0x8000 : 0;	/* Button3Mask */
 	case 4: return mask & (1 << 9) ? 0x8000 : 0;	/* Button2Mask */
 	}
+	return 0;
+}
+
+EXPORT int ShowWindow(void *hWnd, int nCmdShow)
+{
+	(void)hWnd;
+	(void)nCmdShow;
 	return 0;
 }

@@ -804,6 +804,14 @@ namespace Janus.Windows.TimeLine
             DateTime first = StartDate.Date;
             double days = Math.Max(1, (EndDate.Date.AddDays(1) - first).TotalDays);
             Rectangle bounds = e.MarginBounds;
+            // Mono's printer clips text laid out in a rectangle wrongly in its own unit (1/100
+            // inch), so that little more than the first line is left; in points scaled to 1/100
+            // inch it clips right.
+            if (PrintController == null || !PrintController.IsPreview)
+            {
+                e.Graphics.PageUnit = GraphicsUnit.Point;
+                e.Graphics.PageScale = 0.72f;
+            }
             float dayWidth = (float)(bounds.Width / days);
             int next = TimeLine.Render(e.Graphics, bounds, first, dayWidth, m_NextRow, false);
             m_NextRow = next;

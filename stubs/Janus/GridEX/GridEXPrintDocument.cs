@@ -47,6 +47,14 @@ namespace Janus.Windows.GridEX
             base.OnPrintPage(e);
             if (GridEX == null) return;
             Graphics g = e.Graphics;
+            // Mono's printer clips text laid out in a rectangle wrongly in its own unit (1/100
+            // inch), so that little more than the first line is left; in points scaled to 1/100
+            // inch it clips right.
+            if (PrintController == null || !PrintController.IsPreview)
+            {
+                g.PageUnit = GraphicsUnit.Point;
+                g.PageScale = 0.72f;
+            }
             Rectangle area = e.MarginBounds;
             List<GridEXColumn> columns = GridEX.ShownColumns;
             float total = 0;
@@ -60,7 +68,7 @@ namespace Janus.Windows.GridEX
             using (Font font = new Font(GridEX.Font.FontFamily, GridEX.Font.Size))
             using (Font bold = new Font(font, FontStyle.Bold))
             {
-                float lineHeight = font.GetHeight(g) + 4;
+                float lineHeight = font.GetHeight(100f) + 4;
                 float y = area.Top;
                 StringFormat format = new StringFormat(StringFormatFlags.NoWrap) { Trimming = StringTrimming.EllipsisCharacter };
                 if (next == 0 || RepeatHeaders)

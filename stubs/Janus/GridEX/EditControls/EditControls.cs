@@ -91,8 +91,19 @@ namespace Janus.Windows.GridEX.EditControls
     /// <summary>Up-down for whole numbers between Minimum and Maximum.</summary>
     public class IntegerUpDown : EditControlBase
     {
-        private readonly NumericUpDown box = new NumericUpDown { Dock = DockStyle.Fill, Minimum = int.MinValue, Maximum = int.MaxValue };
+        private readonly NumericUpDown box = new UpDown { Dock = DockStyle.Fill, Minimum = int.MinValue, Maximum = int.MaxValue };
         private TextAlignment alignment;
+
+        /// <summary>Mono lays the up-down's text box under its buttons, which then hide
+        /// right-aligned digits: the text box ends where the buttons begin.</summary>
+        private sealed class UpDown : NumericUpDown
+        {
+            protected override void OnLayout(LayoutEventArgs e)
+            {
+                base.OnLayout(e);
+                if (Controls.Count == 2 && Controls[1] is TextBox) Controls[1].Width = Math.Min(Controls[1].Width, Controls[0].Left);
+            }
+        }
 
         public IntegerUpDown()
         {

@@ -14,7 +14,7 @@ namespace Janus.Windows.GridEX.EditControls
         private readonly TextBox box = new TextBox { Dock = DockStyle.Fill };
         private readonly Button button = new Button { Dock = DockStyle.Right, Width = 18, Text = "▾", TabStop = false, FlatStyle = FlatStyle.Flat };
         private readonly GridEXDropDown list = new GridEXDropDown();
-        private readonly ToolStripDropDown popup = new ToolStripDropDown { AutoSize = false, Padding = Padding.Empty };
+        private readonly Popup popup = new Popup { AutoSize = false, Padding = Padding.Empty };
         private object dataSource;
         private string dataMember = "";
         private string displayMember;
@@ -24,6 +24,7 @@ namespace Janus.Windows.GridEX.EditControls
         private ComboStyle comboStyle;
         private TextAlignment alignment;
         private bool settingText;
+        private bool binding;
 
         public MultiColumnCombo()
         {
@@ -34,12 +35,14 @@ namespace Janus.Windows.GridEX.EditControls
             popup.Items.Add(host);
             popup.Closed += (s, e) => button.Invalidate();
             button.Click += (s, e) => DroppedDown = !DroppedDown;
-            list.RowDoubleClick += (s, e) => PickCurrent();
-            list.KeyDown += (s, e) =>
+            // A click on a row takes it, as do the arrow keys and Enter.
+            list.View.CellClick += (s, e) =>
             {
-                if (e.KeyCode == Keys.Enter) { PickCurrent(); e.Handled = true; }
-                else if (e.KeyCode == Keys.Escape) { DroppedDown = false; e.Handled = true; }
+                if (e.RowIndex < 0) return;
+                list.Row = e.RowIndex;
+                PickCurrent();
             };
+            popup.Key = ListKey;
             box.Click += (s, e) => OnClick(e);
             box.KeyDown += (s, e) =>
             {
@@ -144,6 +147,16 @@ namespace Janus.Windows.GridEX.EditControls
         [Browsable(true), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)]
         public override string Text { get { return box.Text; } set { box.Text = value; } }
 
+        /// <summary>Nothing until the window exists: while a form is being built its combos choose
+        /// no first row (013's SelectFirst skips them then), as their handlers may read combos
+        /// that are filled after them.</summary>
+        [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+        public override BindingContext BindingContext
+        {
+            get { return IsHandleCreated ? base.BindingContext : null; }
+            set { base.BindingContext = value; }
+        }
+
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public bool DroppedDown
         {
@@ -213,6 +226,33 @@ namespace Janus.Windows.GridEX.EditControls
             box.Focus();
         }
 
+        /// <summary>A key pressed while the list is open: Mono hands it to the drop-down, not to
+        /// the list.</summary>
+        private bool ListKey(Keys key)
+        {
+            switch (key)
+            {
+                case Keys.Enter: PickCurrent(); return true;
+                case Keys.Escape: DroppedDown = false; return true;
+                case Keys.Up:
+                case Keys.Down:
+                    int row = list.Row + (key == Keys.Up ? -1 : 1);
+                    if (row >= 0 && row < list.RowCount) list.Row = row;
+                    return true;
+            }
+            return false;
+        }
+
+        private sealed class Popup : ToolStripDropDown
+        {
+            internal Func<Keys, bool> Key;
+
+            protected override bool ProcessCmdKey(ref Message msg, Keys keyData)
+            {
+                return Key(keyData) || base.ProcessCmdKey(ref msg, keyData);
+            }
+        }
+
         /// <summary>In Combo style a typed text chooses the row whose display text it is.</summary>
         private void MatchText()
         {
@@ -232,9 +272,17 @@ namespace Janus.Windows.GridEX.EditControls
         /// list without a matching value shows its first row, as a bound WinForms ComboBox does.</summary>
         private void Reselect()
         {
-            int index = IndexOfValue(value);
-            if (index < 0 && comboStyle == ComboStyle.DropDownList) index = FirstRecord();
-            if (index >= 0) Choose(index); else if (value != null) selectedIndex = -1;
+            binding = true;
+            try
+            {
+                int index = IndexOfValue(value);
+                if (index < 0 && comboStyle == ComboStyle.DropDownList) index = FirstRecord();
+                if (index >= 0) Choose(index); else if (value != null) selectedIndex = -1;
+            }
+            finally
+            {
+                binding = false;
+            }
         }
 
         private int FirstRecord()
@@ -250,14 +298,14 @@ namespace Janus.Windows.GridEX.EditControls
             OnTextChanged(EventArgs.Empty);
         }
 
-        /// <summary>Like WinForms controls that report changes from their window (TabControl),
-        /// ValueChanged comes only once the handle exists: values set while the form is
-        /// still being built raise none.</summary>
+        /// <summary>A value the caller or the user sets raises ValueChanged at once, also before
+        /// the window exists (a dialog's properties load its data so). One that follows from a
+        /// new list or new members raises it only once the window exists.</summary>
         private void SetValue(object v)
         {
             bool changed = !Equals(value, v);
             value = v;
-            if (changed && IsHandleCreated) OnValueChanged(EventArgs.Empty);
+            if (changed && (!binding || IsHandleCreated)) OnValueChanged(EventArgs.Empty);
         }
 
         protected override void Dispose(bool disposing)
