@@ -25,9 +25,8 @@ Public Class VerordnungenImportTests
         Try
             ImportAndCheck()
         Finally
-            ' Nobody stays logged in for the tests that follow.
-            DbConnection.UserName = ""
-            DbConnection.LoginTime = Date.MinValue
+            ' Nobody stays logged in for the tests that follow (Open forgets the login).
+            TelteVexDatabase.Open()
         End Try
     End Sub
 
