@@ -14,13 +14,8 @@ Public Class BlankoLeistungTests
     Public Sub BlankoServiceIsAddedToAPrescription()
         Using boxes As New MessageBoxes
             ' As MainModule creates the blanko services of ergotherapy once.
-            Dim ergo As New DbCommand("PRC_CREATE_LEISTUNG_BLANKO") With {.CommandType = CommandType.StoredProcedure, .ShowErrors = False}
-            ergo.Parameters.Add(New DbParameter("@ben_kurz", DbConnection.UserName))
-            ergo.Parameters.Add(New DbParameter("@anmzeit", DbConnection.LoginTime))
-            ergo.Parameters.Add(New DbParameter("@physio", False))
-            ergo.Parameters.Add(New DbParameter("@logo", False))
-            ergo.Parameters.Add(New DbParameter("@ergo", True))
-            ergo.ExecuteNonQuery()
+            TelteVexDatabase.Procedure("PRC_CREATE_LEISTUNG_BLANKO", "@ben_kurz", DbConnection.UserName, "@anmzeit", DbConnection.LoginTime,
+                                       "@physio", False, "@logo", False, "@ergo", True).ExecuteNonQuery()
             Dim blanko As Integer = CInt(DbCommand.ExecuteScalar("select LEI_ID from ST_LEISTUNG where LEI_KURZ = 'BLANKO ER'", False))
 
             Using dialog As New AuftragDialog With {.InsertMode = True},
