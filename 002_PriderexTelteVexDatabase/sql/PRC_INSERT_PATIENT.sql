@@ -33,8 +33,8 @@ declare
     v_man_id int;
 begin
     if v_nummer is null then
-        v_nummer := coalesce((select max(p.PAT_NUMMER) from ST_PATIENT p), 0) + 1;
-    elsif exists (select 1 from ST_PATIENT p where p.PAT_NUMMER = v_nummer and coalesce(p.PAT_STATUS, 'A') <> 'D') then
+        v_nummer := coalesce((select max(case when p.PAT_NUMMER ~ '^[0-9]+$' then p.PAT_NUMMER::int end) from ST_PATIENT p), 0) + 1;
+    elsif exists (select 1 from ST_PATIENT p where p.PAT_NUMMER = v_nummer::text and coalesce(p.PAT_STATUS, 'A') <> 'D') then
         return HLP_ERROR(32, 'PRC_INSERT_PATIENT');
     end if;
     v_man_id := coalesce((select m.MAN_ID from ST_MANDANT m where m.MAN_IK = ik and coalesce(ik, '') <> '' order by m.MAN_ID limit 1),

@@ -32,12 +32,12 @@ declare
     v_nummer int := case when trim(coalesce(nummer, '')) ~ '^[0-9]+$' then trim(nummer)::int end;
     v_man_id int;
 begin
-    if v_nummer is not null and exists (select 1 from ST_PATIENT p where p.PAT_NUMMER = v_nummer and p.PAT_ID <> id
+    if v_nummer is not null and exists (select 1 from ST_PATIENT p where p.PAT_NUMMER = v_nummer::text and p.PAT_ID <> id
                                           and coalesce(p.PAT_STATUS, 'A') <> 'D') then
         return HLP_ERROR(32, 'PRC_UPDATE_PATIENT');
     end if;
     update ST_PATIENT p set
-        PAT_NUMMER = coalesce(v_nummer, p.PAT_NUMMER), PAT_NACHNAME = nachname, PAT_VORNAME = vorname,
+        PAT_NUMMER = coalesce(v_nummer::text, p.PAT_NUMMER), PAT_NACHNAME = nachname, PAT_VORNAME = vorname,
         PAT_GEBURTSDATUM = geburtsdatum, PAT_GESCHLECHT = nullif(geschlecht, ''), PAT_TITEL = titel,
         PAT_NAMENSZUSATZ = namenszusatz, PAT_TELEFON = telefon, PAT_KAT_ID = kat_id, PAT_TAR_ID = tar_id, PAT_TEXT = text,
         PAT_SMSEINZEL = coalesce(smseinzel, false), PAT_SMSGRUPPE = coalesce(smsgruppe, false), PAT_VNUMMER = vnummer,
@@ -48,11 +48,11 @@ begin
 
     v_man_id := (select m.MAN_ID from ST_MANDANT m where m.MAN_IK = ik and coalesce(ik, '') <> '' order by m.MAN_ID limit 1);
     if v_man_id is not null then
-        update ST_PATIENT_MANDANT pm set PMA_KAT_ID = kat_id, PMA_TAR_ID = tar_id, PMA_NUMMER = coalesce(v_nummer, pm.PMA_NUMMER)
+        update ST_PATIENT_MANDANT pm set PMA_KAT_ID = kat_id, PMA_TAR_ID = tar_id, PMA_NUMMER = coalesce(v_nummer::text, pm.PMA_NUMMER)
         where pm.PMA_PAT_ID = id and pm.PMA_MAN_ID = v_man_id;
         if not found then
             insert into ST_PATIENT_MANDANT (PMA_MAN_ID, PMA_PAT_ID, PMA_NUMMER, PMA_KAT_ID, PMA_TAR_ID)
-            values (v_man_id, id, coalesce(v_nummer, (select p.PAT_NUMMER from ST_PATIENT p where p.PAT_ID = id)), kat_id, tar_id);
+            values (v_man_id, id, coalesce(v_nummer::text, (select p.PAT_NUMMER from ST_PATIENT p where p.PAT_ID = id)), kat_id, tar_id);
         end if;
     end if;
 

@@ -9,6 +9,6 @@ create table if not exists ST_ANMELDUNG (
     ANM_BEN_ID int,
     ANM_BEN_KURZ varchar(20),
     ANM_STATUS varchar(20),
-    ANM_ZEIT timestamp(3),
+    ANM_ZEIT timestamp(3) default localtimestamp,
     ANM_HOSTNAME varchar(255)
 );

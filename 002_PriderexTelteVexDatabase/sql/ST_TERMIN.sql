@@ -7,7 +7,7 @@ update ST_VERSION set VER_ERLEDIGT = 0 where VER_AKTION = 'Create' and VER_DATEI
 create table if not exists ST_TERMIN (
     TER_ID serial primary key,
     TER_GUID uuid,
-    TER_ATGUID uuid,
+    TER_ATGUID uuid default gen_random_uuid(),
     TER_TEXT text,
     TER_STATUS varchar(20),
     TER_TYP int,
@@ -63,7 +63,7 @@ create table if not exists ST_TERMIN (
     TER_ANM_ID int,
     TER_TIMESTAMP timestamp(3) default localtimestamp,
     TER_NOTRIGGER int,
-    TER_TEMP boolean,
+    TER_TEMP boolean default false,
     TER_PASSIV boolean,
     AppointmentId int,
     ContactId int,

@@ -300,9 +300,10 @@ namespace WebApiSyncClient
 
         public void CheckTimeZone()
         {
-            // The check looks for "Berlin" in the local zone's display text, not its id.
+            // The check looks for "Berlin" in the local zone's display text (Windows) or, where
+            // that is only the zone's abbreviation (Mono: "CET"), in its id ("Europe/Berlin").
             var timeZoneId = TimeZoneInfo.Local.ToString();
-            if (!timeZoneId.Contains("Berlin"))
+            if (!timeZoneId.Contains("Berlin") && !TimeZoneInfo.Local.Id.Contains("Berlin"))
             {
                 MessageBox.Show("Die eingestellte Zeitzone ist ungültig. Ändern Sie die Zeitzone in den Windows-Systemeinstellungen." + Environment.NewLine + Environment.NewLine +
                     "Eingestellte Zeitzone:" + timeZoneId + Environment.NewLine +

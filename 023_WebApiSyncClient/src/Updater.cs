@@ -15,7 +15,7 @@ namespace WebApiSyncClient
         /// The triggers that mark local changes in Modified; they skip rows written with
         /// TER_NOTRIGGER = 1.
         /// </summary>
-        private static readonly string[] SyncTriggers = { "TRG_ST_MITARBEITER_MODIFIED", "TRG_ST_LEISTUNG_MODIFIED", "TRG_ST_PATIENT_MODIFIED", "TRG_ST_TERMIN_MODIFIED" };
+        private static readonly string[] SyncTriggers = { "TRG_ST_MITARBEITER_MODIFIED", "TRG_ST_LEISTUNG_MODIFIED", "TRG_ST_PATIENT_MODIFIED", "TRG_ST_TERMIN_GEAENDERT" };
 
         /// <summary>
         /// The old trigger of ST_TERMIN that version 3 replaces.

@@ -112,11 +112,22 @@ create or replace view sys.databases as
   select datname::text as name, oid::int as database_id, now()::timestamp(3) as create_date, 150 as compatibility_level,
          0 as state, 'ONLINE'::text as state_desc, 0 as user_access, 'MULTI_USER'::text as user_access_desc
   from pg_database where datname not in ('template0', 'template1', 'postgres');
-create or replace view tsql_tables as
-  select table_catalog::text, case table_schema when 'public' then 'dbo' else table_schema::text end as table_schema,
-         upper(table_name) as table_name, table_type::text from information_schema.tables;
+-- names compared without regard to case, as in T-SQL (EF's check for its model's tables)
+create collation if not exists tsql_ci (provider = icu, locale = 'und-u-ks-level2', deterministic = false);
+drop view if exists tsql_tables;
+create view tsql_tables as
+  select table_catalog::text, case table_schema when 'public' then 'dbo' else table_schema::text end collate tsql_ci as table_schema,
+         upper(table_name) collate tsql_ci as table_name, table_type::text from information_schema.tables;
 create or replace view sysservers as
   select 0 as srvid, 'TELTEVEX'::text as srvname, 'SQLOLEDB'::text as providername, 'TELTEVEX'::text as datasource,
          to_timestamp((select system_identifier >> 32 from pg_control_system()))::timestamp(3) as schemadate;
 create or replace view sys.database_scoped_configurations as
   select 1 as configuration_id, 'TSQL_SCALAR_UDF_INLINING'::text as name, false as value;
+-- catalog views 023's Helpers.Database asks (tables, their columns and triggers)
+create or replace view sys.tables as
+  select oid::int as object_id, relname::text collate tsql_ci as name from pg_class where relkind in ('r', 'p') and relnamespace = 'public'::regnamespace;
+create or replace view sys.columns as
+  select attrelid::int as object_id, attname::text collate tsql_ci as name from pg_attribute where attnum > 0 and not attisdropped;
+create or replace view sys.triggers as
+  select oid::int as object_id, tgname::text collate tsql_ci as name, tgrelid::int as parent_id, tgenabled = 'D' as is_disabled
+  from pg_trigger where not tgisinternal;

@@ -1,6 +1,7 @@
 #!/bin/bash
 # Starts the sync web API stand-in (stubs/SyncApi) in the background and waits for its port.
-# Settings: SYNCAPI_PORT (5023), SYNCAPI_DATA (folder of JSON records to start with, optional).
+# Settings: SYNCAPI_PORT (5023), SYNCAPI_DATA (folder of JSON records to start with; default data/ here:
+# the lookups, and one resource with its user, short name AM as the employee of 020's create.ini).
 set -e
 HERE="$(cd "$(dirname "$0")" && pwd)"
 PORT="${SYNCAPI_PORT:-5023}"
@@ -11,7 +12,7 @@ if [ ! -f "$EXE" ] || [ -n "$(find "$HERE" -maxdepth 1 \( -name '*.cs' -o -name 
   dotnet build "$HERE/SyncApi.csproj" -nologo -v q > /dev/null
 fi
 if ! listening "$PORT"; then
-  nohup mono "$EXE" --port "$PORT" ${SYNCAPI_DATA:+--data "$SYNCAPI_DATA"} > "$LOG" 2>&1 < /dev/null &
+  nohup mono "$EXE" --port "$PORT" --data "${SYNCAPI_DATA:-$HERE/data}" > "$LOG" 2>&1 < /dev/null &
   for i in $(seq 1 60); do listening "$PORT" && break; sleep 0.5; done
   listening "$PORT" || { echo "Sync API stand-in did not start, see $LOG" >&2; exit 1; }
 fi
