@@ -18,6 +18,10 @@ create or replace function db_id(text) returns int language sql stable as $$ sel
 create or replace function serverproperty(text) returns text language sql stable as
 $$ select case lower($1) when 'productversion' then '15.0.2000.5' when 'edition' then 'Express Edition'
    when 'engineedition' then '4' when 'servername' then 'TELTEVEX' when 'collation' then 'SQL_Latin1_General_CP1_CI_AS' end $$;
+-- SCOPE_IDENTITY() after an INSERT into the table: its own identity column's last value in this session
+create or replace function tsql_identity(text) returns bigint language sql volatile as $$
+  select currval(pg_get_serial_sequence($1, a.attname)) from pg_attribute a
+  where a.attrelid = $1::regclass and a.attnum > 0 and not a.attisdropped and pg_get_serial_sequence($1, a.attname) is not null limit 1 $$;
 create or replace function tsql_trancount() returns int language sql stable as $$ select case when txid_current_if_assigned() is null then 0 else 1 end $$;
 create or replace function tsql_datefirst() returns int language sql stable as $$ select coalesce(nullif(current_setting('tsql.datefirst', true), ''), '7')::int $$;
 

@@ -185,9 +185,21 @@ namespace SqlServer
       // Local variables of the batch (DECLARE @x type [= expr]; SET @x = expr): each later use
       // becomes the expression last assigned to it.
       var vars = new Dictionary<string, List<Tok>>(StringComparer.OrdinalIgnoreCase);
+      string inserted = null;
       foreach (var raw in Split(Tokenize(sql)))
       {
         var s = Solid(raw);
+        // SCOPE_IDENTITY() is the identity of the batch's last INSERT (EF reads back a new row so), not of
+        // the rows that the table's triggers insert elsewhere, which lastval() would give.
+        int into = s.Count > 2 && s[0].Is("INSERT") ? (s[1].Is("INTO") ? 2 : 1) : -1;
+        if (into > 0 && into + 2 < s.Count && s[into].Text.Equals("dbo", StringComparison.OrdinalIgnoreCase) && s[into + 1].IsSym(".")) into += 2;
+        if (into > 0) inserted = s[into].Text.ToLowerInvariant();
+        int scope = raw.FindIndex(t => t.Is("SCOPE_IDENTITY")), open = scope < 0 ? -1 : NextSolid(raw, scope);
+        if (inserted != null && open > 0 && raw[open].IsSym("("))
+        {
+          raw[scope] = new Tok(TokKind.Word, "tsql_identity", raw[scope].Orig);
+          raw.Insert(open + 1, new Tok(TokKind.String, "'" + inserted.Replace("'", "''") + "'"));
+        }
         if (s.Count > 1 && s[1].Kind == TokKind.Param && (s[0].Is("DECLARE") || s[0].Is("SET") && s.Count > 3 && s[2].IsSym("=")))
         {
           int eq = raw.FindIndex(t => t.IsSym("="));

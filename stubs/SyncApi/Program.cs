@@ -235,6 +235,10 @@ namespace SyncApi
     {
       var table = s_Tables[name];
       string key = s_Keys[name];
+      // kept as the web service keeps a contact: lists sent as null come back empty
+      if (name == "patients")
+        foreach (var list in new[] { "addresses", "contactPhones", "contactMails" })
+          if (item[list] == null || item[list].Type == JTokenType.Null) item[list] = new JArray();
       if (key != null)
       {
         if ((string)item[key] == null || (string)item[key] == Guid.Empty.ToString())
