@@ -1,7 +1,9 @@
 -- PRC_UPDATE_TERMIN (PostgreSQL, for the SQL Server stand-in): 020 CalendarForm (move/resize a
 -- cell, also each part of a multi-resource appointment in one transaction) and TerminMultiDialog
 -- write the appointment @id's time, resources and data. Error 3 for a change of an appointment
--- in the past unless @init; with @full the remaining fields are written as given.
+-- in the past unless @init; with @full the end, duration and remaining fields are written as
+-- given, else (a move) the appointment keeps its duration from the new begin. The recorded
+-- conflicts (ST_TERMIN_KONFLIKT) of this and of the other appointments are taken anew.
 drop function if exists PRC_UPDATE_TERMIN;
 create function PRC_UPDATE_TERMIN(
     ben_kurz varchar default null, anm_zeit varchar default null, id int default null,
@@ -25,8 +27,10 @@ begin
     end if;
     update ST_TERMIN t set
         TER_BEGINN = coalesce(beginn, t.TER_BEGINN),
-        TER_ENDE = coalesce(ende, coalesce(beginn, t.TER_BEGINN) + make_interval(mins => coalesce(dauer, t.TER_DAUER, 0))),
-        TER_DAUER = coalesce(dauer, (extract(epoch from coalesce(ende, t.TER_ENDE) - coalesce(beginn, t.TER_BEGINN)) / 60)::int),
+        TER_ENDE = case when "full" then coalesce(ende, coalesce(beginn, t.TER_BEGINN) + make_interval(mins => coalesce(dauer, t.TER_DAUER, 0)))
+                        else coalesce(beginn, t.TER_BEGINN) + make_interval(mins => coalesce(t.TER_DAUER, 0)) end,
+        TER_DAUER = case when "full" then coalesce(dauer, (extract(epoch from coalesce(ende, t.TER_ENDE) - coalesce(beginn, t.TER_BEGINN)) / 60)::int)
+                         else t.TER_DAUER end,
         TER_MIT_ID = nullif(mit_id, 0), TER_RAU_ID = nullif(rau_id, 0), TER_GER_ID = nullif(ger_id, 0),
         TER_AUF_ID = case when "full" then nullif(auf_id, 0) else t.TER_AUF_ID end,
         TER_GRU_MINIMUM = case when "full" then gru_minimum else t.TER_GRU_MINIMUM end,
@@ -43,5 +47,6 @@ begin
         TER_TIMESTAMP = localtimestamp
     where t.TER_ID = id;
     perform HLP_TERMIN_NAMEN(id);
+    perform PRC_GET_KONFLIKT(k.TER_ID) from (select distinct x.TER_ID from ST_TERMIN_KONFLIKT x union select id) k;
     retvalue := 0;
 end $$;

@@ -25,7 +25,8 @@ End Class
 
 ''' <summary>
 ''' Closes every message box shown while it lives and keeps its text: each one stands for a
-''' failure the test reports (Mono's MessageBox is a form with a private msgbox_text).
+''' failure the test reports (Mono's MessageBox is a form with a private msgbox_text). Given an
+''' answer, it gives that one instead, as a user who confirms the question.
 ''' </summary>
 Public Class MessageBoxes
     Implements IDisposable
@@ -33,11 +34,11 @@ Public Class MessageBoxes
     Public ReadOnly Texts As New List(Of String)
     Private ReadOnly m_Closer As New Timer With {.Interval = 200}
 
-    Public Sub New()
+    Public Sub New(Optional answer As DialogResult = DialogResult.None)
         AddHandler m_Closer.Tick, Sub()
                                       For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
                                           Texts.Add(box.Text & ": " & CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                          box.Close()
+                                          If answer = DialogResult.None Then box.Close() Else box.DialogResult = answer
                                       Next
                                   End Sub
         m_Closer.Start()
