@@ -8,7 +8,7 @@ language plpgsql as $$
 #variable_conflict use_variable
 begin
     if exists (select 1 from ST_SERIE s where s.SER_ID = ser_id and coalesce(s.SER_STATUS, '') <> 'GELOESCHT'
-               and not coalesce(s.SER_ABGESETZT, false) and (s.SER_ENDE is null or s.SER_ENDE::date >= datum::date)) then
+               and s.SER_ABGESETZT is null and (s.SER_ENDE is null or s.SER_ENDE::date >= datum::date)) then
         retvalue := 0;
     else
         retvalue := HLP_ERROR(39, 'PRC_CHECK_SERIE_INIT');

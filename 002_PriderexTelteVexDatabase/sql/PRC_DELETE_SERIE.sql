@@ -1,7 +1,7 @@
 -- PRC_DELETE_SERIE (PostgreSQL, for the SQL Server stand-in): 020 SerieDialog ends series @id
 -- (with the series of the same SER_GUID) at @abgesetzt: its appointments from that day on are
--- deleted (GELOESCHT) and the series is discontinued; without a date the whole series and all
--- its appointments from today on are deleted. With @terminprotokoll each deleted appointment is
+-- deleted (GELOESCHT) and the series is discontinued (SER_ABGESETZT, that day); without a date
+-- the whole series and all its appointments from today on are deleted. With @terminprotokoll each deleted appointment is
 -- logged (type 4, series deleted).
 drop function if exists PRC_DELETE_SERIE;
 create function PRC_DELETE_SERIE(
@@ -27,7 +27,7 @@ begin
     where s.SER_ID = t.TER_SER_ID and (s.SER_ID = id or s.SER_GUID = v_guid)
       and t.TER_BEGINN >= v_ab and coalesce(t.TER_DELETED, 0) <> 1;
     update ST_SERIE s set
-        SER_ABGESETZT = true, SER_ENDE = coalesce(abgesetzt, s.SER_ENDE),
+        SER_ABGESETZT = v_ab, SER_ENDE = coalesce(abgesetzt, s.SER_ENDE),
         SER_STATUS = case when abgesetzt is null then 'GELOESCHT' else s.SER_STATUS end,
         SER_TIMESTAMP = localtimestamp
     where s.SER_ID = id or s.SER_GUID = v_guid;

@@ -19,7 +19,7 @@ declare
 begin
     retvalue := 0;
     select * into v_ser from ST_SERIE s where s.SER_ID = ser_id;
-    if v_ser.SER_ID is null or coalesce(v_ser.SER_STATUS, '') = 'GELOESCHT' or coalesce(v_ser.SER_ABGESETZT, false) then
+    if v_ser.SER_ID is null or coalesce(v_ser.SER_STATUS, '') = 'GELOESCHT' or v_ser.SER_ABGESETZT is not null then
         return;
     end if;
     v_bis := current_date + make_interval(days => coalesce((select nullif(a.AUS_WERT, '')::int from ST_AUSWAHL a

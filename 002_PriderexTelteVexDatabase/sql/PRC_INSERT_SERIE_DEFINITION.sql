@@ -39,7 +39,7 @@ begin
             SER_SMS, SER_LEI_FARBE, SER_PAT_ID, SER_AUF_ID, SER_GRU_ID, SER_GRU_MINIMUM, SER_GRU_MAXIMUM,
             SER_LEI_ID, SER_LGR_ID, SER_MIT_ID, SER_RAU_ID, SER_GER_ID, SER_ANM_ID, SER_TIMESTAMP)
         select v_guid, typ, status, betreff, text, muster, beginn, beginn, case when ende >= beginn then ende end,
-            coalesce(x.dauer, dauer), v_folge, false, hausbesuch, sms, farbe,
+            coalesce(x.dauer, dauer), v_folge, null, hausbesuch, sms, farbe,
             x.pat_id, x.auf_id, x.gru_id, x.gru_minimum, x.gru_maximum, x.lei_id, x.lgr_id,
             x.mit_id, x.rau_id, x.ger_id, HLP_ANM_ID(ben_kurz, anm_zeit), localtimestamp
         from (select

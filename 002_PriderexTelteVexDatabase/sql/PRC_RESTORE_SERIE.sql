@@ -9,7 +9,7 @@ language plpgsql as $$
 declare
     v_guid uuid := (select s.SER_GUID from ST_SERIE s where s.SER_ID = id);
 begin
-    update ST_SERIE s set SER_ABGESETZT = false,
+    update ST_SERIE s set SER_ABGESETZT = null,
         SER_STATUS = case when s.SER_STATUS = 'GELOESCHT' then null else s.SER_STATUS end, SER_TIMESTAMP = localtimestamp
     where s.SER_ID = id or s.SER_GUID = v_guid;
     update ST_TERMIN t set TER_STATUS = coalesce(nullif(s.SER_STATUS, ''), 'TERMINIERT'), TER_DELETED = 0,

@@ -22,7 +22,7 @@ create table if not exists ST_SERIE (
     SER_DAUER int,
     SER_DAUERSCHRITT int,
     SER_SORT int,
-    SER_ABGESETZT boolean,
+    SER_ABGESETZT timestamp(3),
     SER_HAUSBESUCH boolean,
     SER_SMS int,
     SER_AUF_ID int,

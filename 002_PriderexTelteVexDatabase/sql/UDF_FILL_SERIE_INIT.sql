@@ -12,7 +12,7 @@ begin
     select s.SER_ID, s.SER_MAXBEGINN, s.SER_SMS
     from ST_SERIE s
     where coalesce(s.SER_STATUS, '') <> 'GELOESCHT'
-      and not coalesce(s.SER_ABGESETZT, false)
+      and s.SER_ABGESETZT is null
       and s.SER_MAXBEGINN is not null
       and (s.SER_ENDE is null or s.SER_ENDE > s.SER_MAXBEGINN)
       and s.SER_MAXBEGINN < tsql_todate(p_datum, case when p_datum like '%.%.%' then 104 end) + make_interval(days => coalesce(

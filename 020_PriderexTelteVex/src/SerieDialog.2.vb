@@ -3,13 +3,13 @@ Partial Public Class SerieDialog
     Inherits Priderex.Control.FormBase
 
     Private m_Auftrag As Integer = 0
-	Private m_Berufsgruppe As Integer = 0
-	Private m_Geraetegruppe As Integer = 0
+	Private m_Berufsgruppe As Object = 0
+	Private m_Geraetegruppe As Object = 0
     Private m_HasChanges As Boolean = True
     Private m_Offset As Integer = 0
     Private m_Post As Integer = 0
-	Private m_Qualifikation As Integer = 0
-	Private m_Raumgruppe As Integer = 0
+	Private m_Qualifikation As Object = 0
+	Private m_Raumgruppe As Object = 0
 	Private m_TextChanged As Boolean = False
 
 	Public Sub New()

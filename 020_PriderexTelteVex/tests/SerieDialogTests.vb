@@ -1,0 +1,31 @@
+Imports Priderex.Common
+Imports Priderex.TelteVex.Database
+Imports Xunit
+
+<Collection("Database")>
+Public Class SerieDialogTests
+
+    ''' <summary>
+    ''' An existing series of a patient, whose service asks for no professional group,
+    ''' qualification, room or device, opens with its own time, length and number of dates.
+    ''' </summary>
+    <Fact>
+    Public Sub ExistingSeriesOpensWithItsValues()
+        Using boxes As New MessageBoxes
+            Dim start As Date = Today.AddDays(3)
+            Dim lei As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG-SD", "@name", "Krankengymnastik", "@dauer", 30)
+            Dim pat As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Serie", "@vorname", "Sabine")
+            Serien.Procedure("PRC_INSERT_PARAMETER", "@bereich", "PRC_INSERT_SERIE", "@folge", 0, "@name", "@pat_id", "@wert", pat.ToString)
+            Serien.Procedure("PRC_INSERT_PARAMETER", "@bereich", "PRC_INSERT_SERIE", "@folge", 1, "@name", "@lei_id", "@wert", lei.ToString)
+            Dim ser As Integer = Serien.Define(start, 4)
+            Serien.Procedure("PRC_DELETE_PARAMETER", "@bereich", "PRC_INSERT_SERIE")
+            Using dialog As New SerieDialog With {.IndexValue = ser}
+                dialog.Show()
+                Assert.Equal({start.AddHours(9), start.AddHours(9).AddMinutes(30)}, {dialog.Beginn, dialog.Beginn.AddMinutes(dialog.Dauer)})
+                Assert.Equal(4, Control(Of Priderex.Control.AppointmentPattern)(dialog, "patSerie").EndCount)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+End Class
