@@ -1,8 +1,8 @@
 -- PRC_DELETE_SERIE (PostgreSQL, for the SQL Server stand-in): 020 SerieDialog ends series @id
 -- (with the series of the same SER_GUID) at @abgesetzt: its appointments from that day on are
 -- deleted (GELOESCHT) and the series is discontinued (SER_ABGESETZT, that day); without a date
--- the whole series and all its appointments from today on are deleted. With @terminprotokoll each deleted appointment is
--- logged (type 4, series deleted).
+-- the whole series and all its appointments from today on are deleted. With @terminprotokoll
+-- each deleted appointment is logged (type 4, series deleted).
 drop function if exists PRC_DELETE_SERIE;
 create function PRC_DELETE_SERIE(
     ben_kurz varchar default null, anm_zeit varchar default null, id int default null,
