@@ -16,7 +16,6 @@ declare
     v_lei int;
     v_feh int;
     v_id int;
-    r record;
 begin
     select * into v_gru from ST_GRUPPE g where g.GRU_ID = gru_id;
     v_dauer := coalesce((select sum(l.GRL_DAUER)::int from ST_GRUPPE_LEISTUNG l where l.GRL_GRU_ID = gru_id), 30);
@@ -36,12 +35,6 @@ begin
         coalesce(temp, false), 0, HLP_ANM_ID(ben_kurz, anm_zeit), ben_kurz, localtimestamp)
     returning TER_ID into v_id;
     perform HLP_TERMIN_NAMEN(v_id);
-    for r in select p.GRP_PAT_ID, p.GRP_MAN_ID from ST_GRUPPE_PATIENT p where p.GRP_GRU_ID = gru_id
-             and (p.GRP_BEGINN is null or p.GRP_BEGINN::date <= beginn::date)
-             and (p.GRP_ENDE is null or p.GRP_ENDE::date >= beginn::date) loop
-        perform PRC_INSERT_TERMIN_GRUPPE(ben_kurz => ben_kurz, anm_zeit => anm_zeit, ter_id => v_id,
-            gru_id => gru_id, pat_id => r.GRP_PAT_ID, man_id => r.GRP_MAN_ID);
-    end loop;
-    delete from ST_ERROR e where e.ResultName = 'PRC_INSERT_TERMIN_GRUPPE';
+    perform HLP_GRUPPE_TEILNEHMER(v_id, gru_id, ben_kurz, anm_zeit);
     retvalue := -v_id;
 end $$;

@@ -4,6 +4,7 @@
 -- resources used come back in @new_mit_id/@new_rau_id/@new_ger_id. Refused: an appointment in
 -- the past (error 2) unless @checkpast is false, and, with @strict, one that conflicts (the
 -- first HLP_KONFLIKT row). The caller checks the remaining conflicts afterwards (PRC_GET_KONFLIKT).
+-- An appointment of group @gru_id gets the group's patients whose time span covers the day.
 drop function if exists PRC_INSERT_TERMIN;
 create function PRC_INSERT_TERMIN(
     ben_kurz varchar default null, anm_zeit varchar default null,
@@ -51,6 +52,7 @@ begin
         0, HLP_ANM_ID(ben_kurz, anm_zeit), ben_kurz, localtimestamp)
     returning TER_ID into v_id;
     perform HLP_TERMIN_NAMEN(v_id);
+    perform HLP_GRUPPE_TEILNEHMER(v_id, nullif(gru_id, 0), ben_kurz, anm_zeit);
     new_mit_id := nullif(mit_id, 0);
     new_rau_id := nullif(rau_id, 0);
     new_ger_id := nullif(ger_id, 0);

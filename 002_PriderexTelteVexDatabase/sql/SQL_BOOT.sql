@@ -138,6 +138,7 @@ from (values
     (1406, 2, 'Create', 'HLP_KONFLIKT', 'Funktion HLP_KONFLIKT', 0),
     (1406, 2, 'Create', 'HLP_SERIE_DATEN', 'Funktion HLP_SERIE_DATEN', 0),
     (1406, 2, 'Create', 'HLP_TERMIN_NAMEN', 'Funktion HLP_TERMIN_NAMEN', 0),
+    (1406, 2, 'Create', 'HLP_GRUPPE_TEILNEHMER', 'Funktion HLP_GRUPPE_TEILNEHMER', 0),
     (1406, 2, 'Create', 'UDF_CHECK_FEIERTAG', 'Funktion UDF_CHECK_FEIERTAG', 0),
     (1406, 2, 'Create', 'UDF_CHECK_GRUPPE_AUFTRAG_PATIENT', 'Funktion UDF_CHECK_GRUPPE_AUFTRAG_PATIENT', 0),
     (1406, 2, 'Create', 'UDF_FILL_GRUPPE_TERMIN_PATIENT', 'Funktion UDF_FILL_GRUPPE_TERMIN_PATIENT', 0),

@@ -271,7 +271,8 @@ Public Class GridExBase
                         Exit Property
                     End If
                 End If
-                SelectRow(IndexMember, value)
+                ' A single value of a composite key is its first part.
+                SelectRow(IndexMember.Split(";"c)(0), value)
             Else
                 ' Suchspalte ist die erste Spalte
                 SelectRow(0, value)

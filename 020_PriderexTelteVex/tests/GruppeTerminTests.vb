@@ -1,0 +1,108 @@
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Priderex.TelteVex.Database
+Imports Xunit
+
+''' <summary>Groups: their patients, and their appointments booked and listed in the Termine list.</summary>
+<Collection("Database")>
+Public Class GruppeTerminTests
+    Inherits Hauptfenster
+
+    ''' <summary>
+    ''' A patient added to a group in GruppeDialog (picked in the patient list, confirmed in
+    ''' GruppePatientDialog) is listed with the patient's number.
+    ''' </summary>
+    <Fact>
+    Public Sub PatientAddedToAGroupIsListedWithItsNumber()
+        Using boxes As New MessageBoxes
+            Dim gru As Integer = Gruppe("Nordic Walking")
+            Dim pat As Integer = Patient("Nord")
+            Dim ik As Object = DbCommand.ExecuteScalar("select min(MAN_IK) from ST_MANDANT", False)
+            Using dialog As New GruppeDialog With {.IndexValue = gru},
+                  auswahl As New Bedienung(Of PatientGrid)(Sub(grid)
+                                                                grid.GridControl.SelectedIndex = New Object() {pat, ik}
+                                                                grid.OnSelect()
+                                                            End Sub),
+                  zusatz As New Bedienung(Of GruppePatientDialog)(Sub(zusatzdialog) Control(Of Button)(zusatzdialog, "btnOK").PerformClick())
+                dialog.Show(False)
+                Control(Of Button)(dialog, "btnAddPatient").PerformClick()
+                Dim row As DataRow = CType(Control(Of GridExBase)(dialog, "grdPatient").DataSource, DataSet).Tables(0).Rows.Cast(Of DataRow).Single()
+                Assert.Equal({pat.ToString, Nummer(pat)}, {row("GRP_PAT_ID").ToString, row("IndexMember").ToString})
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A group appointment booked in TerminInsertDialog gets the group's patients, and the Termine
+    ''' list filtered by the group shows it once for each of them.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupAppointmentGetsTheGroupsPatientsAndIsListedForEach()
+        Using boxes As New MessageBoxes
+            Dim gru As Integer = Gruppe("Rückenschule")
+            Dim patienten As Integer() = {Patient("Alt"), Patient("Berg")}
+            For Each pat As Integer In patienten
+                Serien.Procedure("PRC_INSERT_GRUPPE_PATIENT", "@gru_id", gru, "@pat_id", pat)
+            Next
+            Dim beginn As Date = Today.AddDays(2).AddHours(10)
+            Dim id As Integer
+            Using dialog As New TerminInsertDialog With {.Gruppe = gru, .Datum = beginn.Date, .Beginn = beginn}
+                dialog.Show(False)
+                dialog.Dirty = True
+                dialog.Accept()
+                id = DataConvert.ReadInteger(dialog.IndexValue)
+            End Using
+            Using liste As New TerminGrid
+                liste.Show()
+                Control(Of CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
+                Control(Of DbMultiColumnCombo)(liste, "cboGruppe").Value = gru
+                liste.Fill()
+                Dim rows = CType(Control(Of GridExBase)(liste, "grdTermin").DataSource, DataSet).Tables(0).Rows.Cast(Of DataRow)
+                Assert.Equal(patienten.Select(Function(pat) id & ";" & pat), rows.Select(Function(row) CStr(row("TER_ID")) & ";" & CStr(row("TER_PAT_ID"))))
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    Private Shared Function Gruppe(name As String) As Integer
+        Return -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", name)
+    End Function
+
+    ''' <summary>A new patient; the patient list kept by the program (DataSetFactory) is read anew.</summary>
+    Friend Shared Function Patient(nachname As String) As Integer
+        DataSetFactory.Set("ST_PATIENT", "", Nothing)
+        Return -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", nachname, "@vorname", "Eva")
+    End Function
+
+    Private Shared Function Nummer(pat As Integer) As String
+        Return DbCommand.ExecuteScalar("select PAT_NUMMER from ST_PATIENT where PAT_ID = " & pat, False).ToString
+    End Function
+
+End Class
+
+''' <summary>
+''' Handles each modal window of type T that opens while it lives, as the user does who works in it;
+''' one the handling leaves open is closed.
+''' </summary>
+Public Class Bedienung(Of T As Form)
+    Implements IDisposable
+
+    Private ReadOnly m_Timer As New Timer With {.Interval = 200}
+
+    Public Sub New(handle As Action(Of T))
+        AddHandler m_Timer.Tick, Sub()
+                                     For Each form As T In Application.OpenForms.OfType(Of T).Where(Function(f) f.Modal AndAlso f.Visible).ToArray()
+                                         m_Timer.Stop()
+                                         handle(form)
+                                         If form.Visible Then form.Close()
+                                         m_Timer.Start()
+                                     Next
+                                 End Sub
+        m_Timer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Dispose()
+    End Sub
+End Class
