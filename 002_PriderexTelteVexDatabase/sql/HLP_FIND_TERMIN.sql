@@ -1,8 +1,9 @@
 -- Helper (PostgreSQL, for the SQL Server stand-in): free times for the services p_lei_ids one
 -- after the other (their LEI_DAUER, or p_dauer in all when a service has none), searched every 15
--- minutes from 08:00 to 18:00 on the p_horizont days from p_beginn, on working days: for each
--- service an employee who may do it (ST_LEISTUNG_MITARBEITER, or any active one when the service
--- lists none; only p_mit_id when given) and who has no appointment then. One row per service
+-- minutes from 08:00 to 18:00 on the p_horizont days from p_beginn, on working days, from the next
+-- quarter hour on (no time that is already past): for each service an employee who may do it
+-- (ST_LEISTUNG_MITARBEITER, or any active one when the service lists none; only p_mit_id when
+-- given) and who has no appointment then. One row per service
 -- and hit (TREFFER 1..p_treffer, FOLGE the service's place), the columns of the search grids.
 drop function if exists HLP_FIND_TERMIN;
 create function HLP_FIND_TERMIN(p_lei_ids int[], p_beginn timestamp, p_dauer int, p_horizont int,
@@ -13,7 +14,8 @@ returns table (TREFFER int, FOLGE int, Selected int, TER_DATUM timestamp, TER_BE
 language plpgsql stable as $$
 #variable_conflict use_variable
 declare
-    v_zeit timestamp := greatest(date_trunc('hour', coalesce(p_beginn, localtimestamp)), date_trunc('day', localtimestamp) + interval '8 hours');
+    v_zeit timestamp := greatest(date_trunc('hour', coalesce(p_beginn, localtimestamp)), date_trunc('day', localtimestamp) + interval '8 hours',
+                                 date_trunc('hour', localtimestamp) + make_interval(mins => (extract(minute from localtimestamp)::int / 15 + 1) * 15));
     v_bis timestamp := date_trunc('day', coalesce(p_beginn, localtimestamp)) + make_interval(days => greatest(coalesce(p_horizont, 7), 1));
     v_n int := 0;
     v_t timestamp;

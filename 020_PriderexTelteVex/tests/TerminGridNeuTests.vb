@@ -3,7 +3,7 @@ Imports Priderex.Control
 Imports Xunit
 
 <Collection("Database")>
-Public Class TerminGridTests
+Public Class TerminGridNeuTests
 
     ''' <summary>
     ''' Neu in the Termine list books an appointment in TerminInsertDialog (opened on the next full
