@@ -3,8 +3,9 @@ Imports Priderex.Control
 Imports Priderex.TelteVex.Database
 
 ''' <summary>
-''' Books a new appointment: for a patient, an order (Verordnung), a group or as an administrative
-''' entry, with service, date, begin, duration, staff, room, device, home visit and text. A single
+''' Books a new appointment: for a patient, an order (Verordnung), a group, as an administrative
+''' entry or as a meeting (Besprechung; SerieDialog keeps the participants of a meeting series),
+''' with service, date, begin, duration, staff, room, device, home visit and text. A single
 ''' appointment goes through PRC_INSERT_TERMIN; the caller's Accepting handler then runs the home
 ''' visit, conflict and times checks on IdValue. With a pattern from the series dialog
 ''' (Serienmuster) the series is defined through PRC_INSERT_SERIE_DEFINITION and booked in
@@ -38,7 +39,7 @@ Public Class TerminInsertDialog
     ''' <summary>
     ''' Entries of cboTyp, in list order.
     ''' </summary>
-    Private ReadOnly m_Typen() As TerminTyp = {TerminTyp.PATIENT, TerminTyp.AUFTRAG, TerminTyp.GRUPPE, TerminTyp.VERWALTUNG}
+    Private ReadOnly m_Typen() As TerminTyp = {TerminTyp.PATIENT, TerminTyp.AUFTRAG, TerminTyp.GRUPPE, TerminTyp.VERWALTUNG, TerminTyp.BESPRECHUNG}
 
     Public Sub New()
         MyBase.New()
@@ -194,7 +195,7 @@ Public Class TerminInsertDialog
 #Region "Methods"
 
     Public Overrides Sub Create()
-        cboTyp.Items.AddRange(New Object() {Config.Config.Patient.S1, Config.Config.Auftrag.S1, "Gruppe", "Verwaltung"})
+        cboTyp.Items.AddRange(New Object() {Config.Config.Patient.S1, Config.Config.Auftrag.S1, "Gruppe", "Verwaltung", "Besprechung"})
         cboPatient.Fill()
         cboGruppe.Fill()
         cboLeistung.Fill()
@@ -255,7 +256,7 @@ Public Class TerminInsertDialog
 
     ''' <summary>
     ''' Only the fields of the chosen type can be filled: patient for patient and order, order for
-    ''' order, group for group. Administrative entries have neither.
+    ''' order, group for group. Administrative entries and meetings have neither.
     ''' </summary>
     Private Sub CheckTyp()
         cboPatient.Enabled = (m_Typ = TerminTyp.PATIENT OrElse m_Typ = TerminTyp.AUFTRAG)
@@ -486,8 +487,8 @@ Public Class TerminInsertDialog
         dlg.Beginn = TerminBeginn
         dlg.Dauer = CInt(numDauer.Value)
         dlg.EndCountEnabled = True
-        dlg.GanztaegigVisible = (m_Typ = TerminTyp.VERWALTUNG)
-        dlg.HausbesuchVisible = (m_Typ <> TerminTyp.VERWALTUNG)
+        dlg.GanztaegigVisible = (m_Typ = TerminTyp.VERWALTUNG OrElse m_Typ = TerminTyp.BESPRECHUNG)
+        dlg.HausbesuchVisible = Not dlg.GanztaegigVisible
         dlg.HausbesuchChecked = chkHausbesuch.Checked
         dlg.Serientext = txtText.Text
         If dlg.ShowDialog() = DialogResult.OK Then

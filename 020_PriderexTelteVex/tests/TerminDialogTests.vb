@@ -58,6 +58,30 @@ Public Class TerminDialogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A meeting (Besprechung) is offered among the types and booked as a meeting of the staff
+    ''' member chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub MeetingIsOfferedAndBooked()
+        Using boxes As New MessageBoxes
+            Dim mit As Integer = CalendarFormTests.Mitarbeiter("BS")
+            Dim id As Integer
+            Using dialog As New TerminInsertDialog With {.Datum = New Date(2030, 3, 6), .Beginn = New Date(2030, 3, 6, 14, 0, 0)}
+                dialog.Show(False)
+                Dim typ As ComboBox = Control(Of ComboBox)(dialog, "cboTyp")
+                typ.SelectedIndex = typ.Items.IndexOf("Besprechung")
+                Control(Of DbComboBox)(dialog, "cboMitarbeiter").SelectedValue = mit
+                dialog.Dirty = True
+                dialog.Accept()
+                id = DataConvert.ReadInteger(dialog.IndexValue)
+            End Using
+            Dim row As DataRow = CalendarFormTests.Gespeichert(id)
+            Assert.Equal({CInt(TerminTyp.BESPRECHUNG), mit}, {CInt(row("TER_TYP")), CInt(row("TER_MIT_ID"))})
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
     ''' <summary>An administrative entry on 5 March 2030, 9:30, 45 minutes, booked as OK books it.</summary>
     Private Shared Function Book(text As String) As Integer
         Using dialog As New TerminInsertDialog With {.Typ = TerminTyp.VERWALTUNG, .Datum = New Date(2030, 3, 5), .Beginn = New Date(2030, 3, 5, 9, 30, 0)}
