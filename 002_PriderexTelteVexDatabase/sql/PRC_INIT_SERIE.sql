@@ -27,6 +27,8 @@ begin
     for d in select u.SEL_BEGINN from UDF_PARSE_SERIE(v_ser.SER_MUSTER, ser_id,
                  coalesce(ser_maxbeginn + interval '1 minute', v_ser.SER_STARTDATUM, v_ser.SER_BEGINN)) u
              where u.SEL_RESERVE = 0 and u.SEL_BEGINN <= v_bis
+               and (split_part(split_part(v_ser.SER_MUSTER, ';', 3), ',', 1) <> '2'
+                    or u.SEL_NR <= nullif(split_part(split_part(v_ser.SER_MUSTER, ';', 3), ',', 2), '')::int)
                and (v_ser.SER_ENDE is null or u.SEL_BEGINN::date <= v_ser.SER_ENDE::date) loop
         select i.retvalue into v_ter from PRC_INSERT_SERIE_TERMIN(ben_kurz => ben_kurz, anm_zeit => anm_zeit,
             ser_id => ser_id, datum => d.SEL_BEGINN) i;

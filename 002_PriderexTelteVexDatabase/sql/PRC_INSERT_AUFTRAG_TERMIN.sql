@@ -1,7 +1,8 @@
 -- PRC_INSERT_AUFTRAG_TERMIN (PostgreSQL, for the SQL Server stand-in): 020 CalendarForm books one
 -- appointment of prescription @auf_id at @beginn: its open service lines (ST_AUFTRAG_LEISTUNG in
 -- ALE_FOLGE order) one after the other through PRC_INSERT_AUFTRAG_TERMIN_LEISTUNG, all with one
--- TER_GUID. Error 19 when nothing is open; a failing part undoes the booking and is the error.
+-- TER_GUID (the parts of one appointment; TER_FOLGE stays for passive services). Error 19 when
+-- nothing is open; a failing part undoes the booking and is the error.
 -- The first TER_ID comes back as the negative return value.
 drop function if exists PRC_INSERT_AUFTRAG_TERMIN;
 create function PRC_INSERT_AUFTRAG_TERMIN(
@@ -16,7 +17,6 @@ declare
     v_ret int;
     v_first int;
     v_guid uuid := newid();
-    v_folge int := 0;
 begin
     for r in select a.ALE_ID from ST_AUFTRAG_LEISTUNG a where a.ALE_AUF_ID = auf_id and coalesce(a.ALE_OFFEN, 1) > 0
              order by a.ALE_FOLGE, a.ALE_ID loop
@@ -26,8 +26,7 @@ begin
         if v_ret >= 0 then
             raise exception using message = coalesce((select e.ResultText from ST_ERROR e where e.Id = v_ret), 'PRC_INSERT_AUFTRAG_TERMIN');
         end if;
-        v_folge := v_folge + 1;
-        update ST_TERMIN t set TER_GUID = v_guid, TER_FOLGE = v_folge, TER_NOTRIGGER = 1 where t.TER_ID = -v_ret;
+        update ST_TERMIN t set TER_GUID = v_guid, TER_NOTRIGGER = 1 where t.TER_ID = -v_ret;
         v_t := (select t.TER_ENDE from ST_TERMIN t where t.TER_ID = -v_ret);
         v_first := coalesce(v_first, -v_ret);
     end loop;

@@ -3,7 +3,8 @@
 -- of this user and login: @pat_id, @auf_id, @gru_id, @gru_minimum/maximum with folge 0; per
 -- service or meeting participant folge 1, 2, ... with @lei_id, @lgr_id, @dauer, @mit_id,
 -- @rau_id, @ger_id) give one ST_SERIE row per part, all with one SER_GUID (a single row when
--- there are no parts). The first SER_ID comes back as the negative return value; PRC_INIT_SERIE
+-- there are no parts; a meeting's part names its participant in SER_ART, SER_KURZ and SER_NAME, as
+-- SerieDialog lists them). The first SER_ID comes back as the negative return value; PRC_INIT_SERIE
 -- books the appointments. An @ende before @beginn (the empty end date of a series without end or
 -- ending after a count) stores no end. @force and @wegegeld are accepted as passed.
 drop function if exists PRC_INSERT_SERIE_DEFINITION;
@@ -70,5 +71,10 @@ begin
     from ST_GRUPPE g where s.SER_GUID = v_guid and g.GRU_ID = s.SER_GRU_ID;
     update ST_SERIE s set SER_AUF_NUMMER = a.AUF_NUMMER
     from ST_AUFTRAG a where s.SER_GUID = v_guid and a.AUF_ID = s.SER_AUF_ID;
+    update ST_SERIE s set SER_KURZ = coalesce(m.MIT_KURZ, r.RAU_KURZ, g.GER_KURZ), SER_NAME = coalesce(m.MIT_NAME, r.RAU_NAME, g.GER_NAME),
+        SER_ART = case when m.MIT_ID is not null then 'Mitarbeiter' when r.RAU_ID is not null then 'Raum' when g.GER_ID is not null then 'Gerät' end
+    from ST_SERIE x left join ST_MITARBEITER m on m.MIT_ID = x.SER_MIT_ID left join ST_RAUM r on r.RAU_ID = x.SER_RAU_ID
+    left join ST_GERAET g on g.GER_ID = x.SER_GER_ID
+    where x.SER_ID = s.SER_ID and s.SER_GUID = v_guid and typ = 5;
     retvalue := -v_first;
 end $$;

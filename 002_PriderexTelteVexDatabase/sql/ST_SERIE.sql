@@ -8,7 +8,7 @@ create table if not exists ST_SERIE (
     SER_ID serial primary key,
     SER_GUID uuid,
     SER_TYP int,
-    SER_ART int,
+    SER_ART varchar(50),
     SER_STATUS varchar(20),
     SER_KURZ varchar(255),
     SER_NAME varchar(255),

@@ -99,31 +99,56 @@ Public Class CalendarFormTests
     End Sub
 
     ''' <summary>
-    ''' Cancelling (Abgesagt) the first date of a series of three dates offers to complete the series.
+    ''' Cancelling (Abgesagt) the first date of a series of three dates offers to complete the series,
+    ''' and completing it books a date after its last one.
     ''' </summary>
     <Fact>
-    Public Sub CancelledDateOffersToCompleteTheSeries()
-        Using boxes As New MessageBoxes(DialogResult.No)
+    Public Sub CancelledDateOfASeriesIsReplacedAfterItsLast()
+        Using boxes As New MessageBoxes(DialogResult.Yes), info As New Bedienung(Of SerieInfoDialog)(Sub(dialog) dialog.Close())
             Dim kal As Integer = Tageskalender("VS")
-            Dim form As CalendarForm = Kalender(kal, Serie(kal, 3))
+            Dim tag As Date = Serie(kal, 3)
+            Dim form As CalendarForm = Kalender(kal, tag)
             Dim grid As CalendarGrid = Control(Of CalendarGrid)(form, "CalendarGrid")
             form.SelectedCalendar = grid
             grid.SelectedIndex = Zellen(form).Single().Split("_"c)(0)
             Control(Of MenuItem)(form, "menAbgesagt").PerformClick()
             Assert.Contains("Serie vervollständigen", boxes.ToString())
+            Assert.Equal(tag.AddDays(21).AddHours(9), CDate(DbCommand.ExecuteScalar("select max(TER_BEGINN) from ST_TERMIN where TER_MIT_ID = " & Spalte(kal), False)))
         End Using
     End Sub
 
     ''' <summary>
-    ''' A weekly series of the employee of calendar kal, 9:00 for 30 minutes, from a week ahead for
-    ''' anzahl dates, defined and booked; returns its first day.
+    ''' A meeting of two participants (a meeting series of two parts) is moved whole: the calendar
+    ''' hands it to TerminMultiDialog, which moves both parts.
     ''' </summary>
-    Private Shared Function Serie(kal As Integer, anzahl As Integer) As Date
+    <Fact>
+    Public Sub MeetingOfTwoParticipantsIsMovedWhole()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            Dim kal As Integer = Tageskalender("BA")
+            Dim tag As Date = Serie(kal, 1, TerminTyp.BESPRECHUNG, Mitarbeiter("BB"))
+            Dim form As CalendarForm = Kalender(kal, tag)
+            Assert.True(form.Move(Zellen(form).Single().Split("_"c)(0), tag.AddHours(10), DBNull.Value, DBNull.Value, DBNull.Value), boxes.ToString())
+            Assert.Contains("gesamte Besprechung", boxes.ToString())
+            Assert.Equal({tag.AddHours(10), tag.AddHours(10)}, Werte(Of Date)("select TER_BEGINN from ST_TERMIN where TER_GUID = (select TER_GUID from ST_TERMIN where TER_MIT_ID = " & Spalte(kal) & ")"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A weekly series of the employee of calendar kal (and of a further employee, each a part),
+    ''' 9:00 for 30 minutes, from a week ahead for anzahl dates, defined and booked; returns its
+    ''' first day.
+    ''' </summary>
+    Private Shared Function Serie(kal As Integer, anzahl As Integer, Optional typ As TerminTyp = TerminTyp.VERWALTUNG, Optional weiterer As Integer = 0) As Date
         Dim tag As Date = Today.AddDays(7)
-        Serien.Procedure("PRC_INSERT_PARAMETER", "@bereich", "PRC_INSERT_SERIE", "@folge", 0, "@name", "@mit_id", "@wert", Spalte(kal).ToString)
-        Dim ser As Integer = Serien.Define(tag, anzahl)
+        Dim teile As Integer() = If(weiterer = 0, {Spalte(kal)}, {Spalte(kal), weiterer})
+        For i As Integer = 0 To teile.Length - 1
+            Serien.Procedure("PRC_INSERT_PARAMETER", "@bereich", "PRC_INSERT_SERIE", "@folge", If(weiterer = 0, 0, i + 1), "@name", "@mit_id", "@wert", teile(i).ToString)
+        Next
+        Dim ser As Integer = Serien.Define(tag, anzahl, typ)
         Serien.Procedure("PRC_DELETE_PARAMETER", "@bereich", "PRC_INSERT_SERIE")
-        Serien.Procedure("PRC_INIT_SERIE", "@ser_id", ser)
+        For Each teil As Integer In Werte(Of Integer)("select SER_ID from ST_SERIE where SER_GUID = (select SER_GUID from ST_SERIE where SER_ID = " & ser & ")")
+            Serien.Procedure("PRC_INIT_SERIE", "@ser_id", teil)
+        Next
         Return tag
     End Function
 
@@ -171,6 +196,13 @@ Public Class CalendarFormTests
         Dim result As New DataSet
         DbCommand.Fill(result, "select * from ST_TERMIN where TER_ID = " & id, False)
         Return result.Tables(0).Rows(0)
+    End Function
+
+    ''' <summary>The first column of the rows of sql.</summary>
+    Friend Shared Function Werte(Of T)(sql As String) As T()
+        Dim result As New DataSet
+        DbCommand.Fill(result, sql, False)
+        Return result.Tables(0).Rows.Cast(Of DataRow).Select(Function(row) CType(row(0), T)).ToArray()
     End Function
 
     Private Shared Function Konflikte(id As Integer) As Integer

@@ -39,14 +39,14 @@ End Class
 
 Public Module Serien
     ''' <summary>
-    ''' Defines an administrative series as SerieDialog does (AppointmentPattern → PRC_INSERT_SERIE_DEFINITION):
-    ''' weekly on start's weekday at 9:00 for 30 minutes, ending after count dates (0: without end), the
-    ''' end date left empty as in SerieDialog's designer. Returns its SER_ID.
+    ''' Defines an administrative series (or one of type typ) as SerieDialog does (AppointmentPattern →
+    ''' PRC_INSERT_SERIE_DEFINITION): weekly on start's weekday at 9:00 for 30 minutes, ending after count
+    ''' dates (0: without end), the end date left empty as in SerieDialog's designer. Returns its SER_ID.
     ''' </summary>
-    Public Function Define(start As Date, count As Integer) As Integer
+    Public Function Define(start As Date, count As Integer, Optional typ As TerminTyp = TerminTyp.VERWALTUNG) As Integer
         Using pattern As New AppointmentPattern With {.StartDate = start, .Beginn = start.AddHours(9), .Dauer = 30, .EndCount = count, .EndDate = New Date(0)}
             pattern.Create()
-            Return -Procedure("PRC_INSERT_SERIE_DEFINITION", "@typ", CInt(TerminTyp.VERWALTUNG), "@muster", pattern.GetValues(),
+            Return -Procedure("PRC_INSERT_SERIE_DEFINITION", "@typ", CInt(typ), "@muster", pattern.GetValues(),
                               "@farbe", 0, "@beginn", pattern.Beginn, "@dauer", 30, "@ende", pattern.EndDate.Add(pattern.Beginn.TimeOfDay),
                               "@hausbesuch", False, "@betreff", "Serie", "@text", "Teamsitzung", "@force", False, "@sms", 0)
         End Using

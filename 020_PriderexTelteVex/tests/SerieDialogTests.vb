@@ -28,4 +28,30 @@ Public Class SerieDialogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' An existing meeting series lists its participant and takes a further one picked in
+    ''' TerminRessourceDialog (Teilnehmer hinzufügen).
+    ''' </summary>
+    <Fact>
+    Public Sub MeetingSeriesTakesAParticipant()
+        Using boxes As New MessageBoxes
+            Dim erste As Integer = CalendarFormTests.Mitarbeiter("TA")
+            Dim zweite As Integer = CalendarFormTests.Mitarbeiter("TB")
+            Serien.Procedure("PRC_INSERT_PARAMETER", "@bereich", "PRC_INSERT_SERIE", "@folge", 1, "@name", "@mit_id", "@wert", erste.ToString)
+            Dim ser As Integer = Serien.Define(Today.AddDays(5), 2, TerminTyp.BESPRECHUNG)
+            Serien.Procedure("PRC_DELETE_PARAMETER", "@bereich", "PRC_INSERT_SERIE")
+            Using dialog As New SerieDialog With {.IndexValue = ser},
+                  teilnehmer As New Bedienung(Of TerminRessourceDialog)(Sub(ressourcen)
+                                                                          ressourcen.Mitarbeiter = zweite
+                                                                          Control(Of Button)(ressourcen, "btnOK").PerformClick()
+                                                                      End Sub)
+                dialog.Show()
+                Control(Of Button)(dialog, "btnAddTeilnehmer").PerformClick()
+                Dim rows = CType(Control(Of Priderex.Control.GridExBase)(dialog, "grdBesprechung").DataSource, DataSet).Tables(0).Rows.Cast(Of DataRow)
+                Assert.Equal({"Mitarbeiter TA", "Mitarbeiter TB"}, rows.Select(Function(row) CStr(row("SER_ART")) & " " & CStr(row("SER_KURZ"))))
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
 End Class
