@@ -371,7 +371,7 @@ Public Module MainModule
             ' remaining files silently, because of the outer Catch.
             For Each rptPath As String In Directory.GetFiles("reports", "*.rpx")
                 Dim rptName As String = ""
-                Dim pos As Integer = rptPath.LastIndexOf("\")
+                Dim pos As Integer = rptPath.LastIndexOfAny("\/".ToCharArray())
                 If (pos >= 0) Then
                     rptName = rptPath.Substring(pos + 1)
                 End If

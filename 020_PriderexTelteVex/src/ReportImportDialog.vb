@@ -15,10 +15,9 @@ Public Class ReportImportDialog
     Private Sub ImportReport(ByVal fileName As String, ByVal reportBereich As String, ByVal reportKommentar As String)
         Dim reportName As String = ""
 
-        ' Only the part after the last backslash is used as the report name, e.g.
-        ' "C:\Vorlagen\kalender.rpx" gives "kalender.rpx". A path without a backslash leaves the
-        ' name empty, and nothing is imported.
-        Dim nPos As Integer = fileName.LastIndexOf("\")
+        ' Only the part after the last backslash or slash is used as the report name, e.g.
+        ' "C:\Vorlagen\kalender.rpx" or "/home/vorlagen/kalender.rpx" gives "kalender.rpx".
+        Dim nPos As Integer = fileName.LastIndexOfAny("\/".ToCharArray())
         If nPos >= 0 Then
             reportName = fileName.Substring(nPos + 1)
         End If
@@ -191,7 +190,7 @@ Public Class ReportImportDialog
                     m_FileName = ""
                     Exit Sub
                 Else
-                    txtDatei.Text = m_FileName.Substring(m_FileName.LastIndexOf("\"c) + 1)
+                    txtDatei.Text = m_FileName.Substring(m_FileName.LastIndexOfAny("\/".ToCharArray()) + 1)
                     ' The description defaults to the file name without its extension, e.g.
                     ' "kalender.rpx" gives "kalender".
                     txtBeschreibung.Text = txtDatei.Text.Substring(0, txtDatei.Text.LastIndexOf("."c))

@@ -393,7 +393,8 @@ namespace SqlServer
           if (k.Text.StartsWith("#")) { t.Add(new Tok(TokKind.Word, "\"" + k.Text.ToLowerInvariant() + "\"", k.Orig)); continue; }
           if (k.Is("@@ROWCOUNT")) { t.Add(new Tok(TokKind.Word, RowCountMarker)); continue; }
           if (k.Is("@@IDENTITY")) { t.Add(new Tok(TokKind.Word, "lastval()")); continue; }
-          if (k.Is("@@LANGUAGE")) { t.Add(new Tok(TokKind.String, "'us_english'")); continue; }
+          // Deutsch, as the German dates (dd.MM.yyyy) that the parameters are read in
+          if (k.Is("@@LANGUAGE")) { t.Add(new Tok(TokKind.String, "'Deutsch'")); continue; }
           if (k.Is("@@VERSION")) { t.Add(new Tok(TokKind.Word, "version()")); continue; }
           if (k.Is("@@SPID")) { t.Add(new Tok(TokKind.Word, "pg_backend_pid()")); continue; }
           if (k.Is("@@TRANCOUNT")) { t.Add(new Tok(TokKind.Word, "tsql_trancount()")); continue; }
