@@ -10,7 +10,7 @@ Imports Xunit
 ''' ST_REPORT at the start: the views' Drucken, the appointment slip with and without a template,
 ''' the appointment list, "Vorlage drucken...", the import of a template, the designer and the PDF
 ''' export of the viewer. The data: a patient with appointments today, tomorrow and on this week's
-''' Monday, an employee and a prescription.
+''' Monday with an employee, another employee's appointment today, a prescription and a category.
 ''' </summary>
 <Collection("Database")>
 Public Class DruckvorlagenTests
@@ -110,7 +110,8 @@ Public Class DruckvorlagenTests
                 Control(Of CalendarComboBase)(dialog, "calDatum").Value = Today
                 Dim text As String = Modal(Of ReportViewer)(Sub() dialog.Print(m_Mitarbeiter.ToString), AddressOf ViewerText)
                 Assert.Contains("DRP " & Today.ToString("dd.MM.yyyy") & " 14:00 14:45 Druckprobe, Paula", text)
-                Assert.DoesNotContain(Today.AddDays(1).ToString("dd.MM.yyyy"), text.Replace("Terminliste " & Today.ToString("dd.MM.yyyy"), ""))
+                Assert.DoesNotContain(Today.AddDays(1).ToString("dd.MM.yyyy"), text)
+                Assert.DoesNotContain("Anders", text)
             End Using
             Assert.Equal("", boxes.ToString())
         End Using
@@ -234,6 +235,8 @@ Public Class DruckvorlagenTests
             Scalar("insert into ST_TERMIN (TER_TYP, TER_STATUS, TER_BEGINN, TER_ENDE, TER_DAUER, TER_PAT_ID, TER_PAT_NAME, TER_LEI_KURZ, TER_MIT_ID, TER_MIT_KURZ, TER_DELETED) " &
                    "values (1, 'TERMINIERT', @p0, @p1, 30, @p2, 'Druckprobe, Paula', 'KG', @p3, 'DRP', 0)", beginn, beginn.AddMinutes(If(beginn.Hour = 14, 45, 30)), m_Patient, m_Mitarbeiter)
         Next
+        Scalar("insert into ST_TERMIN (TER_TYP, TER_STATUS, TER_BEGINN, TER_ENDE, TER_DAUER, TER_PAT_NAME, TER_MIT_ID, TER_MIT_KURZ, TER_DELETED) " &
+               "values (1, 'TERMINIERT', @p0, @p1, 30, 'Anders, Anton', @p2, 'AND', 0)", Today.AddHours(15), Today.AddHours(15.5), m_Mitarbeiter + 1)
     End Sub
 
     ''' <summary>Runs sql with the values as @p0, @p1, ...; returns the first value it gives.</summary>
@@ -275,19 +278,23 @@ Public Class DruckvorlagenTests
 
     ''' <summary>
     ''' Runs show, which opens a window of type T modally; look reads it once it is ready (else
-    ''' Nothing) and it is closed then. Returns what look read.
+    ''' Nothing) and it is closed then. Returns what look read; Nothing when look read nothing
+    ''' within a minute (the window is closed then too).
     ''' </summary>
     Private Shared Function Modal(Of T As Form)(show As Action, look As Func(Of T, String)) As String
         Dim seen As String = Nothing
+        Dim deadline As Date = Date.Now.AddMinutes(1)
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
                                    If seen IsNot Nothing OrElse Application.OpenForms.OfType(Of WaitForm)().Any() Then Return
                                    For Each f As T In Application.OpenForms.OfType(Of T)().Where(Function(x) x.Modal AndAlso x.Visible).ToArray()
-                                       seen = look(f)
-                                       If seen IsNot Nothing Then
-                                           If f.Visible Then f.Close()
-                                           Return
+                                       If Date.Now > deadline Then
+                                           f.Close()
+                                       Else
+                                           seen = look(f)
+                                           If seen IsNot Nothing AndAlso f.Visible Then f.Close()
                                        End If
+                                       If seen IsNot Nothing Then Return
                                    Next
                                End Sub
         timer.Start()
