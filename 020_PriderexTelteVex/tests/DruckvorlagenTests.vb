@@ -10,7 +10,7 @@ Imports Xunit
 ''' ST_REPORT at the start: the views' Drucken, the appointment slip with and without a template,
 ''' the appointment list, "Vorlage drucken...", the import of a template, the designer and the PDF
 ''' export of the viewer. The data: a patient with appointments today, tomorrow and on this week's
-''' Monday with an employee, another employee's appointment today, a prescription and a category.
+''' Monday with an employee and today with another, another patient's prescription and a category.
 ''' </summary>
 <Collection("Database")>
 Public Class DruckvorlagenTests
@@ -111,7 +111,7 @@ Public Class DruckvorlagenTests
                 Dim text As String = Modal(Of ReportViewer)(Sub() dialog.Print(m_Mitarbeiter.ToString), AddressOf ViewerText)
                 Assert.Contains("DRP " & Today.ToString("dd.MM.yyyy") & " 14:00 14:45 Druckprobe, Paula", text)
                 Assert.DoesNotContain(Today.AddDays(1).ToString("dd.MM.yyyy"), text)
-                Assert.DoesNotContain("Anders", text)
+                Assert.DoesNotContain("AND", text)
             End Using
             Assert.Equal("", boxes.ToString())
         End Using
@@ -227,24 +227,21 @@ Public Class DruckvorlagenTests
             Directory.SetCurrentDirectory(current)
         End Try
         If m_Patient > 0 Then Return
-        m_Patient = CInt(Scalar("insert into ST_PATIENT (PAT_NUMMER, PAT_NAME, PAT_NACHNAME, PAT_VORNAME, PAT_GEBURTSDATUM, PAT_STATUS) values (4711, 'Druckprobe, Paula', 'Druckprobe', 'Paula', @p0, 'A') returning PAT_ID", New Date(1961, 2, 3)))
-        m_Mitarbeiter = CInt(Scalar("insert into ST_MITARBEITER (MIT_KURZ, MIT_NAME, MIT_NACHNAME, MIT_VORNAME, MIT_STATUS) values ('DRP', 'Druckprobe, Dora', 'Druckprobe', 'Dora', 'A') returning MIT_ID"))
-        Scalar("insert into ST_AUFTRAG (AUF_NUMMER, AUF_PAT_ID, AUF_PAT_NACHNAME, AUF_PAT_VORNAME, AUF_DATUM, AUF_ANZAHL, AUF_STATUS) values ('VO-4711', @p0, 'Druckprobe', 'Paula', @p1, 6, 'A')", m_Patient, Today)
-        Scalar("insert into ST_KATEGORIE (KAT_NAME, KAT_STATUS) values ('Druckprobe-Kategorie', 'A')")
-        For Each beginn As Date In {Monday.AddHours(8), Today.AddHours(14), Today.AddDays(1).AddHours(9)}
-            Scalar("insert into ST_TERMIN (TER_TYP, TER_STATUS, TER_BEGINN, TER_ENDE, TER_DAUER, TER_PAT_ID, TER_PAT_NAME, TER_LEI_KURZ, TER_MIT_ID, TER_MIT_KURZ, TER_DELETED) " &
-                   "values (1, 'TERMINIERT', @p0, @p1, 30, @p2, 'Druckprobe, Paula', 'KG', @p3, 'DRP', 0)", beginn, beginn.AddMinutes(If(beginn.Hour = 14, 45, 30)), m_Patient, m_Mitarbeiter)
-        Next
-        Scalar("insert into ST_TERMIN (TER_TYP, TER_STATUS, TER_BEGINN, TER_ENDE, TER_DAUER, TER_PAT_NAME, TER_MIT_ID, TER_MIT_KURZ, TER_DELETED) " &
-               "values (1, 'TERMINIERT', @p0, @p1, 30, 'Anders, Anton', @p2, 'AND', 0)", Today.AddHours(15), Today.AddHours(15.5), m_Mitarbeiter + 1)
+        ' Stored as the program's dialogs store them.
+        m_Patient = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "4711", "@nachname", "Druckprobe", "@vorname", "Paula", "@geburtsdatum", New Date(1961, 2, 3))
+        m_Mitarbeiter = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "DRP", "@nachname", "Druckprobe", "@vorname", "Dora", "@takt", 15)
+        Dim anders As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "AND", "@nachname", "Anders", "@vorname", "Anton", "@takt", 15)
+        Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG", "@name", "Krankengymnastik", "@dauer", 30)
+        Dim verordnet As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Verordnet", "@vorname", "Vera")
+        Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "VO-4711", "@pat_id", verordnet, "@anzahl", 6, "@datum", Today, "@typ", 1)
+        Serien.Procedure("PRC_INSERT_KATEGORIE", "@name", "Druckprobe-Kategorie", "@ik", "")
+        Dim book = Sub(beginn As Date, dauer As Integer, mitarbeiter As Integer) Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT),
+                       "@beginn", beginn, "@dauer", dauer, "@pat_id", m_Patient, "@lei_id", leistung, "@mit_id", mitarbeiter, "@checkpast", False)
+        book(Monday.AddHours(8), 30, m_Mitarbeiter)
+        book(Today.AddHours(14), 45, m_Mitarbeiter)
+        book(Today.AddDays(1).AddHours(9), 30, m_Mitarbeiter)
+        book(Today.AddHours(15), 30, anders)
     End Sub
-
-    ''' <summary>Runs sql with the values as @p0, @p1, ...; returns the first value it gives.</summary>
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Dim command As New DbCommand(CommandType.Text, sql)
-        values.Select(Function(v, i) New DbParameter("@p" & i.ToString, v.GetType, v)).ToList().ForEach(Sub(p) command.Parameters.Add(p))
-        Return command.ExecuteScalar()
-    End Function
 
     ''' <summary>The program's folder: the tests' output, which holds 020's reports/.</summary>
     Private Shared Function Folder() As String
