@@ -40,10 +40,10 @@ Public Class DruckvorlagenTests
     Public Sub DruckenInEachViewShowsItsRows()
         Using boxes As New MessageBoxes
             Prepare()
-            Assert.Contains("Druckprobe Paula " & New Date(1961, 2, 3).ToString("dd.MM.yyyy"), Printed(Sub() Call New PatientGrid().Print()))
-            Assert.Contains("DRP Druckprobe Dora", Printed(Sub() Call New MitarbeiterGrid().Print()))
-            Assert.Contains("VO-4711", Printed(Sub() Call New AuftragGrid().Print()))
-            Assert.Contains(Monday.ToString("dd.MM.yyyy") & " 08:00 08:30 Druckprobe, Paula", Printed(Sub() Call New TerminGrid().Print()))
+            Assert.Contains("Druckprobe Paula " & New Date(1961, 2, 3).ToString("dd.MM.yyyy"), Printed(New PatientGrid))
+            Assert.Contains("DRP Druckprobe Dora", Printed(New MitarbeiterGrid))
+            Assert.Contains("VO-4711", Printed(New AuftragGrid))
+            Assert.Contains(Monday.ToString("dd.MM.yyyy") & " 08:00 08:30 Druckprobe, Paula", Printed(New TerminGrid))
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub
@@ -122,7 +122,8 @@ Public Class DruckvorlagenTests
     Public Sub VorlageDruckenPrintsTheChosenTemplate()
         Using boxes As New MessageBoxes
             Prepare()
-            Using grid As New TerminGrid
+            Dim grid As New TerminGrid
+            Try
                 Dim listed As String = Modal(Of ReportGrid)(Sub() grid.OnPrintReport(),
                                                             Function(picker)
                                                                 Dim name As String = DataConvert.ReadString(Control(Of Janus.Windows.GridEX.GridEX)(picker, "grdReport").GetValue("REP_NAME"))
@@ -136,7 +137,9 @@ Public Class DruckvorlagenTests
                     Assert.Equal("termine.rpx", viewer.ReportName)
                     Assert.Contains("Druckprobe, Paula", ViewerText(viewer))
                 End Using
-            End Using
+            Finally
+                Close(grid)
+            End Try
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub
@@ -197,7 +200,7 @@ Public Class DruckvorlagenTests
         Using boxes As New MessageBoxes
             Prepare()
             Dim file As String = Path.Combine(Path.GetTempPath(), "patienten-" & Guid.NewGuid().ToString("N") & ".pdf")
-            Using shown As ReportViewer = Viewer(Sub() Call New PatientGrid().Print())
+            Using grid As New PatientGrid, shown As ReportViewer = Viewer(Sub() grid.Print())
                 Dim save As ToolStripItem = Control(Of Viewer.Viewer)(shown, "Viewer1").Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem).Single(Function(t) t.Text = "Als PDF-Dokument speichern")
                 Modal(Of Form)(Sub() save.PerformClick(), Function(dialog) SaveAs(dialog, file))
             End Using
@@ -265,6 +268,26 @@ Public Class DruckvorlagenTests
         print()
         Return Application.OpenForms.OfType(Of ReportViewer)().Except(before).Single()
     End Function
+
+    ''' <summary>The pages that a list's Drucken shows; the list and the viewer are closed then.</summary>
+    Private Shared Function Printed(grid As GridBase) As String
+        Try
+            Return Printed(Sub() grid.Print())
+        Finally
+            Close(grid)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Closes a list. A Termine list stays registered for the shared patient list (it lives as long
+    ''' as the main window), so a later change of that list would still fill it: it is taken off.
+    ''' </summary>
+    Private Shared Sub Close(grid As GridBase)
+        If TypeOf grid Is TerminGrid Then
+            DataSetFactory.RemoveHandler("PatientUnique", CType([Delegate].CreateDelegate(GetType(DataSetFactory.DataSetFactoryChangeHandler), grid, "PatientDataSetChangedHandler"), DataSetFactory.DataSetFactoryChangeHandler))
+        End If
+        grid.Dispose()
+    End Sub
 
     ''' <summary>The pages that print shows in a viewer, which is closed then.</summary>
     Private Shared Function Printed(print As Action) As String
