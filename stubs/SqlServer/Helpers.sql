@@ -65,6 +65,15 @@ create or replace function datediff(text, timestamp, timestamp) returns int lang
     when lower($1) in ('millisecond', 'ms') then round((extract(epoch from $3) - extract(epoch from $2)) * 1000)
     else $3::date - $2::date end::int $$;
 
+-- a number as a date counts days from 1900-01-01: DATEDIFF(DAY, 0, x), CONVERT(datetime, <int>)
+create or replace function tsql_daytots(int) returns timestamp language sql immutable as $$ select timestamp '1900-01-01' + make_interval(days => $1) $$;
+create or replace function datediff(text, int, timestamp) returns int language sql immutable as $$ select datediff($1, tsql_daytots($2), $3) $$;
+do $$ begin
+  if not exists (select 1 from pg_cast where castsource = 'int4'::regtype and casttarget = 'timestamp'::regtype) then
+    create cast (int as timestamp) with function tsql_daytots(int);
+  end if;
+end $$;
+
 create or replace function datename(text, timestamp) returns text language sql stable as $$
   select case when lower($1) in ('weekday', 'dw', 'w') then trim(to_char($2, 'Day'))
               when lower($1) in ('month', 'mm', 'm') then trim(to_char($2, 'Month'))
@@ -98,6 +107,18 @@ do $$ begin
   if not exists (select 1 from pg_operator where oprname = '+' and oprleft = 'timestamp'::regtype and oprright = 'float8'::regtype) then
     create operator + (leftarg = timestamp, rightarg = float8, function = tsql_tsplus);
     create operator - (leftarg = timestamp, rightarg = float8, function = tsql_tsminus);
+  end if;
+end $$;
+-- text compares as in SQL Server's default collation: case-insensitive, accent-sensitive (the
+-- listener puts public before pg_catalog, so these take the place of PostgreSQL's own)
+create or replace function tsql_texteq(text, text) returns boolean language sql immutable as $$ select lower($1) operator(pg_catalog.=) lower($2) $$;
+create or replace function tsql_textne(text, text) returns boolean language sql immutable as $$ select lower($1) operator(pg_catalog.<>) lower($2) $$;
+do $$ begin
+  if not exists (select 1 from pg_operator where oprname = '=' and oprleft = 'text'::regtype and oprnamespace = 'public'::regnamespace) then
+    create operator public.= (leftarg = text, rightarg = text, function = tsql_texteq, restrict = eqsel, join = eqjoinsel);
+    create operator public.<> (leftarg = text, rightarg = text, function = tsql_textne, restrict = neqsel, join = neqjoinsel);
+    create operator public.~~ (leftarg = text, rightarg = text, function = pg_catalog.texticlike, restrict = iclikesel, join = iclikejoinsel);
+    create operator public.!~~ (leftarg = text, rightarg = text, function = pg_catalog.texticnlike, restrict = icnlikesel, join = icnlikejoinsel);
   end if;
 end $$;
 -- bit columns are boolean: 1 and 0 compare and assign as in T-SQL

@@ -4,6 +4,7 @@
 using System;
 using System.Collections.Generic;
 using System.Configuration;
+using System.Diagnostics;
 using System.IO;
 using System.Net;
 using System.Net.Sockets;
@@ -30,6 +31,14 @@ namespace SqlServer
       }
       // master holds the server-level views
       if (FindDatabase("master") == null) CreateDatabase("master");
+      // As SQL Server's setup does, the default instance is registered where clients look for a
+      // local server (Mono keeps the registry in files).
+      try
+      {
+        using (var key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@"SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL"))
+          key.SetValue("MSSQLSERVER", "MSSQL15.MSSQLSERVER");
+      }
+      catch (Exception ex) { Log("instance not registered: " + ex.Message); }
       var listener = new TcpListener(IPAddress.Loopback, port);
       listener.Start();
       Log("listening on 127.0.0.1:" + port + ", PostgreSQL " + s_PgBase);
@@ -44,8 +53,10 @@ namespace SqlServer
 
     public static void Log(string text) => Console.Error.WriteLine(DateTime.Now.ToString("HH:mm:ss.fff") + " " + text);
 
+    // No pool: a client's PostgreSQL session ends with its TDS connection. public before
+    // pg_catalog: the text comparisons of Helpers.sql take the place of PostgreSQL's own.
     public static string PgConnectionString(string database) =>
-      new NpgsqlConnectionStringBuilder(s_PgBase) { Database = database, Enlist = false }.ConnectionString;
+      new NpgsqlConnectionStringBuilder(s_PgBase) { Database = database, Enlist = false, Pooling = false, SearchPath = "public, pg_catalog" }.ConnectionString;
 
     static NpgsqlConnection Admin()
     {
@@ -72,6 +83,24 @@ namespace SqlServer
       using (var c = Admin())
       using (var cmd = new NpgsqlCommand("CREATE DATABASE \"" + name.Replace("\"", "\"\"") + "\"", c))
         cmd.ExecuteNonQuery();
+      // a catalog dropped and made again under its old name needs its helpers again
+      lock (s_Lock) s_Ready.Remove(name);
+    }
+
+    /// <summary>BACKUP DATABASE: a dump of the catalog's database (pg_dump's own format, read back by
+    /// pg_restore) in the file.</summary>
+    public static void Backup(string catalog, string file)
+    {
+      string name = FindDatabase(catalog) ?? throw new TdsError(911, "Database '" + catalog + "' does not exist.");
+      var pg = new NpgsqlConnectionStringBuilder(s_PgBase);
+      var start = new ProcessStartInfo("pg_dump", "-Fc -h " + pg.Host + " -p " + pg.Port + " -U " + pg.Username + " -f \"" + file + "\" \"" + name + "\"")
+      { UseShellExecute = false, RedirectStandardError = true };
+      using (var dump = Process.Start(start))
+      {
+        string error = dump.StandardError.ReadToEnd();
+        dump.WaitForExit();
+        if (dump.ExitCode != 0) throw new TdsError(3201, "Cannot open backup device '" + file + "'. " + error.Trim());
+      }
     }
 
     /// <summary>Creates the helper functions, operators and views once per database and run.</summary>

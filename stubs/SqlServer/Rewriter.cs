@@ -4,6 +4,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text;
+using System.Text.RegularExpressions;
 
 namespace SqlServer
 {
@@ -20,7 +21,7 @@ namespace SqlServer
     public override string ToString() => Text;
   }
 
-  enum StmtKind { Sql, Skip, Use, CreateDatabase, Begin, Commit, Rollback, FmtOnly }
+  enum StmtKind { Sql, Skip, Use, CreateDatabase, Begin, Commit, Rollback, FmtOnly, Backup }
 
   class Statement
   {
@@ -35,6 +36,9 @@ namespace SqlServer
   {
     /// <summary>Stands for @@ROWCOUNT; the session puts in the count of the statement before.</summary>
     public const string RowCountMarker = "/*@@ROWCOUNT*/";
+
+    /// <summary>A German date, dd.MM.yyyy [HH:mm[:ss]], as a de-DE client writes it.</summary>
+    public static readonly Regex GermanDate = new Regex(@"^(\d{1,2})\.(\d{1,2})\.(\d{4})((?: \d{1,2}:\d{2}(?::\d{2})?)?)$");
 
     static readonly Dictionary<string, string> TypeWords = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase)
     {
@@ -240,6 +244,14 @@ namespace SqlServer
       if (w0 == "USE") { st.Kind = StmtKind.Use; st.Name = s[1].Orig; return st; }
       if (w0 == "CREATE" && w1 == "DATABASE") { st.Kind = StmtKind.CreateDatabase; st.Name = s[2].Orig; return st; }
       if (w0 == "ALTER" && w1 == "DATABASE") { st.Kind = StmtKind.Skip; return st; }
+      // BACKUP DATABASE db TO DISK = 'file' [WITH ...]: Name is the catalog, Text the file (each a
+      // name, a literal or a parameter)
+      if (w0 == "BACKUP" && w1 == "DATABASE")
+      {
+        int eq = s.FindIndex(t => t.IsSym("="));
+        st.Kind = StmtKind.Backup; st.Name = s[2].Text; st.Text = s[eq + 1].Text;
+        return st;
+      }
       if (w0 == "BEGIN" && (w1 == "TRAN" || w1 == "TRANSACTION" || s.Count == 1)) { st.Kind = StmtKind.Begin; return st; }
       if ((w0 == "COMMIT" || w0 == "ROLLBACK") && (s.Count == 1 || w1 == "TRAN" || w1 == "TRANSACTION" || w1 == "WORK"))
       { st.Kind = w0 == "COMMIT" ? StmtKind.Commit : StmtKind.Rollback; return st; }
@@ -382,6 +394,9 @@ namespace SqlServer
           if (dot1 && i + 2 < input.Count && input[i + 2].IsSym(".")) { i += 2; continue; }
           if (dot1 && i + 3 < input.Count && IsDbo(input[i + 2]) && input[i + 3].IsSym(".")) { i += 3; continue; }
         }
+        // a German date literal reaches PostgreSQL as ISO, as a German date parameter does
+        if (k.Kind == TokKind.String && k.Text.StartsWith("'") && GermanDate.IsMatch(k.Text.Trim('\'')))
+        { t.Add(new Tok(TokKind.String, "'" + GermanDate.Replace(k.Text.Trim('\''), "$3-$2-$1$4") + "'")); continue; }
         if (k.Kind == TokKind.Ident)
         {
           if (TypeWords.ContainsKey(k.Text)) { t.Add(new Tok(TokKind.Word, k.Text, k.Orig)); continue; }

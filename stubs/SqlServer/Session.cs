@@ -275,6 +275,10 @@ namespace SqlServer
           Program.CreateDatabase(st.Name);
           w.Done(DoneToken, DoneMore, 0, 0);
           return;
+        case StmtKind.Backup:
+          Program.Backup(Operand(st.Name, prms), Operand(st.Text, prms));
+          w.Done(DoneToken, DoneMore, 0, 0);
+          return;
         case StmtKind.Begin: BeginTran(w); return;
         case StmtKind.Commit: EndTran(w, true); return;
         case StmtKind.Rollback: EndTran(w, false); return;
@@ -299,6 +303,14 @@ namespace SqlServer
       }
     }
 
+    /// <summary>The value of a name, a 'literal' or a @parameter.</summary>
+    static string Operand(string text, List<RpcParam> prms)
+    {
+      if (text.StartsWith("@")) return Convert.ToString(prms?.FirstOrDefault(p => string.Equals(p.Name, text, StringComparison.OrdinalIgnoreCase))?.Value);
+      if (text.StartsWith("'")) return text.Substring(1, text.Length - 2).Replace("''", "'");
+      return text;
+    }
+
     byte DoneToken => m_InRpc ? (byte)0xFF : (byte)0xFD;
 
     void BeginTran(TdsWriter w)
@@ -318,8 +330,6 @@ namespace SqlServer
       w.EnvChangeBytes((byte)(commit ? 9 : 10), new byte[0], BitConverter.GetBytes(m_TranId));
     }
 
-    static readonly Regex GermanDate = new Regex(@"^(\d{1,2})\.(\d{1,2})\.(\d{4})((?: \d{1,2}:\d{2}(?::\d{2})?)?)$");
-
     static string ParamText(object v)
     {
       switch (v)
@@ -327,7 +337,7 @@ namespace SqlServer
         case null: case DBNull _: return null;
         // A German client (de-DE, as SQL Server with language Deutsch reads it) sends dates as text
         // dd.MM.yyyy [HH:mm[:ss]]; PostgreSQL reads them day first only when written as ISO.
-        case string s when GermanDate.IsMatch(s): return GermanDate.Replace(s, "$3-$2-$1$4");
+        case string s when Rewriter.GermanDate.IsMatch(s): return Rewriter.GermanDate.Replace(s, "$3-$2-$1$4");
         case string s: return s;
         case DateTime dt: return dt.ToString("yyyy-MM-dd HH:mm:ss.fffffff", CultureInfo.InvariantCulture);
         case DateTimeOffset dto: return dto.ToString("yyyy-MM-dd HH:mm:ss.fffffffzzz", CultureInfo.InvariantCulture);
@@ -647,7 +657,7 @@ namespace SqlServer
     /// </summary>
     int CallFunction(TdsWriter w, string proc, List<RpcParam> prms, Dictionary<string, object> outputs, bool passByRef)
     {
-      var passed = prms.Where(p => p.Name.Length > 1 && (passByRef || !p.ByRef)).ToList();
+      var passed = BitValues(proc, prms.Where(p => p.Name.Length > 1 && (passByRef || !p.ByRef)).ToList());
       string sql = "select * from \"" + proc.Replace("\"", "") + "\"(" +
                    string.Join(", ", passed.Select(p => "\"" + p.Name.TrimStart('@').ToLowerInvariant() + "\" => @" + p.Name.TrimStart('@'))) + ")";
       var sets = new List<(List<Column>, List<object[]>)>();
@@ -692,6 +702,26 @@ namespace SqlServer
         w.Done(0xFF, DoneMore | DoneCount, 0xC1, rows.Count);
       }
       return retValue;
+    }
+
+    static bool IsNumber(object v) => v is byte || v is short || v is int || v is long || v is decimal;
+
+    /// <summary>
+    /// SQL Server takes any non-zero number for a bit parameter as 1, PostgreSQL's boolean only 0
+    /// and 1: numbers passed to the function's boolean parameters become true or false.
+    /// </summary>
+    List<RpcParam> BitValues(string proc, List<RpcParam> prms)
+    {
+      if (!prms.Any(p => IsNumber(p.Value) && Convert.ToDecimal(p.Value) != 0 && Convert.ToDecimal(p.Value) != 1)) return prms;
+      var bits = new HashSet<string>();
+      using (var cmd = new NpgsqlCommand("select a.n from pg_proc p, unnest(p.proargnames, coalesce(p.proallargtypes, p.proargtypes::oid[])) a(n, t) " +
+                                         "where p.proname = @proc and a.t = 'boolean'::regtype and a.n is not null", m_Pg))
+      {
+        cmd.Parameters.AddWithValue("proc", proc);
+        using (var reader = cmd.ExecuteReader()) while (reader.Read()) bits.Add(reader.GetString(0));
+      }
+      return prms.Select(p => IsNumber(p.Value) && bits.Contains(p.Name.TrimStart('@').ToLowerInvariant())
+        ? new RpcParam { Name = p.Name, ByRef = p.ByRef, Type = p.Type, Value = Convert.ToDecimal(p.Value) != 0 } : p).ToList();
     }
 
     void WriteReturnValues(TdsWriter w, List<RpcParam> prms, Dictionary<string, object> outputs)

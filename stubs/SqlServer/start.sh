@@ -23,8 +23,8 @@ mkdir -p "$DATA"
 if [ ! -f "$DATA/pg/PG_VERSION" ]; then
   as_pg "'$PGBIN/initdb' -D '$DATA/pg' -U postgres --auth=trust -E UTF8 --locale=C.UTF-8" > "$DATA/initdb.log"
 fi
-# The listener keeps a connection pool per catalog, and the tests make catalogs of their own:
-# PostgreSQL gets room for 500 connections.
+# The tests make catalogs of their own and keep connections to each: PostgreSQL gets room for 500
+# connections.
 if ! listening "$PGPORT"; then
   as_pg "'$PGBIN/pg_ctl' -D '$DATA/pg' -l '$DATA/postgresql.log' -w -o \"-p $PGPORT -k '$DATA' -c listen_addresses=127.0.0.1 -c max_connections=500\" start" > /dev/null
 fi
