@@ -10,35 +10,9 @@ Public Class DatabaseCreateTests
 
     <Fact>
     Public Sub CheckCreatesTheDatabaseAndTheUserLogsIn()
-        ' A new catalog on each run, named in a connection file as the program keeps it. The
-        ' scripts go to "database\" beside that file (MONO_IOMAP maps the backslashes).
-        Dim catalog As String = "teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim folder As String = Path.Combine(Path.GetTempPath(), catalog)
-        Directory.CreateDirectory(folder)
-        File.WriteAllLines(Path.Combine(folder, "connect.ini"), {
-            "[Connection]", "Provider=sql", "DataSource=127.0.0.1,1433", "InitialCatalog=" & catalog, "UserId=sa", "Password=test"})
-        Database.ConnectionFileName = folder & "\connect.ini"
-        ' Create reads Database.zip from the current folder; 002's build puts it beside its assembly.
-        Dim current As String = Directory.GetCurrentDirectory()
-        Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(DatabaseCreateTests).Assembly.Location), "..", "..", "..", "src", "bin", "Debug"))
-
-        ' Every message box stands for a failure: it is closed and its text is reported.
         Dim messages As New List(Of String)
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                        Dim text = form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(form)
-                                        messages.Add(form.Text & ": " & CStr(text))
-                                        form.Close()
-                                    Next
-                                End Sub
-        closer.Start()
+        Dim closer As Timer = Check("teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8), messages)
         Try
-            Assert.True(Database.Check("TelteVex", "TelteVex"))
-            Assert.Equal("", String.Join(vbLf, messages))
-            Assert.Equal(0, CInt(DbCommand.ExecuteScalar("select count(*) from ST_VERSION where VER_ERLEDIGT = 0", False)))
-            Assert.True(Database.Exists("ST_TERMIN"))
-
             ' The login as 020's MainModule.Login makes it: SUPER with an empty password.
             Dim login As DbCommand = InsertAnmeldung("SUPER", "")
             Assert.False(login.HasErrors, login.GetLastError().Text)
@@ -58,10 +32,70 @@ Public Class DatabaseCreateTests
             Assert.Null(refused.GetParameter("@ben_kurz").Value)
         Finally
             closer.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A restart on a database that was dropped once the program had ended (as the try harness and
+    ''' StartTests drop theirs) and is made again under its name: the ended program holds no session
+    ''' on it, and Check creates it anew as the first time.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseDroppedAfterTheProgramEndedIsCreatedAgain()
+        Dim catalog As String = "teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim messages As New List(Of String)
+        Check(catalog, messages).Stop()
+        ' The program ends: its connection closes.
+        DbCommand.DefaultConnection.Close()
+        SqlClient.SqlConnection.ClearAllPools()
+        Using dropdb As Process = Process.Start(New ProcessStartInfo("dropdb", "-h 127.0.0.1 -p 5433 -U postgres " & catalog) With {.UseShellExecute = False})
+            dropdb.WaitForExit()
+            Assert.Equal(0, dropdb.ExitCode)
+        End Using
+        Check(catalog, messages).Stop()
+        ' T-SQL's + on text, as MainModule joins the names of its staff, room and device lists.
+        Assert.Equal("SUPER - Administrator", DbCommand.ExecuteScalar("select BEN_KURZ + ' - ' + BEN_NACHNAME from ST_BENUTZER where BEN_KURZ = 'SUPER'", False))
+    End Sub
+
+    ''' <summary>
+    ''' Database.Check on a new catalog named in a connection file, as the program keeps it (the
+    ''' scripts go to "database\" beside that file; MONO_IOMAP maps the backslashes). Every message
+    ''' box stands for a failure: the timer returned closes each one and adds its text to messages.
+    ''' </summary>
+    Private Shared Function Check(catalog As String, messages As List(Of String)) As Timer
+        TelteVexDatabase.ForgetLogin()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), catalog)
+        Directory.CreateDirectory(folder)
+        File.WriteAllLines(Path.Combine(folder, "connect.ini"), {
+            "[Connection]", "Provider=sql", "DataSource=127.0.0.1,1433", "InitialCatalog=" & catalog, "UserId=sa", "Password=test"})
+        Database.ConnectionFileName = folder & "\connect.ini"
+        ' Create reads Database.zip from the current folder; 002's build puts it beside its assembly.
+        Dim current As String = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(DatabaseCreateTests).Assembly.Location), "..", "..", "..", "src", "bin", "Debug"))
+
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        Dim text = form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(form)
+                                        messages.Add(form.Text & ": " & CStr(text))
+                                        form.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            Assert.True(Database.Check("TelteVex", "TelteVex"))
+            Assert.Equal("", String.Join(vbLf, messages))
+            Assert.Equal(0, CInt(DbCommand.ExecuteScalar("select count(*) from ST_VERSION where VER_ERLEDIGT = 0", False)))
+            Assert.True(Database.Exists("ST_TERMIN"))
+        Catch
+            closer.Stop()
+            Throw
+        Finally
             Directory.SetCurrentDirectory(current)
             Directory.Delete(folder, True)
         End Try
-    End Sub
+        Return closer
+    End Function
 
     Private Shared Function InsertAnmeldung(kurz As String, passwort As String) As DbCommand
         Dim login As New DbCommand(CommandType.StoredProcedure, "PRC_INSERT_ANMELDUNG")

@@ -61,7 +61,7 @@ Public Class TelteVexDatabase
     ''' own). DbConnection keeps its PRC_GET_LOGIN command on the connection of the first login, so
     ''' with a second database in the same run it is made anew.
     ''' </summary>
-    Private Shared Sub ForgetLogin()
+    Public Shared Sub ForgetLogin()
         DbConnection.UserName = ""
         DbConnection.LoginTime = Date.MinValue
         DbConnection.LoginKey = Nothing

@@ -5,8 +5,10 @@ Imports Priderex.Common
 Imports Xunit
 
 ''' <summary>
-''' Runs against a TelteVex database on the SQL Server stand-in (TelteVexDatabase, from 002's tests).
+''' Runs against a TelteVex database on the SQL Server stand-in (TelteVexDatabase, from 002's tests),
+''' one test of the collection at a time.
 ''' </summary>
+<Collection("Database")>
 Public Class XmlPatientServerTests
 
     Public Sub New()

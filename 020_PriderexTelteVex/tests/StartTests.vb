@@ -12,7 +12,8 @@ Public Class StartTests
     ''' next start (MainModule.Main, connect.ini named as CONNECT= names it) finds the database,
     ''' logs SUPER in without a dialog, keeps the licence check (LizenzDialog, cancelled: read-only)
     ''' and shows the main window with today's calendar, the folder tree, the toolbar and the
-    ''' navigator; Datei → Beenden ends Main with 0.
+    ''' navigator; Datei → Beenden offers the backup of this machine's server, writes it and ends
+    ''' Main with 0.
     ''' </summary>
     <Fact(Timeout:=600000)>
     Public Async Function StartsOnANewDatabaseToTheMainWindowWithTodaysCalendar() As Task
@@ -108,8 +109,30 @@ Public Class StartTests
 
             Dim datei As MenuItem = window.Menu.MenuItems(0)
             window.BeginInvoke(Sub() datei.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "&Beenden").PerformClick())
+            ' connect.ini names this machine's server: Beenden offers the backup, Ja writes it into
+            ' the folder the user picks, and the message of its success is answered.
+            Dim sicherung As SicherungDialog = Nothing
+            deadline = Date.Now.AddMinutes(1)
+            Do While sicherung Is Nothing AndAlso program.IsAlive AndAlso Date.Now < deadline
+                Thread.Sleep(500)
+                sicherung = OpenForms().OfType(Of SicherungDialog)().FirstOrDefault(Function(x) x.Visible)
+            Loop
+            Assert.True(sicherung IsNot Nothing, "Datei → Beenden offered no backup")
+            sicherung.Invoke(Sub()
+                                 Control(Of TextBoxBase)(sicherung, "txtOrdner").Text = Path.GetTempPath()
+                                 Control(Of Button)(sicherung, "btnYes").PerformClick()
+                             End Sub)
+            Do Until program.Join(500) OrElse Date.Now > deadline
+                For Each box As Form In OpenForms().Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible)
+                    dialogs.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                    box.Invoke(Sub() box.Close())
+                Next
+            Loop
             Assert.True(program.Join(60000), "Datei → Beenden did not end the program")
             Assert.Equal(0, result)
+            Dim backup As String = Directory.GetFiles(Path.GetTempPath(), catalog & "_*.bak").Single()
+            File.Delete(backup)
+            Assert.Equal("Die Sicherung wurde erfolgreich durchgeführt.", dialogs.Last())
         Finally
             File.Delete(connect)
             File.Delete(create)

@@ -1,0 +1,35 @@
+Imports System.IO
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Xunit
+
+<Collection("Database")>
+Public Class SicherungTests
+
+    ''' <summary>
+    ''' Datei → Sichern on the server's own machine: the backup dialog writes the database into the
+    ''' folder chosen there.
+    ''' </summary>
+    <Fact>
+    Public Sub BackupIsWrittenIntoTheChosenFolder()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "sicherung_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(folder)
+        Using boxes As New MessageBoxes, answer As New Timer With {.Interval = 200}, window As New MainForm()
+            ' The user picks the folder and answers Ja.
+            AddHandler answer.Tick, Sub()
+                                        For Each dialog As SicherungDialog In Application.OpenForms.OfType(Of SicherungDialog)().ToArray()
+                                            If Control(Of TextBoxBase)(dialog, "txtOrdner").Enabled Then
+                                                Control(Of TextBoxBase)(dialog, "txtOrdner").Text = folder
+                                                Control(Of Button)(dialog, "btnYes").PerformClick()
+                                            End If
+                                        Next
+                                    End Sub
+            answer.Start()
+            Control(Of MenuItem)(window, "menSichern").PerformClick()
+            Assert.Equal("Datensicherung: Die Sicherung wurde erfolgreich durchgeführt.", boxes.ToString())
+        End Using
+        Dim backup As String = Directory.GetFiles(folder, DbCommand.DefaultConnection.InitialCatalog & "_*.bak").Single()
+        Assert.True(New FileInfo(backup).Length > 0)
+    End Sub
+
+End Class
