@@ -15,13 +15,15 @@ Public Class SicherungTests
         Dim folder As String = Path.Combine(Path.GetTempPath(), "sicherung_" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(folder)
         Using boxes As New MessageBoxes, answer As New Timer With {.Interval = 200}, window As New MainForm()
-            ' The user picks the folder and answers Ja.
+            ' The user picks the folder and answers Ja; a dialog still open after that is left with Nein.
+            Dim answered As Boolean = False
             AddHandler answer.Tick, Sub()
                                         For Each dialog As SicherungDialog In Application.OpenForms.OfType(Of SicherungDialog)().ToArray()
-                                            If Control(Of TextBoxBase)(dialog, "txtOrdner").Enabled Then
-                                                Control(Of TextBoxBase)(dialog, "txtOrdner").Text = folder
-                                                Control(Of Button)(dialog, "btnYes").PerformClick()
-                                            End If
+                                            If Not Control(Of TextBoxBase)(dialog, "txtOrdner").Enabled Then Continue For
+                                            If answered Then dialog.DialogResult = DialogResult.No : Continue For
+                                            answered = True
+                                            Control(Of TextBoxBase)(dialog, "txtOrdner").Text = folder
+                                            Control(Of Button)(dialog, "btnYes").PerformClick()
                                         Next
                                     End Sub
             answer.Start()
