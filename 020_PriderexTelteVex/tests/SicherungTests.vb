@@ -32,6 +32,7 @@ Public Class SicherungTests
         End Using
         Dim backup As String = Directory.GetFiles(folder, DbCommand.DefaultConnection.InitialCatalog & "_*.bak").Single()
         Assert.True(New FileInfo(backup).Length > 0)
+        Directory.Delete(folder, True)
     End Sub
 
 End Class
