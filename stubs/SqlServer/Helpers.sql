@@ -109,6 +109,13 @@ do $$ begin
     create operator - (leftarg = timestamp, rightarg = float8, function = tsql_tsminus);
   end if;
 end $$;
+-- a number compared with text converts the text, '' to 0 (020 MitarbeiterDialog: TER_PAT_ID > '')
+create or replace function tsql_inttextgt(int, text) returns boolean language sql immutable as $$ select $1 > coalesce(nullif(trim($2), ''), '0')::int $$;
+do $$ begin
+  if not exists (select 1 from pg_operator where oprname = '>' and oprleft = 'int4'::regtype and oprright = 'text'::regtype) then
+    create operator > (leftarg = int, rightarg = text, function = tsql_inttextgt);
+  end if;
+end $$;
 -- text compares as in SQL Server's default collation: case-insensitive, accent-sensitive (the
 -- listener puts public before pg_catalog, so these take the place of PostgreSQL's own)
 create or replace function tsql_texteq(text, text) returns boolean language sql immutable as $$ select lower($1) operator(pg_catalog.=) lower($2) $$;

@@ -139,14 +139,23 @@ namespace SqlServer
         else
         {
           string two = i + 1 < n ? sql.Substring(i, 2) : "";
-          if (two == "<>" || two == "<=" || two == ">=" || two == "!=" || two == "::" || two == "=>") { list.Add(new Tok(TokKind.Symbol, two)); i += 2; }
+          if (c == '!' && sql.Substring(i + 1).TrimStart().StartsWith("=")) { list.Add(new Tok(TokKind.Symbol, "!=")); i = sql.IndexOf('=', i) + 1; }  // T-SQL reads "! =" as "!="
+          else if (two == "<>" || two == "<=" || two == ">=" || two == "!=" || two == "::" || two == "=>") { list.Add(new Tok(TokKind.Symbol, two)); i += 2; }
           else { list.Add(new Tok(TokKind.Symbol, c.ToString())); i++; }
         }
       }
       return list;
     }
 
-    static readonly string[] StatementStarts = { "INSERT", "UPDATE", "DELETE", "TRUNCATE", "USE", "DECLARE", "EXEC", "EXECUTE" };
+    static readonly string[] StatementStarts = { "INSERT", "UPDATE", "DELETE", "TRUNCATE", "USE", "DECLARE", "EXEC", "EXECUTE", "ALTER" };
+
+    /// <summary>"BEGIN TRAN[SACTION]" and "ALTER TABLE t ENABLE|DISABLE TRIGGER ALL" end where the next word begins.</summary>
+    static bool Closed(List<Tok> cur)
+    {
+      var w = cur.Where(t => t.Kind != TokKind.Space).ToList();
+      return w.Count == 2 && w[0].Is("BEGIN") && (w[1].Is("TRAN") || w[1].Is("TRANSACTION")) ||
+             w.Count == 6 && w[0].Is("ALTER") && w[1].Is("TABLE") && (w[3].Is("ENABLE") || w[3].Is("DISABLE")) && w[4].Is("TRIGGER");
+    }
 
     /// <summary>Splits a batch at ';' and where a new statement begins without one.</summary>
     static List<List<Tok>> Split(List<Tok> toks)
@@ -165,7 +174,8 @@ namespace SqlServer
           result.Add(cur); cur = new List<Tok>(); first = null; prev = null; values = false; continue;
         }
         if (depth == 0 && t.Is("VALUES")) values = true;
-        if (depth == 0 && first != null && t.Kind == TokKind.Word && prev != null &&
+        if (depth == 0 && first != null && t.Kind == TokKind.Word && Closed(cur) ||
+            depth == 0 && first != null && t.Kind == TokKind.Word && prev != null &&
             !(prev.Is("ON") || prev.Is("FOR") || prev.Is("OF") || prev.Is("AFTER") || prev.Is("BEFORE") || prev.IsSym(",") ||
               prev.Is("UNION") || prev.Is("ALL") || prev.Is("EXCEPT") || prev.Is("INTERSECT") || prev.Is("INSTEAD")) &&
             !first.Is("CREATE") && !first.Is("IF") && !first.Is("BEGIN") && !first.Is("ALTER") &&
@@ -410,6 +420,9 @@ namespace SqlServer
         // a German date literal reaches PostgreSQL as ISO, as a German date parameter does
         if (k.Kind == TokKind.String && k.Text.StartsWith("'") && GermanDate.IsMatch(k.Text.Trim('\'')))
         { t.Add(new Tok(TokKind.String, "'" + GermanDate.Replace(k.Text.Trim('\''), "$3-$2-$1$4") + "'")); continue; }
+        // "x > ''" compares as text, or as a number with '' read as 0 (Helpers.sql), as T-SQL converts it
+        if (k.Kind == TokKind.String && k.Text == "''" && t.LastOrDefault(x => x.Kind != TokKind.Space)?.IsSym(">") == true)
+        { t.Add(new Tok(TokKind.String, "''::text")); continue; }
         if (k.Kind == TokKind.Ident)
         {
           if (TypeWords.ContainsKey(k.Text)) { t.Add(new Tok(TokKind.Word, k.Text, k.Orig)); continue; }
