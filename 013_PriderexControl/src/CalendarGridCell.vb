@@ -1196,7 +1196,7 @@ Public Class CalendarGridCell
         End Select
 
         If CalendarGridCell.m_DisplayImage Then
-            Me.Font = New Font(FontFamily.GenericSansSerif, 6.5, FontStyle.Regular)
+            If Me.Font.Size <> 6.5 Then Me.Font = New Font(FontFamily.GenericSansSerif, 6.5, FontStyle.Regular)
 
             If Me.Number >= 0 Then
 
