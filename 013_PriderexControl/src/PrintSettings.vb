@@ -148,7 +148,8 @@ Public Class PrintSettings
     End Sub
 
     ''' <summary>
-    ''' The text before "Copies=" holds the printer name after a fixed 17-character prefix. An empty
+    ''' The text before "Copies=" holds the printer name after the 17 characters "[PrinterSettings "
+    ''' (Mono puts "Printer " before them). An empty
     ''' char array makes TrimEnd remove white space. Without "Copies=", the previous shared
     ''' PrinterName is kept.
     ''' </summary>
@@ -163,7 +164,7 @@ Public Class PrintSettings
             Dim i As Integer = s.IndexOf("Copies=")
             If i >= 0 Then
                 PrinterName = s.Substring(0, i).TrimEnd(New Char() {})
-                PrinterName = PrinterName.Substring(17)
+                PrinterName = PrinterName.Substring(PrinterName.IndexOf("[PrinterSettings ") + 17)
                 s = s.Substring(i)
             End If
 
@@ -195,7 +196,9 @@ Public Class PrintSettings
                     newps.PrinterName = PrinterName
                     newps.Copies = Short.Parse(match.Groups(1).Value)
                     newps.Collate = Boolean.Parse(match.Groups(2).Value)
-                    newps.Duplex = CType(System.Enum.Parse(GetType(Duplex), match.Groups(3).Value), Duplex)
+                    ' Mono writes whether the printer can print both sides (True/False) there.
+                    Dim duplex As Duplex
+                    If System.Enum.TryParse(match.Groups(3).Value, duplex) Then newps.Duplex = duplex
                     newps.FromPage = Integer.Parse(match.Groups(4).Value)
                     newps.ToPage = Integer.Parse(match.Groups(8).Value)
 

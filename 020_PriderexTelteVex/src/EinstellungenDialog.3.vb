@@ -346,9 +346,10 @@ Partial Public Class EinstellungenDialog
     ''' The printer name out of a printer settings' text (see PrintSettings.ParsePrinterSettings).
     ''' </summary>
     Private Shared Function GetPrinterName(ByVal settings As String) As String
+        Dim start As Integer = settings.IndexOf("[PrinterSettings ") + 17
         Dim i As Integer = settings.IndexOf(" Copies=")
-        If i < 17 Then Return ""
-        Return settings.Substring(17, i - 17)
+        If i < start Then Return ""
+        Return settings.Substring(start, i - start)
     End Function
 
     Private Sub SetTerminControls()
