@@ -1376,6 +1376,9 @@ Public Class CalendarPrinter
             ' Initialize resets the counters that rendering the preview has moved on, so printing
             ' starts again at page 1 with the first column group.
             Me.Initialize()
+            ' Mono's preview control leaves its own controller on the document, which would print
+            ' into the preview again.
+            Me.PPC1.Document.PrintController = New Printing.StandardPrintController
             Me.PPC1.Document.Print()
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()

@@ -182,6 +182,9 @@ Public Class TimelinePrinter
             Me.Initialize()
             ' OK is set only after Print returns. Cancelling the dialog leaves DialogResult
             ' unchanged.
+            ' Mono's preview control leaves its own controller on the document, which would print
+            ' into the preview again.
+            Me.PPC1.Document.PrintController = New Printing.StandardPrintController
             Me.PPC1.Document.Print()
             'Clossing
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
