@@ -805,7 +805,19 @@ namespace Janus.Windows.TimeLine
             double days = Math.Max(1, (EndDate.Date.AddDays(1) - first).TotalDays);
             Rectangle bounds = e.MarginBounds;
             float dayWidth = (float)(bounds.Width / days);
-            int next = TimeLine.Render(e.Graphics, bounds, first, dayWidth, m_NextRow, false);
+            // Mono's libgdiplus places text on a printer's page as if its units were points, not
+            // hundredths of an inch: the page is drawn on a bitmap (3 pixels to the unit) and printed.
+            int next;
+            using (var page = new Bitmap(bounds.Width * 3, bounds.Height * 3))
+            using (var g = Graphics.FromImage(page))
+            {
+                page.SetResolution(100, 100);
+                g.Clear(Color.White);
+                g.ScaleTransform(3, 3);
+                g.TranslateTransform(-bounds.Left, -bounds.Top);
+                next = TimeLine.Render(g, bounds, first, dayWidth, m_NextRow, false);
+                e.Graphics.DrawImage(page, bounds);
+            }
             m_NextRow = next;
             e.HasMorePages = next >= 0;
         }
