@@ -1,0 +1,162 @@
+Imports System.Drawing.Printing
+Imports System.Text.RegularExpressions
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Xunit
+
+''' <summary>
+''' Printing as a user prints, to the machine's printer (CUPS; CI sets up its "PDF" printer), with
+''' the printer stored as Mono writes it (Printing.PrinterSettings' text).
+''' </summary>
+<Collection("Database")>
+Public Class PrintTests
+    Implements IDisposable
+
+    ''' <summary>An appointment in the day view paints once: drawing it asks for no new paint.</summary>
+    <Fact>
+    Public Sub ShownAppointmentIsNotRepaintedWithoutEnd()
+        ' On by default (MainForm: setCellTerminZahl).
+        CalendarGridCell.DisplayImage = True
+        Using boxes As New MessageBoxes, form As CalendarForm = DayWithAppointment()
+            ' A cell that keeps asking is hidden after 100 requests, so that the messages run dry.
+            Dim grid As CalendarGrid = Control(Of CalendarGrid)(form, "CalendarGrid")
+            Dim requests As Integer = 0
+            AddHandler grid.ControlAdded, Sub(sender, e)
+                                              AddHandler e.Control.Invalidated, Sub()
+                                                                                    requests += 1
+                                                                                    If requests = 100 Then e.Control.Hide()
+                                                                                End Sub
+                                          End Sub
+            Dim until As Date = Date.Now.AddSeconds(1)
+            Do While Date.Now < until
+                Application.DoEvents()
+            Loop
+            Assert.NotEmpty(grid.Cells.Values)
+            Assert.True(requests < 5, requests & " repaints asked for in a second")
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CalendarDayPrintsEachTime()
+        Using boxes As New MessageBoxes, printouts As New Printouts, form As CalendarForm = DayWithAppointment()
+            Control(Of DbSetting)(form, "setCalendarPrinterDevice").SetValue(New PrinterSettings().ToString())
+            form.Print()
+            form.Print()
+            Assert.True(printouts.Jobs >= 2, printouts.Jobs & " jobs")
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LeaveTimelinePrints()
+        Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "UT", "@nachname", "Urlaubsplan")
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", 6, "@beginn", Today.AddDays(7), "@ende", Today.AddDays(21), "@mit_id", mitId, "@text", "Sommerurlaub")
+        Using boxes As New MessageBoxes, printouts As New Printouts, form As New UrlaubTimeLineForm
+            form.Show()
+            Control(Of MenuItem)(form, "menPrint").PerformClick()
+            Assert.True(printouts.Jobs >= 1, printouts.Jobs & " jobs")
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The appointment slip (Terminzettel) of a patient with a coming appointment, twice, on the
+    ''' printer that Einstellungen shows for it.
+    ''' </summary>
+    <Fact>
+    Public Sub AppointmentSlipPrintsEachTime()
+        Dim patId As Integer = TelteVexDatabase.Insert("PRC_INSERT_PATIENT", "@nachname", "Zettel", "@vorname", "Zora")
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", Today.AddDays(7).AddHours(9), "@ende", Today.AddDays(7).AddHours(10),
+                                "@pat_id", patId, "@status", "TERMINIERT")
+        TerminPrint2Dialog.WritePrivateProfileString("Printer", "Terminzettel", New PrinterSettings().ToString(), Database.Database.GetConnectionFile())
+        Using boxes As New MessageBoxes, printouts As New Printouts
+            For i As Integer = 1 To 2
+                Using dialog As New TerminPrint2Dialog With {.Patient = patId}
+                    dialog.Show()
+                    Control(Of Button)(dialog, "btnOK").PerformClick()
+                    Assert.True(dialog.IsDisposed, "the slip stays open")
+                End Using
+            Next
+            Assert.True(printouts.Jobs >= 2, printouts.Jobs & " jobs")
+            Using einstellungen As New EinstellungenDialog
+                einstellungen.Show(False)
+                Assert.Equal(New PrinterSettings().PrinterName, Control(Of Label)(einstellungen, "lblTerminzettel").Text)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>The system calendar on Monday 11 March 2030, an appointment of an employee at 9:00.</summary>
+    Private Shared Function DayWithAppointment() As CalendarForm
+        Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "KD", "@nachname", "Kalenderdruck", "@tagesansicht", "1")
+        Dim tag As Date = #3/11/2030#
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", tag.AddHours(9), "@ende", tag.AddHours(10), "@mit_id", mitId, "@text", "Kalenderdruck")
+        ' The calendar takes its category icons from the main window and enables its Drucken.
+        MainWindow = New MainForm With {.ToolBarForm = New ToolBarForm(New MenuItem)}
+        Dim form As New CalendarForm(DbCommand.ExecuteScalar("select KAL_ID from ST_KALENDER where KAL_SYSTEM = 1", False), False)
+        ' As the main window shows a calendar (ShowKalender).
+        form.AutoRefresh = True
+        form.Datum = tag
+        form.Show()
+        Return form
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CalendarGridCell.DisplayImage = False
+        MainWindow?.ToolBarForm.Dispose()
+        MainWindow?.Dispose()
+        MainWindow = Nothing
+    End Sub
+
+End Class
+
+''' <summary>
+''' While it lives, answers the print windows as a user who prints: Drucken in a preview, OK in
+''' the print dialog. Jobs: the jobs that reached the printer since (CUPS' job ids, lpstat; a
+''' program printing meanwhile adds its own).
+''' </summary>
+Public Class Printouts
+    Implements IDisposable
+
+    Private ReadOnly m_First As Integer = LastJob()
+    Private ReadOnly m_Printed As New List(Of Form)
+    Private ReadOnly m_Answerer As New Timer With {.Interval = 200}
+
+    Public Sub New()
+        AddHandler m_Answerer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToArray()
+                                            If m_Printed.Contains(f) Then Continue For
+                                            ' Clicked after the tick: the print dialog's modal loop must not hold the timer.
+                                            If TypeOf f Is CalendarPrinter Then
+                                                m_Printed.Add(f)
+                                                f.BeginInvoke(Sub() CType(f, CalendarPrinter).btnPrint.PerformClick())
+                                            ElseIf TypeOf f Is TimelinePrinter Then
+                                                m_Printed.Add(f)
+                                                f.BeginInvoke(Sub() CType(f, TimelinePrinter).btnPrint.PerformClick())
+                                            ElseIf f.Text = "Print" AndAlso f.AcceptButton IsNot Nothing Then
+                                                f.AcceptButton.PerformClick()
+                                            End If
+                                        Next
+                                    End Sub
+        m_Answerer.Start()
+    End Sub
+
+    Public ReadOnly Property Jobs As Integer
+        Get
+            Return LastJob() - m_First
+        End Get
+    End Property
+
+    Private Shared Function LastJob() As Integer
+        Using lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-W all -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim ids = Regex.Matches(lpstat.StandardOutput.ReadToEnd(), "^\S+-(\d+) ", RegexOptions.Multiline).Cast(Of Match).Select(Function(m) CInt(m.Groups(1).Value)).ToArray()
+            lpstat.WaitForExit()
+            Return If(ids.Length = 0, 0, ids.Max())
+        End Using
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Answerer.Dispose()
+    End Sub
+End Class
