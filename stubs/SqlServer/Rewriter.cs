@@ -126,8 +126,11 @@ namespace SqlServer
         }
         else if (char.IsDigit(c) || (c == '.' && i + 1 < n && char.IsDigit(sql[i + 1])))
         {
-          while (i < n && (char.IsLetterOrDigit(sql[i]) || sql[i] == '.')) i++;
+          // A number ends at a letter, as T-SQL reads "1AND" as 1 AND (but for a hex literal 0x..).
+          bool hex = c == '0' && i + 1 < n && (sql[i + 1] == 'x' || sql[i + 1] == 'X');
+          while (i < n && (char.IsDigit(sql[i]) || sql[i] == '.' || (hex && char.IsLetter(sql[i])))) i++;
           list.Add(new Tok(TokKind.Number, sql.Substring(start, i - start)));
+          if (i < n && char.IsLetter(sql[i])) list.Add(new Tok(TokKind.Space, " "));
         }
         else
         {
@@ -282,6 +285,16 @@ namespace SqlServer
         var next = os[i + 1];
         if (next.Kind != TokKind.Word || next.Is("INTO") || next.Is("FROM") || next.Is("ON") || next.Is("OR")) continue;
         os[i].Text = os[i].Is("INSERT") ? "INSERT INTO" : "DELETE FROM";
+      }
+      // UPDATE t SET .. FROM t [INNER] JOIN u ON c [WHERE w] -> UPDATE t SET .. FROM u WHERE (c) [AND w]
+      int from = w0 == "UPDATE" ? os.FindIndex(t => t.Is("FROM")) : -1;
+      if (from > 0 && from + 3 < os.Count && os[from + 1].Text.Equals(os[1].Text, StringComparison.OrdinalIgnoreCase) &&
+          (os[from + 2].Is("JOIN") || os[from + 2].Is("INNER") && os[from + 3].Is("JOIN")))
+      {
+        int on = os.FindIndex(from, t => t.Is("ON")), where = os.FindIndex(from, t => t.Is("WHERE")), join = os.FindIndex(from, t => t.Is("JOIN"));
+        for (int i = from + 1; i <= join; i++) os[i].Text = "";
+        os[on].Text = "WHERE (";
+        if (where > on) os[where].Text = ") AND"; else os[os.Count - 1].Text += ")";
       }
       string text = Join(outToks);
       if (w0 == "IF")
