@@ -37,13 +37,16 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>The day with its appointment, twice (the PDF printer's text).</summary>
     <Fact>
     Public Sub CalendarDayPrintsEachTime()
+        Dim since As Date = Date.Now
         Using boxes As New MessageBoxes, printouts As New Printouts, form As CalendarForm = DayWithAppointment()
             Control(Of DbSetting)(form, "setCalendarPrinterDevice").SetValue(New PrinterSettings().ToString())
             form.Print()
             form.Print()
             Assert.True(printouts.Jobs >= 2, printouts.Jobs & " jobs")
+            Assert.Contains("Rückenschule", PdfPrinter.PrintedText(since, "11. März 2030"))
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub
@@ -91,7 +94,7 @@ Public Class PrintTests
     Private Shared Function DayWithAppointment() As CalendarForm
         Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "KD", "@nachname", "Kalenderdruck", "@tagesansicht", "1")
         Dim tag As Date = #3/11/2030#
-        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", tag.AddHours(9), "@ende", tag.AddHours(10), "@mit_id", mitId, "@text", "Kalenderdruck")
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", tag.AddHours(9), "@ende", tag.AddHours(10), "@mit_id", mitId, "@text", "Rückenschule")
         ' The calendar takes its category icons from the main window and enables its Drucken.
         MainWindow = New MainForm With {.ToolBarForm = New ToolBarForm(New MenuItem)}
         Dim form As New CalendarForm(DbCommand.ExecuteScalar("select KAL_ID from ST_KALENDER where KAL_SYSTEM = 1", False), False)
