@@ -4,6 +4,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text;
+using System.Text.RegularExpressions;
 
 namespace SqlServer
 {
@@ -20,7 +21,7 @@ namespace SqlServer
     public override string ToString() => Text;
   }
 
-  enum StmtKind { Sql, Skip, Use, CreateDatabase, Begin, Commit, Rollback, FmtOnly }
+  enum StmtKind { Sql, Skip, Use, CreateDatabase, Begin, Commit, Rollback, FmtOnly, Backup }
 
   class Statement
   {
@@ -35,6 +36,9 @@ namespace SqlServer
   {
     /// <summary>Stands for @@ROWCOUNT; the session puts in the count of the statement before.</summary>
     public const string RowCountMarker = "/*@@ROWCOUNT*/";
+
+    /// <summary>A German date, dd.MM.yyyy [HH:mm[:ss]], as a de-DE client writes it.</summary>
+    public static readonly Regex GermanDate = new Regex(@"^(\d{1,2})\.(\d{1,2})\.(\d{4})((?: \d{1,2}:\d{2}(?::\d{2})?)?)$");
 
     static readonly Dictionary<string, string> TypeWords = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase)
     {
@@ -126,20 +130,32 @@ namespace SqlServer
         }
         else if (char.IsDigit(c) || (c == '.' && i + 1 < n && char.IsDigit(sql[i + 1])))
         {
-          while (i < n && (char.IsLetterOrDigit(sql[i]) || sql[i] == '.')) i++;
+          // A number ends at a letter, as T-SQL reads "1AND" as 1 AND (but for a hex literal 0x..).
+          bool hex = c == '0' && i + 1 < n && (sql[i + 1] == 'x' || sql[i + 1] == 'X');
+          while (i < n && (char.IsDigit(sql[i]) || sql[i] == '.' || (hex && char.IsLetter(sql[i])))) i++;
           list.Add(new Tok(TokKind.Number, sql.Substring(start, i - start)));
+          if (i < n && char.IsLetter(sql[i])) list.Add(new Tok(TokKind.Space, " "));
         }
         else
         {
           string two = i + 1 < n ? sql.Substring(i, 2) : "";
-          if (two == "<>" || two == "<=" || two == ">=" || two == "!=" || two == "::" || two == "=>") { list.Add(new Tok(TokKind.Symbol, two)); i += 2; }
+          if (c == '!' && sql.Substring(i + 1).TrimStart().StartsWith("=")) { list.Add(new Tok(TokKind.Symbol, "!=")); i = sql.IndexOf('=', i) + 1; }  // T-SQL reads "! =" as "!="
+          else if (two == "<>" || two == "<=" || two == ">=" || two == "!=" || two == "::" || two == "=>") { list.Add(new Tok(TokKind.Symbol, two)); i += 2; }
           else { list.Add(new Tok(TokKind.Symbol, c.ToString())); i++; }
         }
       }
       return list;
     }
 
-    static readonly string[] StatementStarts = { "INSERT", "UPDATE", "DELETE", "TRUNCATE", "USE", "DECLARE", "EXEC", "EXECUTE" };
+    static readonly string[] StatementStarts = { "INSERT", "UPDATE", "DELETE", "TRUNCATE", "USE", "DECLARE", "EXEC", "EXECUTE", "ALTER" };
+
+    /// <summary>"BEGIN TRAN[SACTION]" and "ALTER TABLE t ENABLE|DISABLE TRIGGER ALL" end where the next word begins.</summary>
+    static bool Closed(List<Tok> cur)
+    {
+      var w = cur.Where(t => t.Kind != TokKind.Space).ToList();
+      return w.Count == 2 && w[0].Is("BEGIN") && (w[1].Is("TRAN") || w[1].Is("TRANSACTION")) ||
+             w.Count == 6 && w[0].Is("ALTER") && w[1].Is("TABLE") && (w[3].Is("ENABLE") || w[3].Is("DISABLE")) && w[4].Is("TRIGGER");
+    }
 
     /// <summary>Splits a batch at ';' and where a new statement begins without one.</summary>
     static List<List<Tok>> Split(List<Tok> toks)
@@ -158,7 +174,8 @@ namespace SqlServer
           result.Add(cur); cur = new List<Tok>(); first = null; prev = null; values = false; continue;
         }
         if (depth == 0 && t.Is("VALUES")) values = true;
-        if (depth == 0 && first != null && t.Kind == TokKind.Word && prev != null &&
+        if (depth == 0 && first != null && t.Kind == TokKind.Word && Closed(cur) ||
+            depth == 0 && first != null && t.Kind == TokKind.Word && prev != null &&
             !(prev.Is("ON") || prev.Is("FOR") || prev.Is("OF") || prev.Is("AFTER") || prev.Is("BEFORE") || prev.IsSym(",") ||
               prev.Is("UNION") || prev.Is("ALL") || prev.Is("EXCEPT") || prev.Is("INTERSECT") || prev.Is("INSTEAD")) &&
             !first.Is("CREATE") && !first.Is("IF") && !first.Is("BEGIN") && !first.Is("ALTER") &&
@@ -240,6 +257,14 @@ namespace SqlServer
       if (w0 == "USE") { st.Kind = StmtKind.Use; st.Name = s[1].Orig; return st; }
       if (w0 == "CREATE" && w1 == "DATABASE") { st.Kind = StmtKind.CreateDatabase; st.Name = s[2].Orig; return st; }
       if (w0 == "ALTER" && w1 == "DATABASE") { st.Kind = StmtKind.Skip; return st; }
+      // BACKUP DATABASE db TO DISK = 'file' [WITH ...]: Name is the catalog, Text the file (each a
+      // name, a literal or a parameter)
+      if (w0 == "BACKUP" && w1 == "DATABASE")
+      {
+        int eq = s.FindIndex(t => t.IsSym("="));
+        st.Kind = StmtKind.Backup; st.Name = s[2].Text; st.Text = s[eq + 1].Text;
+        return st;
+      }
       if (w0 == "BEGIN" && (w1 == "TRAN" || w1 == "TRANSACTION" || s.Count == 1)) { st.Kind = StmtKind.Begin; return st; }
       if ((w0 == "COMMIT" || w0 == "ROLLBACK") && (s.Count == 1 || w1 == "TRAN" || w1 == "TRANSACTION" || w1 == "WORK"))
       { st.Kind = w0 == "COMMIT" ? StmtKind.Commit : StmtKind.Rollback; return st; }
@@ -282,6 +307,16 @@ namespace SqlServer
         var next = os[i + 1];
         if (next.Kind != TokKind.Word || next.Is("INTO") || next.Is("FROM") || next.Is("ON") || next.Is("OR")) continue;
         os[i].Text = os[i].Is("INSERT") ? "INSERT INTO" : "DELETE FROM";
+      }
+      // UPDATE t SET .. FROM t [INNER] JOIN u ON c [WHERE w] -> UPDATE t SET .. FROM u WHERE (c) [AND w]
+      int from = w0 == "UPDATE" ? os.FindIndex(t => t.Is("FROM")) : -1;
+      if (from > 0 && from + 3 < os.Count && os[from + 1].Text.Equals(os[1].Text, StringComparison.OrdinalIgnoreCase) &&
+          (os[from + 2].Is("JOIN") || os[from + 2].Is("INNER") && os[from + 3].Is("JOIN")))
+      {
+        int on = os.FindIndex(from, t => t.Is("ON")), where = os.FindIndex(from, t => t.Is("WHERE")), join = os.FindIndex(from, t => t.Is("JOIN"));
+        for (int i = from + 1; i <= join; i++) os[i].Text = "";
+        os[on].Text = "WHERE (";
+        if (where > on) os[where].Text = ") AND"; else os[os.Count - 1].Text += ")";
       }
       string text = Join(outToks);
       if (w0 == "IF")
@@ -382,6 +417,12 @@ namespace SqlServer
           if (dot1 && i + 2 < input.Count && input[i + 2].IsSym(".")) { i += 2; continue; }
           if (dot1 && i + 3 < input.Count && IsDbo(input[i + 2]) && input[i + 3].IsSym(".")) { i += 3; continue; }
         }
+        // a German date literal reaches PostgreSQL as ISO, as a German date parameter does
+        if (k.Kind == TokKind.String && k.Text.StartsWith("'") && GermanDate.IsMatch(k.Text.Trim('\'')))
+        { t.Add(new Tok(TokKind.String, "'" + GermanDate.Replace(k.Text.Trim('\''), "$3-$2-$1$4") + "'")); continue; }
+        // "x > ''" compares as text, or as a number with '' read as 0 (Helpers.sql), as T-SQL converts it
+        if (k.Kind == TokKind.String && k.Text == "''" && t.LastOrDefault(x => x.Kind != TokKind.Space)?.IsSym(">") == true)
+        { t.Add(new Tok(TokKind.String, "''::text")); continue; }
         if (k.Kind == TokKind.Ident)
         {
           if (TypeWords.ContainsKey(k.Text)) { t.Add(new Tok(TokKind.Word, k.Text, k.Orig)); continue; }
@@ -393,7 +434,8 @@ namespace SqlServer
           if (k.Text.StartsWith("#")) { t.Add(new Tok(TokKind.Word, "\"" + k.Text.ToLowerInvariant() + "\"", k.Orig)); continue; }
           if (k.Is("@@ROWCOUNT")) { t.Add(new Tok(TokKind.Word, RowCountMarker)); continue; }
           if (k.Is("@@IDENTITY")) { t.Add(new Tok(TokKind.Word, "lastval()")); continue; }
-          if (k.Is("@@LANGUAGE")) { t.Add(new Tok(TokKind.String, "'us_english'")); continue; }
+          // Deutsch, as the German dates (dd.MM.yyyy) that the parameters are read in
+          if (k.Is("@@LANGUAGE")) { t.Add(new Tok(TokKind.String, "'Deutsch'")); continue; }
           if (k.Is("@@VERSION")) { t.Add(new Tok(TokKind.Word, "version()")); continue; }
           if (k.Is("@@SPID")) { t.Add(new Tok(TokKind.Word, "pg_backend_pid()")); continue; }
           if (k.Is("@@TRANCOUNT")) { t.Add(new Tok(TokKind.Word, "tsql_trancount()")); continue; }
