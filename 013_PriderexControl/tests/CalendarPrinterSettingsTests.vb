@@ -30,4 +30,14 @@ Public Class CalendarPrinterSettingsTests
         Assert.True(loaded.ShowTime)
     End Sub
 
+    ''' <summary>The print setup shows the stored hours in "Drucken von/bis", as OK reads them back.</summary>
+    <Fact>
+    Public Sub PrintSetupShowsItsHours()
+        Using dialog As New CalendarPrinterDialog With {.Settings = New CalendarPrinterSettings With {.StartHour = 8, .EndHour = 17}}
+            dialog.Show()
+            Dim hour = Function(name As String) CInt(CType(dialog.Controls.Find(name, True)(0), Janus.Windows.GridEX.EditControls.ValueListUpDown).Value)
+            Assert.Equal({8, 18}, {hour("numBeginn"), hour("numEnde")})
+        End Using
+    End Sub
+
 End Class

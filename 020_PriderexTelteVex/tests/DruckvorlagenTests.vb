@@ -107,7 +107,8 @@ Public Class DruckvorlagenTests
             Prepare()
             Using dialog As New TerminlisteDialog
                 dialog.Show(False)
-                Control(Of CalendarComboBase)(dialog, "calDatum").Value = Today
+                ' "Heute", as the setting Terminliste/Tag keeps it.
+                Assert.Equal(Today, CDate(Control(Of CalendarComboBase)(dialog, "calDatum").Value))
                 Dim text As String = Modal(Of ReportViewer)(Sub() dialog.Print(m_Mitarbeiter.ToString), AddressOf ViewerText)
                 Assert.Contains("DRP " & Today.ToString("dd.MM.yyyy") & " 14:00 14:45 Druckprobe, Paula", text)
                 Assert.DoesNotContain(Today.AddDays(1).ToString("dd.MM.yyyy"), text)

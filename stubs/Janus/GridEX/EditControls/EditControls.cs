@@ -133,10 +133,13 @@ namespace Janus.Windows.GridEX.EditControls
         public override string Text { get { return box.Text; } set { box.Text = value; } }
     }
 
-    /// <summary>Up-down that steps through the entries of ValueItems; Value is the chosen entry's value.</summary>
+    /// <summary>
+    /// Up-down that steps through the entries of ValueItems; Value is the chosen entry's value.
+    /// Without entries it holds the value it is given, or typed, as text (013 CalendarPrinterDialog's hours).
+    /// </summary>
     public class ValueListUpDown : EditControlBase
     {
-        private readonly DomainUpDown box = new DomainUpDown { Dock = DockStyle.Fill, ReadOnly = true };
+        private readonly DomainUpDown box = new DomainUpDown { Dock = DockStyle.Fill };
         private readonly GridEXValueListItemCollection items;
         private TextAlignment alignment;
 
@@ -158,6 +161,7 @@ namespace Janus.Windows.GridEX.EditControls
             get
             {
                 int index = box.SelectedIndex;
+                if (items.Count == 0) return box.Text == "" ? null : box.Text;
                 return index >= 0 && index < items.Count ? items[index].Value : null;
             }
             set
@@ -169,6 +173,7 @@ namespace Janus.Windows.GridEX.EditControls
                         return;
                     }
                 box.SelectedIndex = -1;
+                if (items.Count == 0) box.Text = Convert.ToString(value);
             }
         }
 
@@ -179,6 +184,7 @@ namespace Janus.Windows.GridEX.EditControls
             object value = Value;
             box.Items.Clear();
             foreach (GridEXValueListItem item in items) box.Items.Add(item.Text ?? Convert.ToString(item.Value));
+            box.ReadOnly = items.Count > 0;
             Value = value;
         }
     }

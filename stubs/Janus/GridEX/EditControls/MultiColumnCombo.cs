@@ -25,6 +25,7 @@ namespace Janus.Windows.GridEX.EditControls
         private TextAlignment alignment;
         private bool settingText;
         private bool binding;
+        private bool unannounced;  // a row a new list chose before the window existed, its ValueChanged not raised
 
         public MultiColumnCombo()
         {
@@ -299,13 +300,15 @@ namespace Janus.Windows.GridEX.EditControls
         }
 
         /// <summary>A value the caller or the user sets raises ValueChanged at once, also before
-        /// the window exists (a dialog's properties load its data so). One that follows from a
-        /// new list or new members raises it only once the window exists.</summary>
+        /// the window exists (a dialog's properties load its data so), and so does the caller's
+        /// setting the row a new list chose before then. One that follows from a new list or new
+        /// members raises it only once the window exists.</summary>
         private void SetValue(object v)
         {
             bool changed = !Equals(value, v);
             value = v;
-            if (changed && (!binding || IsHandleCreated)) OnValueChanged(EventArgs.Empty);
+            if (binding && !IsHandleCreated) unannounced |= changed;
+            else if (changed || unannounced && !binding) { unannounced = false; OnValueChanged(EventArgs.Empty); }
         }
 
         protected override void Dispose(bool disposing)
