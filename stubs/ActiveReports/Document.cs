@@ -141,11 +141,12 @@ namespace DataDynamics.ActiveReports.Document
             int last = PrinterSettings.PrintRange == PrintRange.SomePages ? Math.Min(PrinterSettings.ToPage, m_Document.Pages.Count) : m_Document.Pages.Count;
             if (m_Next < last)
             {
-                // Mono's printer clips text laid out in a rectangle wrongly in its own unit (1/100
-                // inch), so that little more than the first line is left; in points scaled to
-                // 1/100 inch it clips right.
+                // libgdiplus places a printer page's text by the world transform alone, in points,
+                // ignores PageScale and keeps the Graphics from page to page: in the printer's
+                // points, 1/100 inch is a world scale of 0.72, set afresh on each page.
                 e.Graphics.PageUnit = GraphicsUnit.Point;
-                e.Graphics.PageScale = 0.72f;
+                e.Graphics.ResetTransform();
+                e.Graphics.ScaleTransform(0.72f, 0.72f);
                 // The printer's origin is the corner of its printable area; pages are laid out
                 // from the paper's corner.
                 e.Graphics.TranslateTransform(-e.PageSettings.HardMarginX, -e.PageSettings.HardMarginY);

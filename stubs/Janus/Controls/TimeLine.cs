@@ -805,19 +805,16 @@ namespace Janus.Windows.TimeLine
             double days = Math.Max(1, (EndDate.Date.AddDays(1) - first).TotalDays);
             Rectangle bounds = e.MarginBounds;
             float dayWidth = (float)(bounds.Width / days);
-            // Mono's libgdiplus places text on a printer's page as if its units were points, not
-            // hundredths of an inch: the page is drawn on a bitmap (3 pixels to the unit) and printed.
-            int next;
-            using (var page = new Bitmap(bounds.Width * 3, bounds.Height * 3))
-            using (var g = Graphics.FromImage(page))
+            // libgdiplus places a printer page's text by the world transform alone, in points,
+            // and ignores PageScale: 1/100 inch is the printer's point with a world scale of 0.72
+            // (the Graphics stays from page to page: set afresh). A preview's page is in 1/100 inch.
+            if (PrintController == null || !PrintController.IsPreview)
             {
-                page.SetResolution(100, 100);
-                g.Clear(Color.White);
-                g.ScaleTransform(3, 3);
-                g.TranslateTransform(-bounds.Left, -bounds.Top);
-                next = TimeLine.Render(g, bounds, first, dayWidth, m_NextRow, false);
-                e.Graphics.DrawImage(page, bounds);
+                e.Graphics.PageUnit = GraphicsUnit.Point;
+                e.Graphics.ResetTransform();
+                e.Graphics.ScaleTransform(0.72f, 0.72f);
             }
+            int next = TimeLine.Render(e.Graphics, bounds, first, dayWidth, m_NextRow, false);
             m_NextRow = next;
             e.HasMorePages = next >= 0;
         }

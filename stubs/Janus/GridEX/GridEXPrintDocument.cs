@@ -47,13 +47,14 @@ namespace Janus.Windows.GridEX
             base.OnPrintPage(e);
             if (GridEX == null) return;
             Graphics g = e.Graphics;
-            // Mono's printer clips text laid out in a rectangle wrongly in its own unit (1/100
-            // inch), so that little more than the first line is left; in points scaled to 1/100
-            // inch it clips right.
+            // libgdiplus places a printer page's text by the world transform alone, in points,
+            // and ignores PageScale: 1/100 inch is the printer's point with a world scale of 0.72
+            // (the Graphics stays from page to page: set afresh). A preview's page is in 1/100 inch.
             if (PrintController == null || !PrintController.IsPreview)
             {
                 g.PageUnit = GraphicsUnit.Point;
-                g.PageScale = 0.72f;
+                g.ResetTransform();
+                g.ScaleTransform(0.72f, 0.72f);
             }
             Rectangle area = e.MarginBounds;
             List<GridEXColumn> columns = GridEX.ShownColumns;
