@@ -759,12 +759,14 @@ Public Class CalendarPrinter
     ''' </summary>
     Private Sub Initialize()
         ' Initialize variables and properties.
-        m_FooterFont = New Font(Settings.LabelFont.Name, 8, FontStyle.Regular, GraphicsUnit.Point)
-        m_HeaderFont = New Font(Settings.HeaderFont.Name, Settings.HeaderFont.SizeInPoints, FontStyle.Bold, GraphicsUnit.Point)
-        m_HourBoxFont = New Font(Settings.LabelFont.Name, 20, FontStyle.Regular, GraphicsUnit.Point)
+        ' The fonts are sized in world units, the page's points: libgdiplus sizes a font given in
+        ' points as if the page were in hundredths of an inch.
+        m_FooterFont = New Font(Settings.LabelFont.Name, 8, FontStyle.Regular, GraphicsUnit.World)
+        m_HeaderFont = New Font(Settings.HeaderFont.Name, Settings.HeaderFont.SizeInPoints, FontStyle.Bold, GraphicsUnit.World)
+        m_HourBoxFont = New Font(Settings.LabelFont.Name, 20, FontStyle.Regular, GraphicsUnit.World)
         m_HourBox00Font = m_FooterFont
-        m_LabelFont = Settings.LabelFont
-        m_ItemFont = Settings.ItemFont
+        m_LabelFont = New Font(Settings.LabelFont.FontFamily, Settings.LabelFont.SizeInPoints, Settings.LabelFont.Style, GraphicsUnit.World)
+        m_ItemFont = New Font(Settings.ItemFont.FontFamily, Settings.ItemFont.SizeInPoints, Settings.ItemFont.Style, GraphicsUnit.World)
 
         ' StartDate and EndDate become the earliest and latest column date; with no columns both
         ' are today.
@@ -797,12 +799,12 @@ Public Class CalendarPrinter
             If Settings.ShowName AndAlso Settings.ShowDate Then
                 ' Two header lines need 11/4 of the font size. A 9 point font gives a height of
                 ' 25, a 2 point indent and the second line at 13.
-                m_HeaderHeight = CType(m_HeaderFont.SizeInPoints * 11 / 4, Integer)
+                m_HeaderHeight = CType(m_HeaderFont.Size * 11 / 4, Integer)
                 m_HeaderLeft = m_HeaderHeight \ 11
                 m_Header1Top = m_HeaderLeft
                 m_Header2Top = m_HeaderHeight \ 2 + 1
             Else
-                m_HeaderHeight = CType(m_HeaderFont.SizeInPoints * 3 / 2, Integer)
+                m_HeaderHeight = CType(m_HeaderFont.Size * 3 / 2, Integer)
                 m_HeaderLeft = m_HeaderHeight \ 6
                 m_Header1Top = m_HeaderLeft
             End If
@@ -815,7 +817,7 @@ Public Class CalendarPrinter
         End If
         ' The two-line column labels follow the same 11/4 rule; an 8 point font gives 22 points
         ' with lines at 2 and 12.
-        m_LabelHeight = CType(m_LabelFont.SizeInPoints * 11 / 4, Integer)
+        m_LabelHeight = CType(m_LabelFont.Size * 11 / 4, Integer)
         m_Label1Top = m_LabelHeight \ 11
         m_Label2Top = m_LabelHeight \ 2 + 1
         m_ContainerWidth = MaxWidth - c_HourBoxWidth
@@ -1061,7 +1063,7 @@ Public Class CalendarPrinter
                         Dim FontStyleStrikeOut As FontStyle
                         FontStyleStrikeOut = New FontStyle()
                         FontStyleStrikeOut = FontStyle.Strikeout
-                        Dim newFont As Font = New Font(m_ItemFont.FontFamily, m_ItemFont.Size, FontStyleStrikeOut)
+                        Dim newFont As Font = New Font(m_ItemFont, FontStyleStrikeOut)
                         g.DrawString(s1, newFont, Brushes.Black, textRect)
                     Else
                         g.DrawString(s1, m_ItemFont, Brushes.Black, textRect)
@@ -1117,7 +1119,7 @@ Public Class CalendarPrinter
                         Dim FontStyleStrikeOut As FontStyle
                         FontStyleStrikeOut = New FontStyle()
                         FontStyleStrikeOut = FontStyle.Strikeout
-                        Dim newFont As Font = New Font(m_ItemFont.FontFamily, m_ItemFont.Size, FontStyleStrikeOut)
+                        Dim newFont As Font = New Font(m_ItemFont, FontStyleStrikeOut)
                         g.DrawString(s1, newFont, Brushes.Black, textRect)
                     Else
                         g.DrawString(s1, m_ItemFont, Brushes.Black, textRect)
@@ -1513,8 +1515,9 @@ Public Class CalendarPrinter
         ' Based on results of SetHourInterval, kicks column past last displayed one if necessary.
         hasMorePages = SetHourInterval()
         ' Points match the *72/100 conversions of margins and paper size, so every drawing
-        ' coordinate is in points.
-        e.Graphics.PageUnit = GraphicsUnit.Point
+        ' coordinate is in points. libgdiplus places text by the world transform alone, in the
+        ' page's own unit (a printer's points, a preview's hundredths of an inch).
+        If PD1.PrintController.IsPreview Then e.Graphics.ScaleTransform(100 / 72, 100 / 72) Else e.Graphics.PageUnit = GraphicsUnit.Point
         DrawPage(e.Graphics)
 
         ' After the last hour band of a column group, paging continues with the next group from
