@@ -26,6 +26,12 @@ Public Class BerichtDruckTests
             Dim text As String = PdfPrinter.PrintedText(since, "Berufsgruppen zur Druckprobe")
             Assert.Contains("Druckprobe Alpha", text)
             Assert.Contains("Druckprobe Beta", text)
+            ' Where the layout and the viewer put them (72 points to the inch): the title at the 1 inch
+            ' margins, the rows 0.5 and 0.8 inch below it.
+            Dim words = PdfPrinter.PrintedWords(since, "Berufsgruppen zur Druckprobe")
+            Assert.Equal(New Point(72, 72), Point.Round(words("Berufsgruppen").Single().Location))
+            Assert.Equal(108, CInt(words("Alpha").Single().Top))
+            Assert.Equal(130, CInt(words("Beta").Single().Top))
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub

@@ -47,6 +47,11 @@ Public Class PrintTests
             form.Print()
             Assert.True(printouts.Jobs >= 2, printouts.Jobs & " jobs")
             Assert.Contains("Rückenschule", PdfPrinter.PrintedText(since, "11. März 2030"))
+            ' As the preview shows it: the header's two lines one below the other, the appointment in
+            ' the row of 9 o'clock.
+            Dim words = PdfPrinter.PrintedWords(since, "11. März 2030")
+            Assert.InRange(words("März").First().Top, words("Tagesansicht").Single().Bottom, 841)
+            Assert.InRange(words("Rückenschule").First().Top, words("09").Single().Top - 6, words("10").Single().Top)
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub
@@ -55,10 +60,16 @@ Public Class PrintTests
     Public Sub LeaveTimelinePrints()
         Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "UT", "@nachname", "Urlaubsplan")
         TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", 6, "@beginn", Today.AddDays(7), "@ende", Today.AddDays(21), "@mit_id", mitId, "@text", "Sommerurlaub")
+        Dim since As Date = Date.Now
         Using boxes As New MessageBoxes, printouts As New Printouts, form As New UrlaubTimeLineForm
             form.Show()
             Control(Of MenuItem)(form, "menPrint").PerformClick()
             Assert.True(printouts.Jobs >= 1, printouts.Jobs & " jobs")
+            ' As text where the preview shows it: the year over the scale at the top margin, the
+            ' employee's row at the left margin (72 points to the inch).
+            Dim words = PdfPrinter.PrintedWords(since, "Urlaubsplan")
+            Assert.InRange(words(Today.Year.ToString()).First().Top, 72, 80)
+            Assert.InRange(words("Urlaubsplan").Single().Left, 72, 90)
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub
@@ -73,6 +84,7 @@ Public Class PrintTests
         TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", Today.AddDays(7).AddHours(9), "@ende", Today.AddDays(7).AddHours(10),
                                 "@pat_id", patId, "@status", "TERMINIERT")
         TerminPrint2Dialog.WritePrivateProfileString("Printer", "Terminzettel", New PrinterSettings().ToString(), Database.Database.GetConnectionFile())
+        Dim since As Date = Date.Now
         Using boxes As New MessageBoxes, printouts As New Printouts
             For i As Integer = 1 To 2
                 Using dialog As New TerminPrint2Dialog With {.Patient = patId}
@@ -82,6 +94,14 @@ Public Class PrintTests
                 End Using
             Next
             Assert.True(printouts.Jobs >= 2, printouts.Jobs & " jobs")
+            ' What the slip shows, on the right half of the paper: the heading, the appointment's
+            ' date and time.
+            Dim words = PdfPrinter.PrintedWords(since, "Zettel, Zora")
+            Dim paper As Single = New PrinterSettings().DefaultPageSettings.PaperSize.Width * 0.72F
+            For Each word As String In {"Zettel,", "T", Today.AddDays(7).ToString("dd.MM.yyyy"), "09:00"}
+                Assert.InRange(words(word).First().Left, paper / 2, paper)
+                Assert.InRange(words(word).First().Right, paper / 2, paper)
+            Next
             Using einstellungen As New EinstellungenDialog
                 einstellungen.Show(False)
                 Assert.Equal(New PrinterSettings().PrinterName, Control(Of Label)(einstellungen, "lblTerminzettel").Text)
