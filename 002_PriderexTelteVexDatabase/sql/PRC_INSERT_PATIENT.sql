@@ -1,8 +1,8 @@
 -- PRC_INSERT_PATIENT (PostgreSQL, for the SQL Server stand-in): 020 PatientDialog.Insert, 014
 -- XmlPatient, 002 DbPatient (card) and DbImport. Inserts an active patient for the client whose IK is
 -- @ik (else the first client) and returns its id negated. An empty @nummer takes the next free
--- number; a number already in use is error 32. The address is made by PRC_INSERT_ADRESSE or, for the
--- dialog, by PRC_GET_PATIENT_ADRESSE.
+-- number (numbers are text, e.g. TurboImport's "TM42"); a number already in use is error 32. The
+-- address is made by PRC_INSERT_ADRESSE or, for the dialog, by PRC_GET_PATIENT_ADRESSE.
 drop function if exists PRC_INSERT_PATIENT;
 create function PRC_INSERT_PATIENT(
     ben_kurz varchar default null,
@@ -29,11 +29,11 @@ language plpgsql as $$
 #variable_conflict use_variable
 declare
     v_id int;
-    v_nummer int := case when trim(coalesce(nummer, '')) ~ '^[0-9]+$' then trim(nummer)::int end;
+    v_nummer varchar := nullif(trim(coalesce(nummer, '')), '');
     v_man_id int;
 begin
     if v_nummer is null then
-        v_nummer := coalesce((select max(p.PAT_NUMMER) from ST_PATIENT p), 0) + 1;
+        v_nummer := coalesce((select max(p.PAT_NUMMER::int) from ST_PATIENT p where p.PAT_NUMMER ~ '^[0-9]{1,9}$'), 0) + 1;
     elsif exists (select 1 from ST_PATIENT p where p.PAT_NUMMER = v_nummer and coalesce(p.PAT_STATUS, 'A') <> 'D') then
         return HLP_ERROR(32, 'PRC_INSERT_PATIENT');
     end if;

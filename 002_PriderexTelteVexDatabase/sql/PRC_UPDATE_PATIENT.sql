@@ -29,7 +29,7 @@ create function PRC_UPDATE_PATIENT(
 language plpgsql as $$
 #variable_conflict use_variable
 declare
-    v_nummer int := case when trim(coalesce(nummer, '')) ~ '^[0-9]+$' then trim(nummer)::int end;
+    v_nummer varchar := nullif(trim(coalesce(nummer, '')), '');
     v_man_id int;
 begin
     if v_nummer is not null and exists (select 1 from ST_PATIENT p where p.PAT_NUMMER = v_nummer and p.PAT_ID <> id

@@ -7,7 +7,7 @@ update ST_VERSION set VER_ERLEDIGT = 0 where VER_AKTION = 'Create' and VER_DATEI
 create table if not exists ST_PATIENT (
     PAT_ID serial primary key,
     PAT_GUID uuid,
-    PAT_NUMMER int,
+    PAT_NUMMER varchar(20),
     PAT_NR int,
     PAT_NAME varchar(255),
     PAT_NACHNAME varchar(255),

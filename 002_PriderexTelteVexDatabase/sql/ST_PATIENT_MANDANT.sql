@@ -8,7 +8,7 @@ create table if not exists ST_PATIENT_MANDANT (
     PMA_ID serial primary key,
     PMA_MAN_ID int,
     PMA_PAT_ID int,
-    PMA_NUMMER int,
+    PMA_NUMMER varchar(20),
     PMA_KAT_ID int,
     PMA_TAR_ID int
 );

@@ -6,6 +6,9 @@ Public Class ImportWatcher
     Private WithEvents tmWatch As New Timers.Timer
 
     Public Sub New(Optional ByVal singleImport As Boolean = False)
+        ' The records' sync to Starke Praxis goes through Database's XmlDll, on the ini [StarkePraxis] names.
+        Database.Database.XmlDll = StarkePraxis.XmlDllFactory.GetDll("dll", False, "")
+        Database.Database.XmlDll.SetIniFile(Settings.PraxisIni)
         If Not singleImport Then
             XmlInterface.IniFileName = Settings.IniFileName
             ' The setting is in seconds. For example, 30 gives 30000 ms.

@@ -17,6 +17,8 @@ Public Class TurboImportService
     ' Der Haupteinsprungspunkt für den Prozess
     <MTAThread()> _
     Shared Sub Main()
+        ' Mono has no OleDb, DbConnection's default provider: SqlClient, as the other programs start.
+        Priderex.Common.DbConnection.Provider = Priderex.Common.DataProvider.SqlClient
         ' Index 0 of GetCommandLineArgs is the program path, so this is true only when at least
         ' one switch was given.
         If UBound(Environment.GetCommandLineArgs()) > 0 Then

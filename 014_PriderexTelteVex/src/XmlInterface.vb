@@ -376,6 +376,15 @@ Public Class XmlInterface
       GetPrivateProfileString(LocalIniSection, "Termine", "1", sb, 10, IniFileName)
       SyncDescriptor.Termin = sb.ToString = "1"
 
+      GetPrivateProfileString(LocalIniSection, "Provider", String.Empty, sb, 10, IniFileName)
+      ' Provider is a shared setting on DbConnection, so the last client section read decides it
+      ' for every connection in the process. It is read before the connection is made,
+      ' which binds the provider's native connection.
+      Select Case sb.ToString.ToUpper
+        Case "OLEDB" : Common.DbConnection.Provider = DataProvider.oleDB
+        Case "SQL" : Common.DbConnection.Provider = DataProvider.sQL
+      End Select
+
       SyncDescriptor.Connection = New DbConnection
 
       GetPrivateProfileString(LocalIniSection, "Server", String.Empty, sb, 80, IniFileName)
@@ -386,13 +395,6 @@ Public Class XmlInterface
       SyncDescriptor.Connection.UserId = sb.ToString
       GetPrivateProfileString(LocalIniSection, "Pass", String.Empty, sb, 80, IniFileName)
       SyncDescriptor.Connection.Password = sb.ToString
-      GetPrivateProfileString(LocalIniSection, "Provider", String.Empty, sb, 10, IniFileName)
-      ' Provider is a shared setting on DbConnection, so the last client section read decides it
-      ' for every connection in the process.
-      Select Case sb.ToString.ToUpper
-        Case "OLEDB" : Common.DbConnection.Provider = DataProvider.oleDB
-        Case "SQL" : Common.DbConnection.Provider = DataProvider.sQL
-      End Select
       ' The buffer size of 11 returns at most 10 characters. Parsing uses the current culture. A
       ' value that does not parse turns the client off rather than failing the call.
       GetPrivateProfileString(LocalIniSection, "Start", String.Empty, sb, 11, IniFileName)
@@ -573,10 +575,11 @@ Public Class XmlInterface
   End Function
 
   ''' <summary>
-  ''' No client is taken from the query and no connection is swapped, so the handlers use whatever
-  ''' connection they last received.
+  ''' The query's client gives the connection, as the key's does for the other calls; the
+  ''' handlers keep the connection they last received.
   ''' </summary>
   Public Function FillXml(ByVal query As String, ByVal xmlFile As String) As Long
+    ChangeConnection(query)
     Logger.WriteLine("FillXml", 0, query & ", " & xmlFile)
     Dim ReturnValue As Long = -1
     Try
