@@ -198,11 +198,12 @@ Public Class AOKPersonReader
   Public LastChange As DateTime
 
   Public Overrides Function Read() As Boolean
-    ' A False return ends the caller's While loop, not just this row. A row whose LastChange is
-    ' not greater than the saved value therefore stops the whole pass.
+    ' A False return ends the caller's While loop, not just this row. A row older than the saved
+    ' value therefore stops the whole pass; rows of the same time (the ALTER gives every existing
+    ' row one time) all pass.
     If MyBase.Read = False Then Return False
     LastChange = DataConvert.ReadDateTime(dr("LastChange"))
-    If LastChange > AOKImport.Settings.AOKLastChange Then
+    If LastChange >= AOKImport.Settings.AOKLastChange Then
       Name = DataConvert.ReadString(dr("Name"))
       Vorname = DataConvert.ReadString(dr("Vorname"))
       Strasse = DataConvert.ReadString(dr("Strasse"))

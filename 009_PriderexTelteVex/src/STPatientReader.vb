@@ -70,24 +70,25 @@ Public Class STPatientReader
   End Function
 
   Public Shared Function InsertFromST(dr As STPatientReader) As Boolean
-    Using cn As SqlClient.SqlConnection = dr.AOKConnection.GetNativeConnection(DataProvider.SqlClient)
-      Dim cmd As New SqlClient.SqlCommand("UpdatePerson", cn)
-      cmd.CommandType = CommandType.StoredProcedure
-      ' The lengths are those of the UpdatePerson parameters.
-      cmd.Parameters.AddWithValue("@nachname", Helpers.Delimit(dr.Nachname, 50))
-      cmd.Parameters.AddWithValue("@vorname", Helpers.Delimit(dr.Vorname, 30))
-      cmd.Parameters.AddWithValue("@geburtsdatum", If(dr.Geburtsdatum < #1/1/1753#, CObj(DBNull.Value), dr.Geburtsdatum))
-      cmd.Parameters.AddWithValue("@geschlecht", Helpers.Delimit(dr.Geschlecht, 1))
-      cmd.Parameters.AddWithValue("@strasse", Helpers.Delimit(dr.Strasse, 50))
-      cmd.Parameters.AddWithValue("@plz", Helpers.Delimit(dr.PLZ, 10))
-      cmd.Parameters.AddWithValue("@ort", Helpers.Delimit(dr.Ort, 50))
-      cmd.Parameters.AddWithValue("@telefon", Helpers.Delimit(dr.Telefon, 100))
-      cmd.Parameters.AddWithValue("@firma", Helpers.Delimit(dr.Firma, 100))
-      cmd.Parameters.AddWithValue("@vnummer", Helpers.Delimit(dr.VNummer, 12))
-      cmd.Parameters.AddWithValue("@lastchange", dr.LastChange)
-      cn.Open()
-      cmd.ExecuteNonQuery()
-    End Using
+    ' The native connection belongs to AOKConnection, which hands it out again: closed, not disposed.
+    Dim cn As SqlClient.SqlConnection = dr.AOKConnection.GetNativeConnection(DataProvider.SqlClient)
+    Dim cmd As New SqlClient.SqlCommand("UpdatePerson", cn)
+    cmd.CommandType = CommandType.StoredProcedure
+    ' The lengths are those of the UpdatePerson parameters.
+    cmd.Parameters.AddWithValue("@nachname", Helpers.Delimit(dr.Nachname, 50))
+    cmd.Parameters.AddWithValue("@vorname", Helpers.Delimit(dr.Vorname, 30))
+    cmd.Parameters.AddWithValue("@geburtsdatum", If(dr.Geburtsdatum < #1/1/1753#, CObj(DBNull.Value), dr.Geburtsdatum))
+    cmd.Parameters.AddWithValue("@geschlecht", Helpers.Delimit(dr.Geschlecht, 1))
+    cmd.Parameters.AddWithValue("@strasse", Helpers.Delimit(dr.Strasse, 50))
+    cmd.Parameters.AddWithValue("@plz", Helpers.Delimit(dr.PLZ, 10))
+    cmd.Parameters.AddWithValue("@ort", Helpers.Delimit(dr.Ort, 50))
+    cmd.Parameters.AddWithValue("@telefon", Helpers.Delimit(dr.Telefon, 100))
+    cmd.Parameters.AddWithValue("@firma", Helpers.Delimit(dr.Firma, 100))
+    cmd.Parameters.AddWithValue("@vnummer", Helpers.Delimit(dr.VNummer, 12))
+    cmd.Parameters.AddWithValue("@lastchange", dr.LastChange)
+    cn.Open()
+    cmd.ExecuteNonQuery()
+    cn.Close()
     Return True
   End Function
 

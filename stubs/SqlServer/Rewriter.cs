@@ -31,7 +31,7 @@ namespace SqlServer
     public Dictionary<string, string> Names = new Dictionary<string, string>();
   }
 
-  static class Rewriter
+  static partial class Rewriter
   {
     /// <summary>Stands for @@ROWCOUNT; the session puts in the count of the statement before.</summary>
     public const string RowCountMarker = "/*@@ROWCOUNT*/";
@@ -238,6 +238,7 @@ namespace SqlServer
         st.Kind = StmtKind.Skip; return st;      // NOCOUNT, ANSI_*, FMTONLY, NO_BROWSETABLE, LANGUAGE ...
       }
       if (w0 == "USE") { st.Kind = StmtKind.Use; st.Name = s[1].Orig; return st; }
+      if (w0 == "CREATE" && (w1 == "PROCEDURE" || w1 == "PROC" || w1 == "TRIGGER")) { st.Text = CreateModule(toks); return st; }
       if (w0 == "CREATE" && w1 == "DATABASE") { st.Kind = StmtKind.CreateDatabase; st.Name = s[2].Orig; return st; }
       if (w0 == "ALTER" && w1 == "DATABASE") { st.Kind = StmtKind.Skip; return st; }
       if (w0 == "BEGIN" && (w1 == "TRAN" || w1 == "TRANSACTION" || s.Count == 1)) { st.Kind = StmtKind.Begin; return st; }
