@@ -45,6 +45,8 @@ Public Class TelteVexDatabase
                 Priderex.TelteVex.Database.Database.ConnectionFileName = folder & "\connect.ini"
                 Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(TelteVexDatabase).Assembly.Location), "..", "..", "..", "..", "002_PriderexTelteVexDatabase", "src", "bin", "Debug"))
                 Priderex.TelteVex.Database.Database.Create()
+                ' Create leaves the connection open; readers that open it themselves (009's ST reader) expect it closed.
+                connection.Close()
             Finally
                 closer.Stop()
                 Directory.SetCurrentDirectory(current)

@@ -5,8 +5,10 @@ Imports Priderex.Common
 Imports Xunit
 
 ''' <summary>
-''' One pass of the ATP import: persons changed since the stored [validity] time become TelteVex
-''' patients, older ones are skipped, and the time reached is written back to config.ini.
+''' Passes of the ATP import on the stand-in ATP database (stubs/ImportSources/atp.sql): persons
+''' changed since the stored [validity] time become TelteVex patients, older ones and those without
+''' a surname are skipped, the time reached is written back to config.ini, and a person changed in
+''' the source comes over on the next pass.
 ''' </summary>
 Public Class ATPImportTests
     Implements IDisposable
@@ -27,12 +29,7 @@ Public Class ATPImportTests
             Run("master", "create database ATP_TESTS")
         Catch ex As SqlException When ex.Number = 1801
         End Try
-        ' The source table as the reader queries it, in the stand-in's PostgreSQL dialect.
-        Run("ATP_TESTS", "drop table if exists Personen; create table Personen (id int, changed timestamp, PatientenID varchar(20), " &
-            "Vorname varchar(30), NachName varchar(50), GebDat varchar(20), Strasse varchar(50), PLZ varchar(10), Ort varchar(50), " &
-            "TelPriv varchar(50), TelGesch varchar(50), TelMobil varchar(50), EMail varchar(50), Geschlecht varchar(1)); " &
-            "insert into Personen values (1, '2023-12-31', 'A1', 'Otto', 'AtpAlt', '01.02.1950', '', '', '', '', '', '', '', 'M'), " &
-            "(2, '2024-06-01 10:00', 'A123456789', 'Max', 'AtpNeu', '17.05.1964', 'Weg 2', '20095', 'Hamburg', '040 1', '040 2', '0171 1234567', '', 'm')")
+        Run("ATP_TESTS", File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(ATPImportTests).Assembly.Location), "..", "..", "..", "..", "stubs", "ImportSources", "atp.sql")))
         File.WriteAllText(Path.Combine(Application.StartupPath, "config.ini"),
             "[connection]" & vbCrLf & "server=127.0.0.1,1433" & vbCrLf & "database=ATP_TESTS" & vbCrLf & "user=sa" & vbCrLf & "pass=sa" & vbCrLf &
             "[validity]" & vbCrLf & "*=2024-01-01" & vbCrLf &
@@ -46,17 +43,26 @@ Public Class ATPImportTests
 
     <Fact>
     Public Sub ChangedPersonsBecomePatients()
+        ' Max Atpmann was last changed before the stored validity.
+        Run("ATP_TESTS", "update Personen set changed = '2023-12-31' where id = 1")
         Call New ATPImport().Import()
 
-        Assert.Equal(0, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_PATIENT where PAT_NACHNAME = 'AtpAlt'", False)))
+        Assert.Equal(0, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_PATIENT where PAT_NACHNAME = 'Atpmann' or PAT_VORNAME = 'Ohne'", False)))
         Dim ds As New DbDataSet
-        Call New DbCommand("select PAT_GESCHLECHT, PAT_GEBURTSDATUM, PAT_VNUMMER from ST_PATIENT where PAT_NACHNAME = 'AtpNeu'").Fill(ds.DataSet)
+        Call New DbCommand("select PAT_GESCHLECHT, PAT_GEBURTSDATUM, PAT_VNUMMER from ST_PATIENT where PAT_NACHNAME = 'Atpfrau'").Fill(ds.DataSet)
         Assert.Equal(1, ds.Rows.Count)
-        Assert.Equal("M", ds.GetString("PAT_GESCHLECHT"))
-        Assert.Equal(#5/17/1964#, ds.GetDateTime("PAT_GEBURTSDATUM"))
-        Assert.Equal("A123456789", ds.GetString("PAT_VNUMMER"))
+        Assert.Equal("W", ds.GetString("PAT_GESCHLECHT"))
+        Assert.Equal(#11/3/1958#, ds.GetDateTime("PAT_GEBURTSDATUM"))
+        Assert.Equal("B200300400", ds.GetString("PAT_VNUMMER"))
         ' The watermark moves to the newest change read, stored as a short de-DE date.
-        Assert.Contains("*=01.06.2024", File.ReadAllText(ATPImport.Settings.IniFileName.Replace("\", "/")).Replace(" ", ""))
+        Assert.Contains("*=02.05.2024", File.ReadAllText(ATPImport.Settings.IniFileName.Replace("\", "/")).Replace(" ", ""))
+
+        Run("ATP_TESTS", "update Personen set changed = '2024-05-03 08:00', Strasse = 'Elbchaussee 5' where id = 1")
+        Call New ATPImport().Import()
+
+        Assert.Equal("Elbchaussee 5", DbCommand.ExecuteScalar("select ADR_STRASSE from ST_PATIENT join ST_PATIENT_ADRESSE on PAD_PAT_ID = PAT_ID " &
+                                                              "join ST_ADRESSE on ADR_ID = PAD_ADR_ID where PAT_NACHNAME = 'Atpmann'", False))
+        Assert.Contains("*=03.05.2024", File.ReadAllText(ATPImport.Settings.IniFileName.Replace("\", "/")).Replace(" ", ""))
     End Sub
 
 End Class

@@ -1,22 +1,33 @@
+Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Windows.Forms
 Imports Priderex.Common
 Imports Xunit
 
 ''' <summary>
-''' Both directions of the AOK import as far as they touch TelteVex: an AOK person becomes a
-''' patient, and STPatientReader hands on the TelteVex patients changed since [lastchange] st=.
-''' Reading the AOK database itself needs SQL Server's catalog views and T-SQL procedures (see
-''' AOKReader.Open), which the stand-in has not, so it is not run here.
+''' Both directions of the AOK import, on the stand-in AOK database (stubs/ImportSources/aok.sql),
+''' whose catalog views, columns, trigger and UpdatePerson the reader sets up itself: AOK persons
+''' become patients, and STPatientReader hands on the TelteVex patients changed since [lastchange] st=.
 ''' </summary>
 Public Class AOKImportTests
     Implements IDisposable
 
+    Private Shared Function Run(sql As String, Optional catalog As String = "AOK_TESTS") As Object
+        Using c As New SqlConnection("Data Source=127.0.0.1,1433;User ID=sa;Password=sa;Initial Catalog=" & catalog)
+            c.Open()
+            Return New SqlCommand(sql, c).ExecuteScalar()
+        End Using
+    End Function
+
     ' Runs before a test method is compiled, which already starts AOKImport's Settings.
     Public Sub New()
         TelteVexDatabase.Open()
+        Try
+            Run("create database AOK_TESTS", "master")
+        Catch ex As SqlException When ex.Number = 1801
+        End Try
         File.WriteAllText(Path.Combine(Application.StartupPath, "config.ini"),
-            "[aok]" & vbCrLf & "server=127.0.0.1,1433" & vbCrLf & "database=AOK" & vbCrLf & "user=sa" & vbCrLf & "pass=sa" & vbCrLf &
+            "[aok]" & vbCrLf & "server=127.0.0.1,1433" & vbCrLf & "database=AOK_TESTS" & vbCrLf & "user=sa" & vbCrLf & "pass=sa" & vbCrLf &
             "[teltevex]" & vbCrLf & "server=127.0.0.1,1433" & vbCrLf & "database=" & DbCommand.DefaultConnection.InitialCatalog & vbCrLf & "user=sa" & vbCrLf & "pass=sa" & vbCrLf)
     End Sub
 
@@ -31,18 +42,31 @@ Public Class AOKImportTests
     End Sub
 
     <Fact>
-    Public Sub PersonBecomesPatientWithPostcodeAndTownSplit()
-        Insert("AokMuster", "50667 Köln")
+    Public Sub PassImportsPersonsAndWritesPatientsBack()
+        Run(File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(AOKImportTests).Assembly.Location), "..", "..", "..", "..", "stubs", "ImportSources", "aok.sql")))
+        DbCommand.ExecuteNonQuery("insert into ST_PATIENT (PAT_NACHNAME, PAT_VORNAME, PAT_STATUS, PAT_TIMESTAMP) values ('Tvexeins', 'Ida', 'A', getdate()), ('Tvexzwei', 'Udo', 'A', getdate())", False)
+        Call New AOKImport().Import()
+
         Dim ds As New DbDataSet
-        Call New DbCommand("select PAT_GESCHLECHT, PAT_VNUMMER, ADR_ANREDEKURZ, ADR_PLZ, ADR_ORT from ST_PATIENT " &
-                           "join ST_PATIENT_ADRESSE on PAD_PAT_ID = PAT_ID join ST_ADRESSE on ADR_ID = PAD_ADR_ID where PAT_NACHNAME = 'AokMuster'").Fill(ds.DataSet)
+        Call New DbCommand("select PAT_GESCHLECHT, PAT_VNUMMER, PAT_KAS_NAME, ADR_ANREDEKURZ, ADR_PLZ, ADR_ORT from ST_PATIENT " &
+                           "join ST_PATIENT_ADRESSE on PAD_PAT_ID = PAT_ID join ST_ADRESSE on ADR_ID = PAD_ADR_ID where PAT_NACHNAME = 'Aokfrau'").Fill(ds.DataSet)
         Assert.Equal(1, ds.Rows.Count)
-        ' Geschlecht 1 is a woman.
+        ' Geschlecht 1 is a woman; PLZ_Ort is split at its first space.
         Assert.Equal("W", ds.GetString("PAT_GESCHLECHT"))
         Assert.Equal("Frau", ds.GetString("ADR_ANREDEKURZ"))
-        Assert.Equal("X123456789", ds.GetString("PAT_VNUMMER"))
-        Assert.Equal("50667", ds.GetString("ADR_PLZ"))
-        Assert.Equal("Köln", ds.GetString("ADR_ORT"))
+        Assert.Equal("B987654321", ds.GetString("PAT_VNUMMER"))
+        Assert.Equal("AOK Nordost", ds.GetString("PAT_KAS_NAME"))
+        Assert.Equal("10115", ds.GetString("ADR_PLZ"))
+        Assert.Equal("Berlin", ds.GetString("ADR_ORT"))
+        ' A person without a surname is skipped; the TelteVex patients reach AOK through UpdatePerson.
+        Assert.Equal(0, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_PATIENT where PAT_VORNAME = 'Ohne'", False)))
+        Assert.Equal(2, Run("select count(*) from DPS2.Personen where Name in ('Tvexeins', 'Tvexzwei')"))
+
+        ' A person changed in AOK (its trigger stamps LastChange) comes over on the next pass.
+        Run("update DPS2.Personen set Strasse = 'Neuer Weg 9' where Name = 'Aokmann'")
+        Call New AOKImport().Import()
+        Assert.Equal("Neuer Weg 9", DbCommand.ExecuteScalar("select ADR_STRASSE from ST_PATIENT join ST_PATIENT_ADRESSE on PAD_PAT_ID = PAT_ID " &
+                                                            "join ST_ADRESSE on ADR_ID = PAD_ADR_ID where PAT_NACHNAME = 'Aokmann'", False))
     End Sub
 
     <Fact>

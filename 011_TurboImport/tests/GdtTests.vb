@@ -7,12 +7,12 @@ Imports Xunit
 Public Class GdtTests
 
     ''' <summary>One GDT line: three-digit length (with CRLF), field id, value.</summary>
-    Private Shared Function Line(ByVal id As String, ByVal value As String) As String
+    Friend Shared Function Line(ByVal id As String, ByVal value As String) As String
         Return (value.Length + 9).ToString("000") & id & value & vbCrLf
     End Function
 
     ''' <summary>A record of the given type whose 8100 field holds its length.</summary>
-    Private Shared Function Record(ByVal type As String, ParamArray fields As String()) As String
+    Friend Shared Function Record(ByVal type As String, ParamArray fields As String()) As String
         Dim body As String = Line("9218", "02.10") & String.Join("", fields)
         Dim length As Integer = Line("8000", type).Length + Line("8100", "00000").Length + body.Length
         Return Line("8000", type) & Line("8100", length.ToString("00000")) & body
