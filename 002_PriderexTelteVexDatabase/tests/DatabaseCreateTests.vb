@@ -10,9 +10,61 @@ Public Class DatabaseCreateTests
 
     <Fact>
     Public Sub CheckCreatesTheDatabaseAndTheUserLogsIn()
-        ' A new catalog on each run, named in a connection file as the program keeps it. The
-        ' scripts go to "database\" beside that file (MONO_IOMAP maps the backslashes).
+        Dim messages As New List(Of String)
+        Dim closer As Timer = Check("teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8), messages)
+        Try
+            ' The login as 020's MainModule.Login makes it: SUPER with an empty password.
+            Dim login As DbCommand = InsertAnmeldung("SUPER", "")
+            Assert.False(login.HasErrors, login.GetLastError().Text)
+            Dim anmeldung As Integer = DataConvert.ReadInteger(login.GetParameter("@id").ValueObject)
+            Assert.True(anmeldung > 0)
+
+            DbConnection.UserName = login.GetParameter("@ben_kurz").Value
+            Assert.Equal("SUPER", DbConnection.UserName)
+            DbConnection.LoginTime = DataConvert.ReadDateTime(login.GetParameter("@anm_zeit").ValueObject)
+            Assert.Equal(anmeldung, DataConvert.ReadInteger(DbConnection.LoginKey))
+            Assert.Equal("", String.Join(vbLf, messages))
+
+            ' A wrong password gets no login and no outputs, but no error: error 1 is
+            ' DbCommand.LoginError, a login taken over at another computer.
+            Dim refused As DbCommand = InsertAnmeldung("SUPER", "falsch")
+            Assert.False(refused.HasErrors)
+            Assert.Null(refused.GetParameter("@ben_kurz").Value)
+            Assert.Equal(Date.MinValue, DataConvert.ReadDateTime(refused.GetParameter("@anm_zeit").ValueObject))
+        Finally
+            closer.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A restart on a database that was dropped once the program had ended (as the try harness and
+    ''' StartTests drop theirs) and is made again under its name: the ended program holds no session
+    ''' on it, and Check creates it anew as the first time.
+    ''' </summary>
+    <Fact>
+    Public Sub DatabaseDroppedAfterTheProgramEndedIsCreatedAgain()
         Dim catalog As String = "teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim messages As New List(Of String)
+        Check(catalog, messages).Stop()
+        ' The program ends: its connection closes.
+        DbCommand.DefaultConnection.Close()
+        SqlClient.SqlConnection.ClearAllPools()
+        Using dropdb As Process = Process.Start(New ProcessStartInfo("dropdb", "-h 127.0.0.1 -p 5433 -U postgres " & catalog) With {.UseShellExecute = False})
+            dropdb.WaitForExit()
+            Assert.Equal(0, dropdb.ExitCode)
+        End Using
+        Check(catalog, messages).Stop()
+        ' T-SQL's + on text, as MainModule joins the names of its staff, room and device lists.
+        Assert.Equal("SUPER - Administrator", DbCommand.ExecuteScalar("select BEN_KURZ + ' - ' + BEN_NACHNAME from ST_BENUTZER where BEN_KURZ = 'SUPER'", False))
+    End Sub
+
+    ''' <summary>
+    ''' Database.Check on a new catalog named in a connection file, as the program keeps it (the
+    ''' scripts go to "database\" beside that file; MONO_IOMAP maps the backslashes). Every message
+    ''' box stands for a failure: the timer returned closes each one and adds its text to messages.
+    ''' </summary>
+    Private Shared Function Check(catalog As String, messages As List(Of String)) As Timer
+        TelteVexDatabase.ForgetLogin()
         Dim folder As String = Path.Combine(Path.GetTempPath(), catalog)
         Directory.CreateDirectory(folder)
         File.WriteAllLines(Path.Combine(folder, "connect.ini"), {
@@ -22,8 +74,6 @@ Public Class DatabaseCreateTests
         Dim current As String = Directory.GetCurrentDirectory()
         Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(DatabaseCreateTests).Assembly.Location), "..", "..", "..", "src", "bin", "Debug"))
 
-        ' Every message box stands for a failure: it is closed and its text is reported.
-        Dim messages As New List(Of String)
         Dim closer As New Timer With {.Interval = 200}
         AddHandler closer.Tick, Sub()
                                     For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
@@ -38,30 +88,15 @@ Public Class DatabaseCreateTests
             Assert.Equal("", String.Join(vbLf, messages))
             Assert.Equal(0, CInt(DbCommand.ExecuteScalar("select count(*) from ST_VERSION where VER_ERLEDIGT = 0", False)))
             Assert.True(Database.Exists("ST_TERMIN"))
-
-            ' The login as 020's MainModule.Login makes it: SUPER with an empty password.
-            Dim login As DbCommand = InsertAnmeldung("SUPER", "")
-            Assert.False(login.HasErrors, login.GetLastError().Text)
-            Dim anmeldung As Integer = DataConvert.ReadInteger(login.GetParameter("@id").ValueObject)
-            Assert.True(anmeldung > 0)
-
-            DbConnection.UserName = login.GetParameter("@ben_kurz").Value
-            Assert.Equal("SUPER", DbConnection.UserName)
-            DbConnection.LoginTime = DataConvert.ReadDateTime(login.GetParameter("@anm_zeit").ValueObject)
-            Assert.Equal(anmeldung, DataConvert.ReadInteger(DbConnection.LoginKey))
-            Assert.Equal("", String.Join(vbLf, messages))
-
-            ' A wrong password is refused with error 1 (InvalidLoginError) and no outputs.
-            Dim refused As DbCommand = InsertAnmeldung("SUPER", "falsch")
-            Assert.True(refused.HasErrors)
-            Assert.Equal(1, refused.GetLastError().Error)
-            Assert.Null(refused.GetParameter("@ben_kurz").Value)
-        Finally
+        Catch
             closer.Stop()
+            Throw
+        Finally
             Directory.SetCurrentDirectory(current)
             Directory.Delete(folder, True)
         End Try
-    End Sub
+        Return closer
+    End Function
 
     Private Shared Function InsertAnmeldung(kurz As String, passwort As String) As DbCommand
         Dim login As New DbCommand(CommandType.StoredProcedure, "PRC_INSERT_ANMELDUNG")
