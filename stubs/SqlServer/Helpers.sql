@@ -148,16 +148,15 @@ create or replace view sysservers as
          to_timestamp((select system_identifier >> 32 from pg_control_system()))::timestamp(3) as schemadate;
 create or replace view sys.database_scoped_configurations as
   select 1 as configuration_id, 'TSQL_SCALAR_UDF_INLINING'::text as name, false as value;
--- catalog views that 009's AOK import asks; names compare without regard to case, as in SQL Server
-create collation if not exists tsql_ci (provider = icu, locale = 'und-u-ks-level2', deterministic = false);
+-- catalog views that 009's AOK import asks (their names compare as text does, without regard to case)
 create or replace view sys.tables as
-  select c.oid::int as object_id, c.relname::text collate tsql_ci as name from pg_class c
+  select c.oid::int as object_id, c.relname::text as name from pg_class c
   where c.relkind in ('r', 'p') and c.relnamespace not in ('pg_catalog'::regnamespace, 'information_schema'::regnamespace);
 create or replace view sys.columns as
-  select a.attrelid::int as object_id, a.attname::text collate tsql_ci as name from pg_attribute a where a.attnum > 0 and not a.attisdropped;
+  select a.attrelid::int as object_id, a.attname::text as name from pg_attribute a where a.attnum > 0 and not a.attisdropped;
 create or replace view sys.triggers as
-  select t.oid::int as object_id, t.tgname::text collate tsql_ci as name from pg_trigger t where not t.tgisinternal;
+  select t.oid::int as object_id, t.tgname::text as name from pg_trigger t where not t.tgisinternal;
 -- procedures are functions here (README)
 create or replace view sys.objects as
-  select p.oid::int as object_id, p.proname::text collate tsql_ci as name, 'P'::char(2) as type from pg_proc p
+  select p.oid::int as object_id, p.proname::text as name, 'P'::char(2) as type from pg_proc p
   where p.prorettype <> 'trigger'::regtype and p.pronamespace not in ('pg_catalog'::regnamespace, 'information_schema'::regnamespace);

@@ -25,6 +25,17 @@ namespace SqlServer
       public void Next() { I = NextSolid(T, I); if (I < 0) I = T.Count; }
     }
 
+    /// <summary>
+    /// T-SQL, not PostgreSQL: a trigger's table follows its name (ON), a procedure's body follows
+    /// AS (PostgreSQL's is a string).
+    /// </summary>
+    static bool IsTSqlModule(List<Tok> s)
+    {
+      if (s[1].Is("TRIGGER")) { int on = s.Count > 4 && s[3].IsSym(".") ? 5 : 3; return on < s.Count && s[on].Is("ON"); }
+      int a = s.FindIndex(t => t.Is("AS"));
+      return a > 0 && a + 1 < s.Count && s[a + 1].Kind != TokKind.String;
+    }
+
     static string CreateModule(List<Tok> toks)
     {
       var m = new Module { T = toks, I = NextSolid(toks, -1) };
@@ -68,8 +79,8 @@ namespace SqlServer
       var refs = new List<string>();
       if (events.Contains("INSERT") || events.Contains("UPDATE")) refs.Add("NEW TABLE AS inserted");
       if (events.Contains("DELETE") || events.Contains("UPDATE")) refs.Add("OLD TABLE AS deleted");
-      // Unqualified names in the body are looked up in the table's schema first.
-      return "CREATE FUNCTION " + fn + "() RETURNS trigger LANGUAGE plpgsql SET search_path = " + (tableSchema ?? "public") + ", public AS " +
+      // Unqualified names in the body are looked up in the table's schema first (then as the listener's connections do).
+      return "CREATE FUNCTION " + fn + "() RETURNS trigger LANGUAGE plpgsql SET search_path = " + (tableSchema ?? "public") + ", public, pg_catalog AS " +
              Function(m, triggerBody) + "; CREATE TRIGGER " + name + " AFTER " + string.Join(" OR ", events) + " ON " + Qualified(tableSchema, table) +
              " REFERENCING " + string.Join(" ", refs) + " FOR EACH STATEMENT EXECUTE FUNCTION " + fn + "()";
     }

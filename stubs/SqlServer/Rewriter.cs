@@ -255,7 +255,7 @@ namespace SqlServer
         st.Kind = StmtKind.Skip; return st;      // NOCOUNT, ANSI_*, FMTONLY, NO_BROWSETABLE, LANGUAGE ...
       }
       if (w0 == "USE") { st.Kind = StmtKind.Use; st.Name = s[1].Orig; return st; }
-      if (w0 == "CREATE" && (w1 == "PROCEDURE" || w1 == "PROC" || w1 == "TRIGGER")) { st.Text = CreateModule(toks); return st; }
+      if (w0 == "CREATE" && (w1 == "PROCEDURE" || w1 == "PROC" || w1 == "TRIGGER") && IsTSqlModule(s)) { st.Text = CreateModule(toks); return st; }
       if (w0 == "CREATE" && w1 == "DATABASE") { st.Kind = StmtKind.CreateDatabase; st.Name = s[2].Orig; return st; }
       if (w0 == "ALTER" && w1 == "DATABASE") { st.Kind = StmtKind.Skip; return st; }
       // BACKUP DATABASE db TO DISK = 'file' [WITH ...]: Name is the catalog, Text the file (each a
