@@ -1,7 +1,8 @@
 -- PRC_FILL_KALENDER_KALENDERSPALTE (PostgreSQL, for the SQL Server stand-in): 020 CalendarForm.OnFill
 -- gets the columns to show around @datum: for the calendar @kal_id its columns in order, each with
 -- the date it shows (KSP_DATUM: @datum for weekday 0, else that weekday of @datum's week, Monday
--- first) and its resource's takt, start and 5-in-2 setting; for the patient @pat_id one column per
+-- first), the weekday of that date (KSP_WOCHENTAG, 1 = Monday: the calendar matches the plan rows by
+-- it) and its resource's takt, start and 5-in-2 setting; for the patient @pat_id one column per
 -- weekday of that week, without resource.
 drop function if exists PRC_FILL_KALENDER_KALENDERSPALTE;
 create function PRC_FILL_KALENDER_KALENDERSPALTE(
@@ -25,7 +26,8 @@ begin
                           coalesce(m.MIT_BEGINN, r.RAU_BEGINN, g.GER_BEGINN, s.KSP_BEGINN) as KSP_BEGINN,
                           case when coalesce(s.KSP_WOCHENTAG, 0) = 0 then v_tag else v_montag + make_interval(days => s.KSP_WOCHENTAG - 1) end as KSP_DATUM,
                           coalesce(m.MIT_5IN2, r.RAU_5IN2, g.GER_5IN2, s.KSP_5IN2, false) as KSP_5IN2,
-                          s.KSP_WOCHENTAG, s.KSP_TEXT, s.KSP_FOLGE
+                          extract(isodow from case when coalesce(s.KSP_WOCHENTAG, 0) = 0 then v_tag else v_montag + make_interval(days => s.KSP_WOCHENTAG - 1) end)::int as KSP_WOCHENTAG,
+                          s.KSP_TEXT, s.KSP_FOLGE
                    from ST_KALENDERSPALTE s
                    left join ST_MITARBEITER m on m.MIT_ID = s.KSP_MIT_ID
                    left join ST_RAUM r on r.RAU_ID = s.KSP_RAU_ID

@@ -1,7 +1,8 @@
 -- PRC_FILL_PATIENT (PostgreSQL, for the SQL Server stand-in): the patient list of 020 PatientGrid,
 -- PatientTask and the patient combo boxes (AuftragDialog, TerminSearchDialog, TerminGrid, SerieGrid,
 -- GruppeTerminSearchDialog), 014 XmlPatient, 006 and 007. Each row is the ST_PATIENT row with its
--- client (MAN_ID, MAN_IK, MAN_KURZ, from ST_PATIENT_MANDANT) and its first address (ADR_*).
+-- client (MAN_ID, MAN_IK, MAN_KURZ, MandantName, from ST_PATIENT_MANDANT), its number there (PMA_NUMMER,
+-- and as IndexMember, else PAT_NUMMER) and its first address (ADR_*).
 -- @unique gives one row per patient; otherwise, with @mandanten, one row per patient and client.
 -- @gru_id keeps the patients of that group; deactivated patients (status D) only with @deleted.
 drop function if exists PRC_FILL_PATIENT;
@@ -19,12 +20,13 @@ declare
     v_all boolean := not coalesce("unique", true) and coalesce(mandanten, false);
 begin
     open c for
-        select p.*, m.MAN_ID, m.MAN_IK, m.MAN_KURZ, m.MAN_NAME,
+        select p.*, m.MAN_ID, m.MAN_IK, m.MAN_KURZ, m.MAN_NAME, m.MAN_NAME as MandantName, m.PMA_NUMMER,
+               coalesce(m.PMA_NUMMER, p.PAT_NUMMER) as IndexMember,
                a.ADR_ID, a.ADR_ANREDEKURZ, a.ADR_ANREDELANG, a.ADR_NAME, a.ADR_ZUSATZ, a.ADR_STRASSE, a.ADR_LAND,
                a.ADR_PLZ, a.ADR_ORT, a.ADR_TELEFON, a.ADR_FIRMA, a.ADR_MOBIL, a.ADR_FAX, a.ADR_EMAIL, a.ADR_WEB, a.ADR_TEXT,
                concat_ws(', ', p.PAT_NACHNAME, nullif(p.PAT_VORNAME, '')) as DisplayMember
         from ST_PATIENT p
-        left join lateral (select x.* from ST_PATIENT_MANDANT pm join ST_MANDANT x on x.MAN_ID = pm.PMA_MAN_ID
+        left join lateral (select x.*, pm.PMA_NUMMER from ST_PATIENT_MANDANT pm join ST_MANDANT x on x.MAN_ID = pm.PMA_MAN_ID
                            where pm.PMA_PAT_ID = p.PAT_ID
                            order by pm.PMA_MAN_ID limit case when v_all then null else 1 end) m on true
         left join lateral (select d.* from ST_PATIENT_ADRESSE pa join ST_ADRESSE d on d.ADR_ID = pa.PAD_ADR_ID

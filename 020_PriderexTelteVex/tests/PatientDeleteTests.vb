@@ -1,0 +1,80 @@
+Imports Priderex.Common
+Imports Priderex.Control
+Imports Xunit
+
+<Collection("Database")>
+Public Class PatientDeleteTests
+
+    ''' <summary>
+    ''' Verwaltung → Patienten: the Nummer column shows the patient's number; Löschen, answered as a
+    ''' user answers (Ja, then "LÖSCHEN" and the user's short name), anonymises the patient, and the
+    ''' list finds its place again through its locator (client name, then patient name).
+    ''' </summary>
+    <Fact>
+    Public Sub DeletedPatientIsAnonymisedAndTheListFindsItsPlace()
+        Dim id As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "4711", "@nachname", "Löschmann", "@vorname", "Lea")
+        Dim shown As New List(Of String)
+        Using window As New MainWindowScope, answers As New Answers(Sub(form) Answer(form, shown)), grid As New PatientGrid
+            grid.Show(False)
+            Dim patienten As GridExBase = Control(Of GridExBase)(grid, "grdPatient")
+            grid.Locate("Löschmann")
+            Assert.Equal(id, CInt(patienten.GetValue("PAT_ID")))
+            Assert.Equal(4711, CInt(patienten.GetValue("IndexMember")))
+            Assert.True(grid.Delete())
+            grid.Locate("Anonym")
+            Assert.Equal(id, CInt(patienten.GetValue("PAT_ID")))
+        End Using
+        Assert.Equal({"Patient löschen", "PatientDeleteDialog"}, shown)
+        Assert.Equal("Anonym", CStr(DbCommand.ExecuteScalar("select PAT_NACHNAME from ST_PATIENT where PAT_ID = " & id, False)))
+    End Sub
+
+    Private Shared Sub Answer(form As Form, shown As List(Of String))
+        If form.GetType().Name = "MessageBoxForm" Then
+            shown.Add(form.Text)
+            form.DialogResult = DialogResult.Yes
+        ElseIf TypeOf form Is PatientDeleteDialog Then
+            shown.Add(form.GetType().Name)
+            Control(Of TextBox)(form, "txtDeleteText").Text = "LÖSCHEN"
+            Control(Of TextBox)(form, "txtShortName").Text = DbConnection.UserName
+            Control(Of Button)(form, "btnDelete").PerformClick()
+        End If
+    End Sub
+
+End Class
+
+''' <summary>
+''' Answers the modal windows that a job opens, as its user would: while it lives, every 200 ms each
+''' open form is handed to the answer.
+''' </summary>
+Public Class Answers
+    Implements IDisposable
+
+    Private ReadOnly m_Timer As New Timer With {.Interval = 200}
+
+    Public Sub New(answer As Action(Of Form))
+        AddHandler m_Timer.Tick, Sub()
+                                     For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                         answer(form)
+                                     Next
+                                 End Sub
+        m_Timer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Dispose()
+    End Sub
+End Class
+
+''' <summary>The main window, as MainModule keeps it after the start, while it lives (the grids and the calendar reach it).</summary>
+Public Class MainWindowScope
+    Implements IDisposable
+
+    Public Sub New()
+        MainModule.MainWindow = New MainForm
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MainModule.MainWindow.Dispose()
+        MainModule.MainWindow = Nothing
+    End Sub
+End Class
