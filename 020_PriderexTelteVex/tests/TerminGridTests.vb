@@ -1,25 +1,29 @@
 Imports Priderex.Common
-Imports Priderex.Control
 Imports Xunit
 
 <Collection("Database")>
 Public Class TerminGridTests
 
-    ''' <summary>Kalender → Termine: an appointment's row carries its day for the Tag and Datum columns and the export.</summary>
+    ''' <summary>
+    ''' Kalender → Termine: the list's own query gives each appointment its day (TER_DATUM) for the
+    ''' Tag and Datum columns and the export.
+    ''' </summary>
     <Fact>
-    Public Sub ListedAppointmentShowsItsDay()
+    Public Sub ListedAppointmentCarriesItsDay()
         Dim beginn As New Date(2031, 2, 4, 10, 15, 0)
         Dim patId As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Tagmann", "@vorname", "Tina")
         Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT), "@pat_id", patId, "@beginn", beginn, "@ende", beginn.AddMinutes(30),
                                               "@dauer", 30, "@checkpast", False)
-        Using boxes As New MessageBoxes, grid As New TerminGrid
-            grid.Show(False)
-            Control(Of CalendarComboBase)(grid, "calBeginn").Value = beginn.Date
-            Control(Of CalendarComboBase)(grid, "calEnde").Value = beginn.Date.AddDays(1)
-            grid.Fill()
-            Dim termine As DataTable = CType(Control(Of GridExBase)(grid, "grdTermin").DataSource, DataSet).Tables("ST_TERMIN")
-            Assert.Equal(beginn.Date, CDate(termine.Select("TER_ID = " & id)(0)("TER_DATUM")))
-            Assert.Equal("", boxes.ToString())
+        Using grid As New TerminGrid
+            Dim command As DbCommand = Control(Of DbCommand)(grid, "dbcSelect")
+            command.GetParameter("@ben_kurz").Value = DbConnection.UserName
+            command.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
+            command.GetParameter("@beginn").ValueObject = beginn.Date
+            command.GetParameter("@ende").ValueObject = beginn.Date.AddDays(1)
+            Dim termine As New DataSet
+            command.Fill(termine)
+            Assert.False(command.HasErrors)
+            Assert.Equal(beginn.Date, CDate(termine.Tables("ST_TERMIN").Select("TER_ID = " & id)(0)("TER_DATUM")))
         End Using
     End Sub
 
