@@ -1,6 +1,7 @@
 -- PRC_FILL_QUALIFIKATION (PostgreSQL, for the SQL Server stand-in): 020 QualifikationGrid. The
 -- qualifications, of the Berufsgruppe @ber_id when given, with the group's BER_KURZ/BER_NAME (and
--- BER_NAME as Berufsgruppe, the grid's group column); deleted ones (status D) only with @deleted.
+-- the name again as Berufsgruppe, the grid's group column);
+-- deleted ones (status D) only with @deleted.
 drop function if exists PRC_FILL_QUALIFIKATION;
 create function PRC_FILL_QUALIFIKATION(
     ben_kurz varchar default null,

@@ -12,7 +12,8 @@ Public Class StartTests
     ''' next start (MainModule.Main, connect.ini named as CONNECT= names it) finds the database,
     ''' logs SUPER in without a dialog, keeps the licence check (LizenzDialog, cancelled: read-only)
     ''' and shows the main window with today's calendar, the folder tree, the toolbar and the
-    ''' navigator; Datei → Beenden ends Main with 0.
+    ''' navigator; Datei → Beenden offers the backup of this machine's server, writes it and ends
+    ''' Main with 0.
     ''' </summary>
     <Fact(Timeout:=600000)>
     Public Async Function StartsOnANewDatabaseToTheMainWindowWithTodaysCalendar() As Task
@@ -106,10 +107,37 @@ Public Class StartTests
                 window.FolderForm.StandardName = Find(Of TreeView)(window.FolderForm).Nodes(0).Text}), Object())
             Assert.Equal(New Object() {Date.Today, True, True, True}, seen)
 
+            ' A day clicked in the navigator, the month calendar at the top right, moves the calendar to it.
+            Dim picked As Date = CDate(window.Invoke(Function() Click(Find(Of Janus.Windows.Schedule.Calendar)(window))))
+            Assert.NotEqual(Date.MinValue, picked)
+            Assert.Equal(picked, CDate(window.Invoke(Function() calendar.Datum)))
+
             Dim datei As MenuItem = window.Menu.MenuItems(0)
             window.BeginInvoke(Sub() datei.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "&Beenden").PerformClick())
+            ' connect.ini names this machine's server: Beenden offers the backup, Ja writes it into
+            ' the folder the user picks, and the message of its success is answered.
+            Dim sicherung As SicherungDialog = Nothing
+            deadline = Date.Now.AddMinutes(1)
+            Do While sicherung Is Nothing AndAlso program.IsAlive AndAlso Date.Now < deadline
+                Thread.Sleep(500)
+                sicherung = OpenForms().OfType(Of SicherungDialog)().FirstOrDefault(Function(x) x.Visible)
+            Loop
+            Assert.True(sicherung IsNot Nothing, "Datei → Beenden offered no backup")
+            sicherung.Invoke(Sub()
+                                 Control(Of TextBoxBase)(sicherung, "txtOrdner").Text = Path.GetTempPath()
+                                 Control(Of Button)(sicherung, "btnYes").PerformClick()
+                             End Sub)
+            Do Until program.Join(500) OrElse Date.Now > deadline
+                For Each box As Form In OpenForms().Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible)
+                    dialogs.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                    box.Invoke(Sub() box.Close())
+                Next
+            Loop
             Assert.True(program.Join(60000), "Datei → Beenden did not end the program")
             Assert.Equal(0, result)
+            Dim backup As String = Directory.GetFiles(Path.GetTempPath(), catalog & "_*.bak").Single()
+            File.Delete(backup)
+            Assert.Equal("Die Sicherung wurde erfolgreich durchgeführt.", dialogs.Last())
         Finally
             File.Delete(connect)
             File.Delete(create)
@@ -134,6 +162,21 @@ Public Class StartTests
             If found IsNot Nothing Then Return found
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Clicks the month calendar at the middle day of its last week (the pointer is put there, as a
+    ''' user's hand puts it) and returns the day under the pointer, as the calendar names it.
+    ''' </summary>
+    Private Shared Function Click(ByVal navigator As Janus.Windows.Schedule.Calendar) As Date
+        Dim point As New Point(navigator.Width \ 2, navigator.Height - 3)
+        Cursor.Position = navigator.PointToScreen(point)
+        Dim day As Date = navigator.GetDateAt()
+        For Each code As Integer In {&H201, &H202}   ' WM_LBUTTONDOWN, WM_LBUTTONUP
+            Dim m As Message = Message.Create(navigator.Handle, code, New IntPtr(If(code = &H201, 1, 0)), New IntPtr(point.Y << 16 Or point.X))
+            GetType(System.Windows.Forms.Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(navigator, New Object() {m})
+        Next
+        Return day
     End Function
 
     Private Shared Function Texts(ByVal c As System.Windows.Forms.Control) As String
