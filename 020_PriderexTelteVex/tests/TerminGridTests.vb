@@ -24,6 +24,8 @@ Public Class TerminGridTests
             command.Fill(termine)
             Assert.False(command.HasErrors)
             Assert.Equal(beginn.Date, CDate(termine.Tables("ST_TERMIN").Select("TER_ID = " & id)(0)("TER_DATUM")))
+            ' The program's list lives as long as the program: its handler of the patients' list goes with it.
+            DataSetFactory.RemoveHandler("PatientUnique", CType([Delegate].CreateDelegate(GetType(DataSetFactory.DataSetFactoryChangeHandler), grid, "PatientDataSetChangedHandler"), DataSetFactory.DataSetFactoryChangeHandler))
         End Using
     End Sub
 
