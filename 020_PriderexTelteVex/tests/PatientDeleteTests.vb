@@ -14,7 +14,7 @@ Public Class PatientDeleteTests
     Public Sub DeletedPatientIsAnonymisedAndTheListFindsItsPlace()
         Dim id As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "4711", "@nachname", "Löschmann", "@vorname", "Lea")
         Dim shown As New List(Of String)
-        Using window As New MainWindowScope, answers As New Answers(Sub(form) Answer(form, shown)), grid As New PatientGrid
+        Using window As New MainWindowScope, answers As New DialogAnswer(Of Form)(Sub(form) Answer(form, shown)), grid As New PatientGrid
             grid.Show(False)
             Dim patienten As GridExBase = Control(Of GridExBase)(grid, "grdPatient")
             grid.Locate("Löschmann")
@@ -40,29 +40,6 @@ Public Class PatientDeleteTests
         End If
     End Sub
 
-End Class
-
-''' <summary>
-''' Answers the modal windows that a job opens, as its user would: while it lives, every 200 ms each
-''' open form is handed to the answer.
-''' </summary>
-Public Class Answers
-    Implements IDisposable
-
-    Private ReadOnly m_Timer As New Timer With {.Interval = 200}
-
-    Public Sub New(answer As Action(Of Form))
-        AddHandler m_Timer.Tick, Sub()
-                                     For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                         answer(form)
-                                     Next
-                                 End Sub
-        m_Timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        m_Timer.Dispose()
-    End Sub
 End Class
 
 ''' <summary>The main window, as MainModule keeps it after the start, while it lives (the grids and the calendar reach it).</summary>

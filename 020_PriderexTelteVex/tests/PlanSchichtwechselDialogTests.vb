@@ -13,7 +13,7 @@ Public Class PlanSchichtwechselDialogTests
     Public Sub AddedShiftChangeIsKeptWithDateAndWeekday()
         Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "SW", "@nachname", "Schicht")
         Dim ab As New Date(2031, 5, 6)
-        Using answers As New Answers(Sub(form) Answer(form, ab)), dialog As New PlanSchichtwechselDialog With {.Mitarbeiter = mitId}
+        Using answers As New DialogAnswer(Of PlanSchichtwechselInsertDialog)(Sub(form) Answer(form, ab)), dialog As New PlanSchichtwechselDialog With {.Mitarbeiter = mitId}
             dialog.Show(False)
             Control(Of Button)(dialog, "btnAdd").PerformClick()
             Assert.Equal(DialogBaseResult.OK, dialog.Accept())
@@ -25,13 +25,11 @@ Public Class PlanSchichtwechselDialogTests
         End Using
     End Sub
 
-    Private Shared Sub Answer(form As Form, ab As Date)
-        If TypeOf form Is PlanSchichtwechselInsertDialog Then
-            Control(Of DbMultiColumnCombo)(form, "cboWochentag").Value = 2
-            Control(Of CalendarComboBase)(form, "calDatum").Value = ab
-            Control(Of CalendarComboBase)(form, "calBeginn").Value = ab.AddHours(6)
-            Control(Of Button)(form, "btnOK").PerformClick()
-        End If
+    Private Shared Sub Answer(form As PlanSchichtwechselInsertDialog, ab As Date)
+        Control(Of DbMultiColumnCombo)(form, "cboWochentag").Value = 2
+        Control(Of CalendarComboBase)(form, "calDatum").Value = ab
+        Control(Of CalendarComboBase)(form, "calBeginn").Value = ab.AddHours(6)
+        Control(Of Button)(form, "btnOK").PerformClick()
     End Sub
 
 End Class

@@ -16,7 +16,7 @@ Public Class TerminlisteDialogTests
         Dim ressourcen As New DbSetting("Terminliste", "Ressourcen", "")
         ressourcen.SetValue(mitId & "|999999")
         Dim shown As New List(Of String)
-        Using answers As New Answers(Sub(form) If TypeOf form Is ReportViewer OrElse form.GetType().Name = "MessageBoxForm" Then shown.Add(form.Text) : form.Close()),
+        Using answers As New DialogAnswer(Of Form)(Sub(form) If TypeOf form Is ReportViewer OrElse form.GetType().Name = "MessageBoxForm" Then shown.Add(form.Text) : form.Close()),
               dialog As New TerminlisteDialog
             dialog.Show(False)
             Dim mitarbeiter As DataTable = CType(Control(Of GridExBase)(dialog, "grdMitarbeiter").DataSource, DataSet).Tables(0)
