@@ -78,7 +78,7 @@ Public Class DruckvorlagenTests
                     dialog.Show()
                     Dim text As String = PagesText(dialog.Report.Document)
                     Assert.Contains("Druckprobe, Paula", text)
-                    Assert.Contains(Today.AddDays(1).ToString("dd.MM.yyyy") & " 09:00 KG DRP", text)
+                    Assert.Contains(Today.AddDays(1).ToString("dd.MM.yyyy") & " 09:00 KGD DRP", text)
                 End Using
             Finally
                 standard.SetValue(True)
@@ -234,7 +234,7 @@ Public Class DruckvorlagenTests
         m_Patient = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "4711", "@nachname", "Druckprobe", "@vorname", "Paula", "@geburtsdatum", New Date(1961, 2, 3))
         m_Mitarbeiter = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "DRP", "@nachname", "Druckprobe", "@vorname", "Dora", "@takt", 15)
         Dim anders As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "AND", "@nachname", "Anders", "@vorname", "Anton", "@takt", 15)
-        Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG", "@name", "Krankengymnastik", "@dauer", 30)
+        Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KGD", "@name", "Krankengymnastik", "@dauer", 30)
         Dim verordnet As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Verordnet", "@vorname", "Vera")
         Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "VO-4711", "@pat_id", verordnet, "@anzahl", 6, "@datum", Today, "@typ", 1)
         Serien.Procedure("PRC_INSERT_KATEGORIE", "@name", "Druckprobe-Kategorie", "@ik", "")

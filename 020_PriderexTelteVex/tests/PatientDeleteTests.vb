@@ -12,14 +12,14 @@ Public Class PatientDeleteTests
     ''' </summary>
     <Fact>
     Public Sub DeletedPatientIsAnonymisedAndTheListFindsItsPlace()
-        Dim id As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "4711", "@nachname", "Löschmann", "@vorname", "Lea")
+        Dim id As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "2323", "@nachname", "Löschmann", "@vorname", "Lea")
         Dim shown As New List(Of String)
         Using window As New MainWindowScope, answers As New DialogAnswer(Of Form)(Sub(form) Answer(form, shown)), grid As New PatientGrid
             grid.Show(False)
             Dim patienten As GridExBase = Control(Of GridExBase)(grid, "grdPatient")
             grid.Locate("Löschmann")
             Assert.Equal(id, CInt(patienten.GetValue("PAT_ID")))
-            Assert.Equal(4711, CInt(patienten.GetValue("IndexMember")))
+            Assert.Equal(2323, CInt(patienten.GetValue("IndexMember")))
             Assert.True(grid.Delete())
             grid.Locate("Anonym")
             Assert.Equal(id, CInt(patienten.GetValue("PAT_ID")))
