@@ -78,7 +78,7 @@ Public Class DruckvorlagenTests
                     dialog.Show()
                     Dim text As String = PagesText(dialog.Report.Document)
                     Assert.Contains("Druckprobe, Paula", text)
-                    Assert.Contains(Today.AddDays(1).ToString("dd.MM.yyyy") & " 09:00 KG DRP", text)
+                    Assert.Contains(Today.AddDays(1).ToString("dd.MM.yyyy") & " 09:00 KGD DRP", text)
                 End Using
             Finally
                 standard.SetValue(True)
@@ -107,7 +107,8 @@ Public Class DruckvorlagenTests
             Prepare()
             Using dialog As New TerminlisteDialog
                 dialog.Show(False)
-                Control(Of CalendarComboBase)(dialog, "calDatum").Value = Today
+                ' "Heute", as the setting Terminliste/Tag keeps it.
+                Assert.Equal(Today, CDate(Control(Of CalendarComboBase)(dialog, "calDatum").Value))
                 Dim text As String = Modal(Of ReportViewer)(Sub() dialog.Print(m_Mitarbeiter.ToString), AddressOf ViewerText)
                 Assert.Contains("DRP " & Today.ToString("dd.MM.yyyy") & " 14:00 14:45 Druckprobe, Paula", text)
                 Assert.DoesNotContain(Today.AddDays(1).ToString("dd.MM.yyyy"), text)
@@ -234,7 +235,7 @@ Public Class DruckvorlagenTests
         m_Patient = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "4711", "@nachname", "Druckprobe", "@vorname", "Paula", "@geburtsdatum", New Date(1961, 2, 3))
         m_Mitarbeiter = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "DRP", "@nachname", "Druckprobe", "@vorname", "Dora", "@takt", 15)
         Dim anders As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "AND", "@nachname", "Anders", "@vorname", "Anton", "@takt", 15)
-        Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG", "@name", "Krankengymnastik", "@dauer", 30)
+        Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KGD", "@name", "Krankengymnastik", "@dauer", 30)
         Dim verordnet As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Verordnet", "@vorname", "Vera")
         Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "VO-4711", "@pat_id", verordnet, "@anzahl", 6, "@datum", Today, "@typ", 1)
         Serien.Procedure("PRC_INSERT_KATEGORIE", "@name", "Druckprobe-Kategorie", "@ik", "")
