@@ -104,7 +104,7 @@ Public Class CalendarFormTests
     ''' </summary>
     <Fact>
     Public Sub CancelledDateOfASeriesIsReplacedAfterItsLast()
-        Using boxes As New MessageBoxes(DialogResult.Yes), info As New Bedienung(Of SerieInfoDialog)(Sub(dialog) dialog.Close())
+        Using boxes As New MessageBoxes(DialogResult.Yes), info As New DialogAnswer(Of SerieInfoDialog)(Sub(dialog) dialog.Close())
             Dim kal As Integer = Tageskalender("VS")
             Dim tag As Date = Serie(kal, 3)
             Dim form As CalendarForm = Kalender(kal, tag)

@@ -19,11 +19,11 @@ Public Class GruppeTerminTests
             Dim pat As Integer = Patient("Nord")
             Dim ik As Object = DbCommand.ExecuteScalar("select min(MAN_IK) from ST_MANDANT", False)
             Using dialog As New GruppeDialog With {.IndexValue = gru},
-                  auswahl As New Bedienung(Of PatientGrid)(Sub(grid)
+                  auswahl As New DialogAnswer(Of PatientGrid)(Sub(grid)
                                                                 grid.GridControl.SelectedIndex = New Object() {pat, ik}
                                                                 grid.OnSelect()
                                                             End Sub),
-                  zusatz As New Bedienung(Of GruppePatientDialog)(Sub(zusatzdialog) Control(Of Button)(zusatzdialog, "btnOK").PerformClick())
+                  zusatz As New DialogAnswer(Of GruppePatientDialog)(Sub(zusatzdialog) Control(Of Button)(zusatzdialog, "btnOK").PerformClick())
                 dialog.Show(False)
                 Control(Of Button)(dialog, "btnAddPatient").PerformClick()
                 Dim row As DataRow = CType(Control(Of GridExBase)(dialog, "grdPatient").DataSource, DataSet).Tables(0).Rows.Cast(Of DataRow).Single()
@@ -79,30 +79,4 @@ Public Class GruppeTerminTests
         Return DbCommand.ExecuteScalar("select PAT_NUMMER from ST_PATIENT where PAT_ID = " & pat, False).ToString
     End Function
 
-End Class
-
-''' <summary>
-''' Handles each modal window of type T that opens while it lives, as the user does who works in it;
-''' one the handling leaves open is closed.
-''' </summary>
-Public Class Bedienung(Of T As Form)
-    Implements IDisposable
-
-    Private ReadOnly m_Timer As New Timer With {.Interval = 200}
-
-    Public Sub New(handle As Action(Of T))
-        AddHandler m_Timer.Tick, Sub()
-                                     For Each form As T In Application.OpenForms.OfType(Of T).Where(Function(f) f.Modal AndAlso f.Visible).ToArray()
-                                         m_Timer.Stop()
-                                         handle(form)
-                                         If form.Visible Then form.Close()
-                                         m_Timer.Start()
-                                     Next
-                                 End Sub
-        m_Timer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        m_Timer.Dispose()
-    End Sub
 End Class

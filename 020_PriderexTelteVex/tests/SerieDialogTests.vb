@@ -41,7 +41,7 @@ Public Class SerieDialogTests
             Dim ser As Integer = Serien.Define(Today.AddDays(5), 2, TerminTyp.BESPRECHUNG)
             Serien.Procedure("PRC_DELETE_PARAMETER", "@bereich", "PRC_INSERT_SERIE")
             Using dialog As New SerieDialog With {.IndexValue = ser},
-                  teilnehmer As New Bedienung(Of TerminRessourceDialog)(Sub(ressourcen)
+                  teilnehmer As New DialogAnswer(Of TerminRessourceDialog)(Sub(ressourcen)
                                                                           ressourcen.Mitarbeiter = zweite
                                                                           Control(Of Button)(ressourcen, "btnOK").PerformClick()
                                                                       End Sub)

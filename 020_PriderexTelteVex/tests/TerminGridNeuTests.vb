@@ -12,7 +12,7 @@ Public Class TerminGridNeuTests
     <Fact>
     Public Sub NewAppointmentIsListedAndSelected()
         Using boxes As New MessageBoxes,
-              neu As New Bedienung(Of TerminInsertDialog)(Sub(dialog)
+              neu As New DialogAnswer(Of TerminInsertDialog)(Sub(dialog)
                                                              Control(Of TextBoxBase)(dialog, "txtText").Text = "Neu aus der Liste"
                                                              Control(Of ComboBox)(dialog, "cboTyp").SelectedIndex = 3
                                                              dialog.Dirty = True
