@@ -8,9 +8,9 @@ create function PRC_FILL_TERMIN_PATIENT_LEISTUNG(
 returns setof ST_TERMIN
 language sql stable as $$
     select t.* from ST_TERMIN t
-    join ST_AUFTRAG a on a.AUF_ID = auf_id and t.TER_PAT_ID = a.AUF_PAT_ID
+    join ST_AUFTRAG a on a.AUF_ID = PRC_FILL_TERMIN_PATIENT_LEISTUNG.auf_id and t.TER_PAT_ID = a.AUF_PAT_ID
     where coalesce(t.TER_DELETED, 0) <> 1
       and coalesce(t.TER_STATUS, '') not in ('GELOESCHT', 'ABGESAGT')
-      and (t.TER_AUF_ID is null or t.TER_AUF_ID = auf_id)
+      and (t.TER_AUF_ID is null or t.TER_AUF_ID = PRC_FILL_TERMIN_PATIENT_LEISTUNG.auf_id)
     order by t.TER_BEGINN, t.TER_ID
 $$;

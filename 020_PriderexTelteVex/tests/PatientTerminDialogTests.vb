@@ -22,6 +22,10 @@ Public Class PatientTerminDialogTests
             Dim termin As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT), "@beginn", beginn, "@dauer", 20,
                                                       "@pat_id", patient, "@lei_id", leistung, "@checkpast", False)
             Assert.Equal({6, 1}, Counts(auftrag, termin))
+            ' Another patient's prescription and appointment stay out of the list.
+            Dim andere As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Andere", "@vorname", "Anna")
+            Serien.Procedure("PRC_INSERT_AUFTRAG", "@pat_id", andere, "@anzahl", 6, "@datum", Today, "@typ", 1)
+            Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT), "@beginn", beginn, "@dauer", 20, "@pat_id", andere, "@lei_id", leistung, "@checkpast", False)
 
             Using dialog As New PatientTerminDialog With {.Auftrag = auftrag}
                 dialog.Show(False)
