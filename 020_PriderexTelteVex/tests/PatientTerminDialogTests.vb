@@ -30,6 +30,7 @@ Public Class PatientTerminDialogTests
             Using dialog As New PatientTerminDialog With {.Auftrag = auftrag}
                 dialog.Show(False)
                 dialog.Fill()
+                Assert.Equal(1, Control(Of DbDataSet)(dialog, "dtsTermin").Rows.Count)
                 Control(Of Button)(dialog, "btnCopy").PerformClick()
                 Assert.Equal("1", Control(Of Janus.Windows.GridEX.EditControls.EditBox)(dialog, "txtCount").Text)
             End Using
