@@ -22,7 +22,8 @@ begin
                  'ter_pat_vorname', g.TER_PAT_VORNAME, 'ter_pat_name', concat_ws(', ', g.TER_PAT_NACHNAME, g.TER_PAT_VORNAME),
                  'ter_pat_geburtsdatum', g.TER_PAT_GEBURTSDATUM, 'ter_pat_geschlecht', g.TER_PAT_GESCHLECHT,
                  'ter_auf_id', g.TER_AUF_ID, 'ter_auf_nummer', a.AUF_NUMMER, 'ter_status', coalesce(g.TER_STATUS, t.TER_STATUS)) end)).*,
-           date_trunc('day', t.TER_BEGINN) as TER_DATUM
+           date_trunc('day', t.TER_BEGINN) as TER_DATUM, to_char(t.TER_BEGINN, 'HH24:MI') as TER_BEGINNZEIT,
+           to_char(t.TER_ENDE, 'HH24:MI') as TER_ENDEZEIT
     from ST_TERMIN t
     left join ST_TERMIN_GRUPPE g on g.TER_ID = t.TER_ID and coalesce(g.TER_DELETED, 0) <> 1
     left join ST_AUFTRAG a on a.AUF_ID = g.TER_AUF_ID

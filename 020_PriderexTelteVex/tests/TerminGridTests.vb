@@ -6,7 +6,7 @@ Public Class TerminGridTests
 
     ''' <summary>
     ''' Kalender → Termine: the list's own query gives each appointment its day (TER_DATUM) for the
-    ''' Tag and Datum columns and the export.
+    ''' Tag and Datum columns, and the export its times.
     ''' </summary>
     <Fact>
     Public Sub ListedAppointmentCarriesItsDay()
@@ -23,7 +23,8 @@ Public Class TerminGridTests
             Dim termine As New DataSet
             command.Fill(termine)
             Assert.False(command.HasErrors)
-            Assert.Equal(beginn.Date, CDate(termine.Tables("ST_TERMIN").Select("TER_ID = " & id)(0)("TER_DATUM")))
+            Dim row As DataRow = termine.Tables("ST_TERMIN").Select("TER_ID = " & id)(0)
+            Assert.Equal({beginn.Date.ToString(), "10:15", "10:45"}, {CDate(row("TER_DATUM")).ToString(), CStr(row("TER_BEGINNZEIT")), CStr(row("TER_ENDEZEIT"))})
             ' The program's list lives as long as the program: its handler of the patients' list goes with it.
             DataSetFactory.RemoveHandler("PatientUnique", CType([Delegate].CreateDelegate(GetType(DataSetFactory.DataSetFactoryChangeHandler), grid, "PatientDataSetChangedHandler"), DataSetFactory.DataSetFactoryChangeHandler))
         End Using
