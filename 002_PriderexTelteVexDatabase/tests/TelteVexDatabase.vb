@@ -45,6 +45,8 @@ Public Class TelteVexDatabase
                 Priderex.TelteVex.Database.Database.ConnectionFileName = folder & "\connect.ini"
                 Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(TelteVexDatabase).Assembly.Location), "..", "..", "..", "..", "002_PriderexTelteVexDatabase", "src", "bin", "Debug"))
                 Priderex.TelteVex.Database.Database.Create()
+                ' Create leaves the connection open; readers that open it themselves (009's ST reader) expect it closed.
+                connection.Close()
             Finally
                 closer.Stop()
                 Directory.SetCurrentDirectory(current)
@@ -61,7 +63,7 @@ Public Class TelteVexDatabase
     ''' own). DbConnection keeps its PRC_GET_LOGIN command on the connection of the first login, so
     ''' with a second database in the same run it is made anew.
     ''' </summary>
-    Private Shared Sub ForgetLogin()
+    Public Shared Sub ForgetLogin()
         DbConnection.UserName = ""
         DbConnection.LoginTime = Date.MinValue
         DbConnection.LoginKey = Nothing

@@ -804,15 +804,16 @@ namespace Janus.Windows.TimeLine
             DateTime first = StartDate.Date;
             double days = Math.Max(1, (EndDate.Date.AddDays(1) - first).TotalDays);
             Rectangle bounds = e.MarginBounds;
-            // Mono's printer clips text laid out in a rectangle wrongly in its own unit (1/100
-            // inch), so that little more than the first line is left; in points scaled to 1/100
-            // inch it clips right.
+            float dayWidth = (float)(bounds.Width / days);
+            // libgdiplus places a printer page's text by the world transform alone, in points,
+            // and ignores PageScale: 1/100 inch is the printer's point with a world scale of 0.72
+            // (the Graphics stays from page to page: set afresh). A preview's page is in 1/100 inch.
             if (PrintController == null || !PrintController.IsPreview)
             {
                 e.Graphics.PageUnit = GraphicsUnit.Point;
-                e.Graphics.PageScale = 0.72f;
+                e.Graphics.ResetTransform();
+                e.Graphics.ScaleTransform(0.72f, 0.72f);
             }
-            float dayWidth = (float)(bounds.Width / days);
             int next = TimeLine.Render(e.Graphics, bounds, first, dayWidth, m_NextRow, false);
             m_NextRow = next;
             e.HasMorePages = next >= 0;
