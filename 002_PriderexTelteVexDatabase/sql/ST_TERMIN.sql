@@ -21,7 +21,7 @@ create table if not exists ST_TERMIN (
     TER_AUF_ID int,
     TER_AUF_NUMMER varchar(50),
     TER_AUF_ANZAHL int,
-    TER_AUF_COUNT varchar(255),
+    TER_AUF_COUNT int,
     TER_NUMMER int,
     TER_PAT_ID int,
     TER_PAT_NAME varchar(255),

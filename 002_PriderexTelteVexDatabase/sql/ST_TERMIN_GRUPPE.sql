@@ -33,6 +33,6 @@ create table if not exists ST_TERMIN_GRUPPE (
     Modified int,
     TER_AUF_NUMMER varchar(50),
     TER_AUF_ANZAHL int,
-    TER_AUF_COUNT varchar(255),
+    TER_AUF_COUNT int,
     TER_NUMMER int
 );
