@@ -152,6 +152,10 @@ Partial Public Class CalendarForm
                             Exit Sub
                         End If
                 End Select
+                ' The appointment is kept: its SMS reminder goes to the service, as after a drop.
+                If Database.Database.AzureFlag = 1 AndAlso DbSms.IsActive Then
+                    DbSms.UpdateTerminAsync(CType(form, TerminInsertDialog).Typ, form.IdValue, Nothing)
+                End If
             End If
 
             If CType(form, TerminInsertDialog).ShowTermine Then

@@ -235,6 +235,9 @@ Partial Public Class EinstellungenDialog
         m_SMSSettings.Absender = txtSMSSender.Text
         m_SMSSettings.Inhalt = txtSMSText.Text
         m_SMSSettings.Vorlauf = ReadInteger(cboSmsVorlauf.Text)
+        ' In Azure mode the practice's settings go to the SMS service (with the lead time DbSms uses),
+        ' which also makes DbSms read them again.
+        DbSms.UpdateKunde(New SmsDb.DataAccess.Entities.Kunde With {.SMSBenutzer = txtSmsUser.Text, .SMSPasswort = txtSMSPassword.Text, .SMSKundennummer = txtSMSClientNumber.Text, .SMSEinzeltermin = chkSMSSingleAppointment.Checked, .SMSGruppentermin = chkSMSGroupAppointment.Checked, .SMSAbsender = txtSMSSender.Text, .SMSInhalt = txtSMSText.Text, .SMSVorlauf = m_SMSSettings.Vorlauf + 1})
 
         If lstBenutzer.HasChanges Then
             lstBenutzer.Update()

@@ -205,6 +205,15 @@ Public Class TerminDialog
         If dbcUpdate.HasErrors Then Return False
 
         DbTermin.Update(IdValue, Nothing)
+        ' As the calendar does on a move or a status change: a scheduled appointment with SMS has its
+        ' reminder updated, any other has it withdrawn.
+        If Database.Database.AzureFlag = 1 AndAlso DbSms.IsActive Then
+            If chkSMS.Checked AndAlso DataConvert.ReadString(cboStatus.SelectedItem) = TerminStatus.TERMINIERT.ToString Then
+                DbSms.UpdateTerminAsync(dtsTermin.GetInteger("TER_TYP"), IdValue, Nothing)
+            Else
+                DbSms.DeleteTerminAsync(dtsTermin.GetInteger("TER_TYP"), IdValue, Nothing)
+            End If
+        End If
 
         ' An appointment of several parts (one TER_GUID) is listed once more after saving.
         If DbTermin.IsMulti(IdValue) Then

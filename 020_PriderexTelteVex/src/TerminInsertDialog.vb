@@ -350,6 +350,10 @@ Public Class TerminInsertDialog
 
         Dim id As Integer = dtsResult.GetInteger("ResultId")
         If id <= 0 Then Return Nothing
+        ' A patient who takes SMS reminders of single appointments gets one for each part booked.
+        If cboPatient.Enabled AndAlso DbShortMessageSettings.SMSEinzeltermin(DataConvert.ReadInteger(cboPatient.SelectedValue)) Then
+            Abfrage("update ST_TERMIN set TER_SMS = 1 where TER_GUID = (select TER_GUID from ST_TERMIN where TER_ID = @id)", id)
+        End If
         DbTermin.Update(id, Nothing)
 
         ' A service group books one appointment per service under one TER_GUID; they are listed
