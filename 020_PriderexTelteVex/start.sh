@@ -4,6 +4,7 @@
 # under Xvfb when there is no display. While connect.ini's catalog does not exist yet, the program
 # first runs once with CREATE=create.ini: it creates the database from Database.zip, enters the
 # opening hours and the employee of create.ini, and ends; the start after it logs in.
+# Its arguments (e.g. /AZURE) go to that start.
 set -e
 ROOT="$(cd "$(dirname "$0")/.." && pwd)"
 BIN="$ROOT/020_PriderexTelteVex/src/bin/Debug"
@@ -29,4 +30,4 @@ if [ -z "$(psql -h 127.0.0.1 -p "${SQLSERVER_PGPORT:-5433}" -U postgres -d postg
            "select 1 from pg_database where lower(datname) = lower('$CATALOG')")" ]; then
   run Priderex.TelteVex.exe CREATE=create.ini
 fi
-run Priderex.TelteVex.exe
+run Priderex.TelteVex.exe "$@"
