@@ -24,9 +24,7 @@ Public Class SmsErinnerungTerminTests
         Dim site As Integer = New Random().Next(1000, Integer.MaxValue)
         Dim service As New SmsClient.Services.SmsService(New SmsClient.BaseConfig("http://127.0.0.1:" & port & "/"))
         Using server = SmsServiceHost.Server.Start(port, "Data Source=127.0.0.1,1433;Initial Catalog=SMSDB_TESTS;User Id=sa;Password=sa"),
-              boxes As New MessageBoxes, window As New MainForm
-            MainModule.MainWindow = window
-            window.Show()
+              boxes As New MessageBoxes
             Database.Database.AzureFlag = 1
             DbSms.StandortId = site
             DbSms.Service = service
@@ -48,10 +46,13 @@ Public Class SmsErinnerungTerminTests
                 Dim patient As Integer = PatientSmsErinnerungTests.NewPatient("Termin", "Sina")
 
                 Dim tag As Date = Today.AddDays(3)
-                ' The patient's calendar (PatientTask), where "Neuer Termin" books for the patient.
-                window.ShowKalender(patient, True)
-                Dim erster As Integer = Book(window.Patientenkalender, patient, tag.AddHours(10))
-                Dim zweiter As Integer = Book(window.Patientenkalender, patient, tag.AddHours(12))
+                ' The patient's calendar (PatientTask), where "Neuer Termin" books for the patient; the
+                ' main window only lends it the toolbar.
+                MainModule.MainWindow = New MainForm With {.ToolBarForm = New ToolBarForm(New MenuItem)}
+                Dim calendar As New CalendarForm(patient, True) With {.AuftragTask = New AuftragTask, .GruppeTask = New GruppeTask, .TerminTask = New TerminTask}
+                calendar.Show()
+                Dim erster As Integer = Book(calendar, patient, tag.AddHours(10))
+                Dim zweiter As Integer = Book(calendar, patient, tag.AddHours(12))
                 Assert.Equal(2, CInt(DbCommand.ExecuteScalar("select count(*) from ST_TERMIN where TER_SMS = 1 and TER_PAT_ID = " & patient, False)))
                 Dim held = Function() Task.Run(Function() service.GetTermineAsync(site, "")).Result.Where(Function(x) x.PatientId = patient).ToList()
                 Assert.Equal(2, Until(held, Function(t) t.Count = 2).Count)
@@ -70,8 +71,7 @@ Public Class SmsErinnerungTerminTests
                 Assert.Equal({erster, 1}, {termin.TerminId, termin.Status})
                 Assert.Equal(tag.AddDays(1).AddHours(10), termin.Beginn)
                 Assert.Equal(tag.AddDays(-1).AddHours(10), termin.Sollzeit)
-                ' A new database has no opening hours yet, which the main window's calendar asks for.
-                Assert.All(boxes.Texts, Sub(text) Assert.StartsWith("Öffnungszeiten prüfen:", text))
+                Assert.Equal("", boxes.ToString())
             Finally
                 MainModule.MainWindow = Nothing
                 Database.Database.AzureFlag = 0
