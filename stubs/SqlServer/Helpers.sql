@@ -14,6 +14,7 @@ create or replace function month(timestamp) returns int language sql immutable a
 create or replace function day(timestamp) returns int language sql immutable as $$ select extract(day from $1)::int $$;
 create or replace function isnumeric(text) returns int language sql immutable as $$ select case when $1 ~ '^\s*[-+]?[0-9]*\.?[0-9]+([eE][-+]?[0-9]+)?\s*$' then 1 else 0 end $$;
 create or replace function db_name() returns text language sql stable as $$ select current_database()::text $$;
+create or replace function host_name() returns text language sql stable as $$ select nullif(current_setting('tsql.host_name', true), '') $$;
 create or replace function db_id(text) returns int language sql stable as $$ select oid::int from pg_database where lower(datname) = lower($1) $$;
 create or replace function serverproperty(text) returns text language sql stable as
 $$ select case lower($1) when 'productversion' then '15.0.2000.5' when 'edition' then 'Express Edition'

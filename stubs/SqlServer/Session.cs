@@ -44,7 +44,7 @@ namespace SqlServer
     readonly TcpClient m_Client;
     readonly TdsStream m_Io;
     NpgsqlConnection m_Pg;
-    string m_Catalog, m_LoginCatalog;
+    string m_Catalog, m_LoginCatalog, m_HostName = "";
     bool m_InTran;
     long m_TranId;
     bool m_FmtOnly;
@@ -93,11 +93,21 @@ namespace SqlServer
       try
       {
         if (m_InTran && !keepTransaction) { Exec("ROLLBACK"); m_InTran = false; }
-        if (!m_InTran) Exec("DISCARD ALL");
+        if (!m_InTran) { Exec("DISCARD ALL"); SetHostName(m_Pg); }
         if (!string.Equals(m_Catalog, m_LoginCatalog, StringComparison.OrdinalIgnoreCase)) Open(m_LoginCatalog);
         m_FmtOnly = false;
       }
       catch (Exception ex) { Program.Log("reset: " + ex.Message); }
+    }
+
+    /// <summary>The client's workstation from LOGIN7, which HOST_NAME() gives (Helpers.sql).</summary>
+    void SetHostName(NpgsqlConnection pg)
+    {
+      using (var cmd = new NpgsqlCommand("select set_config('tsql.host_name', @h, false)", pg))
+      {
+        cmd.Parameters.AddWithValue("h", m_HostName);
+        cmd.ExecuteNonQuery();
+      }
     }
 
     void Exec(string sql)
@@ -136,6 +146,7 @@ namespace SqlServer
       r.Pos = 8;
       int packetSize = r.Int();
       string Field(int at) { r.Pos = at; int off = r.UShort(); int len = r.UShort(); r.Pos = off; return r.Unicode(len); }
+      m_HostName = Field(36);
       string database = Field(68);
       if (string.IsNullOrEmpty(database)) database = "master";
       var w = new TdsWriter();
@@ -175,6 +186,7 @@ namespace SqlServer
       var pg = new NpgsqlConnection(Program.PgConnectionString(name));
       pg.Open();
       Program.EnsureHelpers(pg);
+      SetHostName(pg);
       if (m_Pg != null)
       {
         if (m_InTran) { Exec("ROLLBACK"); m_InTran = false; }
@@ -653,7 +665,8 @@ namespace SqlServer
     /// select * from proc(name => @name, ...). Columns named "retvalue" (or the function's own
     /// name, for a function returning an integer) give the return value; columns named like a
     /// byref parameter give its output value; refcursor columns are fetched as result sets (a
-    /// "retvalue" column beside them gives the return value);
+    /// "retvalue" column and columns named like byref parameters beside them give the return and
+    /// output values);
     /// anything else is a result set.
     /// </summary>
     int CallFunction(TdsWriter w, string proc, List<RpcParam> prms, Dictionary<string, object> outputs, bool passByRef)
@@ -670,12 +683,13 @@ namespace SqlServer
         var colNames = Enumerable.Range(0, reader.FieldCount).Select(i => reader.GetName(i).ToLowerInvariant()).ToList();
         var colTypes = Enumerable.Range(0, reader.FieldCount).Select(i => reader.GetDataTypeName(i)).ToList();
         if (colNames.Count == 1 && colTypes[0] == "void") { }
-        else if (colTypes.Where((t, i) => colNames[i] != "retvalue").All(t => t == "refcursor"))
+        else if (colTypes.Where((t, i) => colNames[i] != "retvalue" && !(colTypes.Contains("refcursor") && byRefNames.Contains(colNames[i]))).All(t => t == "refcursor"))
         {
           var cursors = new List<string>();
           while (reader.Read())
             for (int i = 0; i < reader.FieldCount; i++)
-              if (reader.IsDBNull(i)) { }
+              if (colTypes[i] != "refcursor" && colNames[i] != "retvalue") outputs[colNames[i]] = reader.IsDBNull(i) ? DBNull.Value : reader.GetValue(i);
+              else if (reader.IsDBNull(i)) { }
               else if (colNames[i] == "retvalue") retValue = Convert.ToInt32(reader.GetValue(i));
               else cursors.Add(reader.GetString(i));
           reader.Close();
