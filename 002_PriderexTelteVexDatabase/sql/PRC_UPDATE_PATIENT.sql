@@ -29,7 +29,7 @@ create function PRC_UPDATE_PATIENT(
 language plpgsql as $$
 #variable_conflict use_variable
 declare
-    v_nummer int := case when trim(coalesce(nummer, '')) ~ '^[0-9]+$' then trim(nummer)::int end;
+    v_nummer varchar := nullif(trim(coalesce(nummer, '')), '');
     v_man_id int;
 begin
     if v_nummer is not null and exists (select 1 from ST_PATIENT p where p.PAT_NUMMER = v_nummer and p.PAT_ID <> id
@@ -52,7 +52,7 @@ begin
         where pm.PMA_PAT_ID = id and pm.PMA_MAN_ID = v_man_id;
         if not found then
             insert into ST_PATIENT_MANDANT (PMA_MAN_ID, PMA_PAT_ID, PMA_NUMMER, PMA_KAT_ID, PMA_TAR_ID)
-            values (v_man_id, id, v_nummer, kat_id, tar_id);
+            values (v_man_id, id, coalesce(v_nummer, (select p.PAT_NUMMER from ST_PATIENT p where p.PAT_ID = id)), kat_id, tar_id);
         end if;
     end if;
 

@@ -14,10 +14,15 @@ create or replace function month(timestamp) returns int language sql immutable a
 create or replace function day(timestamp) returns int language sql immutable as $$ select extract(day from $1)::int $$;
 create or replace function isnumeric(text) returns int language sql immutable as $$ select case when $1 ~ '^\s*[-+]?[0-9]*\.?[0-9]+([eE][-+]?[0-9]+)?\s*$' then 1 else 0 end $$;
 create or replace function db_name() returns text language sql stable as $$ select current_database()::text $$;
+create or replace function host_name() returns text language sql stable as $$ select nullif(current_setting('tsql.host_name', true), '') $$;
 create or replace function db_id(text) returns int language sql stable as $$ select oid::int from pg_database where lower(datname) = lower($1) $$;
 create or replace function serverproperty(text) returns text language sql stable as
 $$ select case lower($1) when 'productversion' then '15.0.2000.5' when 'edition' then 'Express Edition'
    when 'engineedition' then '4' when 'servername' then 'TELTEVEX' when 'collation' then 'SQL_Latin1_General_CP1_CI_AS' end $$;
+-- SCOPE_IDENTITY() after an INSERT into the table: its own identity column's last value in this session
+create or replace function tsql_identity(text) returns bigint language sql volatile as $$
+  select currval(pg_get_serial_sequence($1, a.attname)) from pg_attribute a
+  where a.attrelid = $1::regclass and a.attnum > 0 and not a.attisdropped and pg_get_serial_sequence($1, a.attname) is not null limit 1 $$;
 create or replace function tsql_trancount() returns int language sql stable as $$ select case when txid_current_if_assigned() is null then 0 else 1 end $$;
 create or replace function tsql_datefirst() returns int language sql stable as $$ select coalesce(nullif(current_setting('tsql.datefirst', true), ''), '7')::int $$;
 
@@ -65,6 +70,15 @@ create or replace function datediff(text, timestamp, timestamp) returns int lang
     when lower($1) in ('millisecond', 'ms') then round((extract(epoch from $3) - extract(epoch from $2)) * 1000)
     else $3::date - $2::date end::int $$;
 
+-- a number as a date counts days from 1900-01-01: DATEDIFF(DAY, 0, x), CONVERT(datetime, <int>)
+create or replace function tsql_daytots(int) returns timestamp language sql immutable as $$ select timestamp '1900-01-01' + make_interval(days => $1) $$;
+create or replace function datediff(text, int, timestamp) returns int language sql immutable as $$ select datediff($1, tsql_daytots($2), $3) $$;
+do $$ begin
+  if not exists (select 1 from pg_cast where castsource = 'int4'::regtype and casttarget = 'timestamp'::regtype) then
+    create cast (int as timestamp) with function tsql_daytots(int);
+  end if;
+end $$;
+
 create or replace function datename(text, timestamp) returns text language sql stable as $$
   select case when lower($1) in ('weekday', 'dw', 'w') then trim(to_char($2, 'Day'))
               when lower($1) in ('month', 'mm', 'm') then trim(to_char($2, 'Month'))
@@ -100,6 +114,25 @@ do $$ begin
     create operator - (leftarg = timestamp, rightarg = float8, function = tsql_tsminus);
   end if;
 end $$;
+-- a number compared with text converts the text, '' to 0 (020 MitarbeiterDialog: TER_PAT_ID > '')
+create or replace function tsql_inttextgt(int, text) returns boolean language sql immutable as $$ select $1 > coalesce(nullif(trim($2), ''), '0')::int $$;
+do $$ begin
+  if not exists (select 1 from pg_operator where oprname = '>' and oprleft = 'int4'::regtype and oprright = 'text'::regtype) then
+    create operator > (leftarg = int, rightarg = text, function = tsql_inttextgt);
+  end if;
+end $$;
+-- text compares as in SQL Server's default collation: case-insensitive, accent-sensitive (the
+-- listener puts public before pg_catalog, so these take the place of PostgreSQL's own)
+create or replace function tsql_texteq(text, text) returns boolean language sql immutable as $$ select lower($1) operator(pg_catalog.=) lower($2) $$;
+create or replace function tsql_textne(text, text) returns boolean language sql immutable as $$ select lower($1) operator(pg_catalog.<>) lower($2) $$;
+do $$ begin
+  if not exists (select 1 from pg_operator where oprname = '=' and oprleft = 'text'::regtype and oprnamespace = 'public'::regnamespace) then
+    create operator public.= (leftarg = text, rightarg = text, function = tsql_texteq, restrict = eqsel, join = eqjoinsel);
+    create operator public.<> (leftarg = text, rightarg = text, function = tsql_textne, restrict = neqsel, join = neqjoinsel);
+    create operator public.~~ (leftarg = text, rightarg = text, function = pg_catalog.texticlike, restrict = iclikesel, join = iclikejoinsel);
+    create operator public.!~~ (leftarg = text, rightarg = text, function = pg_catalog.texticnlike, restrict = icnlikesel, join = icnlikejoinsel);
+  end if;
+end $$;
 -- bit columns are boolean: 1 and 0 compare and assign as in T-SQL
 update pg_cast set castcontext = 'i' where castsource = 'int4'::regtype and casttarget = 'bool'::regtype and castcontext <> 'i';
 
@@ -120,3 +153,17 @@ create or replace view sysservers as
          to_timestamp((select system_identifier >> 32 from pg_control_system()))::timestamp(3) as schemadate;
 create or replace view sys.database_scoped_configurations as
   select 1 as configuration_id, 'TSQL_SCALAR_UDF_INLINING'::text as name, false as value;
+-- catalog views that 009's AOK import and 023's Helpers.Database ask (their names compare as text does,
+-- without regard to case)
+create or replace view sys.tables as
+  select c.oid::int as object_id, c.relname::text as name from pg_class c
+  where c.relkind in ('r', 'p') and c.relnamespace not in ('pg_catalog'::regnamespace, 'information_schema'::regnamespace);
+create or replace view sys.columns as
+  select a.attrelid::int as object_id, a.attname::text as name from pg_attribute a where a.attnum > 0 and not a.attisdropped;
+create or replace view sys.triggers as
+  select t.oid::int as object_id, t.tgname::text as name, t.tgrelid::int as parent_id, t.tgenabled = 'D' as is_disabled
+  from pg_trigger t where not t.tgisinternal;
+-- procedures are functions here (README)
+create or replace view sys.objects as
+  select p.oid::int as object_id, p.proname::text as name, 'P'::char(2) as type from pg_proc p
+  where p.prorettype <> 'trigger'::regtype and p.pronamespace not in ('pg_catalog'::regnamespace, 'information_schema'::regnamespace);

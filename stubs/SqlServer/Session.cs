@@ -44,7 +44,7 @@ namespace SqlServer
     readonly TcpClient m_Client;
     readonly TdsStream m_Io;
     NpgsqlConnection m_Pg;
-    string m_Catalog, m_LoginCatalog;
+    string m_Catalog, m_LoginCatalog, m_HostName = "";
     bool m_InTran;
     long m_TranId;
     bool m_FmtOnly;
@@ -93,11 +93,21 @@ namespace SqlServer
       try
       {
         if (m_InTran && !keepTransaction) { Exec("ROLLBACK"); m_InTran = false; }
-        if (!m_InTran) Exec("DISCARD ALL");
+        if (!m_InTran) { Exec("DISCARD ALL"); SetHostName(m_Pg); }
         if (!string.Equals(m_Catalog, m_LoginCatalog, StringComparison.OrdinalIgnoreCase)) Open(m_LoginCatalog);
         m_FmtOnly = false;
       }
       catch (Exception ex) { Program.Log("reset: " + ex.Message); }
+    }
+
+    /// <summary>The client's workstation from LOGIN7, which HOST_NAME() gives (Helpers.sql).</summary>
+    void SetHostName(NpgsqlConnection pg)
+    {
+      using (var cmd = new NpgsqlCommand("select set_config('tsql.host_name', @h, false)", pg))
+      {
+        cmd.Parameters.AddWithValue("h", m_HostName);
+        cmd.ExecuteNonQuery();
+      }
     }
 
     void Exec(string sql)
@@ -136,6 +146,7 @@ namespace SqlServer
       r.Pos = 8;
       int packetSize = r.Int();
       string Field(int at) { r.Pos = at; int off = r.UShort(); int len = r.UShort(); r.Pos = off; return r.Unicode(len); }
+      m_HostName = Field(36);
       string database = Field(68);
       if (string.IsNullOrEmpty(database)) database = "master";
       var w = new TdsWriter();
@@ -175,6 +186,7 @@ namespace SqlServer
       var pg = new NpgsqlConnection(Program.PgConnectionString(name));
       pg.Open();
       Program.EnsureHelpers(pg);
+      SetHostName(pg);
       if (m_Pg != null)
       {
         if (m_InTran) { Exec("ROLLBACK"); m_InTran = false; }
@@ -275,6 +287,10 @@ namespace SqlServer
           Program.CreateDatabase(st.Name);
           w.Done(DoneToken, DoneMore, 0, 0);
           return;
+        case StmtKind.Backup:
+          Program.Backup(Operand(st.Name, prms), Operand(st.Text, prms));
+          w.Done(DoneToken, DoneMore, 0, 0);
+          return;
         case StmtKind.Begin: BeginTran(w); return;
         case StmtKind.Commit: EndTran(w, true); return;
         case StmtKind.Rollback: EndTran(w, false); return;
@@ -299,6 +315,14 @@ namespace SqlServer
       }
     }
 
+    /// <summary>The value of a name, a 'literal' or a @parameter.</summary>
+    static string Operand(string text, List<RpcParam> prms)
+    {
+      if (text.StartsWith("@")) return Convert.ToString(prms?.FirstOrDefault(p => string.Equals(p.Name, text, StringComparison.OrdinalIgnoreCase))?.Value);
+      if (text.StartsWith("'")) return text.Substring(1, text.Length - 2).Replace("''", "'");
+      return text;
+    }
+
     byte DoneToken => m_InRpc ? (byte)0xFF : (byte)0xFD;
 
     void BeginTran(TdsWriter w)
@@ -318,8 +342,6 @@ namespace SqlServer
       w.EnvChangeBytes((byte)(commit ? 9 : 10), new byte[0], BitConverter.GetBytes(m_TranId));
     }
 
-    static readonly Regex GermanDate = new Regex(@"^(\d{1,2})\.(\d{1,2})\.(\d{4})((?: \d{1,2}:\d{2}(?::\d{2})?)?)$");
-
     static string ParamText(object v)
     {
       switch (v)
@@ -327,7 +349,7 @@ namespace SqlServer
         case null: case DBNull _: return null;
         // A German client (de-DE, as SQL Server with language Deutsch reads it) sends dates as text
         // dd.MM.yyyy [HH:mm[:ss]]; PostgreSQL reads them day first only when written as ISO.
-        case string s when GermanDate.IsMatch(s): return GermanDate.Replace(s, "$3-$2-$1$4");
+        case string s when Rewriter.GermanDate.IsMatch(s): return Rewriter.GermanDate.Replace(s, "$3-$2-$1$4");
         case string s: return s;
         case DateTime dt: return dt.ToString("yyyy-MM-dd HH:mm:ss.fffffff", CultureInfo.InvariantCulture);
         case DateTimeOffset dto: return dto.ToString("yyyy-MM-dd HH:mm:ss.fffffffzzz", CultureInfo.InvariantCulture);
@@ -642,12 +664,14 @@ namespace SqlServer
     /// <summary>
     /// select * from proc(name => @name, ...). Columns named "retvalue" (or the function's own
     /// name, for a function returning an integer) give the return value; columns named like a
-    /// byref parameter give its output value; refcursor columns are fetched as result sets;
+    /// byref parameter give its output value; refcursor columns are fetched as result sets (a
+    /// "retvalue" column and columns named like byref parameters beside them give the return and
+    /// output values);
     /// anything else is a result set.
     /// </summary>
     int CallFunction(TdsWriter w, string proc, List<RpcParam> prms, Dictionary<string, object> outputs, bool passByRef)
     {
-      var passed = prms.Where(p => p.Name.Length > 1 && (passByRef || !p.ByRef)).ToList();
+      var passed = BitValues(proc, prms.Where(p => p.Name.Length > 1 && (passByRef || !p.ByRef)).ToList());
       string sql = "select * from \"" + proc.Replace("\"", "") + "\"(" +
                    string.Join(", ", passed.Select(p => "\"" + p.Name.TrimStart('@').ToLowerInvariant() + "\" => @" + p.Name.TrimStart('@'))) + ")";
       var sets = new List<(List<Column>, List<object[]>)>();
@@ -659,10 +683,15 @@ namespace SqlServer
         var colNames = Enumerable.Range(0, reader.FieldCount).Select(i => reader.GetName(i).ToLowerInvariant()).ToList();
         var colTypes = Enumerable.Range(0, reader.FieldCount).Select(i => reader.GetDataTypeName(i)).ToList();
         if (colNames.Count == 1 && colTypes[0] == "void") { }
-        else if (colTypes.All(t => t == "refcursor"))
+        else if (colTypes.Where((t, i) => colNames[i] != "retvalue" && !(colTypes.Contains("refcursor") && byRefNames.Contains(colNames[i]))).All(t => t == "refcursor"))
         {
           var cursors = new List<string>();
-          while (reader.Read()) for (int i = 0; i < reader.FieldCount; i++) if (!reader.IsDBNull(i)) cursors.Add(reader.GetString(i));
+          while (reader.Read())
+            for (int i = 0; i < reader.FieldCount; i++)
+              if (colTypes[i] != "refcursor" && colNames[i] != "retvalue") outputs[colNames[i]] = reader.IsDBNull(i) ? DBNull.Value : reader.GetValue(i);
+              else if (reader.IsDBNull(i)) { }
+              else if (colNames[i] == "retvalue") retValue = Convert.ToInt32(reader.GetValue(i));
+              else cursors.Add(reader.GetString(i));
           reader.Close();
           foreach (var cur in cursors)
             using (var fetch = new NpgsqlCommand("FETCH ALL FROM \"" + cur.Replace("\"", "\"\"") + "\"", m_Pg))
@@ -692,6 +721,26 @@ namespace SqlServer
         w.Done(0xFF, DoneMore | DoneCount, 0xC1, rows.Count);
       }
       return retValue;
+    }
+
+    static bool IsNumber(object v) => v is byte || v is short || v is int || v is long || v is decimal;
+
+    /// <summary>
+    /// SQL Server takes any non-zero number for a bit parameter as 1, PostgreSQL's boolean only 0
+    /// and 1: numbers passed to the function's boolean parameters become true or false.
+    /// </summary>
+    List<RpcParam> BitValues(string proc, List<RpcParam> prms)
+    {
+      if (!prms.Any(p => IsNumber(p.Value) && Convert.ToDecimal(p.Value) != 0 && Convert.ToDecimal(p.Value) != 1)) return prms;
+      var bits = new HashSet<string>();
+      using (var cmd = new NpgsqlCommand("select a.n from pg_proc p, unnest(p.proargnames, coalesce(p.proallargtypes, p.proargtypes::oid[])) a(n, t) " +
+                                         "where p.proname = @proc and a.t = 'boolean'::regtype and a.n is not null", m_Pg))
+      {
+        cmd.Parameters.AddWithValue("proc", proc);
+        using (var reader = cmd.ExecuteReader()) while (reader.Read()) bits.Add(reader.GetString(0));
+      }
+      return prms.Select(p => IsNumber(p.Value) && bits.Contains(p.Name.TrimStart('@').ToLowerInvariant())
+        ? new RpcParam { Name = p.Name, ByRef = p.ByRef, Type = p.Type, Value = Convert.ToDecimal(p.Value) != 0 } : p).ToList();
     }
 
     void WriteReturnValues(TdsWriter w, List<RpcParam> prms, Dictionary<string, object> outputs)

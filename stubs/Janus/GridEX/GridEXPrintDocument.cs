@@ -47,6 +47,15 @@ namespace Janus.Windows.GridEX
             base.OnPrintPage(e);
             if (GridEX == null) return;
             Graphics g = e.Graphics;
+            // libgdiplus places a printer page's text by the world transform alone, in points,
+            // and ignores PageScale: 1/100 inch is the printer's point with a world scale of 0.72
+            // (the Graphics stays from page to page: set afresh). A preview's page is in 1/100 inch.
+            if (PrintController == null || !PrintController.IsPreview)
+            {
+                g.PageUnit = GraphicsUnit.Point;
+                g.ResetTransform();
+                g.ScaleTransform(0.72f, 0.72f);
+            }
             Rectangle area = e.MarginBounds;
             List<GridEXColumn> columns = GridEX.ShownColumns;
             float total = 0;
@@ -60,7 +69,7 @@ namespace Janus.Windows.GridEX
             using (Font font = new Font(GridEX.Font.FontFamily, GridEX.Font.Size))
             using (Font bold = new Font(font, FontStyle.Bold))
             {
-                float lineHeight = font.GetHeight(g) + 4;
+                float lineHeight = font.GetHeight(100f) + 4;
                 float y = area.Top;
                 StringFormat format = new StringFormat(StringFormatFlags.NoWrap) { Trimming = StringTrimming.EllipsisCharacter };
                 if (next == 0 || RepeatHeaders)

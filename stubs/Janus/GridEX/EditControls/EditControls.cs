@@ -91,8 +91,19 @@ namespace Janus.Windows.GridEX.EditControls
     /// <summary>Up-down for whole numbers between Minimum and Maximum.</summary>
     public class IntegerUpDown : EditControlBase
     {
-        private readonly NumericUpDown box = new NumericUpDown { Dock = DockStyle.Fill, Minimum = int.MinValue, Maximum = int.MaxValue };
+        private readonly NumericUpDown box = new UpDown { Dock = DockStyle.Fill, Minimum = int.MinValue, Maximum = int.MaxValue };
         private TextAlignment alignment;
+
+        /// <summary>Mono lays the up-down's text box under its buttons, which then hide
+        /// right-aligned digits: the text box ends where the buttons begin.</summary>
+        private sealed class UpDown : NumericUpDown
+        {
+            protected override void OnLayout(LayoutEventArgs e)
+            {
+                base.OnLayout(e);
+                if (Controls.Count == 2 && Controls[1] is TextBox) Controls[1].Width = Math.Min(Controls[1].Width, Controls[0].Left);
+            }
+        }
 
         public IntegerUpDown()
         {
@@ -122,10 +133,13 @@ namespace Janus.Windows.GridEX.EditControls
         public override string Text { get { return box.Text; } set { box.Text = value; } }
     }
 
-    /// <summary>Up-down that steps through the entries of ValueItems; Value is the chosen entry's value.</summary>
+    /// <summary>
+    /// Up-down that steps through the entries of ValueItems; Value is the chosen entry's value.
+    /// Without entries it holds the value it is given, or typed, as text (013 CalendarPrinterDialog's hours).
+    /// </summary>
     public class ValueListUpDown : EditControlBase
     {
-        private readonly DomainUpDown box = new DomainUpDown { Dock = DockStyle.Fill, ReadOnly = true };
+        private readonly DomainUpDown box = new DomainUpDown { Dock = DockStyle.Fill };
         private readonly GridEXValueListItemCollection items;
         private TextAlignment alignment;
 
@@ -147,6 +161,7 @@ namespace Janus.Windows.GridEX.EditControls
             get
             {
                 int index = box.SelectedIndex;
+                if (items.Count == 0) return box.Text == "" ? null : box.Text;
                 return index >= 0 && index < items.Count ? items[index].Value : null;
             }
             set
@@ -158,6 +173,7 @@ namespace Janus.Windows.GridEX.EditControls
                         return;
                     }
                 box.SelectedIndex = -1;
+                if (items.Count == 0) box.Text = Convert.ToString(value);
             }
         }
 
@@ -168,6 +184,7 @@ namespace Janus.Windows.GridEX.EditControls
             object value = Value;
             box.Items.Clear();
             foreach (GridEXValueListItem item in items) box.Items.Add(item.Text ?? Convert.ToString(item.Value));
+            box.ReadOnly = items.Count > 0;
             Value = value;
         }
     }
