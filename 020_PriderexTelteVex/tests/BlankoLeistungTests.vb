@@ -24,12 +24,7 @@ Public Class BlankoLeistungTests
                                                                    grid.DialogResult = DialogResult.OK
                                                                End Sub)
                 dialog.Show(False)
-                Try
-                    GetType(AuftragDialog).GetMethod("AddLeistung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, Nothing)
-                Catch ex As TargetInvocationException When TypeOf ex.InnerException Is NullReferenceException AndAlso
-                                                           ex.InnerException.StackTrace.Contains("GridExBase.SelectRow")
-                    ' Selecting the new line needs the key column ALE_FOLGE in the grid's layout (issue 28).
-                End Try
+                GetType(AuftragDialog).GetMethod("AddLeistung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, Nothing)
                 Assert.Equal(1, picked.Count)
                 Dim line As DataRow = Control(Of DbDataSet)(dialog, "dtsAuftragLeistung").Rows(0)
                 Assert.Equal("BLANKO ER", line("ALE_REF_KURZ"))
