@@ -90,7 +90,9 @@ Public Class StartTests
                     End If
                 Else
                     window = OpenForms().OfType(Of MainForm)().FirstOrDefault(Function(x) x.Visible)
-                    If window IsNot Nothing Then calendar = CType(window.Invoke(Function() If(window.Heute IsNot Nothing AndAlso window.Heute.Visible, window.Heute, Nothing)), CalendarForm)
+                    ' The navigator's panel is shown after the calendar, in the same call.
+                    If window IsNot Nothing Then calendar = CType(window.Invoke(Function() If(window.Heute IsNot Nothing AndAlso window.Heute.Visible AndAlso
+                        Find(Of Janus.Windows.Schedule.Calendar)(window).Visible, window.Heute, Nothing)), CalendarForm)
                 End If
             Loop
             Dim shown As String = String.Join(vbLf, dialogs)
