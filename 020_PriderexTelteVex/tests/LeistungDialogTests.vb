@@ -47,8 +47,8 @@ Public Class LeistungDialogTests
             DbCommand.ExecuteNonQuery("insert into ST_BERUFSGRUPPE (BER_KURZ, BER_NAME, BER_STATUS) values ('ERG', 'Ergotherapie', 'A')", False)
             Dim ber As Integer = CInt(DbCommand.ExecuteScalar("select max(BER_ID) from ST_BERUFSGRUPPE", False))
             For Each kurz As String In {"EA", "EB"}
-                DbCommand.ExecuteNonQuery("insert into ST_MITARBEITER (MIT_KURZ, MIT_NAME, MIT_STATUS) values ('" & kurz & "', '" & kurz & "', 'A')", False)
-                DbCommand.ExecuteNonQuery("insert into ST_MITARBEITER_BERUFSGRUPPE (MBE_MIT_ID, MBE_BER_ID) select max(MIT_ID), " & ber & " from ST_MITARBEITER", False)
+                Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", kurz, "@nachname", kurz)
+                DbCommand.ExecuteNonQuery("insert into ST_MITARBEITER_BERUFSGRUPPE (MBE_MIT_ID, MBE_BER_ID) values (" & mitId & ", " & ber & ")", False)
             Next
             Dim id As Object = Neu("ET", "Ergotherapie", 45)
             Using dialog As New LeistungDialog With {.IndexValue = id}

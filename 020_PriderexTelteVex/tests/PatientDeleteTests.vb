@@ -13,6 +13,8 @@ Public Class PatientDeleteTests
     <Fact>
     Public Sub DeletedPatientIsAnonymisedAndTheListFindsItsPlace()
         Dim id As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "2323", "@nachname", "Löschmann", "@vorname", "Lea")
+        ' The patient list kept by the program (DataSetFactory) is read anew, as after a save.
+        DataSetFactory.Set("ST_PATIENT", "", Nothing)
         Dim shown As New List(Of String)
         Using window As New MainWindowScope, answers As New DialogAnswer(Of Form)(Sub(form) Answer(form, shown)), grid As New PatientGrid
             grid.Show(False)

@@ -91,8 +91,8 @@ Public Class WebApiSyncTests
                 Environment.SetEnvironmentVariable("TZ", zone)
                 TimeZoneInfo.ClearCachedData()
             End Try
-            ' A new database has no opening hours yet, which the main window's calendar asks for.
-            Assert.All(boxes.Texts, Sub(text) Assert.StartsWith("Öffnungszeiten prüfen:", text))
+            ' A new database has no opening hours or resources yet, which the main window's calendar asks for.
+            Assert.All(boxes.Texts, Sub(text) Assert.Matches("^(Öffnungszeiten|Ressourcen) prüfen:", text))
         End Using
     End Sub
 
