@@ -1,4 +1,4 @@
-﻿Imports System.ComponentModel
+Imports System.ComponentModel
 Imports System.Data
 Imports Priderex.Common
 Imports Priderex.Control
