@@ -15,9 +15,7 @@ Public Class GridLayoutTests
     Public Sub EveryLayoutCarriesItsKeysAndCaptionsItsColumns()
         Dim faults As New List(Of String)
         Using boxes As New MessageBoxes
-            For Each t As Type In GetType(MainForm).Assembly.GetTypes()
-                If t.IsAbstract OrElse Not (GetType(Form).IsAssignableFrom(t) OrElse GetType(UserControl).IsAssignableFrom(t)) OrElse
-                   t.GetConstructor(Type.EmptyTypes) Is Nothing Then Continue For
+            For Each t As Type In WindowTests.WindowTypes()
                 Dim window As System.Windows.Forms.Control
                 Try
                     window = CType(Activator.CreateInstance(t), System.Windows.Forms.Control)

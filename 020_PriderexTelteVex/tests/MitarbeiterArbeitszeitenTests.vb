@@ -23,20 +23,13 @@ Public Class MitarbeiterArbeitszeitenTests
                                     End Sub
             answer.Start()
             ' The main window whose staff folder and calendars the save refreshes.
-            MainWindow = New MainForm() With {.FolderForm = New FolderForm()}
-            Try
-                Using dialog As New MitarbeiterDialog With {.InsertMode = True}
-                    dialog.Show(False)
-                    Control(Of TextBoxBase)(dialog, "txtKurzname").Text = "NP"
-                    Control(Of TextBoxBase)(dialog, "txtNachname").Text = "Neuplan"
-                    Assert.Equal(DialogBaseResult.OK, dialog.Accept())
-                    id = dialog.IndexValue
-                End Using
-            Finally
-                MainWindow.FolderForm.Dispose()
-                MainWindow.Dispose()
-                MainWindow = Nothing
-            End Try
+            Using window As New MainWindowScope, dialog As New MitarbeiterDialog With {.InsertMode = True}
+                dialog.Show(False)
+                Control(Of TextBoxBase)(dialog, "txtKurzname").Text = "NP"
+                Control(Of TextBoxBase)(dialog, "txtNachname").Text = "Neuplan"
+                Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+                id = dialog.IndexValue
+            End Using
         End Using
         Assert.Equal({"Arbeitszeit", "Berufsgruppe", "Tagesansicht"}, asked)
         Assert.True(CInt(DbCommand.ExecuteScalar("select count(*) from ST_PLAN where PLA_TYP = 1 and PLA_MIT_ID = " & CInt(id), False)) > 0)
@@ -53,21 +46,14 @@ Public Class MitarbeiterArbeitszeitenTests
         For Each typ As String In {"1, 'ARBEITSZEIT', '2000-01-04 08:00', '2000-01-04 12:00'", "2, 'ABWESEND', '2030-01-08 08:00', '2030-01-08 12:00'"}
             DbCommand.ExecuteNonQuery("insert into ST_PLAN (PLA_MIT_ID, PLA_WOCHENTAG, PLA_WERT, PLA_TYP, PLA_STATUS, PLA_BEGINN, PLA_ENDE) values (" & id & ", 2, 1, " & typ & ")", False)
         Next
-        MainWindow = New MainForm() With {.FolderForm = New FolderForm()}
-        Try
-            Using boxes As New MessageBoxes(DialogResult.Yes), dialog As New MitarbeiterDialog With {.IndexValue = id}
-                dialog.Show(False)
-                Dim plan As TimeStatusGrid = Control(Of TimeStatusGrid)(dialog, "grdPlan")
-                plan.Values(0, 0) = 101
-                plan.ForceUpdate()
-                Assert.Equal(DialogBaseResult.OK, dialog.Accept())
-                Assert.Contains(boxes.Texts, Function(text) text.StartsWith("Plan bearbeiten: Es gibt 1 Arbeitstag,"))
-            End Using
-        Finally
-            MainWindow.FolderForm.Dispose()
-            MainWindow.Dispose()
-            MainWindow = Nothing
-        End Try
+        Using window As New MainWindowScope, boxes As New MessageBoxes(DialogResult.Yes), dialog As New MitarbeiterDialog With {.IndexValue = id}
+            dialog.Show(False)
+            Dim plan As TimeStatusGrid = Control(Of TimeStatusGrid)(dialog, "grdPlan")
+            plan.Values(0, 0) = 101
+            plan.ForceUpdate()
+            Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+            Assert.Contains(boxes.Texts, Function(text) text.StartsWith("Plan bearbeiten: Es gibt 1 Arbeitstag,"))
+        End Using
         Assert.Equal(0, CInt(DbCommand.ExecuteScalar("select count(*) from ST_PLAN where PLA_TYP = 2 and PLA_MIT_ID = " & id, False)))
     End Sub
 

@@ -40,8 +40,7 @@ Public Class MitarbeiterDeaktivierenTests
                                                       "@dauer", 30, "@mit_id", mitarbeiter, "@checkpast", False)
             Dim told As String = ""
             ' The main window whose prescriptions and staff folder the dialog refreshes.
-            MainWindow = New MainForm() With {.FolderForm = New FolderForm()}
-            Using dialog As New MitarbeiterDialog With {.IndexValue = mitarbeiter},
+            Using window As New MainWindowScope, dialog As New MitarbeiterDialog With {.IndexValue = mitarbeiter},
                   asked As New DialogAnswer(Of MitarbeiterDeactivateDialog)(Sub(d)
                                                                                   told = Control(Of Label)(d, "Label1").Text
                                                                                   Control(Of TextBoxBase)(d, "txtDeactivate").Text = "DEAKTIVIEREN"
@@ -52,9 +51,6 @@ Public Class MitarbeiterDeaktivierenTests
                 Assert.False(dialog.Update())
                 Assert.True(dialog.Update())
             End Using
-            MainWindow.FolderForm.Dispose()
-            MainWindow.Dispose()
-            MainWindow = Nothing
             Assert.Contains("noch 1 Termine mit 0 Patienten", told)
             Assert.True(CBool(DbCommand.ExecuteScalar("select TER_DELETED from ST_TERMIN where TER_ID = " & termin, False)))
             Assert.Equal("I", CStr(DbCommand.ExecuteScalar("select MIT_STATUS from ST_MITARBEITER where MIT_ID = " & mitarbeiter, False)))

@@ -44,15 +44,19 @@ Public Class PatientDeleteTests
 
 End Class
 
-''' <summary>The main window, as MainModule keeps it after the start, while it lives (the grids and the calendar reach it).</summary>
+''' <summary>
+''' The main window with its folder list, as MainModule keeps it after the start, while it lives
+''' (the grids, dialogs and the calendar reach it).
+''' </summary>
 Public Class MainWindowScope
     Implements IDisposable
 
     Public Sub New()
-        MainModule.MainWindow = New MainForm
+        MainModule.MainWindow = New MainForm With {.FolderForm = New FolderForm()}
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        MainModule.MainWindow.FolderForm.Dispose()
         MainModule.MainWindow.Dispose()
         MainModule.MainWindow = Nothing
     End Sub

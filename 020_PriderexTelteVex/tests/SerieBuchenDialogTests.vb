@@ -54,12 +54,9 @@ Public Module Serien
 
     ''' <summary>Runs a procedure for the logged-in user and returns its return value (a new id is negative).</summary>
     Public Function Procedure(name As String, ParamArray values() As Object) As Integer
-        Dim command As New DbCommand(name) With {.CommandType = CommandType.StoredProcedure}
-        command.Parameters.Add(New DbParameter("@ben_kurz", DbConnection.UserName))
-        command.Parameters.Add(New DbParameter("@anm_zeit", GetType(Date)) With {.ValueObject = DbConnection.LoginTime})
-        For i As Integer = 0 To values.Length - 1 Step 2
-            command.Parameters.Add(New DbParameter(CStr(values(i)), values(i + 1).GetType()) With {.ValueObject = values(i + 1)})
-        Next
+        Dim command As DbCommand = TelteVexDatabase.Procedure(name, New Object() {"@ben_kurz", DbConnection.UserName, "@anm_zeit", DbConnection.LoginTime}.Concat(values).ToArray())
+        command.HasResult = True
+        command.ShowErrors = True
         command.Execute()
         Return command.RetValue
     End Function

@@ -31,7 +31,7 @@ Public Class TerminDialogTests
         Using boxes As New MessageBoxes
             Dim id As Integer = Book("Teambesprechung")
             Assert.True(id > 0, boxes.ToString())
-            Dim row As DataRow = Stored(id)
+            Dim row As DataRow = CalendarFormTests.Gespeichert(id)
             Assert.Equal(CInt(TerminTyp.VERWALTUNG), CInt(row("TER_TYP")))
             Assert.Equal(New Date(2030, 3, 5, 9, 30, 0), CDate(row("TER_BEGINN")))
             Assert.Equal(45, CInt(row("TER_DAUER")))
@@ -50,7 +50,7 @@ Public Class TerminDialogTests
                 Assert.True(dialog.Update())
                 Assert.True(dialog.Delete())
             End Using
-            Dim row As DataRow = Stored(id)
+            Dim row As DataRow = CalendarFormTests.Gespeichert(id)
             Assert.Equal("Besprechung verschoben", CStr(row("TER_TEXT")))
             Assert.Equal(60, CInt(row("TER_DAUER")))
             Assert.Equal(TerminStatus.GELOESCHT.ToString, CStr(row("TER_STATUS")))
@@ -92,12 +92,6 @@ Public Class TerminDialogTests
             dialog.Accept()
             Return DataConvert.ReadInteger(dialog.IndexValue)
         End Using
-    End Function
-
-    Private Shared Function Stored(id As Integer) As DataRow
-        Dim result As New DataSet
-        DbCommand.Fill(result, "select TER_TYP, TER_BEGINN, TER_DAUER, TER_TEXT, TER_STATUS from ST_TERMIN where TER_ID = " & id, False)
-        Return result.Tables(0).Rows(0)
     End Function
 
 End Class

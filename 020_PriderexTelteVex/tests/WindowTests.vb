@@ -14,9 +14,7 @@ Public Class WindowTests
     Public Sub EveryWindowIsBuiltFromItsResources()
         Dim faults As New List(Of String)
         Using boxes As New MessageBoxes
-            For Each t As Type In GetType(MainForm).Assembly.GetTypes()
-                If t.IsAbstract OrElse Not (GetType(Form).IsAssignableFrom(t) OrElse GetType(UserControl).IsAssignableFrom(t)) OrElse
-                   t.GetConstructor(Type.EmptyTypes) Is Nothing Then Continue For
+            For Each t As Type In WindowTypes()
                 Try
                     CType(Activator.CreateInstance(t), IDisposable).Dispose()
                 Catch ex As Reflection.TargetInvocationException
@@ -31,5 +29,11 @@ Public Class WindowTests
         End Using
         Assert.Empty(faults)
     End Sub
+
+    ''' <summary>The program's forms and user controls that it can new up without arguments.</summary>
+    Friend Shared Function WindowTypes() As IEnumerable(Of Type)
+        Return GetType(MainForm).Assembly.GetTypes().Where(Function(t) Not t.IsAbstract AndAlso
+            (GetType(Form).IsAssignableFrom(t) OrElse GetType(UserControl).IsAssignableFrom(t)) AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+    End Function
 
 End Class
