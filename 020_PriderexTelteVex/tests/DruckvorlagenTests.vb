@@ -196,6 +196,25 @@ Public Class DruckvorlagenTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The designer's Vorschau runs a list with its parameters' defaults: its dates '' are read as
+    ''' 1900-01-01, as SQL Server reads them, and the list shows without appointments.
+    ''' </summary>
+    <Fact>
+    Public Sub DesignerPreviewsAListWithItsDefaultDates()
+        Using boxes As New MessageBoxes
+            Prepare()
+            Dim id As Integer = CInt(DbCommand.ExecuteScalar("select REP_ID from ST_REPORT where REP_NAME = 'terminliste.rpx' and REP_STATUS = 'A'", False))
+            Using designer As New ReportDesigner With {.ReportId = id}
+                designer.Show()
+                Dim preview As String = Modal(Of ReportViewer)(Sub() Control(Of DotNetWidgets.DotNetToolbarButtonItem)(designer, "btnPreview").PerformClick(), AddressOf ViewerText)
+                Assert.Contains("Terminliste", preview)
+                Assert.DoesNotContain("Druckprobe", preview)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ViewerSavesThePagesAsPdf()
         Using boxes As New MessageBoxes

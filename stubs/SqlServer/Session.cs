@@ -426,6 +426,14 @@ namespace SqlServer
           if (m_InTran) Exec("ROLLBACK TO SAVEPOINT tsql_statement");
           RunSql(w, sql, prms, names, true);
         }
+        catch (PostgresException pe) when (pe.SqlState == "22007" && !typed && pe.MessageText.EndsWith("\"\"") && pe.Where?.Contains("parameter $") == true)
+        {
+          // SQL Server converts '' to 1900-01-01 where it takes it as a date: so does the parameter $n that failed
+          if (m_InTran) Exec("ROLLBACK TO SAVEPOINT tsql_statement");
+          int n = int.Parse(Regex.Match(pe.Where, @"parameter \$(\d+)").Groups[1].Value);
+          string name = cmd.Statements.Select(s => s.InputParameters.ElementAtOrDefault(n - 1)).First(p => "".Equals(p?.Value)).ParameterName;
+          RunSql(w, sql, prms.Select(p => p.Name.TrimStart('@') == name ? new RpcParam { Name = p.Name, Value = "1900-01-01" } : p).ToList(), names, false);
+        }
       }
     }
 
