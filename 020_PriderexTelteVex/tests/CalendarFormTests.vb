@@ -134,6 +134,40 @@ Public Class CalendarFormTests
     End Sub
 
     ''' <summary>
+    ''' Wahrgenommen on the second appointment of a prescription with an unpaid co-payment asks
+    ''' "Zuzahlung prüfen", and Ja previews the practice software's request for the prescription
+    ''' that was written back to it (the order, then its patient, side by side).
+    ''' </summary>
+    <Fact>
+    Public Sub ZuzahlungPruefenPreviewsTheRequestOfAWrittenBackPrescription()
+        Dim dll As StarkePraxis.IXmlDll = XmlInterface.XmlDll
+        XmlInterface.XmlDll = StarkePraxis.XmlDllFactory.GetDll("dll", False, IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "sp_" & Guid.NewGuid().ToString("N"))).FullName)
+        Database.XmlDll = XmlInterface.XmlDll
+        Try
+            Using boxes As New MessageBoxes(DialogResult.Yes), preview As New DialogAnswer(Of PrintPreviewDialog)(Sub(dialog) dialog.Close())
+                Dim kal As Integer = Tageskalender("ZZ")
+                Dim pat As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Zahler", "@vorname", "Zora")
+                Dim auf As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "VO-ZZ", "@pat_id", pat, "@anzahl", 6, "@typ", 1, "@voranschlag", 10D)
+                Dim book = Function(stunde As Integer) -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.AUFTRAG), "@beginn", Montag.AddHours(stunde),
+                                                                         "@dauer", 30, "@auf_id", auf, "@pat_id", pat, "@mit_id", Spalte(kal), "@checkpast", False)
+                book(8)
+                Dim zweiter As Integer = book(9)
+                ' As a status change writes the prescription back while the interface is on.
+                Assert.True(DbTermin.UpdateAuftrag(auf))
+                Dim form As CalendarForm = Kalender(kal, Montag)
+                Zellen(form)
+                form.SelectedCalendar = Control(Of CalendarGrid)(form, "CalendarGrid")
+                form.SelectedCalendar.SelectedIndex = zweiter
+                Control(Of MenuItem)(form, "menWahrgenommen").PerformClick()
+                Assert.Contains("Zuzahlung prüfen", boxes.ToString())
+                Assert.NotEqual(0, preview.Count)
+            End Using
+        Finally
+            XmlInterface.XmlDll = dll
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A weekly series of the employee of calendar kal (and of a further employee, each a part),
     ''' 9:00 for 30 minutes, from a week ahead for anzahl dates, defined and booked; returns its
     ''' first day.

@@ -10,6 +10,7 @@ using System.IO;
 using System.Linq;
 using System.Text;
 using System.Windows.Forms;
+using System.Xml;
 using System.Xml.Linq;
 using StarkePraxis.Settings;
 
@@ -150,9 +151,15 @@ namespace StarkePraxis
             }
         }
 
+        /// <summary>The first element: a record's data may hold several side by side (an order,
+        /// then its tariff, patient, services and appointments).</summary>
         private static XElement Parse(string xml)
         {
-            return XDocument.Parse(xml).Root;
+            using (var reader = XmlReader.Create(new StringReader(xml), new XmlReaderSettings { ConformanceLevel = ConformanceLevel.Fragment }))
+            {
+                reader.MoveToContent();
+                return (XElement)XNode.ReadFrom(reader);
+            }
         }
 
         /// <summary>The key's attributes over the data's.</summary>
