@@ -103,6 +103,10 @@ namespace Janus.Windows.GridEX.EditControls
                 base.OnLayout(e);
                 if (Controls.Count == 2 && Controls[1] is TextBox) Controls[1].Width = Math.Min(Controls[1].Width, Controls[0].Left);
             }
+
+            /// <summary>Mono keeps ChangingText set when the text it writes is the one shown, and then
+            /// takes the next typed text for its own, which Value never reads: .NET clears it.</summary>
+            public override string Text { get { return base.Text; } set { base.Text = value; ChangingText = false; } }
         }
 
         public IntegerUpDown()
