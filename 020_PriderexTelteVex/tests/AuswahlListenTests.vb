@@ -33,4 +33,21 @@ Public Class AuswahlListenTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Geschlecht chosen for a new patient sets the short salutation to its entry (Herrn), and the
+    ''' long one follows as when that entry is picked by hand.
+    ''' </summary>
+    <Fact>
+    Public Sub ChosenSexSetsBothSalutations()
+        Using boxes As New MessageBoxes
+            Using dialog As New PatientDialog With {.InsertMode = True}
+                dialog.Show(False)
+                Control(Of TextBoxBase)(dialog, "txtNachname").Text = "Anrede"
+                Control(Of DbMultiColumnCombo)(dialog, "cboGeschlecht").Value = "M"
+                Assert.Equal({"Herrn", "Sehr geehrter Herr Anrede"}, {Control(Of DbMultiColumnCombo)(dialog, "cboAnredeKurz").Value, Control(Of TextBoxBase)(dialog, "txtAnredeLang").Text})
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
 End Class

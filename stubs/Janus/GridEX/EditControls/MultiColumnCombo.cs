@@ -146,7 +146,7 @@ namespace Janus.Windows.GridEX.EditControls
         }
 
         [Browsable(true), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)]
-        public override string Text { get { return box.Text; } set { box.Text = value; } }
+        public override string Text { get { return box.Text; } set { box.Text = value; MatchText(); } }
 
         /// <summary>Nothing until the window exists: while a form is being built its combos choose
         /// no first row (013's SelectFirst skips them then), as their handlers may read combos
@@ -254,7 +254,7 @@ namespace Janus.Windows.GridEX.EditControls
             }
         }
 
-        /// <summary>In Combo style a typed text chooses the row whose display text it is.</summary>
+        /// <summary>A text typed (in Combo style) or set chooses the row whose display text it is.</summary>
         private void MatchText()
         {
             for (int i = 0; i < list.RowCount; i++)
