@@ -23,8 +23,9 @@ Public Class TerminGruppeWahrnehmenDialogTests
                 Dim grid As GridExBase = Control(Of GridExBase)(dialog, "grdTeilnehmer")
                 Assert.Equal({True, True}, grid.GetRows().Select(Function(row) CBool(row.Cells("CheckMember").Value)))
                 ' The user clicks the tick of the second row (Berg) away.
-                grid.Row = 1
-                grid.Controls.OfType(Of DataGridView).Single().Rows(1).Cells(0).Value = False
+                Dim view As DataGridView = grid.Controls.OfType(Of DataGridView).Single()
+                view.CurrentCell = view.Rows(1).Cells(0)
+                GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New DataGridViewCellEventArgs(0, 1)})
                 Assert.Equal(DialogBaseResult.OK, dialog.Accept())
             End Using
             Assert.Equal(TerminStatus.WAHRGENOMMEN.ToString, Status(ter, alt))
