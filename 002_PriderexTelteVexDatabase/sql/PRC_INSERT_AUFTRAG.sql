@@ -2,7 +2,7 @@
 -- insert an active prescription of the client whose IK is @ik (else the first client) and return its
 -- id negated; a number the client already has is error 34. Without a number (entered while the
 -- interface was off) AUF_NUMMER is empty, not null: DbAuftrag builds its import key from it. @ausserorts and @kilometer have no
--- column. The services follow through PRC_INSERT_AUFTRAG_LEISTUNG.
+-- column. Without @typ the prescription is KASSE (1). The services follow through PRC_INSERT_AUFTRAG_LEISTUNG.
 drop function if exists PRC_INSERT_AUFTRAG;
 create function PRC_INSERT_AUFTRAG(
     ben_kurz varchar default null,
@@ -49,7 +49,7 @@ begin
         AUF_OFFEN, AUF_HAUSBESUCH, AUF_TAR_ID, AUF_STATUS, AUF_BLANKO, AUF_BLANKO_EXTERN, AUF_BLANKO_GELB, AUF_BLANKO_ROT,
         AUF_DRINGLICH, AUF_ENTLASS, AUF_EXTERN, AUF_FREQUENZART, AUF_FREQUENZVON, AUF_FREQUENZBIS, AUF_VORANSCHLAG, AUF_WEGEZEIT,
         AUF_ZUZAHLUNG, AUF_ZUZ_BETRAG, AUF_ZUZ_STATUS, AUF_ANM_ID, AUF_TIMESTAMP)
-    values (v_man_id, coalesce(nummer, ''), text, typ, pat_id, datum, beginn, anzahl, coalesce(bisher, 0),
+    values (v_man_id, coalesce(nummer, ''), text, coalesce(typ, 1), pat_id, datum, beginn, anzahl, coalesce(bisher, 0),
         greatest(coalesce(anzahl, 0) - coalesce(bisher, 0), 0), coalesce(hausbesuch, false), tar_id, 'A', coalesce(blanko, false),
         coalesce(blanko_extern, 0) <> 0, blanko_gelb, blanko_rot,
         coalesce(dringlich, false), coalesce(entlass, false), extern, frequenzart, frequenzvon, frequenzbis, voranschlag, wegezeit,

@@ -1,6 +1,6 @@
 -- PRC_UPDATE_AUFTRAG (PostgreSQL, for the SQL Server stand-in): 020 AuftragDialog and 014 XmlAuftrag
 -- write the prescription @id (status @status, default A) and recount it (PRC_RECALC_AUFTRAG).
--- @ausserorts, @kilometer and 014's @termine have no column.
+-- Without @typ the prescription is KASSE (1). @ausserorts, @kilometer and 014's @termine have no column.
 drop function if exists PRC_UPDATE_AUFTRAG;
 create function PRC_UPDATE_AUFTRAG(
     ben_kurz varchar default null,
@@ -37,7 +37,7 @@ create function PRC_UPDATE_AUFTRAG(
 language plpgsql as $$
 #variable_conflict use_variable
 begin
-    update ST_AUFTRAG a set AUF_TEXT = text, AUF_TYP = typ, AUF_PAT_ID = pat_id, AUF_DATUM = datum, AUF_BEGINN = beginn,
+    update ST_AUFTRAG a set AUF_TEXT = text, AUF_TYP = coalesce(typ, 1), AUF_PAT_ID = pat_id, AUF_DATUM = datum, AUF_BEGINN = beginn,
         AUF_ANZAHL = anzahl, AUF_BISHER = coalesce(bisher, 0), AUF_HAUSBESUCH = coalesce(hausbesuch, false), AUF_TAR_ID = tar_id,
         AUF_STATUS = coalesce(nullif(status, ''), 'A'), AUF_BLANKO = coalesce(blanko, false),
         AUF_BLANKO_EXTERN = coalesce(blanko_extern, 0) <> 0, AUF_BLANKO_GELB = blanko_gelb, AUF_BLANKO_ROT = blanko_rot,

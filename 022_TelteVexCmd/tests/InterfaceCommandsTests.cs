@@ -139,5 +139,14 @@ namespace TelteVexCmd.Tests
             Assert.Equal(0, Run("-p", "delete", "-k", key));
             Assert.Equal("D", Scalar("select AUF_STATUS from ST_AUFTRAG where AUF_NUMMER = 'V77'"));
         }
+
+        /// <summary>A prescription whose record has neither art nor privat is stored as KASSE (1), as AuftragDialog reads it.</summary>
+        [Fact]
+        public void PrescriptionWithoutTypeIsKasse()
+        {
+            string key = "<auftrag mandant=\"" + Ik + "\" nummer=\"V78\"/>";
+            Assert.NotEqual(255, Run("-p", "insert", "-k", key, "-d", key.Replace("/>", " datum=\"01.03.2024\" anzahl=\"6\"/>")));
+            Assert.Equal(1, Scalar("select AUF_TYP from ST_AUFTRAG where AUF_NUMMER = 'V78'"));
+        }
     }
 }
