@@ -20,7 +20,7 @@ declare
 begin
     update ST_PATIENT_VALNOTIA v set PJI_VORNAME = vorname, PJI_GEBURTSDATUM = geburtsdatum, PJI_DATUM = datum,
         PJI_KINDER = kinder, PJI_ERWACHSENE = erwachsene, PJI_ZEITWUNSCH = zeitwunsch, PJI_PAKET = paket,
-        PJI_OPTION_HS = option_hs <> 0, PJI_OPTION_KL = option_kl <> 0, PJI_OPTION_FU = option_fu <> 0, PJI_OPTION_BO = option_bo <> 0,
+        PJI_OPTION_HS = option_hs <> 0, PJI_OPTION_KL = option_kl <> 0, PJI_OPTION_FU = option_fu <> 0, PJI_OPTION_BO = option_bo,
         PJI_OPTION_SH = option_sh <> 0, PJI_OPTION_JB = option_jb <> 0,
         PJI_ZEIT_ES = zeit_es, PJI_ZEIT_HS = zeit_hs, PJI_ZEIT_KL = zeit_kl, PJI_ZEIT_FU = zeit_fu, PJI_ZEIT_BO = zeit_bo,
         PJI_ESSEN_1 = essen_1, PJI_ESSEN_2 = essen_2, PJI_ESSEN_3 = essen_3, PJI_ESSEN_4 = essen_4, PJI_ESSEN_5 = essen_5,

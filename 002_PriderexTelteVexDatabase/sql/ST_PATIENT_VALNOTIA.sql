@@ -26,7 +26,7 @@ create table if not exists ST_PATIENT_VALNOTIA (
     PJI_ESSEN_8 varchar(255),
     PJI_ESSEN_9 varchar(255),
     PJI_ESSEN_10 varchar(255),
-    PJI_OPTION_BO boolean,
+    PJI_OPTION_BO int,
     PJI_OPTION_FU boolean,
     PJI_OPTION_HS boolean,
     PJI_OPTION_JB boolean,
