@@ -3,7 +3,9 @@
 -- write the appointment @id's time, resources and data. Error 3 for a change of an appointment
 -- in the past unless @init; with @full the end, duration and remaining fields are written as
 -- given, else (a move) the appointment keeps its duration from the new begin. The recorded
--- conflicts (ST_TERMIN_KONFLIKT) of this and of the other appointments are taken anew.
+-- conflicts (ST_TERMIN_KONFLIKT) of this and of the other appointments are taken anew. With
+-- @terminprotokoll a change is logged (PRC_INSERT_TERMIN_PROTOKOLL) with the TerminProtokollTyp bits
+-- of what changed, as 002 DbTermin.InsertProtokoll sets them, and the new values.
 drop function if exists PRC_UPDATE_TERMIN;
 create function PRC_UPDATE_TERMIN(
     ben_kurz varchar default null, anm_zeit varchar default null, id int default null,
@@ -47,6 +49,15 @@ begin
         TER_TIMESTAMP = localtimestamp
     where t.TER_ID = id;
     perform HLP_TERMIN_NAMEN(id);
+    perform PRC_INSERT_TERMIN_PROTOKOLL(ben_kurz, anm_zeit, id, f.bits, t.TER_MAN_ID, t.TER_STATUS, t.TER_TYP, t.TER_BEGINN, t.TER_DAUER,
+        t.TER_AUF_ID, t.TER_PAT_ID, t.TER_GRU_ID, t.TER_LGR_ID, t.TER_LEI_ID, t.TER_MIT_ID, t.TER_RAU_ID, t.TER_GER_ID, t.TER_SER_ID, t.TER_HAUSBESUCH)
+    from ST_TERMIN t cross join lateral (select (t.TER_STATUS is distinct from v_ter.TER_STATUS)::int * 2
+        + (t.TER_BEGINN::date <> v_ter.TER_BEGINN::date)::int * 8 + (to_char(t.TER_BEGINN, 'HH24MI') <> to_char(v_ter.TER_BEGINN, 'HH24MI'))::int * 16
+        + (t.TER_DAUER is distinct from v_ter.TER_DAUER)::int * 32 + (t.TER_MIT_ID is distinct from v_ter.TER_MIT_ID)::int * 64
+        + (t.TER_RAU_ID is distinct from v_ter.TER_RAU_ID)::int * 128 + (t.TER_GER_ID is distinct from v_ter.TER_GER_ID)::int * 256
+        + (coalesce(t.TER_HAUSBESUCH, false) <> coalesce(v_ter.TER_HAUSBESUCH, false))::int * 512
+        + (t.TER_AUF_ID is distinct from v_ter.TER_AUF_ID)::int * 1024 as bits) f
+    where t.TER_ID = id and coalesce(terminprotokoll, false) and f.bits <> 0;
     perform PRC_GET_KONFLIKT(k.TER_ID) from (select distinct x.TER_ID from ST_TERMIN_KONFLIKT x union select id) k;
     retvalue := 0;
 end $$;

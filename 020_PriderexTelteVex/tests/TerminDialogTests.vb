@@ -59,6 +59,29 @@ Public Class TerminDialogTests
     End Sub
 
     ''' <summary>
+    ''' With the appointment log on (the feature Terminprotokoll, as MainModule reads it), a change
+    ''' saved in the dialog is logged with what changed: here the duration.
+    ''' </summary>
+    <Fact>
+    Public Sub ChangeIsLoggedWithWhatChanged()
+        Using boxes As New MessageBoxes
+            Dim id As Integer = Book("Protokoll")
+            Database.Database.TerminprotokollActive = True
+            Try
+                Using dialog As New TerminDialog With {.IndexValue = id}
+                    dialog.Show(False)
+                    Control(Of NumericUpDown)(dialog, "numDauer").Value = 60
+                    Assert.True(dialog.Update())
+                End Using
+            Finally
+                Database.Database.TerminprotokollActive = False
+            End Try
+            Assert.Equal({CInt(TerminProtokollTyp.DAUER)}, CalendarFormTests.Werte(Of Integer)("select TPR_TYP from ST_TERMIN_PROTOKOLL where TER_ID = " & id))
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A meeting (Besprechung) is offered among the types and booked as a meeting of the staff
     ''' member chosen.
     ''' </summary>
