@@ -56,7 +56,8 @@ begin
         + (t.TER_DAUER is distinct from v_ter.TER_DAUER)::int * 32 + (t.TER_MIT_ID is distinct from v_ter.TER_MIT_ID)::int * 64
         + (t.TER_RAU_ID is distinct from v_ter.TER_RAU_ID)::int * 128 + (t.TER_GER_ID is distinct from v_ter.TER_GER_ID)::int * 256
         + (coalesce(t.TER_HAUSBESUCH, false) <> coalesce(v_ter.TER_HAUSBESUCH, false))::int * 512
-        + (t.TER_AUF_ID is distinct from v_ter.TER_AUF_ID)::int * 1024 as bits) f
+        + (t.TER_AUF_ID is distinct from v_ter.TER_AUF_ID)::int * 1024
+        + (t.TER_LEI_ID is distinct from v_ter.TER_LEI_ID)::int * 2048 + (t.TER_PAT_ID is distinct from v_ter.TER_PAT_ID)::int * 4096 as bits) f
     where t.TER_ID = id and coalesce(terminprotokoll, false) and f.bits <> 0;
     perform PRC_GET_KONFLIKT(k.TER_ID) from (select distinct x.TER_ID from ST_TERMIN_KONFLIKT x union select id) k;
     retvalue := 0;
