@@ -408,10 +408,8 @@ Public Module Database
                         Next
 
                     Else
-                        ' A name missing from the archive throws KeyNotFoundException here, even
-                        ' for Call and Execute steps that never use the text. The run then stops
-                        ' in the Catch and the row stays unfinished.
-                        ExecuteAzure(strAktion, dicFiles(strDatei.ToUpper), strDatei, _text, dbcVersion)
+                        ' Call and Execute steps have no script in the archive and run without one.
+                        ExecuteAzure(strAktion, If(strAktion = "Call" OrElse strAktion = "Execute", "", dicFiles(strDatei.ToUpper)), strDatei, _text, dbcVersion)
 
                     End If
 
@@ -1023,7 +1021,7 @@ Public Module Database
                         Next
 
                     Else
-                        ExecuteAzure(strAktion, dicFiles(strDatei.ToUpper), strDatei, _text, dbcVersion)
+                        ExecuteAzure(strAktion, If(strAktion = "Call" OrElse strAktion = "Execute", "", dicFiles(strDatei.ToUpper)), strDatei, _text, dbcVersion)
 
                     End If
 

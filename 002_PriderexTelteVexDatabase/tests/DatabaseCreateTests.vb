@@ -58,6 +58,17 @@ Public Class DatabaseCreateTests
         Assert.Equal("SUPER - Administrator", DbCommand.ExecuteScalar("select BEN_KURZ + ' - ' + BEN_NACHNAME from ST_BENUTZER where BEN_KURZ = 'SUPER'", False))
     End Sub
 
+    ''' <summary>In Azure mode (/AZURE) the scripts are read from Database.zip in memory; the Call steps have none.</summary>
+    <Fact>
+    Public Sub CheckCreatesTheDatabaseInAzureMode()
+        Database.AzureFlag = 1
+        Try
+            Check("teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8), New List(Of String)).Stop()
+        Finally
+            Database.AzureFlag = 0
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Database.Check on a new catalog named in a connection file, as the program keeps it (the
     ''' scripts go to "database\" beside that file; MONO_IOMAP maps the backslashes). Every message
