@@ -218,6 +218,7 @@ Partial Public Class PatientDialog
                                 ' After the insert, further saves of this dialog update instead of
                                 ' inserting again.
                                 InsertMode = False
+                                LoadDialog()
                             Else
                                 Exit Sub
                             End If
