@@ -85,7 +85,9 @@ Public Class STPatientReader
     cmd.Parameters.AddWithValue("@telefon", Helpers.Delimit(dr.Telefon, 100))
     cmd.Parameters.AddWithValue("@firma", Helpers.Delimit(dr.Firma, 100))
     cmd.Parameters.AddWithValue("@vnummer", Helpers.Delimit(dr.VNummer, 12))
-    cmd.Parameters.AddWithValue("@lastchange", dr.LastChange)
+    ' Stamped with the AOK side's own watermark, not TelteVex's newer time: the next pass then does
+    ' not read the write-back again as an AOK change.
+    cmd.Parameters.AddWithValue("@lastchange", If(AOKImport.Settings.AOKLastChange < #1/1/1753#, #1/1/1753#, AOKImport.Settings.AOKLastChange))
     cn.Open()
     cmd.ExecuteNonQuery()
     cn.Close()

@@ -69,6 +69,20 @@ Public Class AOKImportTests
                                                             "join ST_ADRESSE on ADR_ID = PAD_ADR_ID where PAT_NACHNAME = 'Aokmann'", False))
     End Sub
 
+    ''' <summary>
+    ''' A person written back to AOK is no AOK change on the next pass: a phone number changed in
+    ''' TelteVex in the meantime stays.
+    ''' </summary>
+    <Fact>
+    Public Sub WriteBackIsNotReadAgainAsAnAOKChange()
+        Run(File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(AOKImportTests).Assembly.Location), "..", "..", "..", "..", "stubs", "ImportSources", "aok.sql")))
+        Call New AOKImport().Import()
+        Const adresse As String = " where ADR_ID in (select PAD_ADR_ID from ST_PATIENT_ADRESSE join ST_PATIENT on PAT_ID = PAD_PAT_ID where PAT_NACHNAME = 'Aokfrau')"
+        DbCommand.ExecuteNonQuery("update ST_ADRESSE set ADR_TELEFON = '030 999'" & adresse, False)
+        Call New AOKImport().Import()
+        Assert.Equal("030 999", DbCommand.ExecuteScalar("select ADR_TELEFON from ST_ADRESSE" & adresse, False))
+    End Sub
+
     <Fact>
     Public Sub ChangedPatientsAreReadOnceForAOK()
         Insert("AokZurueck", "")
