@@ -133,6 +133,21 @@ Public Class DbTarifLeistung
     End Function
 
     ''' <summary>
+    ''' Gives the service (or the group) the number in the tariff tar_id, as entered in 020's
+    ''' TarifLeistungDialog; an earlier number of that tariff is replaced. False if it failed.
+    ''' </summary>
+    Public Shared Function Insert(ByVal tar_id As Object, ByVal lei_id As Object, ByVal lgr_id As Object, ByVal nummer As String) As Boolean
+        InsertCommand.GetParameter("@ben_kurz").Value = DbConnection.UserName
+        InsertCommand.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
+        InsertCommand.GetParameter("@tar_id").ValueObject = tar_id
+        InsertCommand.GetParameter("@lei_id").ValueObject = lei_id
+        InsertCommand.GetParameter("@lgr_id").ValueObject = lgr_id
+        InsertCommand.GetParameter("@nummer").Value = nummer
+        InsertCommand.Execute()
+        Return Not InsertCommand.HasErrors
+    End Function
+
+    ''' <summary>
     ''' Links every active blank service with group ID 0. Returns False if any of them got no link,
     ''' and True when there are no blank services or the query failed.
     ''' </summary>

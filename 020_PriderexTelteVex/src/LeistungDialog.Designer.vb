@@ -76,9 +76,17 @@ Partial Class LeistungDialog
         Me.dtsLeistung = New Priderex.Common.DbDataSet()
         Me.panData = New Priderex.Control.PanelBase()
         Me.btnPrio = New System.Windows.Forms.Button()
+        Me.lblTarif = New System.Windows.Forms.Label()
+        Me.grdTarif = New Priderex.Control.GridExBase()
+        Me.btnAddTarif = New System.Windows.Forms.Button()
+        Me.dbcTarif = New Priderex.Common.DbCommand()
+        Me.dbpTarifId = New Priderex.Common.DbParameter()
+        Dim GridEXLayout1 As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
         CType(Me.numDauer, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grdTarif, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.panData.SuspendLayout()
         Me.SuspendLayout()
+        GridEXLayout1.LayoutString = "<GridEXLayoutData><RootTable><Columns Collection=""true""><Column0 ID=""TLE_TAR_KURZ""><Caption>Tarif</Caption><DataMember>TLE_TAR_KURZ</DataMember><EditType>NoEdit</EditType><Key>TLE_TAR_KURZ</Key><Position>0</Position><Width>100</Width></Column0><Column1 ID=""TLE_NUMMER""><Caption>Nummer</Caption><DataMember>TLE_NUMMER</DataMember><EditType>NoEdit</EditType><Key>TLE_NUMMER</Key><Position>1</Position><Width>80</Width></Column1><Column2 ID=""TLE_ID""><DataMember>TLE_ID</DataMember><Key>TLE_ID</Key><Position>2</Position><Visible>False</Visible></Column2></Columns><GroupCondition ID="""" /><RowHeight>20</RowHeight></RootTable></GridEXLayoutData>"
         '
         'panData
         '
@@ -98,10 +106,13 @@ Partial Class LeistungDialog
         Me.panData.Controls.Add(Me.cboRaumgruppe)
         Me.panData.Controls.Add(Me.cboGeraetegruppe)
         Me.panData.Controls.Add(Me.btnPrio)
+        Me.panData.Controls.Add(Me.lblTarif)
+        Me.panData.Controls.Add(Me.grdTarif)
+        Me.panData.Controls.Add(Me.btnAddTarif)
         Me.panData.Dock = System.Windows.Forms.DockStyle.Fill
         Me.panData.Location = New System.Drawing.Point(0, 26)
         Me.panData.Name = "panData"
-        Me.panData.Size = New System.Drawing.Size(464, 260)
+        Me.panData.Size = New System.Drawing.Size(464, 370)
         Me.panData.TabIndex = 0
         Me.panData.ValidateName = "Data"
         '
@@ -258,6 +269,51 @@ Partial Class LeistungDialog
         Me.btnPrio.TabIndex = 19
         Me.btnPrio.Text = "&Reihenfolge..."
         Me.btnPrio.Name = "btnPrio"
+        '
+        'lblTarif
+        '
+        Me.lblTarif.Location = New System.Drawing.Point(10, 253)
+        Me.lblTarif.Size = New System.Drawing.Size(100, 13)
+        Me.lblTarif.TabIndex = 6
+        Me.lblTarif.Text = "Tarifnummern"
+        Me.lblTarif.Name = "lblTarif"
+        '
+        'grdTarif
+        '
+        Me.grdTarif.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.grdTarif.DataMember = "ST_TARIF_LEISTUNG"
+        Me.grdTarif.DesignTimeLayout = GridEXLayout1
+        Me.grdTarif.GroupByBoxVisible = False
+        Me.grdTarif.IndexMember = "TLE_ID"
+        Me.grdTarif.Location = New System.Drawing.Point(120, 250)
+        Me.grdTarif.Size = New System.Drawing.Size(200, 105)
+        Me.grdTarif.TabIndex = 20
+        Me.grdTarif.TextMember = "TLE_NUMMER"
+        Me.grdTarif.Name = "grdTarif"
+        '
+        'btnAddTarif
+        '
+        Me.btnAddTarif.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.btnAddTarif.Enabled = False
+        Me.btnAddTarif.Location = New System.Drawing.Point(330, 250)
+        Me.btnAddTarif.Size = New System.Drawing.Size(120, 24)
+        Me.btnAddTarif.TabIndex = 21
+        Me.btnAddTarif.Text = "&Hinzufügen..."
+        Me.btnAddTarif.Name = "btnAddTarif"
+        '
+        'dbcTarif
+        '
+        Me.dbcTarif.CommandText = "select * from ST_TARIF_LEISTUNG where TLE_LEI_ID = ? order by TLE_TAR_KURZ"
+        Me.dbcTarif.Name = "dbcTarif"
+        Me.dbcTarif.Parameters.Add(Me.dbpTarifId)
+        Me.dbcTarif.PrimaryKey = "TLE_ID"
+        Me.dbcTarif.TableName = "ST_TARIF_LEISTUNG"
+        Me.dbcTarif.UpdatedRowSource = System.Data.UpdateRowSource.None
+        '
+        'dbpTarifId
+        '
+        Me.dbpTarifId.DbType = System.Data.DbType.Int32
+        Me.dbpTarifId.ParameterName = "@id"
         '
         'dbcBerufsgruppe
         '
@@ -524,13 +580,14 @@ Partial Class LeistungDialog
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(464, 286)
+        Me.ClientSize = New System.Drawing.Size(464, 396)
         Me.Controls.Add(Me.panData)
-        Me.MinimumSize = New System.Drawing.Size(472, 320)
+        Me.MinimumSize = New System.Drawing.Size(472, 430)
         Me.Name = "LeistungDialog"
         Me.Text = "Leistung"
         Me.Controls.SetChildIndex(Me.panData, 0)
         CType(Me.numDauer, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grdTarif, System.ComponentModel.ISupportInitialize).EndInit()
         Me.panData.ResumeLayout(False)
         Me.panData.PerformLayout()
         Me.ResumeLayout(False)
@@ -539,6 +596,11 @@ Partial Class LeistungDialog
 
     Friend WithEvents panData As Priderex.Control.PanelBase
     Friend WithEvents btnPrio As System.Windows.Forms.Button
+    Friend WithEvents lblTarif As System.Windows.Forms.Label
+    Friend WithEvents grdTarif As Priderex.Control.GridExBase
+    Friend WithEvents btnAddTarif As System.Windows.Forms.Button
+    Friend WithEvents dbcTarif As Priderex.Common.DbCommand
+    Friend WithEvents dbpTarifId As Priderex.Common.DbParameter
     Friend WithEvents dtsLeistung As Priderex.Common.DbDataSet
     Friend WithEvents lblKurzname As System.Windows.Forms.Label
     Friend WithEvents lblName As System.Windows.Forms.Label

@@ -44,6 +44,16 @@ Public Class LeistungDialog
         cboGeraetegruppe.SelectedValue = dtsLeistung.GetValue("LEI_GGR_ID")
         KurzChangedHandler(txtKurzname, Nothing)
         btnPrio.Enabled = True
+        btnAddTarif.Enabled = True
+        FillTarif()
+    End Sub
+
+    ''' <summary>The service's numbers per tariff (ST_TARIF_LEISTUNG).</summary>
+    Private Sub FillTarif()
+        Dim ds As New DataSet
+        dbcTarif.GetParameter("@id").ValueObject = IndexValue
+        dbcTarif.Fill(ds)
+        grdTarif.DataSource = ds
     End Sub
 
     Private Sub SetParameters(ByVal cmd As DbCommand)
@@ -65,6 +75,8 @@ Public Class LeistungDialog
         SetParameters(dbcInsert)
         rid.DataSet = dbcInsert.Execute()
         If dbcInsert.HasErrors Then Return Nothing
+        ' With the Starke Praxis interface active, the service takes its numbers per tariff from it.
+        If XmlInterface.Active("default") Then DbTarifLeistung.Import(txtKurzname.Text, rid.GetInteger("ResultId"), 0)
         Return rid.GetInteger("ResultId")
     End Function
 
@@ -72,6 +84,7 @@ Public Class LeistungDialog
         SetParameters(dbcUpdate)
         dbcUpdate.GetParameter("@id").ValueObject = IndexValue
         dbcUpdate.Execute()
+        If Not dbcUpdate.HasErrors AndAlso XmlInterface.Active("default") Then DbTarifLeistung.Import(txtKurzname.Text, IndexValue, 0)
         Return Not dbcUpdate.HasErrors
     End Function
 
@@ -133,6 +146,15 @@ Public Class LeistungDialog
         dlg.IndexValue = IndexValue
         dlg.TopMost = TopMost
         dlg.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Gives this saved service a number of a tariff (TarifLeistungDialog).
+    ''' </summary>
+    Private Sub AddTarifHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddTarif.Click
+        Dim dlg As New TarifLeistungDialog
+        dlg.TopMost = TopMost
+        If dlg.ShowDialog() = DialogResult.OK AndAlso DbTarifLeistung.Insert(dlg.IndexValue, IndexValue, 0, dlg.txtNummer.Text) Then FillTarif()
     End Sub
 
     Private Sub ValueChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtName.TextChanged, numDauer.ValueChanged, chkVorbereitung.CheckedChanged, chkNachbereitung.CheckedChanged, chkHausbesuch.CheckedChanged

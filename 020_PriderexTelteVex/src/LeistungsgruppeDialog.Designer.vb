@@ -34,6 +34,11 @@ Partial Class LeistungsgruppeDialog
         Me.grdLeistung = New Priderex.Control.GridExBase()
         Me.btnAddLeistung = New System.Windows.Forms.Button()
         Me.btnRemoveLeistung = New System.Windows.Forms.Button()
+        Me.lblTarif = New System.Windows.Forms.Label()
+        Me.grdTarif = New Priderex.Control.GridExBase()
+        Me.btnAddTarif = New System.Windows.Forms.Button()
+        Me.dbcTarif = New Priderex.Common.DbCommand()
+        Me.dbpTarifId = New Priderex.Common.DbParameter()
         Me.dbcLoad = New Priderex.Common.DbCommand()
         Me.dbpLoadId = New Priderex.Common.DbParameter()
         Me.dbcLeistung = New Priderex.Common.DbCommand()
@@ -87,12 +92,15 @@ Partial Class LeistungsgruppeDialog
         Me.dtsLeistungsgruppe = New Priderex.Common.DbDataSet()
         Me.dtsLeistung = New Priderex.Common.DbDataSet()
         Dim GridEXLayout1 As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Dim GridEXLayout2 As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
         CType(Me.numAnzahl, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.numPreis, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.grdLeistung, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grdTarif, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.panData.SuspendLayout()
         Me.SuspendLayout()
         GridEXLayout1.LayoutString = "<GridEXLayoutData><RootTable><Columns Collection=""true""><Column0 ID=""LGL_LEI_KURZ""><Caption>Kurzname</Caption><DataMember>LGL_LEI_KURZ</DataMember><EditType>NoEdit</EditType><Key>LGL_LEI_KURZ</Key><Position>0</Position><Width>90</Width></Column0><Column1 ID=""LGL_LEI_NAME""><Caption>Name</Caption><DataMember>LGL_LEI_NAME</DataMember><EditType>NoEdit</EditType><Key>LGL_LEI_NAME</Key><Position>1</Position><Width>200</Width></Column1><Column2 ID=""LGL_LEI_DAUER""><Caption>Dauer</Caption><DataMember>LGL_LEI_DAUER</DataMember><EditType>NoEdit</EditType><Key>LGL_LEI_DAUER</Key><Position>2</Position><Width>50</Width></Column2><Column3 ID=""LGL_ANZAHL""><Caption>Anzahl</Caption><DataMember>LGL_ANZAHL</DataMember><Key>LGL_ANZAHL</Key><Position>3</Position><Width>50</Width></Column3><Column4 ID=""LGL_ID""><DataMember>LGL_ID</DataMember><Key>LGL_ID</Key><Position>4</Position><Visible>False</Visible></Column4></Columns><GroupCondition ID="""" /><RowHeight>20</RowHeight></RootTable></GridEXLayoutData>"
+        GridEXLayout2.LayoutString = "<GridEXLayoutData><RootTable><Columns Collection=""true""><Column0 ID=""TLE_TAR_KURZ""><Caption>Tarif</Caption><DataMember>TLE_TAR_KURZ</DataMember><EditType>NoEdit</EditType><Key>TLE_TAR_KURZ</Key><Position>0</Position><Width>150</Width></Column0><Column1 ID=""TLE_NUMMER""><Caption>Nummer</Caption><DataMember>TLE_NUMMER</DataMember><EditType>NoEdit</EditType><Key>TLE_NUMMER</Key><Position>1</Position><Width>100</Width></Column1><Column2 ID=""TLE_ID""><DataMember>TLE_ID</DataMember><Key>TLE_ID</Key><Position>2</Position><Visible>False</Visible></Column2></Columns><GroupCondition ID="""" /><RowHeight>20</RowHeight></RootTable></GridEXLayoutData>"
         '
         'panData
         '
@@ -111,10 +119,13 @@ Partial Class LeistungsgruppeDialog
         Me.panData.Controls.Add(Me.grdLeistung)
         Me.panData.Controls.Add(Me.btnAddLeistung)
         Me.panData.Controls.Add(Me.btnRemoveLeistung)
+        Me.panData.Controls.Add(Me.lblTarif)
+        Me.panData.Controls.Add(Me.grdTarif)
+        Me.panData.Controls.Add(Me.btnAddTarif)
         Me.panData.Dock = System.Windows.Forms.DockStyle.Fill
         Me.panData.Location = New System.Drawing.Point(0, 26)
         Me.panData.Name = "panData"
-        Me.panData.Size = New System.Drawing.Size(464, 400)
+        Me.panData.Size = New System.Drawing.Size(464, 510)
         Me.panData.TabIndex = 0
         Me.panData.ValidateName = "Data"
         '
@@ -245,6 +256,51 @@ Partial Class LeistungsgruppeDialog
         Me.btnRemoveLeistung.TabIndex = 19
         Me.btnRemoveLeistung.Text = "Entfernen"
         Me.btnRemoveLeistung.Name = "btnRemoveLeistung"
+        '
+        'lblTarif
+        '
+        Me.lblTarif.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
+        Me.lblTarif.Location = New System.Drawing.Point(10, 398)
+        Me.lblTarif.Size = New System.Drawing.Size(100, 13)
+        Me.lblTarif.Text = "Tarifnummern"
+        Me.lblTarif.Name = "lblTarif"
+        '
+        'grdTarif
+        '
+        Me.grdTarif.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.grdTarif.DataMember = "ST_TARIF_LEISTUNG"
+        Me.grdTarif.DesignTimeLayout = GridEXLayout2
+        Me.grdTarif.GroupByBoxVisible = False
+        Me.grdTarif.IndexMember = "TLE_ID"
+        Me.grdTarif.Location = New System.Drawing.Point(10, 415)
+        Me.grdTarif.Name = "grdTarif"
+        Me.grdTarif.Size = New System.Drawing.Size(350, 85)
+        Me.grdTarif.TabIndex = 20
+        Me.grdTarif.TextMember = "TLE_NUMMER"
+        '
+        'btnAddTarif
+        '
+        Me.btnAddTarif.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.btnAddTarif.Enabled = False
+        Me.btnAddTarif.Location = New System.Drawing.Point(370, 415)
+        Me.btnAddTarif.Size = New System.Drawing.Size(85, 23)
+        Me.btnAddTarif.TabIndex = 21
+        Me.btnAddTarif.Text = "Hinzufügen..."
+        Me.btnAddTarif.Name = "btnAddTarif"
+        '
+        'dbcTarif
+        '
+        Me.dbcTarif.CommandText = "select * from ST_TARIF_LEISTUNG where TLE_LGR_ID = ? order by TLE_TAR_KURZ"
+        Me.dbcTarif.Name = "dbcTarif"
+        Me.dbcTarif.Parameters.Add(Me.dbpTarifId)
+        Me.dbcTarif.PrimaryKey = "TLE_ID"
+        Me.dbcTarif.TableName = "ST_TARIF_LEISTUNG"
+        Me.dbcTarif.UpdatedRowSource = System.Data.UpdateRowSource.None
+        '
+        'dbpTarifId
+        '
+        Me.dbpTarifId.DbType = System.Data.DbType.Int32
+        Me.dbpTarifId.ParameterName = "@id"
         '
         'dbcLoad
         '
@@ -580,15 +636,16 @@ Partial Class LeistungsgruppeDialog
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(464, 426)
+        Me.ClientSize = New System.Drawing.Size(464, 536)
         Me.Controls.Add(Me.panData)
-        Me.MinimumSize = New System.Drawing.Size(472, 460)
+        Me.MinimumSize = New System.Drawing.Size(472, 570)
         Me.Name = "LeistungsgruppeDialog"
         Me.Text = "Leistungsgruppe"
         Me.Controls.SetChildIndex(Me.panData, 0)
         CType(Me.numAnzahl, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.numPreis, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.grdLeistung, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grdTarif, System.ComponentModel.ISupportInitialize).EndInit()
         Me.panData.ResumeLayout(False)
         Me.panData.PerformLayout()
         Me.ResumeLayout(False)
@@ -611,6 +668,11 @@ Partial Class LeistungsgruppeDialog
     Friend WithEvents grdLeistung As Priderex.Control.GridExBase
     Friend WithEvents btnAddLeistung As System.Windows.Forms.Button
     Friend WithEvents btnRemoveLeistung As System.Windows.Forms.Button
+    Friend WithEvents lblTarif As System.Windows.Forms.Label
+    Friend WithEvents grdTarif As Priderex.Control.GridExBase
+    Friend WithEvents btnAddTarif As System.Windows.Forms.Button
+    Friend WithEvents dbcTarif As Priderex.Common.DbCommand
+    Friend WithEvents dbpTarifId As Priderex.Common.DbParameter
     Friend WithEvents dbcLoad As Priderex.Common.DbCommand
     Friend WithEvents dbpLoadId As Priderex.Common.DbParameter
     Friend WithEvents dbcLeistung As Priderex.Common.DbCommand

@@ -51,6 +51,16 @@ Public Class LeistungsgruppeDialog
         KurzChangedHandler(txtKurzname, Nothing)
 
         FillLeistungen(IndexValue)
+        btnAddTarif.Enabled = True
+        FillTarif()
+    End Sub
+
+    ''' <summary>The group's numbers per tariff (ST_TARIF_LEISTUNG).</summary>
+    Private Sub FillTarif()
+        Dim ds As New DataSet
+        dbcTarif.GetParameter("@id").ValueObject = IndexValue
+        dbcTarif.Fill(ds)
+        grdTarif.DataSource = ds
     End Sub
 
     Private Sub SetParameters(ByVal cmd As DbCommand)
@@ -73,6 +83,8 @@ Public Class LeistungsgruppeDialog
         ' UpdateLeistungen writes the services under IndexValue, so the new id is set first.
         IndexValue = rid.GetInteger("ResultId")
         If Not UpdateLeistungen() Then Return Nothing
+        ' With the Starke Praxis interface active, the group takes its numbers per tariff from it.
+        If XmlInterface.Active("default") Then DbTarifLeistung.Import(txtKurzname.Text, 0, IndexValue)
         Return IndexValue
     End Function
 
@@ -80,7 +92,9 @@ Public Class LeistungsgruppeDialog
         SetParameters(dbcUpdate)
         dbcUpdate.GetParameter("@id").ValueObject = IndexValue
         dbcUpdate.Execute()
-        Return Not dbcUpdate.HasErrors AndAlso UpdateLeistungen()
+        If dbcUpdate.HasErrors OrElse Not UpdateLeistungen() Then Return False
+        If XmlInterface.Active("default") Then DbTarifLeistung.Import(txtKurzname.Text, 0, IndexValue)
+        Return True
     End Function
 
     ''' <summary>
@@ -185,6 +199,15 @@ Public Class LeistungsgruppeDialog
         grdLeistung.DataSource = dtsLeistung.DataSet
         grdLeistung.SelectFirst()
         Dirty = True
+    End Sub
+
+    ''' <summary>
+    ''' Gives this saved group a number of a tariff (TarifLeistungDialog).
+    ''' </summary>
+    Private Sub AddTarifHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddTarif.Click
+        Dim dlg As New TarifLeistungDialog
+        dlg.TopMost = TopMost
+        If dlg.ShowDialog() = DialogResult.OK AndAlso DbTarifLeistung.Insert(dlg.IndexValue, 0, IndexValue, dlg.txtNummer.Text) Then FillTarif()
     End Sub
 
     Protected Overrides Function LoadLayout() As String

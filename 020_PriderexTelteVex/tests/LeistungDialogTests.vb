@@ -68,6 +68,36 @@ Public Class LeistungDialogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Saved while the Starke Praxis interface is active, a service takes its number in the
+    ''' client's tariff from the interface; a prescription imported with that number gets it.
+    ''' </summary>
+    <Fact>
+    Public Sub ServiceSavedWithTheInterfaceIsFoundByItsNumberOnImport()
+        Dim dll As StarkePraxis.IXmlDll = XmlInterface.XmlDll
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "sp_" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        XmlInterface.XmlDll = StarkePraxis.XmlDllFactory.GetDll("dll", False, folder)
+        XmlInterface.Active("default") = True
+        Try
+            Using boxes As New MessageBoxes
+                DbCommand.ExecuteNonQuery("insert into ST_MANDANT (MAN_KURZ, MAN_NAME, MAN_IK, MAN_ORDNER, MAN_STATUS) values ('TL', 'Tarif', '260326842', '', 'A')", False)
+                TelteVexDatabase.Insert("PRC_INSERT_TARIF", "@ik", "260326842", "@kurz", "GKV", "@name", "Kasse")
+                XmlInterface.XmlDll.InsertXml("<leistung mandant=""260326842"" kurz=""LY"" tarif=""GKV"" />", "<leistung nummer=""X0501"" />", Nothing, 0)
+                XmlInterface.XmlDll.InsertXml("<auftrag mandant=""260326842"" nummer=""T1"" />", "<auftrag mandant=""260326842"" nummer=""T1"" datum=""" & Today.ToString("dd.MM.yyyy") &
+                                              """ patient=""-"" tarif=""GKV"" anzahl=""6""><leistung nummer=""X0501"" anzahl=""6"" /></auftrag>", Nothing, 0)
+                Dim id As Object = Neu("LY", "Lymphdrainage", 30)
+                DbAuftrag.Import(False)
+                Assert.Equal(CInt(id), CInt(DbCommand.ExecuteScalar("select ALE_LEI_ID from ST_AUFTRAG_LEISTUNG inner join ST_AUFTRAG on AUF_ID = ALE_AUF_ID where AUF_NUMMER = 'T1'", False)))
+                Assert.Equal("", boxes.ToString())
+            End Using
+        Finally
+            XmlInterface.Active("default") = False
+            XmlInterface.XmlDll = dll
+            DbCommand.ExecuteNonQuery("update ST_MANDANT set MAN_STATUS = 'D' where MAN_IK = '260326842'", False)
+        End Try
+    End Sub
+
     ''' <summary>A service entered in the dialog and confirmed with OK, as LeistungGrid's New does.</summary>
     Friend Shared Function Neu(kurz As String, name As String, dauer As Integer) As Object
         Using dialog As New LeistungDialog With {.InsertMode = True}
