@@ -41,7 +41,8 @@ Public Class DataConvert
 			Else
 
 				Dim temp As String = System.IO.Path.GetTempFileName
-				image.Save(temp)
+				' An icon (*.ico) is saved as PNG, as .NET Framework does: Mono has no Icon encoder.
+				image.Save(temp, If(image.RawFormat.Equals(Imaging.ImageFormat.Icon), Imaging.ImageFormat.Png, image.RawFormat))
 
 				Dim fs As New IO.FileStream(temp, IO.FileMode.Open)
 				Dim bytes(CInt(fs.Length) - 1) As Byte

@@ -82,4 +82,19 @@ Public Class DataConvertTests
         Assert.Null(DataConvert.StringToImage("kein Bild"))
     End Sub
 
+    ''' <summary>An icon file (Kategorien → Symbol offers *.ico first) is kept, as PNG.</summary>
+    <Fact>
+    Public Sub IconFileSurvivesTheBase64RoundTrip()
+        Dim file As String = IO.Path.GetTempFileName()
+        Using stream As IO.Stream = IO.File.Create(file)
+            SystemIcons.Application.Save(stream)
+        End Using
+        Using icon As Bitmap = CType(Image.FromFile(file), Bitmap)
+            Dim back As Bitmap = CType(DataConvert.StringToImage(DataConvert.ImageToString(icon)), Bitmap)
+            Assert.Equal(icon.Size, back?.Size)
+            Assert.Equal(icon.GetPixel(10, 10), back.GetPixel(10, 10))
+        End Using
+        IO.File.Delete(file)
+    End Sub
+
 End Class
