@@ -104,7 +104,7 @@ Partial Public Class ExceptionDialog
             str = GetMailString(Me.txtFehler.Text)
         End If
 
-        System.Diagnostics.Process.Start(str)
+        FormBase.OpenUrl(str)
     End Sub
 
     Private Sub TerminateButtonHandler(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTerminate.Click

@@ -429,8 +429,15 @@ Public Class FormBase
             Exit Sub
         End If
 
-        ' Process.Start with a URL opens the default browser.
-        System.Diagnostics.Process.Start("https://manual.example/help/")
+        OpenUrl("https://manual.example/help/")
+    End Sub
+
+    ''' <summary>
+    ''' Opens the address in the system's browser (or mail program). Mono hands an address to no
+    ''' opener, so on Linux the desktop's xdg-open gets it, quoted as one argument.
+    ''' </summary>
+    Public Shared Sub OpenUrl(url As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & url & """") Else Process.Start(url)
     End Sub
 
     ''' <summary>

@@ -383,14 +383,6 @@ Partial Public Class MainForm
 
     End Sub
 
-    ''' <summary>
-    ''' Opens the address in the system's browser. Mono hands an address to no opener, so on Linux
-    ''' the desktop's xdg-open gets it.
-    ''' </summary>
-    Private Shared Sub OpenUrl(url As String)
-        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", url) Else Process.Start(url)
-    End Sub
-
     Private Sub menInfo_Click(sender As Object, e As System.EventArgs) Handles menInfo.Click
 
         Dim dlg As New InfoDialog

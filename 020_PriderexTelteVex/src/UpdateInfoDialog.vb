@@ -42,7 +42,7 @@ Public Class UpdateInfoDialog
 
   Private Sub linkUpdate_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkUpdate.LinkClicked
     If Not String.IsNullOrEmpty(DownloadLink) Then
-      System.Diagnostics.Process.Start(DownloadLink)
+      OpenUrl(DownloadLink)
     End If
   End Sub
 
