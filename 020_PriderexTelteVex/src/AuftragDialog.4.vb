@@ -42,8 +42,9 @@ Partial Public Class AuftragDialog
 			dbcDeleteTerminGruppe.GetParameter("@ben_kurz").Value = DbConnection.UserName
 			dbcDeleteTerminGruppe.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
 			' The group branch reads the appointment and patient from the grid's current row, not
-			' from index.
-			dbcDeleteTerminGruppe.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+			' from index, the appointment once: a refill while a question is open takes the row away.
+			Dim terId As Object = grdTermin.GetValue("TER_ID")
+			dbcDeleteTerminGruppe.GetParameter("@ter_id").ValueObject = terId
 			dbcDeleteTerminGruppe.GetParameter("@pat_id").ValueObject = grdTermin.GetValue("TER_PAT_ID")
 			dbcDeleteTerminGruppe.Execute()
 
@@ -57,9 +58,7 @@ Partial Public Class AuftragDialog
 
 				dbcFillWarteliste.GetParameter("@ben_kurz").Value = DbConnection.UserName
 				dbcFillWarteliste.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-				' The waiting list is looked up with the TER_ID of the grid's current row, so the
-				' grid must still point to the same appointment after the removal.
-				dbcFillWarteliste.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+				dbcFillWarteliste.GetParameter("@ter_id").ValueObject = terId
 
 				dbcFillWarteliste.Fill(dsWarteliste.DataSet)
 				' A failed fill or an empty waiting list skips the offer without a message.
@@ -70,7 +69,7 @@ Partial Public Class AuftragDialog
 
 						dbcCreateTerminWarteliste.GetParameter("@ben_kurz").Value = DbConnection.UserName
 						dbcCreateTerminWarteliste.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-						dbcCreateTerminWarteliste.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+						dbcCreateTerminWarteliste.GetParameter("@ter_id").ValueObject = terId
 						dbcCreateTerminWarteliste.Execute()
 						' Name and phone come from the waiting-list row fetched before the
 						' appointment was created. The notice appears only if creating it

@@ -304,10 +304,12 @@ Partial Public Class PatientDialog
         If MessageBox.Show(msg, "Teilnehmer entfernen", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Return False
       End If
       aufId = DataConvert.ReadInteger(grdTermin.GetValue("TER_AUF_ID"))
+      ' Read once: a refill while a question is open takes the removed row away.
+      Dim terId As Object = grdTermin.GetValue("TER_ID")
 
       dbcDeleteTerminGruppe.GetParameter("@ben_kurz").Value = DbConnection.UserName
       dbcDeleteTerminGruppe.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-      dbcDeleteTerminGruppe.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+      dbcDeleteTerminGruppe.GetParameter("@ter_id").ValueObject = terId
       dbcDeleteTerminGruppe.GetParameter("@pat_id").ValueObject = IdValue
       dbcDeleteTerminGruppe.Execute()
       ok = Not dbcDeleteTerminGruppe.HasErrors
@@ -319,7 +321,7 @@ Partial Public Class PatientDialog
         Dim dts As New DbDataSet
         dbcFillWarteliste.GetParameter("@ben_kurz").Value = DbConnection.UserName
         dbcFillWarteliste.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-        dbcFillWarteliste.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+        dbcFillWarteliste.GetParameter("@ter_id").ValueObject = terId
         dbcFillWarteliste.Fill(dts.DataSet)
 
         ' The first row returned is the waiting-list entry that would take the freed place. Its
@@ -329,7 +331,7 @@ Partial Public Class PatientDialog
            "Gruppentermin", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             dbcCreateTerminWarteliste.GetParameter("@ben_kurz").Value = DbConnection.UserName
             dbcCreateTerminWarteliste.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-            dbcCreateTerminWarteliste.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+            dbcCreateTerminWarteliste.GetParameter("@ter_id").ValueObject = terId
             dbcCreateTerminWarteliste.Execute()
             If Not dbcCreateTerminWarteliste.HasErrors Then
               Dim tmpMsg As String = Config.Config.Patient.Full1 & " " & dts.GetString("PAT_NAME") & vbCrLf

@@ -348,9 +348,11 @@ Public Class TerminGrid
         If groups Then
             If Not prompt OrElse MessageBox.Show(text, "Teilnehmer entfernen", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 auftragId = DataConvert.ReadInteger(grdTermin.GetValue("TER_AUF_ID"))
+                ' Read once: a refill while a question is open takes the removed row away.
+                Dim terId As Object = grdTermin.GetValue("TER_ID")
                 dbcDeleteTerminGruppe.GetParameter("@ben_kurz").Value = DbConnection.UserName
                 dbcDeleteTerminGruppe.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-                dbcDeleteTerminGruppe.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+                dbcDeleteTerminGruppe.GetParameter("@ter_id").ValueObject = terId
                 dbcDeleteTerminGruppe.GetParameter("@pat_id").ValueObject = grdTermin.GetValue("TER_PAT_ID")
                 dbcDeleteTerminGruppe.Execute()
 
@@ -360,14 +362,14 @@ Public Class TerminGrid
                     Dim ds As New DbDataSet
                     dbcFillWarteliste.GetParameter("@ben_kurz").Value = DbConnection.UserName
                     dbcFillWarteliste.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-                    dbcFillWarteliste.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+                    dbcFillWarteliste.GetParameter("@ter_id").ValueObject = terId
                     dbcFillWarteliste.Fill(ds.DataSet)
                     ' A failed or empty waiting-list query skips the offer silently.
                     If Not dbcFillWarteliste.HasErrors AndAlso Not ds.Rows Is Nothing AndAlso ds.Rows.Count > 0 Then
                         If MessageBox.Show("Wollen Sie den frei gewordenen Platz mit dem ersten Eintrag aus der Warteliste besetzen?", "Gruppentermin", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                             dbcCreateTerminWarteliste.GetParameter("@ben_kurz").Value = DbConnection.UserName
                             dbcCreateTerminWarteliste.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-                            dbcCreateTerminWarteliste.GetParameter("@ter_id").ValueObject = grdTermin.GetValue("TER_ID")
+                            dbcCreateTerminWarteliste.GetParameter("@ter_id").ValueObject = terId
                             dbcCreateTerminWarteliste.Execute()
 
                             If Not dbcCreateTerminWarteliste.HasErrors Then

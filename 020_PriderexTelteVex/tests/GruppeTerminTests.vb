@@ -65,6 +65,39 @@ Public Class GruppeTerminTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Termine list of a full group appointment: a participant removed, Ja to the waiting list's
+    ''' offer, and its first patient takes the freed place.
+    ''' </summary>
+    <Fact>
+    Public Sub FreedPlaceGoesToTheFirstOfTheWaitingList()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            Dim gru As Integer = -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", "Aquafit", "@warteliste", 2)
+            Dim erster As Integer = Patient("Erster"), wartend As Integer = Patient("Wartend")
+            Serien.Procedure("PRC_INSERT_GRUPPE_PATIENT", "@gru_id", gru, "@pat_id", erster)
+            Dim beginn As Date = Today.AddDays(3).AddHours(11)
+            Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru, "@gru_maximum", 1,
+                                                  "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60, "@checkpast", False)
+            Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", wartend)
+            Using liste As New TerminGrid
+                liste.Show()
+                Control(Of CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
+                Control(Of DbMultiColumnCombo)(liste, "cboPatient").Value = erster
+                ' As in the main window, the list follows the changes of other workstations (here at
+                ' once, while the questions are open): one books the group's next appointment.
+                FormBase.TimerInterval = 1
+                liste.AutoRefresh = True
+                TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru, "@beginn", beginn.AddDays(1), "@ende", beginn.AddDays(1).AddHours(1), "@dauer", 60)
+                liste.Fill()
+                liste.GridControl.SelectedIndex = New Object() {id, erster}
+                liste.OnDelete()
+                FormBase.TimerInterval = 0
+            End Using
+            Assert.Equal({wartend}, CalendarFormTests.Werte(Of Integer)("select TER_PAT_ID from ST_TERMIN_GRUPPE where TER_ID = " & id))
+            Assert.EndsWith("wurde in den Termin eingetragen.", boxes.ToString())
+        End Using
+    End Sub
+
     Private Shared Function Gruppe(name As String) As Integer
         Return -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", name)
     End Function
