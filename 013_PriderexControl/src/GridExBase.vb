@@ -463,14 +463,24 @@ Public Class GridExBase
     ''' the one document.Print uses.
     ''' </summary>
     Public Overridable Sub Print()
-        Dim document As GridEX.GridEXPrintDocument = GetPrintDocument()
+        Print(GetPrintDocument())
+    End Sub
+
+    ''' <summary>
+    ''' A preview leaves its own controller on the document (also while the dialog is open), which
+    ''' would print into the preview again: the document prints through a StandardPrintController.
+    ''' </summary>
+    Private Function Print(document As Printing.PrintDocument) As Boolean
         With New PrintDialog
             .PrinterSettings = document.PrinterSettings
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                document.PrintController = New Printing.StandardPrintController
                 document.Print()
+                Return True
             End If
         End With
-    End Sub
+        Return False
+    End Function
 
     ''' <summary>
     ''' Centres on Parent only when it is a FormBase. A grid inside a panel or other container
@@ -496,6 +506,12 @@ Public Class GridExBase
             Else
                 .StartPosition = FormStartPosition.CenterScreen
             End If
+            ' Mono's preview only logs "do print here" for its print button, its toolbar's first:
+            ' the button prints as Print does and closes the preview.
+            For Each bar As ToolBar In .Controls.OfType(Of ToolBar)()
+                Dim document As Printing.PrintDocument = .Document
+                AddHandler bar.ButtonClick, Sub(sender, e) If e.Button Is bar.Buttons(0) AndAlso Print(document) Then bar.FindForm().DialogResult = DialogResult.OK
+            Next
             Return .ShowDialog
         End With
     End Function

@@ -1,4 +1,5 @@
 Imports System.Drawing.Printing
+Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports Priderex.Common
 Imports Priderex.Control
@@ -110,6 +111,28 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Kalender → Termine printed as a grid (ST_AUSWAHL GridPrinting): Drucken in the list's
+    ''' preview prints its rows.
+    ''' </summary>
+    <Fact>
+    Public Sub AppointmentListPrintsFromItsPreview()
+        Dim patId As Integer = TelteVexDatabase.Insert("PRC_INSERT_PATIENT", "@nachname", "Gitterdruck", "@vorname", "Greta")
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", Today.AddDays(2).AddHours(8), "@ende", Today.AddDays(2).AddHours(9), "@pat_id", patId, "@status", "TERMINIERT")
+        Dim since As Date = Date.Now
+        Using boxes As New MessageBoxes, printouts As New Printouts, liste As New TerminGrid
+            liste.Show()
+            Dim setting As DbSetting = Control(Of DbSetting)(liste, "setGridPrinting")
+            setting.SetValue(True)
+            liste.Print()
+            setting.SetValue(False)
+            Assert.True(printouts.Jobs >= 1, printouts.Jobs & " jobs")
+            Assert.Contains("Gitterdruck", PdfPrinter.PrintedText(since, "Gitterdruck"))
+            Assert.Equal("", boxes.ToString())
+            DataSetFactory.RemoveHandler("PatientUnique", CType([Delegate].CreateDelegate(GetType(DataSetFactory.DataSetFactoryChangeHandler), liste, "PatientDataSetChangedHandler"), DataSetFactory.DataSetFactoryChangeHandler))
+        End Using
+    End Sub
+
     ''' <summary>The system calendar on Monday 11 March 2030, an appointment of an employee at 9:00.</summary>
     Private Shared Function DayWithAppointment() As CalendarForm
         Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "KD", "@nachname", "Kalenderdruck", "@tagesansicht", "1")
@@ -157,6 +180,14 @@ Public Class Printouts
                                             ElseIf TypeOf f Is TimelinePrinter Then
                                                 m_Printed.Add(f)
                                                 f.BeginInvoke(Sub() CType(f, TimelinePrinter).btnPrint.PerformClick())
+                                            ElseIf TypeOf f Is PrintPreviewDialog Then
+                                                ' Mono's own preview: Drucken is its toolbar's first button. Closed then, also where it prints nothing.
+                                                m_Printed.Add(f)
+                                                Dim bar As ToolBar = f.Controls.OfType(Of ToolBar)().Single()
+                                                f.BeginInvoke(Sub()
+                                                                  GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, {New ToolBarButtonClickEventArgs(bar.Buttons(0))})
+                                                                  f.Close()
+                                                              End Sub)
                                             ElseIf f.Text = "Print" AndAlso f.AcceptButton IsNot Nothing Then
                                                 f.AcceptButton.PerformClick()
                                             End If
