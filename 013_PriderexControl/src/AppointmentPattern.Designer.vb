@@ -24,7 +24,7 @@ Partial Class AppointmentPattern
         Me.lblEnde = New System.Windows.Forms.Label
         Me.dtpEnde = New System.Windows.Forms.DateTimePicker
         Me.lblDauer = New System.Windows.Forms.Label
-        Me.numDauer = New System.Windows.Forms.NumericUpDown
+        Me.numDauer = New Priderex.Control.NumericUpDownBase
         Me.lblMinuten = New System.Windows.Forms.Label
         Me.lblStatus = New System.Windows.Forms.Label
         Me.cboStatus = New Priderex.Control.DbComboBox
@@ -36,7 +36,7 @@ Partial Class AppointmentPattern
         Me.radWoechentlich = New System.Windows.Forms.RadioButton
         Me.radMonatlich = New System.Windows.Forms.RadioButton
         Me.lblJede = New System.Windows.Forms.Label
-        Me.numIntervall = New System.Windows.Forms.NumericUpDown
+        Me.numIntervall = New Priderex.Control.NumericUpDownBase
         Me.lblIntervall = New System.Windows.Forms.Label
         Me.chkMontag = New System.Windows.Forms.CheckBox
         Me.chkDienstag = New System.Windows.Forms.CheckBox
@@ -46,13 +46,13 @@ Partial Class AppointmentPattern
         Me.chkSamstag = New System.Windows.Forms.CheckBox
         Me.chkSonntag = New System.Windows.Forms.CheckBox
         Me.lblTag = New System.Windows.Forms.Label
-        Me.numTag = New System.Windows.Forms.NumericUpDown
+        Me.numTag = New Priderex.Control.NumericUpDownBase
         Me.grpDauer = New System.Windows.Forms.GroupBox
         Me.lblStart = New System.Windows.Forms.Label
         Me.dtpStart = New System.Windows.Forms.DateTimePicker
         Me.radKeinEnde = New System.Windows.Forms.RadioButton
         Me.radEndCount = New System.Windows.Forms.RadioButton
-        Me.numEndCount = New System.Windows.Forms.NumericUpDown
+        Me.numEndCount = New Priderex.Control.NumericUpDownBase
         Me.lblTermine = New System.Windows.Forms.Label
         Me.radEndDate = New System.Windows.Forms.RadioButton
         Me.dtpEndDate = New System.Windows.Forms.DateTimePicker
@@ -464,7 +464,7 @@ Partial Class AppointmentPattern
     Friend WithEvents lblEnde As System.Windows.Forms.Label
     Friend WithEvents dtpEnde As System.Windows.Forms.DateTimePicker
     Friend WithEvents lblDauer As System.Windows.Forms.Label
-    Friend WithEvents numDauer As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numDauer As Priderex.Control.NumericUpDownBase
     Friend WithEvents lblMinuten As System.Windows.Forms.Label
     Friend WithEvents lblStatus As System.Windows.Forms.Label
     Friend WithEvents cboStatus As Priderex.Control.DbComboBox
@@ -476,7 +476,7 @@ Partial Class AppointmentPattern
     Friend WithEvents radWoechentlich As System.Windows.Forms.RadioButton
     Friend WithEvents radMonatlich As System.Windows.Forms.RadioButton
     Friend WithEvents lblJede As System.Windows.Forms.Label
-    Friend WithEvents numIntervall As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numIntervall As Priderex.Control.NumericUpDownBase
     Friend WithEvents lblIntervall As System.Windows.Forms.Label
     Friend WithEvents chkMontag As System.Windows.Forms.CheckBox
     Friend WithEvents chkDienstag As System.Windows.Forms.CheckBox
@@ -486,13 +486,13 @@ Partial Class AppointmentPattern
     Friend WithEvents chkSamstag As System.Windows.Forms.CheckBox
     Friend WithEvents chkSonntag As System.Windows.Forms.CheckBox
     Friend WithEvents lblTag As System.Windows.Forms.Label
-    Friend WithEvents numTag As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numTag As Priderex.Control.NumericUpDownBase
     Friend WithEvents grpDauer As System.Windows.Forms.GroupBox
     Friend WithEvents lblStart As System.Windows.Forms.Label
     Friend WithEvents dtpStart As System.Windows.Forms.DateTimePicker
     Friend WithEvents radKeinEnde As System.Windows.Forms.RadioButton
     Friend WithEvents radEndCount As System.Windows.Forms.RadioButton
-    Friend WithEvents numEndCount As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numEndCount As Priderex.Control.NumericUpDownBase
     Friend WithEvents lblTermine As System.Windows.Forms.Label
     Friend WithEvents radEndDate As System.Windows.Forms.RadioButton
     Friend WithEvents dtpEndDate As System.Windows.Forms.DateTimePicker

@@ -192,8 +192,6 @@ Public Class AppointmentPattern
     <DefaultValue(0)> _
     Public Property EndCount() As Integer
         Get
-            ' Mono's Value misses a number typed after the box wrote its own text: the text is taken as .NET's Value takes it.
-            GetType(NumericUpDown).GetMethod("ValidateEditText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(numEndCount, Nothing)
             Return CInt(numEndCount.Value)
         End Get
         Set(ByVal value As Integer)

@@ -26,7 +26,7 @@ Partial Class LeistungDialog
         Me.lblGeraetegruppe = New System.Windows.Forms.Label()
         Me.txtKurzname = New Priderex.Control.TextBoxBase()
         Me.txtName = New Priderex.Control.TextBoxBase()
-        Me.numDauer = New System.Windows.Forms.NumericUpDown()
+        Me.numDauer = New Priderex.Control.NumericUpDownBase()
         Me.chkVorbereitung = New System.Windows.Forms.CheckBox()
         Me.chkNachbereitung = New System.Windows.Forms.CheckBox()
         Me.chkHausbesuch = New System.Windows.Forms.CheckBox()
@@ -548,7 +548,7 @@ Partial Class LeistungDialog
     Friend WithEvents lblGeraetegruppe As System.Windows.Forms.Label
     Friend WithEvents txtKurzname As Priderex.Control.TextBoxBase
     Friend WithEvents txtName As Priderex.Control.TextBoxBase
-    Friend WithEvents numDauer As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numDauer As Priderex.Control.NumericUpDownBase
     Friend WithEvents chkVorbereitung As System.Windows.Forms.CheckBox
     Friend WithEvents chkNachbereitung As System.Windows.Forms.CheckBox
     Friend WithEvents chkHausbesuch As System.Windows.Forms.CheckBox

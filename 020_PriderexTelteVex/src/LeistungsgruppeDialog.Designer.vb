@@ -26,8 +26,8 @@ Partial Class LeistungsgruppeDialog
         Me.lblLeistungen = New System.Windows.Forms.Label()
         Me.txtKurzname = New Priderex.Control.TextBoxBase()
         Me.txtName = New Priderex.Control.TextBoxBase()
-        Me.numAnzahl = New System.Windows.Forms.NumericUpDown()
-        Me.numPreis = New System.Windows.Forms.NumericUpDown()
+        Me.numAnzahl = New Priderex.Control.NumericUpDownBase()
+        Me.numPreis = New Priderex.Control.NumericUpDownBase()
         Me.chkVariabel = New System.Windows.Forms.CheckBox()
         Me.chkUnzip = New System.Windows.Forms.CheckBox()
         Me.chkInternet = New System.Windows.Forms.CheckBox()
@@ -603,8 +603,8 @@ Partial Class LeistungsgruppeDialog
     Friend WithEvents lblLeistungen As System.Windows.Forms.Label
     Friend WithEvents txtKurzname As Priderex.Control.TextBoxBase
     Friend WithEvents txtName As Priderex.Control.TextBoxBase
-    Friend WithEvents numAnzahl As System.Windows.Forms.NumericUpDown
-    Friend WithEvents numPreis As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numAnzahl As Priderex.Control.NumericUpDownBase
+    Friend WithEvents numPreis As Priderex.Control.NumericUpDownBase
     Friend WithEvents chkVariabel As System.Windows.Forms.CheckBox
     Friend WithEvents chkUnzip As System.Windows.Forms.CheckBox
     Friend WithEvents chkInternet As System.Windows.Forms.CheckBox

@@ -58,8 +58,6 @@ Public Class LeistungsgruppeDialog
         cmd.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
         cmd.GetParameter("@kurz").Value = txtKurzname.Text
         cmd.GetParameter("@name").Value = txtName.Text
-        ' Mono's Value misses a number typed after the box wrote its own text: the text is taken as .NET's Value takes it.
-        GetType(NumericUpDown).GetMethod("ValidateEditText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(numAnzahl, Nothing)
         cmd.GetParameter("@anzahl").ValueObject = CInt(numAnzahl.Value)
         cmd.GetParameter("@preis").ValueObject = numPreis.Value
         cmd.GetParameter("@variabel").ValueObject = chkVariabel.Checked

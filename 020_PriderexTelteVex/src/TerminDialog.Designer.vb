@@ -33,7 +33,7 @@ Partial Class TerminDialog
         Me.txtLeistung = New Priderex.Control.TextBoxBase()
         Me.calDatum = New Priderex.Control.CalendarComboBase()
         Me.calBeginn = New Priderex.Control.CalendarComboBase()
-        Me.numDauer = New System.Windows.Forms.NumericUpDown()
+        Me.numDauer = New Priderex.Control.NumericUpDownBase()
         Me.cboMitarbeiter = New Priderex.Control.DbComboBox()
         Me.cboRaum = New Priderex.Control.DbComboBox()
         Me.cboGeraet = New Priderex.Control.DbComboBox()
@@ -740,7 +740,7 @@ Partial Class TerminDialog
     Friend WithEvents txtLeistung As Priderex.Control.TextBoxBase
     Friend WithEvents calDatum As Priderex.Control.CalendarComboBase
     Friend WithEvents calBeginn As Priderex.Control.CalendarComboBase
-    Friend WithEvents numDauer As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numDauer As Priderex.Control.NumericUpDownBase
     Friend WithEvents cboMitarbeiter As Priderex.Control.DbComboBox
     Friend WithEvents cboRaum As Priderex.Control.DbComboBox
     Friend WithEvents cboGeraet As Priderex.Control.DbComboBox

@@ -39,7 +39,7 @@ Partial Class TerminInsertDialog
         Me.cboLeistung = New Priderex.Control.DbComboBox()
         Me.calDatum = New Priderex.Control.CalendarComboBase()
         Me.calBeginn = New Priderex.Control.CalendarComboBase()
-        Me.numDauer = New System.Windows.Forms.NumericUpDown()
+        Me.numDauer = New Priderex.Control.NumericUpDownBase()
         Me.cboMitarbeiter = New Priderex.Control.DbComboBox()
         Me.cboRaum = New Priderex.Control.DbComboBox()
         Me.cboGeraet = New Priderex.Control.DbComboBox()
@@ -898,7 +898,7 @@ Partial Class TerminInsertDialog
     Friend WithEvents cboLeistung As Priderex.Control.DbComboBox
     Friend WithEvents calDatum As Priderex.Control.CalendarComboBase
     Friend WithEvents calBeginn As Priderex.Control.CalendarComboBase
-    Friend WithEvents numDauer As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numDauer As Priderex.Control.NumericUpDownBase
     Friend WithEvents cboMitarbeiter As Priderex.Control.DbComboBox
     Friend WithEvents cboRaum As Priderex.Control.DbComboBox
     Friend WithEvents cboGeraet As Priderex.Control.DbComboBox
