@@ -7,7 +7,8 @@ Public Class SerieDialogTests
 
     ''' <summary>
     ''' An existing series of a patient, whose service asks for no professional group,
-    ''' qualification, room or device, opens with its own time, length and number of dates.
+    ''' qualification, room or device, opens with its own time, length and number of dates; a later
+    ''' start time (Serie bearbeiten) moves its service by as much.
     ''' </summary>
     <Fact>
     Public Sub ExistingSeriesOpensWithItsValues()
@@ -23,6 +24,8 @@ Public Class SerieDialogTests
                 dialog.Show()
                 Assert.Equal({start.AddHours(9), start.AddHours(9).AddMinutes(30)}, {dialog.Beginn, dialog.Beginn.AddMinutes(dialog.Dauer)})
                 Assert.Equal(4, Control(Of Priderex.Control.AppointmentPattern)(dialog, "patSerie").EndCount)
+                Control(Of DateTimePicker)(Control(Of Priderex.Control.AppointmentPattern)(dialog, "patSerie"), "dtpBeginn").Value = start.AddHours(10.25)
+                Assert.Equal(start.AddHours(10.25), CDate(Control(Of DbDataSet)(dialog, "dtsLeistung").Rows(0)("SER_BEGINN")))
             End Using
             Assert.Equal("", boxes.ToString())
         End Using
