@@ -3,8 +3,8 @@
 -- minutes from 08:00 to 18:00 on the p_horizont days from p_beginn, on working days, from the next
 -- quarter hour on (no time that is already past): for each service an employee who may do it
 -- (ST_LEISTUNG_MITARBEITER, or any active one when the service lists none; only p_mit_id when
--- given) and who has no appointment then. One row per service
--- and hit (TREFFER 1..p_treffer, FOLGE the service's place), the columns of the search grids.
+-- given) and who has no appointment then. One row per service and hit (TREFFER 1..p_treffer,
+-- all in the horizon when null; FOLGE the service's place), the columns of the search grids.
 drop function if exists HLP_FIND_TERMIN;
 create function HLP_FIND_TERMIN(p_lei_ids int[], p_beginn timestamp, p_dauer int, p_horizont int,
                                 p_mit_id int, p_treffer int)
@@ -30,7 +30,7 @@ begin
     if cardinality(p_lei_ids) is null then
         return;
     end if;
-    while v_zeit < v_bis and v_n < greatest(coalesce(p_treffer, 20), 1) loop
+    while v_zeit < v_bis and (p_treffer is null or v_n < p_treffer) loop
         if extract(isodow from v_zeit) <= 5 and v_zeit::time >= time '08:00' and v_zeit::time < time '18:00' then
             v_t := v_zeit;
             v_ok := true;

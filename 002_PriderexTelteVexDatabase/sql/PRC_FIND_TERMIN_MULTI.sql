@@ -1,6 +1,6 @@
 -- PRC_FIND_TERMIN_MULTI (PostgreSQL, for the SQL Server stand-in): 020 PatientTerminSearchDialog
 -- searches free times (table SUCHE) for the services and service groups whose GUIDs the list
--- @guid holds, one after the other, from @beginn within @horizont days, with employee @mit_id
+-- @guid holds, one after the other, from @beginn: every one within @horizont days, with employee @mit_id
 -- when given (HLP_FIND_TERMIN). @anzahl, @hausbesuch and @wegezeit as the caller passes them. ID
 -- numbers the rows (the grid's key); the dialog adds the column Selected itself.
 drop function if exists PRC_FIND_TERMIN_MULTI;
@@ -26,6 +26,6 @@ begin
     open c for select row_number() over (order by f.TREFFER, f.FOLGE)::int as ID, f.TREFFER, f.FOLGE, f.TER_DATUM,
                       f.TER_BEGINN, f.TER_ENDE, f.TER_DAUER, f.LGR_ID, f.LEI_ID, f.LEI_KURZ, f.TER_MIT_ID, f.TER_MIT_KURZ,
                       f.TER_RAU_ID, f.TER_GER_ID
-               from HLP_FIND_TERMIN(v_leis, beginn, dauer, horizont, mit_id, 20) f;
+               from HLP_FIND_TERMIN(v_leis, beginn, dauer, horizont, mit_id, null) f;
     return next c;
 end $$;
