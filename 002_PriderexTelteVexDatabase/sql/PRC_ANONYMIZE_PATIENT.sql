@@ -1,7 +1,8 @@
 -- PRC_ANONYMIZE_PATIENT (PostgreSQL, for the SQL Server stand-in): 020 PatientDialog, 014 XmlPatient
 -- and 021 DataContext remove the personal data of the patient @id: the name becomes "Anonym", the
 -- birth date, contact and insurance data, text and address are cleared (also in its appointments,
--- prescriptions and group entries), PAT_ANONYM is set and the patient is deactivated.
+-- prescriptions and group entries), PAT_ANONYM is set and the patient is deactivated; its planned
+-- appointments (future, not deleted) are deleted, so their prescriptions are recounted.
 drop function if exists PRC_ANONYMIZE_PATIENT;
 create function PRC_ANONYMIZE_PATIENT(
     ben_kurz varchar default null,
@@ -21,6 +22,7 @@ begin
         ADR_FAX = null, ADR_EMAIL = null, ADR_WEB = null, ADR_TEXT = null, ADR_STATUS = 'D'
     where a.ADR_ID in (select pa.PAD_ADR_ID from ST_PATIENT_ADRESSE pa where pa.PAD_PAT_ID = id);
     update ST_PATIENT_ADRESSE pa set PAD_PAT_NAME = 'Anonym' where pa.PAD_PAT_ID = id;
+    update ST_TERMIN t set TER_DELETED = 1 where t.TER_PAT_ID = id and coalesce(t.TER_DELETED, 0) = 0 and t.TER_BEGINN > localtimestamp;
     update ST_TERMIN t set TER_PAT_NAME = 'Anonym', TER_PAT_NACHNAME = 'Anonym', TER_PAT_VORNAME = null,
         TER_PAT_GEBURTSDATUM = null, TER_MOBIL = null
     where t.TER_PAT_ID = id;

@@ -7,12 +7,16 @@ Public Class PatientDeleteTests
 
     ''' <summary>
     ''' Verwaltung → Patienten: the Nummer column shows the patient's number; Löschen, answered as a
-    ''' user answers (Ja, then "LÖSCHEN" and the user's short name), anonymises the patient, and the
-    ''' list finds its place again through its locator (client name, then patient name).
+    ''' user answers (Ja to the planned appointments and to the deletion, then "LÖSCHEN" and the
+    ''' user's short name), anonymises the patient and deletes its planned appointment, whose
+    ''' prescription is open again, and the list finds its place again through its locator (client
+    ''' name, then patient name).
     ''' </summary>
     <Fact>
     Public Sub DeletedPatientIsAnonymisedAndTheListFindsItsPlace()
         Dim id As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nummer", "2323", "@nachname", "Löschmann", "@vorname", "Lea")
+        Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@pat_id", id, "@anzahl", 6, "@datum", Today, "@typ", 1)
+        Dim termin As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.AUFTRAG), "@beginn", Today.AddDays(3).AddHours(10), "@dauer", 30, "@auf_id", auftrag, "@pat_id", id)
         ' The patient list kept by the program (DataSetFactory) is read anew, as after a save.
         DataSetFactory.Set("ST_PATIENT", "", Nothing)
         Dim shown As New List(Of String)
@@ -26,8 +30,9 @@ Public Class PatientDeleteTests
             grid.Locate("Anonym")
             Assert.Equal(id, CInt(patienten.GetValue("PAT_ID")))
         End Using
-        Assert.Equal({"Patient löschen", "PatientDeleteDialog"}, shown)
+        Assert.Equal({"Achtung", "Patient löschen", "PatientDeleteDialog"}, shown)
         Assert.Equal("Anonym", CStr(DbCommand.ExecuteScalar("select PAT_NACHNAME from ST_PATIENT where PAT_ID = " & id, False)))
+        Assert.Equal({1, 6}, {CInt(CalendarFormTests.Gespeichert(termin)("TER_DELETED")), CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False))})
     End Sub
 
     Private Shared Sub Answer(form As Form, shown As List(Of String))
