@@ -1,7 +1,7 @@
 -- PRC_INSERT_TERMIN_GRUPPE (PostgreSQL, for the SQL Server stand-in): 020 CalendarForm and
 -- GruppeTerminSearchDialog add patient @pat_id (prescription @auf_id, client @man_id) to the
 -- group appointment @ter_id (@gru_id). Error 40 when the patient is in it or on its waiting list; when it is
--- full (TER_GRU_MAXIMUM) the patient goes on its waiting list while the group's waiting list
+-- full (TER_GRU_MAXIMUM) the patient goes on its waiting list (with PAT_MOBIL, for the SMS offer) while the group's waiting list
 -- (GRU_WARTELISTE) has room, else error 41 (80 when the waiting list is full too).
 drop function if exists PRC_INSERT_TERMIN_GRUPPE;
 create function PRC_INSERT_TERMIN_GRUPPE(
@@ -33,10 +33,10 @@ begin
         elsif (select count(*) from ST_TERMIN_WARTELISTE w where w.TER_ID = ter_id) >= v_warte then
             retvalue := HLP_ERROR(80, 'PRC_INSERT_TERMIN_GRUPPE');
         else
-            insert into ST_TERMIN_WARTELISTE (TER_ID, TER_PAT_ID, TER_GRU_ID, TER_MAN_ID, TER_FOLGE, TER_ANM_ID)
+            insert into ST_TERMIN_WARTELISTE (TER_ID, TER_PAT_ID, TER_GRU_ID, TER_MAN_ID, TER_FOLGE, TER_ANM_ID, TER_MOBIL)
             values (ter_id, pat_id, coalesce(gru_id, v_ter.TER_GRU_ID), man_id,
                     (select coalesce(max(w.TER_FOLGE), 0) + 1 from ST_TERMIN_WARTELISTE w where w.TER_ID = ter_id),
-                    HLP_ANM_ID(ben_kurz, anm_zeit));
+                    HLP_ANM_ID(ben_kurz, anm_zeit), (select p.PAT_MOBIL from ST_PATIENT p where p.PAT_ID = pat_id));
             retvalue := 0;
         end if;
         return;

@@ -95,13 +95,15 @@ Public Class SmsWatcherTests
 
     <Fact>
     Public Sub WaitlistOfferGoesToGatewayAndIsNoted()
-        Dim pat As Integer = CInt(Scalar("insert into ST_PATIENT (PAT_NACHNAME, PAT_VORNAME, PAT_STATUS) values ('SmsWarte', 'Udo', 'A') returning PAT_ID"))
+        Dim pat As Integer = CInt(Scalar("insert into ST_PATIENT (PAT_NACHNAME, PAT_VORNAME, PAT_MOBIL, PAT_STATUS) values ('SmsWarte', 'Udo', '491701234567', 'A') returning PAT_ID"))
         Dim gru As Integer = CInt(Scalar("insert into ST_GRUPPE (GRU_NAME, GRU_WARTELISTE) values ('Rückenschule', 1) returning GRU_ID"))
         Dim beginn As Date = Date.Today.AddDays(2).AddHours(9)
-        Dim ter As Integer = CInt(Scalar("insert into ST_TERMIN (TER_TYP, TER_BEGINN, TER_ENDE, TER_GRU_ID, TER_GRU_MAXIMUM) values (1, @p0, @p1, @p2, 2) returning TER_ID", beginn, beginn.AddHours(1), gru))
-        ' One of two places taken, so the first on the waiting list gets the offer.
+        Dim ter As Integer = CInt(Scalar("insert into ST_TERMIN (TER_TYP, TER_BEGINN, TER_ENDE, TER_GRU_ID, TER_GRU_MAXIMUM) values (1, @p0, @p1, @p2, 1) returning TER_ID", beginn, beginn.AddHours(1), gru))
+        ' The one place is taken, so the patient goes on the waiting list (as 020 adds a patient);
+        ' a second place then gives the first on the waiting list the offer.
         Scalar("insert into ST_TERMIN_GRUPPE (TER_ID, TER_GRU_ID, TER_PAT_ID, TER_BEGINN) values (@p0, @p1, 0, @p2)", ter, gru, beginn)
-        Scalar("insert into ST_TERMIN_WARTELISTE (TER_ID, TER_PAT_ID, TER_GRU_ID, TER_FOLGE, TER_MOBIL) values (@p0, @p1, @p2, 1, '491701234567')", ter, pat, gru)
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", ter, "@gru_id", gru, "@pat_id", pat)
+        Scalar("update ST_TERMIN set TER_GRU_MAXIMUM = 2 where TER_ID = @p0", ter)
         SmsWatcher.Settings.Text = "Platz frei am %DATUM% in %GRUPPE%"
 
         Dim gateway As HttpListener = Nothing
