@@ -177,7 +177,6 @@ Public Class DruckvorlagenTests
     Public Sub DesignerPreviewsAndSavesTheChangedTemplate()
         Using boxes As New MessageBoxes
             Prepare()
-            Directory.CreateDirectory(Path.Combine(Application.StartupPath, "reports"))
             Dim id As Integer = CInt(DbCommand.ExecuteScalar("select REP_ID from ST_REPORT where REP_NAME = 'kategorien.rpx' and REP_STATUS = 'A'", False))
             Using designer As New ReportDesigner With {.ReportId = id}
                 designer.Show()
@@ -242,6 +241,8 @@ Public Class DruckvorlagenTests
 
     ''' <summary>Stores the templates as the start does, and the data the prints show, once.</summary>
     Private Shared Sub Prepare()
+        ' The designer works in reports/ beside the program, here beside the test runner.
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "reports"))
         Dim current As String = Directory.GetCurrentDirectory()
         Directory.SetCurrentDirectory(Folder())
         Try
