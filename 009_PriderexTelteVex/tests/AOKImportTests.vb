@@ -97,9 +97,8 @@ Public Class AOKImportTests
         Assert.True(found)
         Assert.Contains("ST=", File.ReadAllText(AOKImport.Settings.IniFileName.Replace("\", "/")).ToUpper)
 
-        ' The next pass starts at the newest time read: a patient changed since is read, an
-        ' older one not. (The newest one may come again: the time goes to the server in SQL
-        ' Server's 1/300 s steps, while the stand-in's column keeps milliseconds.)
+        ' The next pass starts at the newest time read: a patient changed since is read, the
+        ' newest one read and older ones not.
         Insert("AokSpaeter", "")
         Dim names As New List(Of String)
         Dim again As New STPatientReader With {.TestFlag = True}
@@ -110,6 +109,7 @@ Public Class AOKImportTests
         again.Close()
         Assert.Contains("AokSpaeter", names)
         Assert.DoesNotContain("AokZurueck", names)
+        Assert.DoesNotContain("AokZwischen", names)
     End Sub
 
 End Class

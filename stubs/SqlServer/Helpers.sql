@@ -2,8 +2,13 @@
 -- project's SQL uses. The listener runs this in each database the first time it connects to it.
 create schema if not exists sys;
 
-create or replace function getdate() returns timestamp(3) language sql volatile as $$ select clock_timestamp()::timestamp(3) $$;
-create or replace function getutcdate() returns timestamp(3) language sql volatile as $$ select (clock_timestamp() at time zone 'utc')::timestamp(3) $$;
+-- SQL Server keeps a datetime on its step of 1/300 s, so a value read back and handed on as a parameter is
+-- the one stored: tsql_datetime gives the value on that step, to the millisecond (as the listener sends
+-- it and reads a parameter back).
+create or replace function tsql_datetime(timestamp) returns timestamp(3) language sql immutable strict as
+$$ select (date_trunc('second', $1) + round(extract(epoch from $1 - date_trunc('second', $1)) * 300) * interval '1 second' / 300)::timestamp(3) $$;
+create or replace function getdate() returns timestamp(3) language sql volatile as $$ select tsql_datetime(clock_timestamp()::timestamp) $$;
+create or replace function getutcdate() returns timestamp(3) language sql volatile as $$ select tsql_datetime((clock_timestamp() at time zone 'utc')::timestamp) $$;
 create or replace function newid() returns uuid language sql volatile as $$ select gen_random_uuid() $$;
 create or replace function len(text) returns int language sql immutable as $$ select length(rtrim($1)) $$;
 create or replace function charindex(text, text) returns int language sql immutable as $$ select strpos($2, $1) $$;
@@ -162,8 +167,37 @@ create or replace view sys.columns as
   select a.attrelid::int as object_id, a.attname::text as name from pg_attribute a where a.attnum > 0 and not a.attisdropped;
 create or replace view sys.triggers as
   select t.oid::int as object_id, t.tgname::text as name, t.tgrelid::int as parent_id, t.tgenabled = 'D' as is_disabled
-  from pg_trigger t where not t.tgisinternal;
+  from pg_trigger t where not t.tgisinternal and t.tgname <> 'tsql_datetime';
 -- procedures are functions here (README)
 create or replace view sys.objects as
   select p.oid::int as object_id, p.proname::text as name, 'P'::char(2) as type from pg_proc p
   where p.prorettype <> 'trigger'::regtype and p.pronamespace not in ('pg_catalog'::regnamespace, 'information_schema'::regnamespace);
+-- Every timestamp(3) column (datetime) keeps its values on that step: a row trigger rounds them, for each
+-- table made or altered (event trigger) and for those that were there before.
+create or replace function tsql_datetime_row() returns trigger language plpgsql as $$
+declare r jsonb := to_jsonb(new); c text; s jsonb := '{}';
+begin
+  foreach c in array tg_argv loop s := s || jsonb_build_object(c, tsql_datetime((r->>c)::timestamp)); end loop;
+  return jsonb_populate_record(new, s);
+end $$;
+-- named to fire after the scripts' own BEFORE triggers (PostgreSQL fires them by name)
+create or replace function tsql_datetime_table(t regclass) returns void language plpgsql as $$
+declare cols text := (select string_agg(quote_literal(attname), ', ') from pg_attribute
+  where attrelid = t and attnum > 0 and not attisdropped and atttypid = 'timestamp'::regtype and atttypmod = 3);
+begin
+  if cols is null then execute format('drop trigger if exists tsql_datetime on %s', t);
+  else execute format('create or replace trigger tsql_datetime before insert or update on %s for each row execute function tsql_datetime_row(%s)', t, cols);
+  end if;
+end $$;
+create or replace function tsql_datetime_tables() returns event_trigger language plpgsql as $$
+begin
+  perform tsql_datetime_table(objid) from pg_event_trigger_ddl_commands() where object_type = 'table';
+end $$;
+do $$ begin
+  if not exists (select from pg_event_trigger where evtname = 'tsql_datetime') then
+    create event trigger tsql_datetime on ddl_command_end when tag in ('CREATE TABLE', 'ALTER TABLE') execute function tsql_datetime_tables();
+  end if;
+end $$;
+select tsql_datetime_table(c.oid) from pg_class c where c.relkind = 'r' and c.relpersistence <> 't'
+  and exists (select from pg_attribute a where a.attrelid = c.oid and a.atttypid = 'timestamp'::regtype and a.atttypmod = 3 and not a.attisdropped)
+  and not exists (select from pg_trigger g where g.tgrelid = c.oid and g.tgname = 'tsql_datetime');
