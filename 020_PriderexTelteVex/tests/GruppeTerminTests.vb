@@ -98,6 +98,36 @@ Public Class GruppeTerminTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Extras → Gruppentermin suchen lists a full appointment while its group's waiting list has
+    ''' room, Termin eintragen puts the patient on that list, and once it is full the appointment
+    ''' is no longer listed.
+    ''' </summary>
+    <Fact>
+    Public Sub FullAppointmentIsBookedOnTheWaitingListUntilThatIsFull()
+        Using boxes As New MessageBoxes
+            Dim gru As Integer = -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", "Pilates", "@warteliste", 1)
+            Dim beginn As Date = Today.AddDays(2).AddHours(9)
+            Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru, "@gru_maximum", 1,
+                                                  "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60, "@checkpast", False)
+            Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", Patient("Voll"))
+            Dim wartend As Integer = Patient("Wartend")
+            Using dialog As New GruppeTerminSearchDialog With {.Datum = Today, .Beginn = Today}
+                dialog.Show(False)
+                dialog.Patient = wartend
+                Control(Of DbMultiColumnCombo)(dialog, "cboGruppe").Value = gru
+                Control(Of Button)(dialog, "btnFind").PerformClick()
+                Dim treffer As DataTable = CType(Control(Of GridExBase)(dialog, "grdTermin").DataSource, DataSet).Tables("SUCHE")
+                Assert.Equal({id & ";1"}, treffer.Rows.Cast(Of DataRow).Select(Function(row) row("TER_ID") & ";" & row("ANZAHL")))
+                Control(Of Button)(dialog, "btnTermin").PerformClick()
+                Control(Of Button)(dialog, "btnFind").PerformClick()
+                Assert.Equal(0, CType(Control(Of GridExBase)(dialog, "grdTermin").DataSource, DataSet).Tables("SUCHE").Rows.Count)
+            End Using
+            Assert.Equal({wartend}, CalendarFormTests.Werte(Of Integer)("select TER_PAT_ID from ST_TERMIN_WARTELISTE where TER_ID = " & id))
+            Assert.Equal("Termin speichern: Der Termin wurde erfolgreich eingetragen.", boxes.ToString())
+        End Using
+    End Sub
+
     Private Shared Function Gruppe(name As String) As Integer
         Return -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", name)
     End Function
