@@ -2,7 +2,8 @@
 -- PatientTask and the patient combo boxes (AuftragDialog, TerminSearchDialog, TerminGrid, SerieGrid,
 -- GruppeTerminSearchDialog), 014 XmlPatient, 006 and 007. Each row is the ST_PATIENT row with its
 -- client (MAN_ID, MAN_IK, MAN_KURZ, MandantName, from ST_PATIENT_MANDANT), its number there (PMA_NUMMER,
--- and as IndexMember, else PAT_NUMMER) and its first address (ADR_*).
+-- and as IndexMember, else PAT_NUMMER), its first address (ADR_*) and DisplayMember "Nachname, Vorname
+-- (dd.MM.yyyy)" (the birth date where there is one; 020 AuftragDialog.Validate reads it from there).
 -- @unique gives one row per patient; otherwise, with @mandanten, one row per patient and client.
 -- @gru_id keeps the patients of that group; deactivated patients (status D) only with @deleted.
 drop function if exists PRC_FILL_PATIENT;
@@ -24,7 +25,8 @@ begin
                coalesce(m.PMA_NUMMER, p.PAT_NUMMER) as IndexMember,
                a.ADR_ID, a.ADR_ANREDEKURZ, a.ADR_ANREDELANG, a.ADR_NAME, a.ADR_ZUSATZ, a.ADR_STRASSE, a.ADR_LAND,
                a.ADR_PLZ, a.ADR_ORT, a.ADR_TELEFON, a.ADR_FIRMA, a.ADR_MOBIL, a.ADR_FAX, a.ADR_EMAIL, a.ADR_WEB, a.ADR_TEXT,
-               concat_ws(', ', p.PAT_NACHNAME, nullif(p.PAT_VORNAME, '')) as DisplayMember
+               concat_ws(' ', concat_ws(', ', p.PAT_NACHNAME, nullif(p.PAT_VORNAME, '')),
+                         '(' || to_char(p.PAT_GEBURTSDATUM, 'DD.MM.YYYY') || ')') as DisplayMember
         from ST_PATIENT p
         left join lateral (select x.*, pm.PMA_NUMMER from ST_PATIENT_MANDANT pm join ST_MANDANT x on x.MAN_ID = pm.PMA_MAN_ID
                            where pm.PMA_PAT_ID = p.PAT_ID

@@ -83,6 +83,39 @@ Public Class PatientTerminDialogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' While the Starke Praxis interface is active, a new prescription is refused for a patient
+    ''' without a birth date and saved for one with it (read from the patient box's text).
+    ''' </summary>
+    <Fact>
+    Public Sub PrescriptionWithTheInterfaceNeedsThePatientsBirthDate()
+        Dim dll As StarkePraxis.IXmlDll = XmlInterface.XmlDll
+        XmlInterface.XmlDll = StarkePraxis.XmlDllFactory.GetDll("dll", False, IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "sp_" & Guid.NewGuid().ToString("N"))).FullName)
+        XmlInterface.Active("default") = True
+        Try
+            ' Yes to the question whether to save it without a tariff.
+            Using boxes As New MessageBoxes(DialogResult.Yes)
+                Dim ohne As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Ohnedatum", "@vorname", "Olga")
+                Dim mit As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Mitdatum", "@vorname", "Mia", "@geburtsdatum", New Date(1970, 4, 3))
+                Using dialog As New AuftragDialog With {.InsertMode = True},
+                      planning As New DialogAnswer(Of PatientTerminDialog)(Sub(d) d.DialogResult = DialogResult.OK)
+                    dialog.Show(False)
+                    Control(Of CalendarComboBase)(dialog, "calDatum").Value = Today
+                    Control(Of IntegerUpDownBase)(dialog, "numAnzahl").Value = 6
+                    Control(Of DbMultiColumnCombo)(dialog, "cboPatient").Value = ohne
+                    Assert.NotEqual(DialogBaseResult.OK, dialog.Accept())
+                    Control(Of DbMultiColumnCombo)(dialog, "cboPatient").Value = mit
+                    Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+                End Using
+                Assert.Equal({mit}, CalendarFormTests.Werte(Of Integer)("select AUF_PAT_ID from ST_AUFTRAG where AUF_PAT_ID in (" & ohne & ", " & mit & ")"))
+                Assert.EndsWith(" für Ohnedatum, Olga: Der Patient hat kein Geburtsdatum.", Assert.Single(boxes.Texts.Where(Function(t) t.EndsWith("Geburtsdatum."))))
+            End Using
+        Finally
+            XmlInterface.Active("default") = False
+            XmlInterface.XmlDll = dll
+        End Try
+    End Sub
+
     ''' <summary>The prescription's open count and the appointment's type.</summary>
     Private Shared Function Counts(auftrag As Integer, termin As Integer) As Integer()
         Return {CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False)),
