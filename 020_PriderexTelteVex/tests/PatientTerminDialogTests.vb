@@ -108,7 +108,8 @@ Public Class PatientTerminDialogTests
                     Assert.Equal(DialogBaseResult.OK, dialog.Accept())
                 End Using
                 Assert.Equal({mit}, CalendarFormTests.Werte(Of Integer)("select AUF_PAT_ID from ST_AUFTRAG where AUF_PAT_ID in (" & ohne & ", " & mit & ")"))
-                Assert.EndsWith(" für Ohnedatum, Olga: Der Patient hat kein Geburtsdatum.", Assert.Single(boxes.Texts.Where(Function(t) t.EndsWith("Geburtsdatum."))))
+                Assert.Equal({"1 - Verordnung für Ohnedatum, Olga: Der Patient hat kein Geburtsdatum.", "1 - Verordnung für Mitdatum, Mia (03.04.1970): Es ist kein Tarif angegeben."},
+                             boxes.Texts.Select(Function(t) t.Split(ControlChars.Cr)(0)))
             End Using
         Finally
             XmlInterface.Active("default") = False

@@ -412,6 +412,25 @@ namespace SqlServer
       return mapped;
     }
 
+    /// <summary>ISNULL's value has its first argument's type: a whole number as the second goes as an untyped
+    /// literal ('0'), which PostgreSQL reads as that type (ISNULL(AUF_NUMMER, 0) on a varchar).</summary>
+    static void UntypedNumber(List<Tok> s, int i)
+    {
+      int depth = 0, comma = -1;
+      for (int j = i + 1; j < s.Count; j++)
+      {
+        if (s[j].IsSym("(")) depth++;
+        else if (s[j].IsSym(",") && depth == 1) comma = j;
+        else if (s[j].IsSym(")") && --depth == 0)
+        {
+          var arg = comma > 0 ? Solid(s.GetRange(comma + 1, j - comma - 1)) : new List<Tok>();
+          if (arg.Count == 1 && arg[0].Kind == TokKind.Number && arg[0].Text.All(char.IsDigit))
+            s[s.IndexOf(arg[0])] = new Tok(TokKind.String, "'" + arg[0].Text + "'");
+          return;
+        }
+      }
+    }
+
     static List<Tok> Transform(List<Tok> input)
     {
       var t = new List<Tok>();
@@ -452,7 +471,7 @@ namespace SqlServer
           if (k.Is("@@VERSION")) { t.Add(new Tok(TokKind.Word, "version()")); continue; }
           if (k.Is("@@SPID")) { t.Add(new Tok(TokKind.Word, "pg_backend_pid()")); continue; }
           if (k.Is("@@TRANCOUNT")) { t.Add(new Tok(TokKind.Word, "tsql_trancount()")); continue; }
-          if (k.Is("ISNULL")) { t.Add(new Tok(TokKind.Word, "COALESCE", k.Orig)); continue; }
+          if (k.Is("ISNULL")) { UntypedNumber(input, i); t.Add(new Tok(TokKind.Word, "COALESCE", k.Orig)); continue; }
           if (k.Is("SCOPE_IDENTITY") || k.Is("IDENT_CURRENT")) { t.Add(new Tok(TokKind.Word, "lastval", k.Orig)); continue; }
         }
         t.Add(k);
