@@ -34,4 +34,59 @@ Public Class TerminSucheVerordnungTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A prescription of 6 with KG and MT, booked through Termin suchen: each hit is one visit whose
+    ''' two parts share one TER_GUID. Two visits count two for the prescription and for each service,
+    ''' as the dialog's message reckons, and both parts of a visit carry its number.
+    ''' </summary>
+    <Fact>
+    Public Sub AVisitOfTwoServicesCountsOnce()
+        Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "BS", "@nachname", "Besuch")
+        Dim kg As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG46", "@name", "Krankengymnastik", "@dauer", 30)
+        Dim mt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "MT46", "@name", "Manuelle Therapie", "@dauer", 30)
+        Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Besucher", "@vorname", "Berta")
+        Using task As New PatientTask
+            task.Fill()
+        End Using
+        Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "V-46", "@typ", 1, "@pat_id", patient, "@datum", Today, "@anzahl", 6)
+        Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", kg, "@anzahl", 6, "@offen", 6, "@folge", 1)
+        Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", mt, "@anzahl", 6, "@offen", 6, "@folge", 2)
+
+        Using dialog As New PatientTerminSearchDialog With {.Patient = patient, .Auftrag = auftrag}
+            Assert.Equal("Termin speichern: Es wurden 2 Termine für " & Config.Config.Auftrag.S1 & " V-46 eingetragen.",
+                         Buchen(dialog, mitId, New Date(2032, 3, 1), New Date(2032, 3, 2)))
+        End Using
+        Assert.Equal(4, CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False)))
+        Assert.Equal("4,4", String.Join(",", Werte("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE")))
+        Assert.Equal("1,1,2,2", String.Join(",", Werte("select TER_NUMMER from ST_TERMIN where TER_AUF_ID = " & auftrag & " order by TER_BEGINN")))
+    End Sub
+
+    ''' <summary>
+    ''' Searches with employee mitId from the first day and books the first hit of each day, as the
+    ''' user ticks them and clicks Termin eintragen; returns the messages shown.
+    ''' </summary>
+    Private Function Buchen(dialog As PatientTerminSearchDialog, mitId As Integer, ParamArray tage() As Date) As String
+        Using window As New MainWindowScope, boxes As New MessageBoxes
+            dialog.Show(False)
+            dialog.Mitarbeiter = mitId
+            Control(Of CalendarComboBase)(dialog, "calDatum").Value = tage(0)
+            Control(Of Button)(dialog, "btnSearch").PerformClick()
+            Dim treffer As DataTable = CType(Control(Of GridExBase)(dialog, "grdTermin").DataSource, DataSet).Tables("SUCHE")
+            For Each tag As Date In tage
+                Dim erster As Integer = treffer.Rows.Cast(Of DataRow).Where(Function(row) CDate(row("TER_DATUM")) = tag).Min(Function(row) CInt(row("TREFFER")))
+                For Each row As DataRow In treffer.Rows.Cast(Of DataRow).Where(Function(r) CInt(r("TREFFER")) = erster)
+                    row("Selected") = 1
+                Next
+            Next
+            Control(Of Button)(dialog, "btnTermin").PerformClick()
+            Return boxes.ToString()
+        End Using
+    End Function
+
+    Private Function Werte(sql As String) As IEnumerable(Of String)
+        Dim data As New DbDataSet
+        DbCommand.Fill(data.DataSet, sql, False)
+        Return data.Rows.Cast(Of DataRow).Select(Function(row) Convert.ToString(row(0)))
+    End Function
+
 End Class
