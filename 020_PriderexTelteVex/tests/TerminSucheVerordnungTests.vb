@@ -62,6 +62,35 @@ Public Class TerminSucheVerordnungTests
     End Sub
 
     ''' <summary>
+    ''' A prescription of 6 with the service group KMT (KG + MT) and an MT of its own, its KMT line
+    ''' searched through Termin suchen as the Verordnungen tab opens it: the visit booked keeps its
+    ''' group, so the KMT line and the prescription count it once and the MT line not at all.
+    ''' </summary>
+    <Fact>
+    Public Sub AVisitOfAServiceGroupCountsForTheGroup()
+        Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "GB", "@nachname", "Gruppenbesuch")
+        Dim kg As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG46G", "@name", "Krankengymnastik", "@dauer", 30)
+        Dim mt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "MT46G", "@name", "Manuelle Therapie", "@dauer", 30)
+        Dim kmt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE", "@kurz", "KMT46", "@name", "KG und MT", "@anzahl", 6)
+        Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE_LEISTUNG", "@lgr_id", kmt, "@lei_id", kg, "@anzahl", 1, "@folge", 1)
+        Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE_LEISTUNG", "@lgr_id", kmt, "@lei_id", mt, "@anzahl", 1, "@folge", 2)
+        Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Gruppe", "@vorname", "Greta")
+        Using task As New PatientTask
+            task.Fill()
+        End Using
+        Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "V-46G", "@typ", 1, "@pat_id", patient, "@datum", Today, "@anzahl", 6)
+        Dim zeile As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@typ", 2, "@ref_id", kmt, "@anzahl", 6, "@offen", 6, "@folge", 1)
+        Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", mt, "@anzahl", 6, "@offen", 6, "@folge", 2)
+
+        Using dialog As New PatientTerminSearchDialog With {.Patient = patient, .AuftragLeistung = zeile}
+            Assert.Equal("Termin speichern: Es wurde ein Termin eingetragen.", Buchen(dialog, mitId, New Date(2032, 3, 1)))
+        End Using
+        Assert.Equal(kmt & "," & kmt, String.Join(",", Werte("select TER_LGR_ID from ST_TERMIN where TER_AUF_ID = " & auftrag & " order by TER_BEGINN")))
+        Assert.Equal("5,6", String.Join(",", Werte("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE")))
+        Assert.Equal(5, CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False)))
+    End Sub
+
+    ''' <summary>
     ''' Searches with employee mitId from the first day and books the first hit of each day, as the
     ''' user ticks them and clicks Termin eintragen; returns the messages shown.
     ''' </summary>
