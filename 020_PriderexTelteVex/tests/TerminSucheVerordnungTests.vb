@@ -57,8 +57,8 @@ Public Class TerminSucheVerordnungTests
                          Buchen(dialog, mitId, New Date(2032, 3, 1), New Date(2032, 3, 2)))
         End Using
         Assert.Equal(4, CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False)))
-        Assert.Equal("4,4", String.Join(",", Werte("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE")))
-        Assert.Equal("1,1,2,2", String.Join(",", Werte("select TER_NUMMER from ST_TERMIN where TER_AUF_ID = " & auftrag & " order by TER_BEGINN")))
+        Assert.Equal({4, 4}, CalendarFormTests.Werte(Of Integer)("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE"))
+        Assert.Equal({1, 1, 2, 2}, CalendarFormTests.Werte(Of Integer)("select TER_NUMMER from ST_TERMIN where TER_AUF_ID = " & auftrag & " order by TER_BEGINN"))
     End Sub
 
     ''' <summary>
@@ -85,8 +85,8 @@ Public Class TerminSucheVerordnungTests
         Using dialog As New PatientTerminSearchDialog With {.Patient = patient, .AuftragLeistung = zeile}
             Assert.Equal("Termin speichern: Es wurde ein Termin eingetragen.", Buchen(dialog, mitId, New Date(2032, 3, 1)))
         End Using
-        Assert.Equal(kmt & "," & kmt, String.Join(",", Werte("select TER_LGR_ID from ST_TERMIN where TER_AUF_ID = " & auftrag & " order by TER_BEGINN")))
-        Assert.Equal("5,6", String.Join(",", Werte("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE")))
+        Assert.Equal({kmt, kmt}, CalendarFormTests.Werte(Of Integer)("select TER_LGR_ID from ST_TERMIN where TER_AUF_ID = " & auftrag & " order by TER_BEGINN"))
+        Assert.Equal({5, 6}, CalendarFormTests.Werte(Of Integer)("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE"))
         Assert.Equal(5, CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False)))
     End Sub
 
@@ -110,12 +110,6 @@ Public Class TerminSucheVerordnungTests
             Control(Of Button)(dialog, "btnTermin").PerformClick()
             Return boxes.ToString()
         End Using
-    End Function
-
-    Private Function Werte(sql As String) As IEnumerable(Of String)
-        Dim data As New DbDataSet
-        DbCommand.Fill(data.DataSet, sql, False)
-        Return data.Rows.Cast(Of DataRow).Select(Function(row) Convert.ToString(row(0)))
     End Function
 
 End Class
