@@ -16,7 +16,7 @@ begin
     if v_w.TER_ID is null then
         retvalue := HLP_ERROR(39, 'PRC_CREATE_TERMIN_WARTELISTE');
     else
-        delete from ST_TERMIN_WARTELISTE w where w.TER_ID = ter_id and w.TER_PAT_ID = v_w.TER_PAT_ID;
+        perform PRC_DELETE_TERMIN_WARTELISTE(ben_kurz => ben_kurz, anm_zeit => anm_zeit, ter_id => ter_id, pat_id => v_w.TER_PAT_ID);
         select i.retvalue into retvalue from PRC_INSERT_TERMIN_GRUPPE(ben_kurz => ben_kurz, anm_zeit => anm_zeit,
             ter_id => ter_id, gru_id => v_w.TER_GRU_ID, pat_id => v_w.TER_PAT_ID, man_id => v_w.TER_MAN_ID) i;
     end if;

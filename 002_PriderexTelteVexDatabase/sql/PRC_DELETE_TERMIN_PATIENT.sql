@@ -9,7 +9,7 @@ language plpgsql as $$
 begin
     delete from ST_TERMIN_GRUPPE g using ST_TERMIN t
     where t.TER_ID = g.TER_ID and t.TER_GRU_ID = gru_id and g.TER_PAT_ID = pat_id and t.TER_BEGINN >= current_date;
-    delete from ST_TERMIN_WARTELISTE w using ST_TERMIN t
-    where t.TER_ID = w.TER_ID and t.TER_GRU_ID = gru_id and w.TER_PAT_ID = pat_id and t.TER_BEGINN >= current_date;
+    perform PRC_DELETE_TERMIN_WARTELISTE(ben_kurz => ben_kurz, anm_zeit => anm_zeit, ter_id => w.TER_ID, pat_id => pat_id)
+    from ST_TERMIN_WARTELISTE w join ST_TERMIN t on t.TER_ID = w.TER_ID where t.TER_GRU_ID = gru_id and w.TER_PAT_ID = pat_id and t.TER_BEGINN >= current_date;
     retvalue := 0;
 end $$;
