@@ -3,8 +3,8 @@
 -- prescription @id from its appointments (not deleted, not cancelled; single appointments in ST_TERMIN
 -- and group places in ST_TERMIN_GRUPPE): both are numbered in time order after AUF_BISHER, a visit
 -- (the parts of one TER_GUID) once (TER_NUMMER, with TER_AUF_ANZAHL/TER_AUF_NUMMER/TER_AUF_COUNT),
--- each service's ALE_OFFEN and the prescription's AUF_OFFEN become the visits still to plan (one
--- booked for a service group counts for the group's line, not for its services' own lines),
+-- each service's ALE_OFFEN and the prescription's AUF_OFFEN become the visits still to plan (a
+-- service's line counts its visits booked with no group or its own, a group's line the group's),
 -- AUF_LEISTUNGEN lists the services, and an active prescription with nothing left open becomes
 -- complete (status V), a complete one with something open active again (A).
 drop function if exists PRC_RECALC_AUFTRAG;
@@ -42,7 +42,7 @@ begin
     from hlp_recalc_nummer n where not n.einzel and g.TER_ID = n.ter_id and g.TER_AUF_ID = id;
 
     update ST_AUFTRAG_LEISTUNG l set ALE_OFFEN = greatest(coalesce(l.ALE_ANZAHL, 0) - (select count(distinct h.besuch) from hlp_recalc_termin h
-        where (l.ALE_LGR_ID is not null and h.lgr_id = l.ALE_LGR_ID) or (l.ALE_LGR_ID is null and h.lgr_id is null and h.lei_id = l.ALE_LEI_ID)), 0)
+        where (l.ALE_LEI_ID is null and h.lgr_id = l.ALE_LGR_ID) or (h.lei_id = l.ALE_LEI_ID and (h.lgr_id is null or h.lgr_id = l.ALE_LGR_ID))), 0)
     where l.ALE_AUF_ID = id;
 
     v_geplant := (select count(distinct h.besuch) from hlp_recalc_termin h);

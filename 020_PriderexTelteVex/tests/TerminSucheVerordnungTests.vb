@@ -69,15 +69,8 @@ Public Class TerminSucheVerordnungTests
     <Fact>
     Public Sub AVisitOfAServiceGroupCountsForTheGroup()
         Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "GB", "@nachname", "Gruppenbesuch")
-        Dim kg As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG46G", "@name", "Krankengymnastik", "@dauer", 30)
-        Dim mt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "MT46G", "@name", "Manuelle Therapie", "@dauer", 30)
-        Dim kmt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE", "@kurz", "KMT46", "@name", "KG und MT", "@anzahl", 6)
-        Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE_LEISTUNG", "@lgr_id", kmt, "@lei_id", kg, "@anzahl", 1, "@folge", 1)
-        Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE_LEISTUNG", "@lgr_id", kmt, "@lei_id", mt, "@anzahl", 1, "@folge", 2)
-        Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Gruppe", "@vorname", "Greta")
-        Using task As New PatientTask
-            task.Fill()
-        End Using
+        Dim g = KgMt("46G", 1)
+        Dim kmt As Integer = g.Kmt, mt As Integer = g.Mt, patient As Integer = g.Patient
         Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "V-46G", "@typ", 1, "@pat_id", patient, "@datum", Today, "@anzahl", 6)
         Dim zeile As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@typ", 2, "@ref_id", kmt, "@anzahl", 6, "@offen", 6, "@folge", 1)
         Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", mt, "@anzahl", 6, "@offen", 6, "@folge", 2)
@@ -89,6 +82,59 @@ Public Class TerminSucheVerordnungTests
         Assert.Equal({5, 6}, CalendarFormTests.Werte(Of Integer)("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE"))
         Assert.Equal(5, CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & auftrag, False)))
     End Sub
+
+    ''' <summary>
+    ''' A prescription of 6 with the service group KMT (KG + MT, not variable) added in the Verordnung
+    ''' dialog gets a KG and an MT line of the group; two visits booked through Termin suchen count
+    ''' on both lines and for the prescription.
+    ''' </summary>
+    <Fact>
+    Public Sub TheServicesOfAServiceGroupCountOnTheirLines()
+        Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "GL", "@nachname", "Gruppenleistung")
+        Dim g = KgMt("50", 0)
+        Dim kmt As Integer = g.Kmt, patient As Integer = g.Patient
+        Dim auftrag As Object
+        Using boxes As New MessageBoxes, dialog As New AuftragDialog With {.InsertMode = True},
+              gruppe As New DialogAnswer(Of LeistungsgruppeGrid)(Sub(grid)
+                                                                     grid.IndexValue = kmt
+                                                                     grid.DialogResult = DialogResult.OK
+                                                                 End Sub),
+              planung As New DialogAnswer(Of PatientTerminDialog)(Sub(d) d.DialogResult = DialogResult.OK)
+            dialog.Show(False)
+            Control(Of DbMultiColumnCombo)(dialog, "cboPatient").Value = patient
+            Control(Of CalendarComboBase)(dialog, "calDatum").Value = Today
+            Control(Of IntegerUpDownBase)(dialog, "numAnzahl").Value = 6
+            Control(Of Button)(dialog, "btnAddLeistungsgruppe").PerformClick()
+            dialog.Accept()
+            auftrag = dialog.IndexValue
+            Assert.Equal("", boxes.ToString())
+        End Using
+        Assert.Equal({kmt, kmt}, CalendarFormTests.Werte(Of Integer)("select ALE_LGR_ID from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & CInt(auftrag) & " and ALE_LEI_ID is not null"))
+
+        Using dialog As New PatientTerminSearchDialog With {.Patient = patient, .Auftrag = auftrag}
+            Buchen(dialog, mitId, New Date(2032, 3, 1), New Date(2032, 3, 2))
+        End Using
+        Assert.Equal(4, CInt(DbCommand.ExecuteScalar("select AUF_OFFEN from ST_AUFTRAG where AUF_ID = " & CInt(auftrag), False)))
+        Assert.Equal({4, 4}, CalendarFormTests.Werte(Of Integer)("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & CInt(auftrag)))
+    End Sub
+
+    ''' <summary>
+    ''' The services KG and MT, the service group KMT of both (6 visits; each service anzahl times,
+    ''' 0 for the prescription's count) and a patient, named after kurz; the patient list is filled
+    ''' again, so the dialogs offer the patient.
+    ''' </summary>
+    Private Shared Function KgMt(kurz As String, anzahl As Integer) As (Mt As Integer, Kmt As Integer, Patient As Integer)
+        Dim kg As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG" & kurz, "@name", "Krankengymnastik", "@dauer", 30)
+        Dim mt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "MT" & kurz, "@name", "Manuelle Therapie", "@dauer", 30)
+        Dim kmt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE", "@kurz", "KMT" & kurz, "@name", "KG und MT", "@anzahl", 6)
+        Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE_LEISTUNG", "@lgr_id", kmt, "@lei_id", kg, "@anzahl", anzahl, "@folge", 1)
+        Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE_LEISTUNG", "@lgr_id", kmt, "@lei_id", mt, "@anzahl", anzahl, "@folge", 2)
+        Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Gruppe", "@vorname", kurz)
+        Using task As New PatientTask
+            task.Fill()
+        End Using
+        Return (mt, kmt, patient)
+    End Function
 
     ''' <summary>
     ''' Searches with employee mitId from the first day and books the first hit of each day, as the
