@@ -1,4 +1,6 @@
 -- Tabelle ST_AUFTRAG_LEISTUNG_DELETED (PostgreSQL, for the SQL Server stand-in in stubs/SqlServer).
+-- 020 AuftragDialog reads its rows for a locked prescription and adds to them (in memory) a line removed
+-- there, with its ALE_DAUER ("variabel" for a group), ALE_LEI_VORBEREITUNG and ALE_LGR_VARIABEL.
 -- The part before the table runs only as the ST_VERSION step "Delete" (DbCommand.ExecuteScriptHeader):
 -- it drops the table and marks its "Create" step unfinished, so the next pass builds it again.
 drop table if exists ST_AUFTRAG_LEISTUNG_DELETED;
@@ -13,7 +15,7 @@ create table if not exists ST_AUFTRAG_LEISTUNG_DELETED (
     ALE_LGR_ID int,
     ALE_LGR_KURZ varchar(255),
     ALE_ANZAHL int,
-    ALE_DAUER int,
+    ALE_DAUER varchar(255),
     ALE_FOLGE int,
     ALE_FREQUENZVON int,
     ALE_FREQUENZBIS int,
@@ -25,5 +27,7 @@ create table if not exists ST_AUFTRAG_LEISTUNG_DELETED (
     ALE_REF_KURZ varchar(255),
     ALE_REF_NAME varchar(255),
     ALE_REF_TYP int,
+    ALE_LEI_VORBEREITUNG boolean,
+    ALE_LGR_VARIABEL boolean,
     ALE_TIMESTAMP timestamp(3) default localtimestamp
 );

@@ -18,14 +18,9 @@ Public Class BlankoLeistungTests
                                        "@physio", False, "@logo", False, "@ergo", True).ExecuteNonQuery()
             Dim blanko As Integer = CInt(DbCommand.ExecuteScalar("select LEI_ID from ST_LEISTUNG where LEI_KURZ = 'BLANKO ER'", False))
 
-            Using dialog As New AuftragDialog With {.InsertMode = True},
-                  picked As New DialogAnswer(Of LeistungGrid)(Sub(grid)
-                                                                   grid.IndexValue = blanko
-                                                                   grid.DialogResult = DialogResult.OK
-                                                               End Sub)
+            Using dialog As New AuftragDialog With {.InsertMode = True}
                 dialog.Show(False)
-                GetType(AuftragDialog).GetMethod("AddLeistung", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, Nothing)
-                Assert.Equal(1, picked.Count)
+                Assert.Equal(1, DialogAnswer(Of LeistungGrid).Pick(dialog, "AddLeistung", blanko))
                 Dim line As DataRow = Control(Of DbDataSet)(dialog, "dtsAuftragLeistung").Rows(0)
                 Assert.Equal("BLANKO ER", line("ALE_REF_KURZ"))
                 Assert.Equal(False, line("ALE_LEI_HAUSBESUCH"))
@@ -59,4 +54,18 @@ Public Class DialogAnswer(Of T As Form)
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Timer.Dispose()
     End Sub
+
+    ''' <summary>
+    ''' Calls form's private method that opens a list of type T, picks the row id there as a user
+    ''' does (Auswählen), and returns how many lists were answered.
+    ''' </summary>
+    Public Shared Function Pick(form As Form, method As String, id As Integer) As Integer
+        Using picked As New DialogAnswer(Of T)(Sub(grid)
+                                                   CType(CObj(grid), FormBase).IndexValue = id
+                                                   grid.DialogResult = DialogResult.OK
+                                               End Sub)
+            form.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing)
+            Return picked.Count
+        End Using
+    End Function
 End Class
