@@ -128,6 +128,32 @@ Public Class GruppeTerminTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A patient only on the waiting list of the group's future appointment, taken out of the group
+    ''' in GruppeDialog: Ja to the question takes the entry off and the one behind moves up.
+    ''' </summary>
+    <Fact>
+    Public Sub PatientOnlyOnTheWaitingListIsTakenOffIt()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            Dim gru As Integer = -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", "Rehasport", "@warteliste", 2)
+            Dim beginn As Date = Today.AddDays(2).AddHours(8)
+            Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru, "@gru_maximum", 1,
+                                                  "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60, "@checkpast", False)
+            Dim patienten As Integer() = {Patient("Platz"), Patient("Wartend"), Patient("Dahinter")}
+            For Each pat As Integer In patienten
+                Serien.Procedure("PRC_INSERT_GRUPPE_PATIENT", "@gru_id", gru, "@pat_id", pat)
+                Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", pat)
+            Next
+            Using dialog As New GruppeDialog With {.IndexValue = gru}
+                dialog.Show(False)
+                Control(Of GridExBase)(dialog, "grdPatient").SelectedIndex = patienten(1)
+                Control(Of Button)(dialog, "btnRemovePatient").PerformClick()
+            End Using
+            Assert.Equal({patienten(2) & ";1"}, CalendarFormTests.Werte(Of String)("select TER_PAT_ID || ';' || TER_FOLGE from ST_TERMIN_WARTELISTE where TER_ID = " & id))
+            Assert.Contains("aus allen zukünftigen Terminen entfernen?", boxes.ToString())
+        End Using
+    End Sub
+
     Private Shared Function Gruppe(name As String) As Integer
         Return -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", name)
     End Function
