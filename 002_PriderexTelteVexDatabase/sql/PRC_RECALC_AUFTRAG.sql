@@ -4,7 +4,8 @@
 -- and group places in ST_TERMIN_GRUPPE): both are numbered in time order after AUF_BISHER, a visit
 -- (the parts of one TER_GUID) once (TER_NUMMER, with TER_AUF_ANZAHL/TER_AUF_NUMMER/TER_AUF_COUNT),
 -- each service's ALE_OFFEN and the prescription's AUF_OFFEN become the visits still to plan (a
--- service's line counts its visits booked with no group or its own, a group's line the group's),
+-- service's line counts its visits booked with its own group, and those with none if it is the plain
+-- line of the service or the prescription has no such plain line; a group's line the group's),
 -- AUF_LEISTUNGEN lists the services, and an active prescription with nothing left open becomes
 -- complete (status V), a complete one with something open active again (A).
 drop function if exists PRC_RECALC_AUFTRAG;
@@ -42,7 +43,8 @@ begin
     from hlp_recalc_nummer n where not n.einzel and g.TER_ID = n.ter_id and g.TER_AUF_ID = id;
 
     update ST_AUFTRAG_LEISTUNG l set ALE_OFFEN = greatest(coalesce(l.ALE_ANZAHL, 0) - (select count(distinct h.besuch) from hlp_recalc_termin h
-        where (l.ALE_LEI_ID is null and h.lgr_id = l.ALE_LGR_ID) or (h.lei_id = l.ALE_LEI_ID and (h.lgr_id is null or h.lgr_id = l.ALE_LGR_ID))), 0)
+        where (l.ALE_LEI_ID is null and h.lgr_id = l.ALE_LGR_ID) or (h.lei_id = l.ALE_LEI_ID and (h.lgr_id = l.ALE_LGR_ID or h.lgr_id is null
+            and (l.ALE_LGR_ID is null or not exists (select 1 from ST_AUFTRAG_LEISTUNG p where p.ALE_AUF_ID = id and p.ALE_LEI_ID = h.lei_id and p.ALE_LGR_ID is null))))), 0)
     where l.ALE_AUF_ID = id;
 
     v_geplant := (select count(distinct h.besuch) from hlp_recalc_termin h);

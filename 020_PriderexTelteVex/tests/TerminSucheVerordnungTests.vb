@@ -119,11 +119,31 @@ Public Class TerminSucheVerordnungTests
     End Sub
 
     ''' <summary>
+    ''' A prescription of 6 with a plain KG line and the service group KMT (KG + MT): Termin suchen
+    ''' finds each service once, so a visit is KG + MT booked with no group; its KG counts on the
+    ''' plain KG line only, its MT on KMT's MT line.
+    ''' </summary>
+    <Fact>
+    Public Sub AServiceBookedWithNoGroupCountsOnOneLine()
+        Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "EL", "@nachname", "Einzelleistung")
+        Dim g = KgMt("54", 0)
+        Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "V-54", "@typ", 1, "@pat_id", g.Patient, "@datum", Today, "@anzahl", 6)
+        Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", g.Kg, "@anzahl", 6, "@folge", 1)
+        Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", g.Kg, "@lgr_id", g.Kmt, "@anzahl", 6, "@folge", 2)
+        Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", g.Mt, "@lgr_id", g.Kmt, "@anzahl", 6, "@folge", 3)
+
+        Using dialog As New PatientTerminSearchDialog With {.Patient = g.Patient, .Auftrag = auftrag}
+            Buchen(dialog, mitId, New Date(2032, 3, 1))
+        End Using
+        Assert.Equal({5, 6, 5}, CalendarFormTests.Werte(Of Integer)("select ALE_OFFEN from ST_AUFTRAG_LEISTUNG where ALE_AUF_ID = " & auftrag & " order by ALE_FOLGE"))
+    End Sub
+
+    ''' <summary>
     ''' The services KG and MT, the service group KMT of both (6 visits; each service anzahl times,
     ''' 0 for the prescription's count) and a patient, named after kurz; the patient list is filled
     ''' again, so the dialogs offer the patient.
     ''' </summary>
-    Private Shared Function KgMt(kurz As String, anzahl As Integer) As (Mt As Integer, Kmt As Integer, Patient As Integer)
+    Private Shared Function KgMt(kurz As String, anzahl As Integer) As (Kg As Integer, Mt As Integer, Kmt As Integer, Patient As Integer)
         Dim kg As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG" & kurz, "@name", "Krankengymnastik", "@dauer", 30)
         Dim mt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "MT" & kurz, "@name", "Manuelle Therapie", "@dauer", 30)
         Dim kmt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNGSGRUPPE", "@kurz", "KMT" & kurz, "@name", "KG und MT", "@anzahl", 6)
@@ -133,7 +153,7 @@ Public Class TerminSucheVerordnungTests
         Using task As New PatientTask
             task.Fill()
         End Using
-        Return (mt, kmt, patient)
+        Return (kg, mt, kmt, patient)
     End Function
 
     ''' <summary>
