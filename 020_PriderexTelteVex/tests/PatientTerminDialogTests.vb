@@ -84,6 +84,40 @@ Public Class PatientTerminDialogTests
     End Sub
 
     ''' <summary>
+    ''' Termine list → Löschen of a booked visit of a prescription: "Termine übernehmen"
+    ''' (XmlAuftrag.SyncLeistung) does not open while the patient has no appointment without a
+    ''' prescription, and then lists that one only, none of the prescription's own visits.
+    ''' </summary>
+    <Fact>
+    Public Sub DeletedVisitOffersOnlyAppointmentsWithoutPrescription()
+        Dim offen As New List(Of Integer())
+        Using window As New MainWindowScope, boxes As New MessageBoxes(DialogResult.Yes), liste As New TerminGrid,
+              uebernehmen As New DialogAnswer(Of PatientTerminImportDialog)(Sub(d)
+                                                                               offen.Add(d.DataTable.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("TER_ID"))).ToArray())
+                                                                               d.DialogResult = DialogResult.Cancel
+                                                                           End Sub)
+            Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Eigen", "@vorname", "Emil")
+            Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KGE", "@name", "KG Eigen", "@dauer", 20)
+            Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@pat_id", patient, "@anzahl", 6, "@datum", Today, "@typ", 1)
+            Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", leistung, "@anzahl", 6, "@folge", 1, "@dauer", 20)
+            Dim beginn As Date = Today.AddDays(2).AddHours(9)
+            Dim besuche As Integer() = Enumerable.Range(0, 3).Select(Function(tag) -Serien.Procedure("PRC_INSERT_AUFTRAG_TERMIN", "@auf_id", auftrag, "@beginn", beginn.AddDays(tag))).ToArray()
+            liste.Show()
+            Control(Of CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
+            Control(Of DbMultiColumnCombo)(liste, "cboPatient").Value = patient
+            liste.Fill()
+            liste.GridControl.SelectedIndex = New Object() {besuche(0), patient}
+            liste.OnDelete()
+            Dim frei As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT), "@beginn", beginn.AddDays(4), "@dauer", 20,
+                                                    "@pat_id", patient, "@lei_id", leistung, "@checkpast", False)
+            liste.Fill()
+            liste.GridControl.SelectedIndex = New Object() {besuche(1), patient}
+            liste.OnDelete()
+            Assert.Equal({New Integer() {frei}}, offen)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' While the Starke Praxis interface is active, a new prescription is refused for a patient
     ''' without a birth date and saved for one with it (read from the patient box's text).
     ''' </summary>
