@@ -118,7 +118,7 @@ Public Class LeistungsgruppeDialog
             If row.RowState <> DataRowState.Deleted Then
                 folge += 1
                 dbcInsertLeistung.GetParameter("@lei_id").ValueObject = row("LGL_LEI_ID")
-                dbcInsertLeistung.GetParameter("@anzahl").ValueObject = Math.Max(1, DataConvert.ReadInteger(row("LGL_ANZAHL")))
+                dbcInsertLeistung.GetParameter("@anzahl").ValueObject = Math.Max(0, DataConvert.ReadInteger(row("LGL_ANZAHL")))
                 dbcInsertLeistung.GetParameter("@folge").ValueObject = folge
                 dbcInsertLeistung.Execute()
                 If dbcInsertLeistung.HasErrors Then
@@ -186,7 +186,7 @@ Public Class LeistungsgruppeDialog
         row("LGL_LEI_KURZ") = dtsNeu.GetValue("LEI_KURZ")
         row("LGL_LEI_NAME") = dtsNeu.GetValue("LEI_NAME")
         row("LGL_LEI_DAUER") = dtsNeu.GetValue("LEI_DAUER")
-        row("LGL_ANZAHL") = 1
+        row("LGL_ANZAHL") = 0
         dtsLeistung.Add(row)
         grdLeistung.DataSource = dtsLeistung.DataSet
         grdLeistung.SelectedIndex = row("LGL_ID")

@@ -62,6 +62,38 @@ Public Class LeistungsgruppeDialogTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Services added to a group with no count typed (KMT: KG + MT, 6 appointments) take the
+    ''' prescription's count when the group is added to a prescription of 6: KG 6/6 and MT 6/6.
+    ''' </summary>
+    <Fact>
+    Public Sub ServicesAddedWithoutACountTakeThePrescriptionsCount()
+        Using boxes As New MessageBoxes
+            Dim kg As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG53", "@name", "Krankengymnastik", "@dauer", 30)
+            Dim mt As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "MT53", "@name", "Manuelle Therapie", "@dauer", 30)
+            Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Gruppe", "@vorname", "Gerd")
+            Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@pat_id", patient, "@anzahl", 6, "@datum", Today, "@typ", 1)
+            Dim id As Object
+            Using dialog As New LeistungsgruppeDialog With {.InsertMode = True}
+                dialog.Show(False)
+                Control(Of TextBoxBase)(dialog, "txtKurzname").Text = "KMT53"
+                Control(Of TextBoxBase)(dialog, "txtName").Text = "KG und MT"
+                Control(Of NumericUpDown)(dialog, "numAnzahl").Value = 6
+                DialogAnswer(Of LeistungGrid).Pick(dialog, "AddLeistung", kg)
+                DialogAnswer(Of LeistungGrid).Pick(dialog, "AddLeistung", mt)
+                Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+                id = dialog.IndexValue
+            End Using
+            Using dialog As New AuftragDialog With {.IndexValue = auftrag}
+                dialog.Show(False)
+                DialogAnswer(Of LeistungsgruppeGrid).Pick(dialog, "AddLeistungsgruppe", CInt(id))
+                Assert.Equal({"KG53 6/6", "MT53 6/6"}, Control(Of DbDataSet)(dialog, "dtsAuftragLeistung").Rows.Cast(Of DataRow).
+                             Select(Function(row) row("ALE_REF_KURZ") & " " & row("ALE_ANZAHL") & "/" & row("ALE_OFFEN")))
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
     ''' <summary>A service group entered in the dialog and confirmed with OK.</summary>
     Private Shared Function Neu(kurz As String, name As String, anzahl As Integer) As Object
         Using dialog As New LeistungsgruppeDialog With {.InsertMode = True}
