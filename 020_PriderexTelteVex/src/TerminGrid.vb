@@ -346,14 +346,13 @@ Public Class TerminGrid
         End If
 
         If groups Then
+            ' Read once, before the question: a refill while it is open selects another row.
+            Dim terId As Object = grdTermin.GetValue("TER_ID"), patId As Object = grdTermin.GetValue("TER_PAT_ID")
             If Not prompt OrElse MessageBox.Show(text, "Teilnehmer entfernen", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                auftragId = DataConvert.ReadInteger(grdTermin.GetValue("TER_AUF_ID"))
-                ' Read once: a refill while a question is open takes the removed row away.
-                Dim terId As Object = grdTermin.GetValue("TER_ID")
                 dbcDeleteTerminGruppe.GetParameter("@ben_kurz").Value = DbConnection.UserName
                 dbcDeleteTerminGruppe.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
                 dbcDeleteTerminGruppe.GetParameter("@ter_id").ValueObject = terId
-                dbcDeleteTerminGruppe.GetParameter("@pat_id").ValueObject = grdTermin.GetValue("TER_PAT_ID")
+                dbcDeleteTerminGruppe.GetParameter("@pat_id").ValueObject = patId
                 dbcDeleteTerminGruppe.Execute()
 
                 Dim success = Not dbcDeleteTerminGruppe.HasErrors

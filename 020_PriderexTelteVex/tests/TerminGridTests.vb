@@ -30,4 +30,35 @@ Public Class TerminGridTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Termine list with the Gruppe filter, one row for each participant: the second one's row,
+    ''' Löschen, and Ja while the list refills (as under Mono; here through its AutoRefresh, another
+    ''' workstation having booked) takes out the participant the question names.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupFilterRemovesTheNamedParticipant()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            Dim gru As Integer = -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", "Yoga")
+            Dim erster As Integer = GruppeTerminTests.Patient("Erster"), zweiter As Integer = GruppeTerminTests.Patient("Zweiter")
+            Dim beginn As Date = Today.AddDays(2).AddHours(8)
+            Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru, "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60, "@checkpast", False)
+            Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", erster)
+            Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", zweiter)
+            Using liste As New TerminGrid
+                liste.Show()
+                Control(Of Priderex.Control.CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
+                Control(Of Priderex.Control.DbMultiColumnCombo)(liste, "cboGruppe").Value = gru
+                Priderex.Control.FormBase.TimerInterval = 1
+                liste.AutoRefresh = True
+                TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.VERWALTUNG), "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60)
+                liste.Fill()
+                liste.GridControl.MoveLast()
+                liste.OnDelete()
+                Priderex.Control.FormBase.TimerInterval = 0
+            End Using
+            Assert.StartsWith("Teilnehmer entfernen: Wollen Sie den Teilnehmer ""Zweiter", boxes.ToString())
+            Assert.Equal({erster}, CalendarFormTests.Werte(Of Integer)("select TER_PAT_ID from ST_TERMIN_GRUPPE where TER_ID = " & id))
+        End Using
+    End Sub
+
 End Class
