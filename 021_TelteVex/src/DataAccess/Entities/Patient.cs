@@ -138,8 +138,6 @@ namespace TelteVex.DataAccess.Entities
             if (patient == null)
                 return null;
 
-            // SmsEinzel and SmsGruppe are not part of this initializer, so the copy keeps them
-            // null.
             var clone = new Patient
             {
                 Id = patient.Id,
@@ -162,6 +160,8 @@ namespace TelteVex.DataAccess.Entities
                 Versichertenstatus = patient.Versichertenstatus,
                 KasseIK = patient.KasseIK,
                 KasseName = patient.KasseName,
+                SmsEinzel = patient.SmsEinzel,
+                SmsGruppe = patient.SmsGruppe,
                 Text = patient.Text,
                 Status = patient.Status,
                 Anonym = patient.Anonym,
