@@ -14,7 +14,7 @@ namespace TelteVex.Helpers
         public static string AnredeLang(string nachname, string anredeKurz, string titel = "")
         {
             string lang = "Sehr geehrte";
-            if (titel != String.Empty) // Titel bekannt
+            if (!String.IsNullOrEmpty(titel)) // Titel bekannt
             {
                 if (titel.ToUpper().IndexOf("PROF") >= 0) // Professor
                     titel = "Professor";
@@ -39,7 +39,7 @@ namespace TelteVex.Helpers
                     lang += " Damen und Herren";
                     return lang;
             }
-            if (titel != String.Empty)
+            if (!String.IsNullOrEmpty(titel))
                 lang += " " + titel;
             lang += " " + nachname;
 
