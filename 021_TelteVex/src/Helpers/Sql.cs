@@ -9,13 +9,15 @@ namespace TelteVex.Helpers
     {
         public static int ExecuteNonQuery(string cmdText, string connectionString)
         {
-            var conn = new SqlConnection(connectionString);
-            var comm = new SqlCommand(cmdText, conn);
-            bool wasClosed = OpenConnection(conn);
-            int res = comm.ExecuteNonQuery();
-            if (wasClosed)
-                CloseConnection(conn);
-            return res;
+            using (var conn = new SqlConnection(connectionString))
+            using (var comm = new SqlCommand(cmdText, conn))
+            {
+                bool wasClosed = OpenConnection(conn);
+                int res = comm.ExecuteNonQuery();
+                if (wasClosed)
+                    CloseConnection(conn);
+                return res;
+            }
         }
 
         private static void CloseConnection(SqlConnection conn)
@@ -54,7 +56,11 @@ namespace TelteVex.Helpers
                     {
                         conn.Open();
                     }
-                    catch (Exception) { }
+                    catch (Exception)
+                    {
+                        if (i == 9)
+                            throw;
+                    }
                     Thread.Sleep(300);
                 }
             }
