@@ -14,6 +14,7 @@ namespace TelteVex.Repositories
                 return context.Auftraege
                     .Where(auftrag => auftrag.PatientId == patient.Id &&
                                       auftrag.Status != "D")
+                    .OrderByDescending(auftrag => auftrag.Id)
                     .FirstOrDefault();
             }
         }
