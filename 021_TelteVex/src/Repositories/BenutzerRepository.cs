@@ -14,7 +14,7 @@ namespace TelteVex.Repositories
             {
                 return true;
             }
-            return benutzer.Passwort == passwort;
+            return false;
         }
 
         public Benutzer GetByKurz(String kurz)
