@@ -13,13 +13,22 @@ Public Class WebApiSyncTests
     ''' <summary>
     ''' The web sync as "Schnittstelle einrichten…" starts it (MainModule.StartWebApiSync: 023's
     ''' SyncWorker) on the sync API stand-in with its data (stubs/SyncApi/data: resource AM and its
-    ''' user): the employee AM is linked to the API's resource at the first load, a patient and an
-    ''' appointment made in TelteVex while it runs go up, and a booking made at the API comes down into
-    ''' AM's calendar, then its cancellation.
+    ''' user, and a resource NEU with its user that TelteVex doesn't have): the employee AM is linked to
+    ''' the API's resource at the first load and NEU is made an employee, a patient and an appointment
+    ''' made in TelteVex while it runs go up, and a booking made at the API comes down into AM's
+    ''' calendar, then its cancellation.
     ''' </summary>
     <Fact>
     Public Sub PatientAndAppointmentGoUpBookingAndCancellationComeDown()
         Dim stubs As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(WebApiSyncTests).Assembly.Location), "..", "..", "..", "..", "stubs", "SyncApi"))
+        Dim data As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        File.Copy(Path.Combine(stubs, "data", "lookups.json"), Path.Combine(data, "lookups.json"))
+        For Each table As String In {"resources", "users"}
+            Dim rows As JArray = JArray.Parse(File.ReadAllText(Path.Combine(stubs, "data", table & ".json")))
+            rows.Add(JObject.Parse(If(table = "users", "{name: 'nneumann', resourceId: 2, isActive: true}",
+                                      "{id: 2, resourceId: '" & Guid.NewGuid().ToString() & "', resourceTypeId: 1, name: 'Nora.Neumann', shortName: 'NEU', defaultDuration: 20}")))
+            File.WriteAllText(Path.Combine(data, table & ".json"), rows.ToString())
+        Next
         Dim free As New TcpListener(IPAddress.Loopback, 0)
         free.Start()
         Dim api As String = "http://127.0.0.1:" & CType(free.LocalEndpoint, IPEndPoint).Port & "/"
@@ -27,7 +36,7 @@ Public Class WebApiSyncTests
         Dim zone As String = Environment.GetEnvironmentVariable("TZ")
         Dim status As WebSyncStatus = DbConnection.WebSyncActive
         Using boxes As New MessageBoxes, window As New MainForm,
-              server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(stubs, "bin", "Debug", "SyncApi.exe") & """ --port " & New Uri(api).Port & " --data """ & Path.Combine(stubs, "data") & """") With {.UseShellExecute = False})
+              server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(stubs, "bin", "Debug", "SyncApi.exe") & """ --port " & New Uri(api).Port & " --data """ & data & """") With {.UseShellExecute = False})
             Try
                 ' The worker runs only in Berlin's time zone (SyncWorker.CheckTimeZone).
                 Environment.SetEnvironmentVariable("TZ", "Europe/Berlin")
@@ -44,6 +53,7 @@ Public Class WebApiSyncTests
                 window.Show()
                 MainModule.StartWebApiSync(True)
                 WaitFor(Function() window.ToolBarForm.SyncProgressBar.Done, "the first load", boxes)
+                Assert.Equal("Nora", DbCommand.ExecuteScalar("select MIT_VORNAME from ST_MITARBEITER where MIT_KURZ = 'NEU' and MIT_STATUS = 'A'"))
 
                 ' Made while the sync runs.
                 Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Sommer", "@vorname", "Paul")
@@ -88,6 +98,8 @@ Public Class WebApiSyncTests
                 Priderex.TelteVex.Database.Database.WebSyncActive = False
                 DbConnection.WebSyncActive = status
                 server.Kill()
+                server.WaitForExit()
+                Directory.Delete(data, True)
                 Environment.SetEnvironmentVariable("TZ", zone)
                 TimeZoneInfo.ClearCachedData()
             End Try

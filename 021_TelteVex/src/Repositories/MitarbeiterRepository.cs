@@ -122,6 +122,11 @@ namespace TelteVex.Repositories
                             // ones that changed.
                             dataContext.Entry(existingMitarbeiter).State = System.Data.Entity.EntityState.Modified;
                         }
+                        else
+                        {
+                            mitarbeiter.Timestamp = DateTime.Now;
+                            dataContext.Mitarbeiter.Add(mitarbeiter);
+                        }
 
                         dataContext.SaveChanges();
                         dbContextTransaction.Commit();
