@@ -149,7 +149,7 @@ namespace TelteVex.Services
             }
             else
             {
-                if (contact.IsDuplicateOf.HasValue) {
+                if (!contact.IsDuplicateOf.HasValue) {
                     patient.IsDuplicateOf = null;
                 }
                 patient.Status = "A";
