@@ -130,6 +130,7 @@ namespace WebApiSyncClient
             if (!_reloadTermine.ContainsKey(mitarbeiter))
             {
                 var auswahl = _auswahlService.GetAuswahlByName("WebApiSync", "ReloadTermine_" + mitarbeiter.Id.ToString(), true.ToString());
+                auswahl.Wert = true.ToString();
                 _auswahlService.CreateOrUpdateAuswahl(auswahl);
                 _reloadTermine.Add(mitarbeiter, auswahl);
             }
@@ -798,7 +799,8 @@ namespace WebApiSyncClient
 
         /// <summary>
         /// Validates and stores server appointments one by one. A failure is logged for that
-        /// appointment only, and the loop goes on with the next one.
+        /// appointment only, and the loop goes on with the next one. An inactive refresher
+        /// stops the whole loop.
         /// </summary>
         private void ProcessNewAppointments(List<AppointmentModel> appointments, bool initializing = false)
         {
@@ -864,6 +866,10 @@ namespace WebApiSyncClient
                     {
                         StoreNewAppointment(appointment, initializing);
                     }
+                }
+                catch (InactiveException)
+                {
+                    throw;
                 }
                 catch (Exception e)
                 {
