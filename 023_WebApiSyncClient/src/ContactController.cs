@@ -377,90 +377,96 @@ namespace WebApiSyncClient
         private void UploadPatienten()
         {
             _isUploadActive = true;
-            IList<ContactModel> contacts = GetModifiedContacts();
-            Dictionary<Guid, ContactModel> modified = new Dictionary<Guid, ContactModel>();
-            foreach (ContactModel c in contacts)
+            try
             {
-                // Dictionary.Add throws if two models share a ContactId.
-                modified.Add(c.ContactId, c);
-            }
-            
-            int max = 512;
-            int count = 0;
-            int part = modified.Count / 100;
-            int total = modified.Count;
-
-            while (modified.Count > 0)
-            {
-                // Each pass rebuilds the queue from what is still pending, so failed contacts are
-                // picked up again.
-                IList<ContactModel> modifiedList = modified.Values.ToList();
-                int i = modifiedList.Count;
-
-                Dictionary<Guid, ContactModel> set = new Dictionary<Guid, ContactModel>();
-                int j = 0;
-                while (modifiedList.Count > 0)
+                IList<ContactModel> contacts = GetModifiedContacts();
+                Dictionary<Guid, ContactModel> modified = new Dictionary<Guid, ContactModel>();
+                foreach (ContactModel c in contacts)
                 {
-                    if (!_refresher.RefreshActive())
+                    // Dictionary.Add throws if two models share a ContactId.
+                    modified.Add(c.ContactId, c);
+                }
+            
+                int max = 512;
+                int count = 0;
+                int part = modified.Count / 100;
+                int total = modified.Count;
+
+                while (modified.Count > 0)
+                {
+                    // Each pass rebuilds the queue from what is still pending, so failed contacts are
+                    // picked up again.
+                    IList<ContactModel> modifiedList = modified.Values.ToList();
+                    int i = modifiedList.Count;
+
+                    Dictionary<Guid, ContactModel> set = new Dictionary<Guid, ContactModel>();
+                    int j = 0;
+                    while (modifiedList.Count > 0)
                     {
-                        throw new InactiveException();
-                    }
-                    ContactModel contact = modifiedList.ElementAt(0);
-                    modifiedList.RemoveAt(0);
-                    Console.WriteLine(contact.LastName + " wird an Terminheld gesendet, " + i--);
-                    set.Add(contact.ContactId, contact);
-                    if (total >= 100)
-                    {
-                        // count keeps rising across retries, so reported progress can pass total
-                        // before the final report.
-                        if (count++ % part == 0)
+                        if (!_refresher.RefreshActive())
                         {
-                            SyncProgressChanged(count, total, "Kontakte synchronisieren...");
+                            throw new InactiveException();
+                        }
+                        ContactModel contact = modifiedList.ElementAt(0);
+                        modifiedList.RemoveAt(0);
+                        Console.WriteLine(contact.LastName + " wird an Terminheld gesendet, " + i--);
+                        set.Add(contact.ContactId, contact);
+                        if (total >= 100)
+                        {
+                            // count keeps rising across retries, so reported progress can pass total
+                            // before the final report.
+                            if (count++ % part == 0)
+                            {
+                                SyncProgressChanged(count, total, "Kontakte synchronisieren...");
+                            }
+                        }
+                        if (++j >= max)
+                        {
+                            break;
                         }
                     }
-                    if (++j >= max)
+
+                    try
                     {
-                        break;
+                        Console.WriteLine(set.Count.ToString() + " Kontakte senden...");
+                        _syncService.SyncPatients(set.Values);
+                        foreach (Guid key in set.Keys)
+                        {
+                            modified.Remove(key);
+                        }
+                    } catch (TimeoutException)
+                    {
+                        // Repeated halving reaches 0; from then on ++j >= max stops after one contact
+                        // per batch, so the loop keeps going one at a time.
+                        max = max / 2;
+                    } catch (ContentException)
+                    {
+                        max = max / 2;
+                    } catch (SyncException e)
+                    {
+                        // Contacts the service rejects are logged, marked resolved locally and dropped
+                        // from the pending set; contacts not listed in Errors stay pending and are
+                        // sent again.
+                        e.Errors?.ForEach(error =>
+                        {
+                            ErrorLog er = new ErrorLog(error.Exception, "SyncWorker.UploadContacts: " + error.Model);
+                            _errorLogService.Create(er);
+                            ContactModel contact = Serializer.DeserializeObject<ContactModel>(error.Model);
+                            _patientService.ResolvePatientError(contact.ContactId);
+                            modified.Remove(contact.ContactId);
+                        });
                     }
                 }
 
-                try
+                if (total >= 100)
                 {
-                    Console.WriteLine(set.Count.ToString() + " Kontakte senden...");
-                    _syncService.SyncPatients(set.Values);
-                    foreach (Guid key in set.Keys)
-                    {
-                        modified.Remove(key);
-                    }
-                } catch (TimeoutException)
-                {
-                    // Repeated halving reaches 0; from then on ++j >= max stops after one contact
-                    // per batch, so the loop keeps going one at a time.
-                    max = max / 2;
-                } catch (ContentException)
-                {
-                    max = max / 2;
-                } catch (SyncException e)
-                {
-                    // Contacts the service rejects are logged, marked resolved locally and dropped
-                    // from the pending set; contacts not listed in Errors stay pending and are
-                    // sent again.
-                    e.Errors?.ForEach(error =>
-                    {
-                        ErrorLog er = new ErrorLog(error.Exception, "SyncWorker.UploadContacts: " + error.Model);
-                        _errorLogService.Create(er);
-                        ContactModel contact = Serializer.DeserializeObject<ContactModel>(error.Model);
-                        _patientService.ResolvePatientError(contact.ContactId);
-                        modified.Remove(contact.ContactId);
-                    });
+                    SyncProgressChanged(total, total, "Kontakte synchronisieren...");
                 }
             }
-
-            if (total >= 100)
+            finally
             {
-                SyncProgressChanged(total, total, "Kontakte synchronisieren...");
+                _isUploadActive = false;
             }
-            _isUploadActive = false;
         }
 
         public delegate void SyncProgressEventHandler(int count, int total, string syncStep);
