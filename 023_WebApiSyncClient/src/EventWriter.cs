@@ -10,12 +10,19 @@ namespace WebApiSyncClient
     {
         static EventWriter()
         {
-            CreateEventSource();
+            try
+            {
+                CreateEventSource();
+            }
+            catch (System.Exception)
+            {
+                // The source may already exist or be created later by an administrator.
+            }
         }
         public static void CreateEventSource()
         {
-            // Creating an event source usually needs administrator rights, so the static
-            // constructor can fail without them.
+            // Creating an event source usually needs administrator rights, so this call
+            // can fail without them.
             if (!EventLog.SourceExists("TelteVex WebApiSyncClient"))
             {
                 EventLog.CreateEventSource("TelteVex WebApiSyncClient", "Application");
