@@ -174,7 +174,7 @@ namespace WebApiSyncClient
                   Console.WriteLine($"{resource.ShortName} geändert in Terminheld, {i--}");
                   // The total is the filtered count, so progress reaches count == total only for
                   // resources linked to an active user.
-                  SyncProgressChanged(count++, resourceList.Count, "Mitarbeiter synchronisieren...");
+                  SyncProgressChanged?.Invoke(count++, resourceList.Count, "Mitarbeiter synchronisieren...");
                   StoreNewResource(resource, initializing);
                });
 
@@ -210,7 +210,7 @@ namespace WebApiSyncClient
                StoreNewUser(user, initializing);
                // Progress fires after StoreNewUser, which may itself run a full resource sync, so
                // counts from both passes can interleave.
-               SyncProgressChanged(count++, users.Count, "Mitarbeiter synchronisieren...");
+               SyncProgressChanged?.Invoke(count++, users.Count, "Mitarbeiter synchronisieren...");
             });
 
             // Die Auswahl wird erst am Schluss gespeichert, damit bei einem erneuten
