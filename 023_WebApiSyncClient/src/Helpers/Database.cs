@@ -213,19 +213,21 @@ namespace WebApiSyncClient.Helpers
         /// </summary>
         public static int ExecuteNonQuery(string cmdText, string connectionString)
         {
-            var conn = new SqlConnection(connectionString);
-            var cmd = new SqlCommand(cmdText, conn);
-            // Zero means no timeout, so long schema changes are never cut off by the client.
-            cmd.CommandTimeout = 0;
+            using (var conn = new SqlConnection(connectionString))
+            using (var cmd = new SqlCommand(cmdText, conn))
+            {
+                // Zero means no timeout, so long schema changes are never cut off by the client.
+                cmd.CommandTimeout = 0;
 
-            bool connOpen = OpenConnection(conn);
+                bool connOpen = OpenConnection(conn);
 
-            int retValue = cmd.ExecuteNonQuery();
+                int retValue = cmd.ExecuteNonQuery();
 
-            if (connOpen)
-                CloseConnection(conn);
+                if (connOpen)
+                    CloseConnection(conn);
 
-            return retValue;
+                return retValue;
+            }
         }
 
         /// <summary>
@@ -271,8 +273,7 @@ namespace WebApiSyncClient.Helpers
         /// <summary>
         /// Returns true when the connection was closed beforehand, which tells the caller it must
         /// close it later. Each try is followed by a 300 ms pause, so opening can retry for about 3
-        /// seconds. If every try fails it still returns true, and the following Execute call throws
-        /// on the closed connection.
+        /// seconds. If every try fails, the last open error is thrown.
         /// </summary>
         private static bool OpenConnection(SqlConnection conn)
         {
@@ -299,8 +300,8 @@ namespace WebApiSyncClient.Helpers
 
             if (isClosed)
             {
-                // Up to 10 attempts, 300 ms apart. Open errors are swallowed so that the next
-                // attempt runs.
+                // Up to 10 attempts, 300 ms apart. Open errors but the last are swallowed so that
+                // the next attempt runs.
                 for (int i = 0; i < 10; i++)
                 {
                     if (conn.State == ConnectionState.Open)
@@ -311,7 +312,10 @@ namespace WebApiSyncClient.Helpers
                         conn.Open();
                     }
                     catch (Exception)
-                    { }
+                    {
+                        if (i == 9)
+                            throw;
+                    }
 
                     Thread.Sleep(300);
                 }
