@@ -29,12 +29,12 @@ namespace WebApiSyncClient
             _auswahlService = auswahlService;
             // Values below 1000 fall back to the stored interval, which defaults to 60000 ms when
             // no entry exists.
-            if (testInterval >= 1000)
+            if (testInterval >= Constants.MININTERVAL)
             {
                 _wait = testInterval;
             } else
             {
-                Auswahl auswahlWait = _auswahlService.GetAuswahlByName("WebApiSync", "Interval", (60*1000).ToString());
+                Auswahl auswahlWait = _auswahlService.GetAuswahlByName("WebApiSync", "Interval", Constants.DEFAULTINTERVAL.ToString());
                 _wait = int.Parse(auswahlWait.Wert);
             }
 

@@ -167,13 +167,13 @@ namespace WebApiSyncClient
             // A test interval of at least 1000 ms overrides the stored interval. Otherwise the
             // stored value is used, defaulting to 60000 ms, and int.Parse throws if it is not a
             // number.
-            if (_testInterval >= 1000)
+            if (_testInterval >= Constants.MININTERVAL)
             {
                 _wait = _testInterval;
             }
             else
             {
-                _interval = _auswahlService.GetAuswahlByName("WebApiSync", "Interval", "60000");
+                _interval = _auswahlService.GetAuswahlByName("WebApiSync", "Interval", Constants.DEFAULTINTERVAL.ToString());
                 _wait = int.Parse(_interval.Wert);
             }
 
