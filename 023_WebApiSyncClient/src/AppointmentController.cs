@@ -1,5 +1,6 @@
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
+using TelteVex.Helpers;
 using TelteVex.Services;
 using System;
 using System.Collections.Generic;
@@ -45,7 +46,7 @@ namespace WebApiSyncClient
         /// A start value of 1001 makes the first GetModifiedTermine call use paged loading. A
         /// reload sets it to 0, which forces the single unpaged query.
         /// </summary>
-        private int _lastTerminCount = 1001;
+        private int _lastTerminCount = Constants.BLOCKSIZE + 1;
 
         public delegate void SyncProgressEventHandler(int count, int total, string syncStep);
         public event SyncProgressEventHandler SyncProgressChanged;
@@ -766,7 +767,7 @@ namespace WebApiSyncClient
         {
             IList<Termin> modifiedTermine;
 
-            if (_lastTerminCount >= 0 && _lastTerminCount < 1000)
+            if (_lastTerminCount >= 0 && _lastTerminCount < Constants.BLOCKSIZE)
             {
                 modifiedTermine = _terminService.GetTermine(Modification.Modified, 0, 0);
                 _lastTerminCount = modifiedTermine.Count;
@@ -776,7 +777,7 @@ namespace WebApiSyncClient
             var modifiedTermineList = new List<Termin>();
             int maxId = _terminService.GetMaxTerminId();
             int offset = 1;
-            int count = 1000;
+            int count = Constants.BLOCKSIZE;
             // With maxId 2500 the ranges are (1,1000), (1001,2000) and (2001,2500). With maxId 0
             // nothing is loaded.
             if (count > maxId) count = maxId;
@@ -788,8 +789,8 @@ namespace WebApiSyncClient
                     throw new InactiveException();
                 }
                 modifiedTermineList.AddRange(_terminService.GetTermine(Modification.Modified, offset, count));
-                offset += 1000;
-                count += 1000;
+                offset += Constants.BLOCKSIZE;
+                count += Constants.BLOCKSIZE;
                 if (count > maxId) count = maxId;
             }
 

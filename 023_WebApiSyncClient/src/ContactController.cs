@@ -1,5 +1,6 @@
 using TelteVex.DataAccess.Entities;
 using TelteVex.Exceptions;
+using TelteVex.Helpers;
 using TelteVex.Services;
 using Newtonsoft.Json;
 using OfflineDb.DataAccess.Entities;
@@ -32,7 +33,7 @@ namespace WebApiSyncClient
         /// Starts above 1000 so the first upload scans patients in id windows of 1000; later runs
         /// pick the single query or the windowed scan from the previous count.
         /// </summary>
-        private int _lastPatientCount = 1001;
+        private int _lastPatientCount = Constants.BLOCKSIZE + 1;
 
         public event SyncProgressEventHandler SyncProgressChanged;
         public event DispatchHandler Dispatch;
@@ -292,7 +293,7 @@ namespace WebApiSyncClient
         private IList<ContactModel> GetModifiedContacts()
         {
             List<ContactModel> result = new List<ContactModel>();
-            if (_lastPatientCount >= 0 && _lastPatientCount < 1000)
+            if (_lastPatientCount >= 0 && _lastPatientCount < Constants.BLOCKSIZE)
             {
                 IList<Patient> modPatients = _patientService.GetPatienten(TelteVex.DataAccess.Modification.New, 0, 0);
                 _lastPatientCount = modPatients.Count;
@@ -316,7 +317,7 @@ namespace WebApiSyncClient
             {
                 int max = _patientService.GetMaxPatientId();
                 int start = 1;
-                int end = 1000;
+                int end = Constants.BLOCKSIZE;
                 // With max 0 the window is 1 to 0 and the loop never runs.
                 if (end > max) end = max;
 
@@ -341,8 +342,8 @@ namespace WebApiSyncClient
                             }
                         }
                     }
-                    start += 1000;
-                    end += 1000;
+                    start += Constants.BLOCKSIZE;
+                    end += Constants.BLOCKSIZE;
                     if (end > max) end = max;
                 }
             }

@@ -451,7 +451,7 @@ namespace TelteVex.Services
         {
             var maxPatientId = GetMaxPatientId();
             var minPatientId = 1;
-            var maxId = 1000;
+            var maxId = Constants.BLOCKSIZE;
             if (maxId > maxPatientId)
             {
                 maxId = maxPatientId;
@@ -460,8 +460,8 @@ namespace TelteVex.Services
             {
                 Console.WriteLine("Initialisiere Patienten... " + maxId);
                 _repository.Initialize(minPatientId, maxId);
-                minPatientId += 1000;
-                maxId += 1000;
+                minPatientId += Constants.BLOCKSIZE;
+                maxId += Constants.BLOCKSIZE;
                 if (maxId > maxPatientId)
                 {
                     maxId = maxPatientId;

@@ -2,6 +2,7 @@ using OfflineDb.Models;
 using TelteVex.DataAccess;
 using TelteVex.DataAccess.Entities;
 using TelteVex.Exceptions;
+using TelteVex.Helpers;
 using TelteVex.Repositories;
 using System;
 using System.Collections.Generic;
@@ -295,13 +296,13 @@ namespace TelteVex.Services
             var ignoreMitarbeiter = _mitarbeiterRepository.GetAllIgnored().Select(mitarbeiter => mitarbeiter.Id).ToList();
             var maxTerminId = GetMaxTerminId();
             var minId = 1;
-            var maxId = Math.Min(1000, maxTerminId);
+            var maxId = Math.Min(Constants.BLOCKSIZE, maxTerminId);
             while (minId <= maxId)
             {
                 Console.WriteLine("Initialisiere Termine... " + maxId);
                 _repository.Initialize(startDate, minId, maxId, ignoreMitarbeiter);
-                minId += 1000;
-                maxId = Math.Min(maxId + 1000, maxTerminId);
+                minId += Constants.BLOCKSIZE;
+                maxId = Math.Min(maxId + Constants.BLOCKSIZE, maxTerminId);
             }
         }
 
