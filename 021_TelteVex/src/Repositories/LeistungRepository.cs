@@ -72,7 +72,7 @@ namespace TelteVex.Repositories
                     else
                     {
                         // New rows start with Modified 0.
-                        leistung.Modified = 0;
+                        leistung.Modified = (int)Modification.None;
                     }
                 }
 
@@ -262,7 +262,7 @@ namespace TelteVex.Repositories
             {
                 // Marks every non-deleted service with Modified = 1. Deleted rows keep their
                 // state.
-                context.Leistungen.Where(item => item.Status != "D").Update(item => new Leistung { Modified = 1 });
+                context.Leistungen.Where(item => item.Status != "D").Update(item => new Leistung { Modified = (int)Modification.New });
                 context.SaveChanges();
             }
         }
@@ -277,7 +277,7 @@ namespace TelteVex.Repositories
                 if (leistung != null)
                 {
                     // Sets Modified to -2 for the row with this TaskId.
-                    leistung.Modified = -2;
+                    leistung.Modified = (int)Modification.Committed;
                     context.SaveChanges();
                 }
             }
@@ -290,7 +290,7 @@ namespace TelteVex.Repositories
                 // All rows with this LeistungId get Modified = -3, including deleted ones.
                 foreach (var leistung in context.Leistungen.Where(item => item.LeistungId == id))
                 {
-                    leistung.Modified = -3;
+                    leistung.Modified = (int)Modification.Resolved;
                 }
 
                 context.SaveChanges();
