@@ -94,13 +94,13 @@ namespace TelteVex.Services
             kalender.Text = "Wochenkalender";
             _repository.Create(kalender);
 
-            var wochentage = 5;
+            var wochentage = (int)Wochentage.Freitag;
             var oeffnungszeiten = _planRepository.GetOeffnungszeiten();
-            if (oeffnungszeiten.Where(plan => plan.Wochentag == 7).FirstOrDefault() != null)
+            if (oeffnungszeiten.Where(plan => plan.Wochentag == (int)Wochentage.Sonntag).FirstOrDefault() != null)
             {
                 wochentage = (int)Wochentage.Sonntag;
             }
-            else if (oeffnungszeiten.Where(plan => plan.Wochentag == 6).FirstOrDefault() != null)
+            else if (oeffnungszeiten.Where(plan => plan.Wochentag == (int)Wochentage.Samstag).FirstOrDefault() != null)
             {
                 wochentage = (int)Wochentage.Samstag;
             }
