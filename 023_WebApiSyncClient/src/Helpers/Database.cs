@@ -109,11 +109,9 @@ namespace WebApiSyncClient.Helpers
 
             bool connOpen = OpenConnection(cmd.Connection);
 
-            object is_active = cmd.ExecuteScalar();
+            object isDisabled = cmd.ExecuteScalar();
 
-            // The variable holds the is_disabled flag, so true here means the trigger is currently
-            // off.
-            if (is_active != null && (bool)is_active)
+            if (isDisabled != null && (bool)isDisabled)
             {
                 ExecuteNonQuery("ALTER TABLE [" + QuoteIdentifier(tableName) + "] ENABLE TRIGGER [" + QuoteIdentifier(triggerName) + "]", connectionString);
             }
