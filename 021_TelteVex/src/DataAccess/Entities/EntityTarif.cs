@@ -75,12 +75,8 @@ namespace TelteVex.DataAccess.Entities
         [Column("TLE_LGR_ID")]
         public int? LeistungsgruppeId { get; set; }
 
-        /// <summary>
-        /// The property name begins with a non-ASCII letter; use it exactly as written in code that
-        /// refers to it.
-        /// </summary>
         [Column("TLE_LGR_KURZ")]
-        public string ĹeistungsgruppeKurz { get; set; }
+        public string LeistungsgruppeKurz { get; set; }
 
         /// <summary>
         /// Number under which the service or group is billed in this tariff.
