@@ -149,18 +149,18 @@ namespace WebApiSyncClient
                     if (mitarbeiter.Value.Wert == true.ToString())
                     {
                         var mitarbeiterToReload = mitarbeiter.Key;
-                        var _lastMonth = DateTime.Now;
-                        var _lastYear = _lastMonth.Year;
+                        var reloadFrom = DateTime.Now;
+                        var year = reloadFrom.Year;
                         // Gives the first day of the previous month. On 15 March the result is 1
                         // February; in January it is 1 December of the previous year.
-                        var month = _lastMonth.Month - 1;
+                        var month = reloadFrom.Month - 1;
                         if (month == 0)
                         {
                             month = 12;
-                            _lastYear--;
+                            year--;
                         }
-                        _lastMonth = new DateTime(_lastYear, month, 1);
-                        _terminService.SetTermineModifiedByMitarbeiter(mitarbeiterToReload, _lastMonth, Modification.Reload);
+                        reloadFrom = new DateTime(year, month, 1);
+                        _terminService.SetTermineModifiedByMitarbeiter(mitarbeiterToReload, reloadFrom, Modification.Reload);
                         _lastTerminCount = 0;
                     }
                 }
@@ -434,7 +434,7 @@ namespace WebApiSyncClient
             bool? hausbesuch = null;
             bool? pvs = null;
             int? recurrenceId = null;
-            bool? recuccurenceException = null;
+            bool? recurrenceException = null;
 
             // True only when every Termin is "GELOESCHT". An empty list also gives true.
             bool isDeleted = termine.Where(item => item.Status != "GELOESCHT").Any() == false;
@@ -536,7 +536,7 @@ namespace WebApiSyncClient
                     {
                         // Once a task has false, the value stays false. Otherwise the latest
                         // task's value, including null, is taken. The same rule applies to pvs and
-                        // recuccurenceException.
+                        // recurrenceException.
                         if (hausbesuch != null && hausbesuch == false)
                         {
                         }
@@ -560,14 +560,14 @@ namespace WebApiSyncClient
                     {
                         recurrenceId = t.RecurrenceId;
                     }
-                    if (t.IsRecurrenceException != recuccurenceException)
+                    if (t.IsRecurrenceException != recurrenceException)
                     {
-                        if (recuccurenceException != null && recuccurenceException == false)
+                        if (recurrenceException != null && recurrenceException == false)
                         {
                         }
                         else
                         {
-                            recuccurenceException = t.IsRecurrenceException;
+                            recurrenceException = t.IsRecurrenceException;
                         }
                     }
 
@@ -658,7 +658,7 @@ namespace WebApiSyncClient
             }
             appointment.IsRecurrence = recurrenceId != null && recurrenceId > 0;
             appointment.RecurrenceId = recurrenceId;
-            appointment.IsRecurrenceException = recuccurenceException;
+            appointment.IsRecurrenceException = recurrenceException;
             appointment.IsDeleted = status == "GELOESCHT";
 
             // Lookup names are compared in upper case against the local status, for example
