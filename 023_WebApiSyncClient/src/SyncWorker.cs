@@ -706,17 +706,17 @@ namespace WebApiSyncClient
             }
             var version = _auswahlService.GetAuswahlByName("WebApiSync", "Version", "0");
             // An unparseable stored version counts as 0, so all upgrade steps run.
-            var _version = 0;
+            var versionNumber = 0;
             try
             {
-                _version = Int32.Parse(version.Wert);
+                versionNumber = Int32.Parse(version.Wert);
             }
             catch
             {
             }
             // Upgrade steps are cumulative. Version is written as 3 only after the last step, so a
             // failure partway through reruns the earlier steps on the next start.
-            if (_version < 2)
+            if (versionNumber < 2)
             {
                 var maxResourceVersion = _auswahlService.GetAuswahlByName("WebApiSync", "MaxResourceVersion", "");
                 maxResourceVersion.Wert = string.Empty;
@@ -724,7 +724,7 @@ namespace WebApiSyncClient
                 Updater.SetModifiedFromVersion(_connectionString);
                 Updater.InitTerminSync(_connectionString);
             }
-            if (_version < 3)
+            if (versionNumber < 3)
             {
                 Updater.DropTerminTrigger(_connectionString);
                 version.Wert = "3";
@@ -816,12 +816,12 @@ namespace WebApiSyncClient
                         // credentials.
                         if (result == "Ungültige Anmeldedaten.")
                         {
-                            Form toptopmostForm = new Form { TopMost = true };
-                            if (MessageBox.Show(toptopmostForm, 
+                            Form topmostForm = new Form { TopMost = true };
+                            if (MessageBox.Show(topmostForm, 
                                 "Ihr TERMINHELD Passwort hat sich geändert. Bitte tragen Sie im folgenden Fenster Ihr aktuelles TERMINHELD Passwort ein.",
                                 "TERMINHELD Schnittstelle", MessageBoxButtons.OK, MessageBoxIcon.Information) == DialogResult.OK)
                             {
-                                toptopmostForm.Dispose();
+                                topmostForm.Dispose();
                             }
                         }
 
