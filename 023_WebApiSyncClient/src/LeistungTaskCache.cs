@@ -47,11 +47,11 @@ namespace WebApiSyncClient
             {
                 return _tasks[id];
             }
-            TelteVex.DataAccess.Entities.Leistung m = _leistungService.GetLeistungById(id);
-            if (m != null && m.TaskId.HasValue)
+            TelteVex.DataAccess.Entities.Leistung leistung = _leistungService.GetLeistungById(id);
+            if (leistung != null && leistung.TaskId.HasValue)
             {
-                AddTask(m.Id, m.TaskId.Value);
-                return m.TaskId.Value;
+                AddTask(leistung.Id, leistung.TaskId.Value);
+                return leistung.TaskId.Value;
             }
             return null;
         }

@@ -319,27 +319,27 @@ namespace WebApiSyncClient
          Console.WriteLine(resource.ShortName + " wird geändert in TelteVex");
          // The staff member is looked up before and after the update to detect whether
          // CreateOrUpdateResource created a new link.
-         Mitarbeiter mitarbeiter1 = _mitarbeiterService.GetMitarbeiterByResourceId(resource.Id);
+         Mitarbeiter before = _mitarbeiterService.GetMitarbeiterByResourceId(resource.Id);
 
          _mitarbeiterService.CreateOrUpdateResource(resource, initializing);
          
-         Mitarbeiter mitarbeiter2 = _mitarbeiterService.GetMitarbeiterByResourceId(resource.Id);
+         Mitarbeiter after = _mitarbeiterService.GetMitarbeiterByResourceId(resource.Id);
 
          // Im Cache muss auf jeden Fall dafür gesorgt werden, dass die Resource noch oder nicht verknüpft ist.
-         if (mitarbeiter2 == null)
+         if (after == null)
          {
             _cache.RemoveResource(resource.Id);
          }
 
          // Nur dann in den Cache aufnehmen, wenn vorher kein Mitarbeiter da war
-         if (mitarbeiter1 == null && mitarbeiter2 != null)
+         if (before == null && after != null)
          {
-            _cache.AddResource(mitarbeiter2.Id, resource.Id);
+            _cache.AddResource(after.Id, resource.Id);
             if (!initializing)
             {
                // Damit können Termine nachgeladen werden, die absichtlich oder durch
                // ein Internetproblem nicht angelegt werden konnten. Das bezieht sich immer nur auf einzelne Mitarbeiter
-               ReloadAppointments?.Invoke(mitarbeiter2);
+               ReloadAppointments?.Invoke(after);
             }
          }
       }
