@@ -63,8 +63,7 @@ namespace WebApiSyncClient
         public bool IsNotActive() {
             // Before the first successful check the timestamp is DateTime.MinValue, so this
             // returns true.
-            bool notActive = DateTime.Now.Subtract(_activeTimestamp).TotalSeconds > _activeTimeout;
-            return notActive;
+            return DateTime.Now.Subtract(_activeTimestamp).TotalSeconds > _activeTimeout;
         }
 
         public bool RefreshActive()

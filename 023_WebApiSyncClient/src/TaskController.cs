@@ -231,8 +231,7 @@ namespace WebApiSyncClient
 
                     try
                     {
-                        int leistungenZuSenden = tasks.Count;
-                        Console.WriteLine(leistungenZuSenden + " Leistungen senden...");
+                        Console.WriteLine(tasks.Count + " Leistungen senden...");
                         _syncService.SyncTasks(tasks);
                     }
                     catch (TimeoutException)

@@ -9,9 +9,7 @@ namespace OfflineDb.Repositories
         /// </summary>
         public DataContext GetContext()
         {
-            var context = new DataContext(_connectionString);
-
-            return context;
+            return new DataContext(_connectionString);
         }
 
         /// <summary>

@@ -135,9 +135,7 @@ namespace SmsClient.Services
                 }
             }
 
-            IRestResponse response = client.Execute(request);
-
-            return response;
+            return client.Execute(request);
         }
 
         /// <summary>

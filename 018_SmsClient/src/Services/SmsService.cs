@@ -131,12 +131,12 @@ namespace SmsClient.Services
         {
             // Nothing is returned; a failed delete shows only as an exception from the error
             // check.
-            var response = await PostAsync<bool>("sms/DeleteTerminAsync", termin);
+            await PostAsync<bool>("sms/DeleteTerminAsync", termin);
         }
 
         public async Task DeleteTermineAsync(IEnumerable<Termin> termine)
         {
-            var response = await PostAsync<bool>("sms/DeleteTermineAsync", termine);
+            await PostAsync<bool>("sms/DeleteTermineAsync", termine);
         }
 
         public async Task<Kunde> GetKundeAsync(int standortId)
@@ -183,26 +183,26 @@ namespace SmsClient.Services
 
         public async Task UpdateKundeAsync(Kunde kunde)
         {
-            var response = await PostAsync<bool>("sms/UpdateKundeAsync", kunde);
+            await PostAsync<bool>("sms/UpdateKundeAsync", kunde);
         }
 
         public async Task UpdateMobilAsync(Termin termin)
         {
-            var response = await PostAsync<bool>("sms/UpdateMobilAsync", termin);
+            await PostAsync<bool>("sms/UpdateMobilAsync", termin);
         }
 
         public async Task UpdateTerminAsync(Termin termin)
         {
-            var response = await PostAsync<bool>("sms/UpdateTerminAsync", termin);
+            await PostAsync<bool>("sms/UpdateTerminAsync", termin);
         }
 
         public async Task UpdateTermineAsync(IEnumerable<Termin> termine)
         {
-            var response = await PostAsync<bool>("sms/UpdateTermineAsync", termine);
+            await PostAsync<bool>("sms/UpdateTermineAsync", termine);
         }
         public async Task UpdateGruppenterminAsync(IEnumerable<Termin> termine)
         {
-            var response = await PostAsync<bool>("sms/UpdateGruppenterminAsync", termine);
+            await PostAsync<bool>("sms/UpdateGruppenterminAsync", termine);
         }
     }
 }

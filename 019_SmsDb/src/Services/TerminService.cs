@@ -153,8 +153,7 @@ namespace SmsDb.Services
             {
                 // Bulk delete runs directly in the database without loading rows or checking
                 // Beginn, so past unsent group rows go too.
-                var count = await context.Termine.Where(item => item.StandortId == standortId && item.TerminId == terminId && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
-                return count;
+                return await context.Termine.Where(item => item.StandortId == standortId && item.TerminId == terminId && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
             }
         }
 
@@ -166,8 +165,7 @@ namespace SmsDb.Services
             //Nur ungesendete Termin löschen
             using (var context = GetContext())
             {
-                var count = await context.Termine.Where(item => item.StandortId == standortId && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
-                return count;
+                return await context.Termine.Where(item => item.StandortId == standortId && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
             }
         }
         public async Task<int> DeleteKundeEinzeltermineAsync(int standortId)
@@ -175,8 +173,7 @@ namespace SmsDb.Services
             //Nur ungesendete Termin löschen
             using (var context = GetContext())
             {
-                var count = await context.Termine.Where(item => item.StandortId == standortId && item.Typ != (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
-                return count;
+                return await context.Termine.Where(item => item.StandortId == standortId && item.Typ != (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
             }
         }
         public async Task<int> DeleteKundeGruppentermineAsync(int standortId)
@@ -184,8 +181,7 @@ namespace SmsDb.Services
             //Nur ungesendete Termin löschen
             using (var context = GetContext())
             {
-                var count = await context.Termine.Where(item => item.StandortId == standortId && item.Typ == (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
-                return count;
+                return await context.Termine.Where(item => item.StandortId == standortId && item.Typ == (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
             }
         }
         public async Task<int> DeletePatientTermineAsync(int standortId, int patientId)
@@ -193,8 +189,7 @@ namespace SmsDb.Services
             //Nur ungesendete Termin löschen
             using (var context = GetContext())
             {
-                var count = await context.Termine.Where(item => item.StandortId == standortId && item.PatientId == patientId && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
-                return count;
+                return await context.Termine.Where(item => item.StandortId == standortId && item.PatientId == patientId && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
             }
         }
         public async Task<int> DeletePatientEinzeltermineAsync(int standortId, int patientId)
@@ -202,8 +197,7 @@ namespace SmsDb.Services
             //Nur ungesendete Termin löschen
             using (var context = GetContext())
             {
-                var count = await context.Termine.Where(item => item.StandortId == standortId && item.PatientId == patientId && item.Typ != (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
-                return count;
+                return await context.Termine.Where(item => item.StandortId == standortId && item.PatientId == patientId && item.Typ != (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
             }
         }
         public async Task<int> DeletePatientGruppentermineAsync(int standortId, int patientId)
@@ -211,8 +205,7 @@ namespace SmsDb.Services
             //Nur ungesendete Termin löschen
             using (var context = GetContext())
             {
-                var count = await context.Termine.Where(item => item.StandortId == standortId && item.PatientId == patientId && item.Typ == (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
-                return count;
+                return await context.Termine.Where(item => item.StandortId == standortId && item.PatientId == patientId && item.Typ == (int)TerminTyp.GRUPPE && item.Beginn >= DateTime.Now && item.Status <= (int)TerminStatus.NEW).DeleteAsync();
             }
         }
 
@@ -252,8 +245,7 @@ namespace SmsDb.Services
             using (var context = GetContext())
             {
                 // Newer rows only, and only appointments still in the future.
-                var ret = await context.Termine.Where(item => item.Version.Compare(rowVersion) > 0 && item.StandortId == standort && item.Beginn > DateTime.Now).ToListAsync();
-                return ret;
+                return await context.Termine.Where(item => item.Version.Compare(rowVersion) > 0 && item.StandortId == standort && item.Beginn > DateTime.Now).ToListAsync();
             }
         }
 

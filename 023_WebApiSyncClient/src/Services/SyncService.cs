@@ -164,9 +164,7 @@ namespace WebApiSyncClient.Services
             var response = Get("sync/lookups", query, headers);
             // One request only: the Link header is not followed and the status code is not checked
             // before the body is deserialized.
-            LookupsModel lookups = JsonConvert.DeserializeObject<LookupsModel>(response.Content, config.SerializerSettings);
-
-            return lookups;
+            return JsonConvert.DeserializeObject<LookupsModel>(response.Content, config.SerializerSettings);
         }
 
         public List<ContactModel> SyncPatients(string rowVersion = null)
@@ -249,9 +247,7 @@ namespace WebApiSyncClient.Services
             /* client calls server */
             var response = Get("sync/resources", query, headers);
             // One request only, without paging; the status code is not checked.
-            List<ResourceModel> resources = JsonConvert.DeserializeObject<List<ResourceModel>>(response.Content, config.SerializerSettings);
-
-            return resources;
+            return JsonConvert.DeserializeObject<List<ResourceModel>>(response.Content, config.SerializerSettings);
         }
 
         public IRestResponse SyncResources(IEnumerable<ResourceModel> resources)
@@ -290,9 +286,7 @@ namespace WebApiSyncClient.Services
             /* client calls server */
             var response = Get("sync/tasks", query, headers);
             // One request only, without paging; the status code is not checked.
-            List<TaskModel> tasks = JsonConvert.DeserializeObject<List<TaskModel>>(response.Content, config.SerializerSettings);
-
-            return tasks;
+            return JsonConvert.DeserializeObject<List<TaskModel>>(response.Content, config.SerializerSettings);
         }
 
         public IRestResponse SyncTasks(IEnumerable<TaskModel> tasks)
@@ -330,9 +324,7 @@ namespace WebApiSyncClient.Services
             /* client calls server */
             var response = Get("sync/users", query, headers);
             // One request only, without paging; the status code is not checked.
-            List<UserModel> users = JsonConvert.DeserializeObject<List<UserModel>>(response.Content, config.SerializerSettings);
-
-            return users;
+            return JsonConvert.DeserializeObject<List<UserModel>>(response.Content, config.SerializerSettings);
         }
 
         protected void ThrowSyncErrors(IRestResponse response)
