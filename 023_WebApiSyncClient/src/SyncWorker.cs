@@ -212,7 +212,8 @@ namespace WebApiSyncClient
                     if (starkePraxisMandant.Active)
                     {
                         // The dll is created once, and only if at least one client with a
-                        // non-empty IK reports Active. The block at 206 depends on that.
+                        // non-empty IK reports Active. The ini block below (if _dll != null)
+                        // depends on that.
                         if (_dll == null)
                             _dll = XmlDllFactory.GetDll("dll", false);
                         starkePraxisMandant.XmlDllEvent += XmlDllHandler;
