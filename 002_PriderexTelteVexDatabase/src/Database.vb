@@ -134,14 +134,14 @@ Public Module Database
             Return True
         End If
 
-        ' 1406 is the schema version this build installs, and it recurs as the upper limit in
+        ' DbVersion.RequiredDbVersion (1406) is the schema version this build installs, and it recurs as the upper limit in
         ' every ST_VERSION query below. A result of 0 leads to a full Create.
         intVersion = DataConvert.ReadInteger(DbCommand.ExecuteScalar("select max(VER_NUMMER) from ST_VERSION", True))
         If intVersion = 0 Then
             Create()
             Return True
 
-        ElseIf intVersion > 1406 Then
+        ElseIf intVersion > DbVersion.RequiredDbVersion Then
             MessageBox.Show("Diese Programmversion ist veraltet!" & vbNewLine & vbNewLine & "Führen Sie bitte im folgenden Dialog ein Update durch, um weiter arbeiten zu können.", _
                             "Versionskonflikt", _
                             MessageBoxButtons.OK, _
@@ -155,13 +155,13 @@ Public Module Database
         strGuid = Guid.NewGuid()
         If DBUpdate.SetLock(strGuid) Then
 
-            If intVersion < 1406 Then
+            If intVersion < DbVersion.RequiredDbVersion Then
                 Update()
 
             ElseIf ForceUpdateFlag Then
                 ' For a forced update, the rows of version 1406 are removed from ST_VERSION before
                 ' Update runs SQL_BOOT and the unfinished steps again.
-                DbCommand.ExecuteNonQuery("delete from ST_VERSION where VER_NUMMER = " & (1406).ToString, True)
+                DbCommand.ExecuteNonQuery("delete from ST_VERSION where VER_NUMMER = " & DbVersion.RequiredDbVersion.ToString, True)
 
                 If DBUpdate.SetLock(strGuid) Then
                     Update()
@@ -169,10 +169,10 @@ Public Module Database
 
             Else
                 ' intVersion is reused here for the number of unfinished steps up to 1406.
-                intVersion = DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_VERSION where VER_NUMMER <= " & (1406).ToString & " and VER_ERLEDIGT = 0", True))
+                intVersion = DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_VERSION where VER_NUMMER <= " & DbVersion.RequiredDbVersion.ToString & " and VER_ERLEDIGT = 0", True))
                 If intVersion > 0 Then
                     ' The format "0\.00" shows 1406 as "14.06".
-                    If MessageBox.Show("Das Update auf die Datenbank-Version " & (1406).ToString("0\.00") & " wurde nicht vollständig durchgeführt. Wollen Sie das Update jetzt fortsetzen?", _
+                    If MessageBox.Show("Das Update auf die Datenbank-Version " & DbVersion.RequiredDbVersion.ToString("0\.00") & " wurde nicht vollständig durchgeführt. Wollen Sie das Update jetzt fortsetzen?", _
                                        "Datenbank", _
                                        MessageBoxButtons.YesNo, _
                                        MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -242,7 +242,7 @@ Public Module Database
 
             If blnDelete Then
                 dtsDelete = New DbDataSet
-                dbcDelete = New DbCommand("select * from ST_VERSION  where VER_AKTION = 'Delete' and VER_NUMMER <= " & DataConvert.Write(1406))
+                dbcDelete = New DbCommand("select * from ST_VERSION  where VER_AKTION = 'Delete' and VER_NUMMER <= " & DataConvert.Write(DbVersion.RequiredDbVersion))
                 dbcDelete.Fill(dtsDelete.DataSet)
                 If Not dbcDelete.HasErrors Then
                     ' Delete rows up to 1406 run before the unfinished steps are replayed. This is
@@ -262,7 +262,7 @@ Public Module Database
                 dtsVersion = New DbDataSet
                 ' Without ORDER BY, the row order is up to SQL Server. Update instead takes one
                 ' row at a time, ordered by VER_LEVEL and VER_ID.
-                dbcVersion = New DbCommand("select * from ST_VERSION  where VER_ERLEDIGT = 0 and VER_NUMMER <= " & DataConvert.Write(1406))
+                dbcVersion = New DbCommand("select * from ST_VERSION  where VER_ERLEDIGT = 0 and VER_NUMMER <= " & DataConvert.Write(DbVersion.RequiredDbVersion))
                 dbcVersion.Fill(dtsVersion.DataSet)
                 If dbcVersion.HasErrors Then
                     Exit Do
@@ -363,7 +363,7 @@ Public Module Database
 
             If blnDelete Then
                 dtsDelete = New DbDataSet
-                dbcDelete = New DbCommand("select * from ST_VERSION  where VER_AKTION = 'Delete' and VER_NUMMER <= " & DataConvert.Write(1406))
+                dbcDelete = New DbCommand("select * from ST_VERSION  where VER_AKTION = 'Delete' and VER_NUMMER <= " & DataConvert.Write(DbVersion.RequiredDbVersion))
                 dbcDelete.Fill(dtsDelete.DataSet)
                 If Not dbcDelete.HasErrors Then
                     For Each drDelete In dtsDelete.Rows
@@ -380,7 +380,7 @@ Public Module Database
 
             Do
                 dtsVersion = New DbDataSet
-                dbcVersion = New DbCommand("select * from ST_VERSION  where VER_ERLEDIGT = 0 and VER_NUMMER <= " & DataConvert.Write(1406))
+                dbcVersion = New DbCommand("select * from ST_VERSION  where VER_ERLEDIGT = 0 and VER_NUMMER <= " & DataConvert.Write(DbVersion.RequiredDbVersion))
                 dbcVersion.Fill(dtsVersion.DataSet)
                 If dbcVersion.HasErrors Then
                     Exit Do
@@ -925,7 +925,7 @@ Public Module Database
                 ' rows.
                 dbcVersion = New DbCommand("select top 1 * from ST_VERSION" & _
                                            " where VER_ERLEDIGT = 0" & _
-                                           " and VER_NUMMER <= " & DataConvert.Write(1406) & _
+                                           " and VER_NUMMER <= " & DataConvert.Write(DbVersion.RequiredDbVersion) & _
                                            " order by VER_LEVEL, VER_ID")
                 dbcVersion.Fill(dtsVersion.DataSet)
                 If dbcVersion.HasErrors Then
@@ -996,7 +996,7 @@ Public Module Database
                 dtsVersion = New DbDataSet
                 dbcVersion = New DbCommand("select top 1 * from ST_VERSION" & _
                                            " where VER_ERLEDIGT = 0" & _
-                                           " and VER_NUMMER <= " & DataConvert.Write(1406) & _
+                                           " and VER_NUMMER <= " & DataConvert.Write(DbVersion.RequiredDbVersion) & _
                                            " order by VER_LEVEL, VER_ID")
                 dbcVersion.Fill(dtsVersion.DataSet)
                 If dbcVersion.HasErrors Then
