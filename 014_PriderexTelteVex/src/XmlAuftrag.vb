@@ -1155,7 +1155,7 @@ Public Class XmlAuftrag
         Next
 
         Dim stl As New LeistungST
-        stl.Typ = 1
+        stl.Typ = LeistungsTyp.l
         stl.Id = leiId
         stl.Anzahl = anzahl
         stl.Offen = offen
@@ -1194,7 +1194,7 @@ Public Class XmlAuftrag
         End If
         If refId > 0 Then
           Dim stl As New LeistungST
-          stl.Typ = 1
+          stl.Typ = LeistungsTyp.l
           stl.Id = refId
           stl.Anzahl = slt.Anzahl
           stl.Offen = slt.Offen
@@ -1217,7 +1217,7 @@ Public Class XmlAuftrag
           End If
           If refId > 0 Then
             Dim stl As New LeistungST
-            stl.Typ = 2
+            stl.Typ = LeistungsTyp.lg
             stl.Id = refId
             stl.Anzahl = slt.Anzahl
             stl.Offen = slt.Offen
@@ -1787,7 +1787,7 @@ Public Class XmlAuftrag
           Next
 
           Dim stl As New LeistungST
-          stl.Typ = 1
+          stl.Typ = LeistungsTyp.l
           stl.Id = leiId
           stl.Anzahl = anzahl
           stl.Offen = offen
@@ -1823,7 +1823,7 @@ Public Class XmlAuftrag
           End If
           If refId > 0 Then
             Dim stl As New LeistungST
-            stl.Typ = 1
+            stl.Typ = LeistungsTyp.l
             stl.Id = refId
             stl.Anzahl = slt.Anzahl
             stl.Vorrangig = slt.Vorrangig
@@ -1872,7 +1872,7 @@ Public Class XmlAuftrag
                 Return False
               End If
               Dim stl As New LeistungST
-              stl.Typ = 2
+              stl.Typ = LeistungsTyp.lg
               stl.Id = refId
               stl.Anzahl = slt.Anzahl
               stl.Vorrangig = slt.Vorrangig
