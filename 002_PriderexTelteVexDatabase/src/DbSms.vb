@@ -125,7 +125,7 @@ Public Class DbSms
         Dim selectCmd As String = ""
         ' Type 4 is treated as a group appointment. It returns one row per participant who has
         ' PAT_SMSGRUPPE = 1, with the patient id taken from ST_TERMIN_GRUPPE.
-        If typ = 4 Then
+        If typ = TerminTyp.GRUPPE Then
             selectCmd = "SELECT t.TER_ID, t.TER_TYP, tg.TER_PAT_ID, t.TER_GUID, t.TER_BEGINN, CASE WHEN ADR_MOBIL > '' THEN ADR_MOBIL ELSE ADR_TELEFON END AS MOBIL, t.TER_SMS, DATEADD(DAY, -" & DataConvert.Write(Vorlauf) & ", t.TER_BEGINN) AS SOLLZEIT FROM ST_TERMIN t INNER JOIN ST_TERMIN_GRUPPE tg ON t.TER_ID = tg.TER_ID INNER JOIN ST_PATIENT ON tg.TER_PAT_ID = PAT_ID INNER JOIN ST_PATIENT_ADRESSE ON PAT_ID = PAD_PAT_ID INNER JOIN ST_ADRESSE ON PAD_ADR_ID = ADR_ID WHERE PAT_SMSGRUPPE = 1 AND "
         Else
             selectCmd = "SELECT t.TER_ID, t.TER_TYP, t.TER_PAT_ID, t.TER_GUID, t.TER_BEGINN, CASE WHEN ADR_MOBIL > '' THEN ADR_MOBIL ELSE ADR_TELEFON END AS MOBIL, t.TER_SMS, DATEADD(DAY, -" & DataConvert.Write(Vorlauf) & ", t.TER_BEGINN) AS SOLLZEIT FROM ST_TERMIN t INNER JOIN ST_PATIENT_ADRESSE ON TER_PAT_ID = PAD_PAT_ID INNER JOIN ST_ADRESSE ON PAD_ADR_ID = ADR_ID WHERE "
@@ -614,7 +614,7 @@ Public Class DbSms
                 Try
                     ' Group appointments go through a separate service call. All other types
                     ' use the plain upload.
-                    If typ = 4 Then
+                    If typ = TerminTyp.GRUPPE Then
                         Await Service.UpdateGruppenterminAsync(termine)
                     Else
                         Await Service.UpdateTermineAsync(termine)
