@@ -823,7 +823,7 @@ Public Class DbTermin
                 ' on every pass. With CheckHoliday on and that ID equal to 102, the first
                 ' conflict's text is shown as a notice. Because firstConfirm then becomes
                 ' False, the test below skips the question and rejects the appointment.
-                If (DataConvert.ReadInteger(set2.Rows(0)("FEH_ID")) = 102 AndAlso _
+                If (DataConvert.ReadInteger(set2.Rows(0)("FEH_ID")) = Fehler.ConflictHolidayWarning AndAlso _
                     setHoliday.GetBoolean) Then
                     MessageBox.Show(text2, "Terminkonflikt", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     confirmed = False
