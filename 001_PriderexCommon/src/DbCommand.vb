@@ -351,9 +351,9 @@ Public NotInheritable Class DbCommand
             ' Only OleDb and SqlClient transactions are accepted; anything else throws.
             If Not Value Is Nothing Then
                 If TypeOf Value Is OleDbTransaction Then
-                    m_Command.Transaction = CType(CType(Value, OleDbTransaction), System.Data.IDbTransaction)
+                    m_Command.Transaction = Value
                 ElseIf TypeOf Value Is SqlTransaction Then
-                    m_Command.Transaction = CType(CType(Value, SqlTransaction), System.Data.IDbTransaction)
+                    m_Command.Transaction = Value
                 Else
                     Throw New Exception("Invalid argument.")
                 End If
@@ -407,9 +407,9 @@ Public NotInheritable Class DbCommand
 
             If Not m_Transaction Is Nothing Then
                 If TypeOf m_Transaction Is OleDbTransaction Then
-                    m_GetDateCommand.Transaction = CType(CType(m_Transaction, OleDbTransaction), System.Data.IDbTransaction)
+                    m_GetDateCommand.Transaction = m_Transaction
                 ElseIf TypeOf m_Transaction Is SqlTransaction Then
-                    m_GetDateCommand.Transaction = CType(CType(m_Transaction, SqlTransaction), System.Data.IDbTransaction)
+                    m_GetDateCommand.Transaction = m_Transaction
                 End If
             Else
                 m_GetDateCommand.Transaction = Nothing
@@ -1353,11 +1353,11 @@ Public NotInheritable Class DbCommand
                             Select Case Provider
                                 Case DataProvider.OleDb
                                     If TypeOf m_Transaction Is OleDbTransaction Then
-                                        cmd1.Transaction = CType(CType(m_Transaction, OleDbTransaction), System.Data.IDbTransaction)
+                                        cmd1.Transaction = m_Transaction
                                     End If
                                 Case DataProvider.SqlClient
                                     If TypeOf m_Transaction Is SqlTransaction Then
-                                        cmd1.Transaction = CType(CType(m_Transaction, SqlTransaction), System.Data.IDbTransaction)
+                                        cmd1.Transaction = m_Transaction
                                     End If
                             End Select
                         End If
@@ -1465,11 +1465,11 @@ Public NotInheritable Class DbCommand
                                 Select Case Provider
                                     Case DataProvider.OleDb
                                         If TypeOf m_Transaction Is OleDbTransaction Then
-                                            cmd1.Transaction = CType(CType(m_Transaction, OleDbTransaction), System.Data.IDbTransaction)
+                                            cmd1.Transaction = m_Transaction
                                         End If
                                     Case DataProvider.SqlClient
                                         If TypeOf m_Transaction Is SqlTransaction Then
-                                            cmd1.Transaction = CType(CType(m_Transaction, SqlTransaction), System.Data.IDbTransaction)
+                                            cmd1.Transaction = m_Transaction
                                         End If
                                 End Select
                             End If
@@ -1984,7 +1984,7 @@ Public NotInheritable Class DbCommand
         Try
             If TypeOf m_DataAdapter Is OleDbDataAdapter Then
                 m_OleDbCommandBuilder = New OleDbCommandBuilder(CType(m_DataAdapter, OleDbDataAdapter))
-                m_DataAdapter.UpdateCommand = CType(m_OleDbCommandBuilder.GetUpdateCommand(), System.Data.IDbCommand)
+                m_DataAdapter.UpdateCommand = m_OleDbCommandBuilder.GetUpdateCommand()
                 If TableName > "" Then
                     CType(m_DataAdapter, OleDbDataAdapter).Update(ds, TableName)
                 Else
@@ -1992,7 +1992,7 @@ Public NotInheritable Class DbCommand
                 End If
             ElseIf TypeOf m_DataAdapter Is SqlDataAdapter Then
                 m_SqlCommandBuilder = New SqlCommandBuilder(CType(m_DataAdapter, SqlDataAdapter))
-                m_DataAdapter.UpdateCommand = CType(m_SqlCommandBuilder.GetUpdateCommand(), System.Data.IDbCommand)
+                m_DataAdapter.UpdateCommand = m_SqlCommandBuilder.GetUpdateCommand()
                 If TableName > "" Then
                     CType(m_DataAdapter, SqlDataAdapter).Update(ds, TableName)
                 Else
