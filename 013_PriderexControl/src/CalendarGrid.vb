@@ -1409,7 +1409,7 @@ Public Class CalendarGrid
 	End Sub
 
 	Private Sub CellContextMenuHandler(cell As CalendarCell, e As MouseEventArgs)
-		RaiseEvent AppointmentContextMenu(DirectCast(cell, CalendarCell), e)
+		RaiseEvent AppointmentContextMenu(cell, e)
 	End Sub
 
 	Private Sub CellDoubleClickHandler(cell As CalendarCell)
@@ -1434,11 +1434,11 @@ Public Class CalendarGrid
 	End Sub
 
 	Private Sub CellToolTipHandler(cell As CalendarCell)
-		RaiseEvent CellToolTip(DirectCast(cell, CalendarCell))
+		RaiseEvent CellToolTip(cell)
 	End Sub
 
 	Private Sub CellUpdateHandler(cell As CalendarCell)
-		RaiseEvent CellUpdate(DirectCast(cell, CalendarCell))
+		RaiseEvent CellUpdate(cell)
 	End Sub
 
 	Private Sub CalendarGrid_MouseMove(sender As Object, e As MouseEventArgs) Handles MyBase.MouseMove

@@ -63,13 +63,13 @@ Public Class GroupBoxBase
             If m_ValidateName > "" Then
                 Return m_ValidateName
             Else
-                Dim capt As String = CType(Me, System.Windows.Forms.Control).Name
+                Dim baseName As String = MyBase.Name
                 Dim i As Integer = 0
-                While Char.IsLower(capt.Chars(i))
+                While Char.IsLower(baseName.Chars(i))
                     i += 1
                 End While
-                capt = capt.Substring(i)
-                Return capt
+                baseName = baseName.Substring(i)
+                Return baseName
             End If
         End Get
         Set(value As String)

@@ -313,8 +313,8 @@ Public Class TimelinePrinter
             ' The item text must keep the form "R x C Seiten" with single digits. Position 0 gives
             ' the rows and position 4 the columns, so "2 x 3 Seiten" makes 2 rows and 3 columns.
             ' Text that fails to parse is ignored.
-            Me.PPC1.Rows = Integer.Parse(CType(Me.cboPageLayout.Text, String).Substring(0, 1))
-            Me.PPC1.Columns = Integer.Parse(CType(Me.cboPageLayout.Text, String).Substring(4, 1))
+            Me.PPC1.Rows = Integer.Parse(Me.cboPageLayout.Text.Substring(0, 1))
+            Me.PPC1.Columns = Integer.Parse(Me.cboPageLayout.Text.Substring(4, 1))
             ' AutoZoom is turned back on so the new grid fits the window.
             Me.PPC1.AutoZoom = True
         Catch
