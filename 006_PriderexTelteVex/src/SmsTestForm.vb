@@ -125,8 +125,8 @@ Partial Public Class SmsTestForm
         par = New Common.DbParameter("@anm_zeit", GetType(Date))
         par.ValueObject = LoginTime
         c.Parameters.Add(par)
-        c.Parameters.Add(New Common.DbParameter("@deleted", CBool(False)))
-        c.Parameters.Add(New Common.DbParameter("@unique", CBool(True)))
+        c.Parameters.Add(New Common.DbParameter("@deleted", False))
+        c.Parameters.Add(New Common.DbParameter("@unique", True))
         c.TableName = "ST_PATIENT"
         c.PrimaryKey = "PAT_ID"
         Dim ds As New Common.DbDataSet

@@ -54,7 +54,7 @@ Public Class Settings
         Get
             Dim Ini As New IniFile(IniFileName)
             ' Five is used when the key is missing.
-            Return Ini.GetInteger("Exchange", "Interval", CInt("5"))
+            Return Ini.GetInteger("Exchange", "Interval", 5)
         End Get
     End Property
 
