@@ -200,7 +200,7 @@ Public Class DataConvert
 					' Undoes the year mapping of ReadDateTime, so year 1 becomes 1753. Only
 					' the date part is written; the time is dropped.
 					If d.Year < 100 Then
-						d = New Date(1752 + CDate(value).Year, CDate(value).Month, CDate(value).Day).Add(CDate(value).TimeOfDay)
+						d = New Date(1752 + d.Year, d.Month, d.Day).Add(d.TimeOfDay)
 					Else
 						d = CDate(value)
 					End If
