@@ -25,8 +25,7 @@ Public Class SmsTerminReader
 
         Dim tertyp, terid, allowsms, patid, tersms As Integer
         Dim mobil As String
-        Dim data As DbDataSet = New DbDataSet()
-        data = GetAppointmentData()
+        Dim data As DbDataSet = GetAppointmentData()
         ' Clearing here limits the once-per-patient rule to a single pass.
         m_PatientList.Clear()
 
