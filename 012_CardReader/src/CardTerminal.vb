@@ -113,8 +113,7 @@ Public Class CardTerminal
     End Function
 
     Public Function CloseReader() As Int32
-        Dim result As Int32 = CT_close(Me._ctn)
-        Return result
+        Return CT_close(Me._ctn)
     End Function
 
     ''' <summary>
@@ -122,11 +121,7 @@ Public Class CardTerminal
     ''' DefaultTarget, or the lookup throws.
     ''' </summary>
     Public Function Request(ByVal cmd As CardReader.CommandCollection.CommandListEnumeration) As Byte()
-        Dim result() As Byte = Nothing
-
-        result = Request(CommandCollection.Command(cmd), CommandCollection.DefaultTarget(cmd))
-
-        Return result
+        Return Request(CommandCollection.Command(cmd), CommandCollection.DefaultTarget(cmd))
     End Function
 
     Public Function Request(ByVal cmd As Byte(), ByVal dest As CardReader.CommandCollection.CommandDestination) As Byte()

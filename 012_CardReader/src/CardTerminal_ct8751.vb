@@ -106,11 +106,7 @@ Public Class CardTerminal_ct8751
     End Sub
 
     Public Function Request(ByVal cmd As CardReader.CommandCollection.CommandListEnumeration) As Byte()
-        Dim result() As Byte = Nothing
-
-        result = Request(CommandCollection.Command(cmd), CommandCollection.DefaultTarget(cmd))
-
-        Return result
+        Return Request(CommandCollection.Command(cmd), CommandCollection.DefaultTarget(cmd))
     End Function
 
     Public Function Request(ByVal cmd As Byte(), ByVal dest As CardReader.CommandCollection.CommandDestination) As Byte()

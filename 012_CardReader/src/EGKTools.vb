@@ -86,8 +86,7 @@ Friend Class EGKTools
         ' The gzip stream runs from byte 2 to the fifth-last byte. The first two and last four
         ' bytes of the reply are left out.
         For i As Int32 = 2 To data.Length - 5
-            Dim bytes As Byte = data(i)
-            gzData.WriteByte(bytes)
+            gzData.WriteByte(data(i))
         Next
         gzData.Position = 0
         Dim gzInput As New GZipInputStream(gzData)
