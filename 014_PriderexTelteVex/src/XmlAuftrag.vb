@@ -1166,18 +1166,12 @@ Public Class XmlAuftrag
     ' Verrechnungssystematik
 
     Dim slo1 As LeistungSP
-    Dim sltList As New ArrayList
     ' Each pass moves into the insert list the first entry that resolves to an active Leistung
     ' (Typ 1) or, failing that, to an active Leistungsgruppe (Typ 2). The loop ends when the
     ' list is empty or a pass resolves nothing; unresolved entries stay behind in
     ' auftragLeistungList.
     While auftragLeistungList.Count > 0
       slo1 = Nothing
-      sltList.Clear()
-      For Each sl As LeistungSP In auftragLeistungList
-        sltList.Add(sl)
-      Next
-      sltList.Sort()
       For Each slt As LeistungSP In auftragLeistungList
         Dim refId As Integer = 0
         ' A seven-character number that starts with "??" is matched on characters 3 to 7 only
