@@ -870,7 +870,6 @@ Public Module Database
     End Function
 
     Private Function RunScAsAdmin(ByVal arguments As String) As Integer
-        Dim scProcess As New Process
         ' Verb "runas" needs UseShellExecute = True and shows the elevation prompt; declining it
         ' makes Process.Start throw Win32Exception. The result is sc.exe's exit code.
         Dim p As Process = Process.Start(New ProcessStartInfo() With {.FileName = "sc.exe", .Arguments = arguments, .Verb = "runas", .UseShellExecute = True})

@@ -16,7 +16,7 @@ Public Class ATPSettings
 	Public Validity As New Hashtable
 
 	Public Sub New()
-		Dim ok As Boolean, defaultConnection As New DbConnection
+		Dim defaultConnection As New DbConnection
 		IniFileName = Windows.Forms.Application.StartupPath.TrimEnd("\"c) + "\config.ini"
 		Try
 			Dim ini As IniReader = New IniReader(IniFileName)

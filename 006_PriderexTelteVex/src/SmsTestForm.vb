@@ -44,7 +44,6 @@ Partial Public Class SmsTestForm
         ' The countdown only runs when Login left LoginKey above zero. Otherwise the watcher must
         ' be started by hand.
         If LoginKey > 0 Then
-            Dim r As New SmsWartelisteReader(UserName, LoginTime)
             AutoStart = SmsWatcher.Settings.Autostart
             WaitTimer = New Timers.Timer(1000)
             AddHandler WaitTimer.Elapsed, AddressOf WaitTimer_Elapsed
@@ -114,7 +113,6 @@ Partial Public Class SmsTestForm
 
     Private Sub btnTestST_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         txtLog.Text = "TelteVex verbinden..."
-        Dim r As New SmsWartelisteReader(UserName, LoginTime)
         txtLog.Text += "OK." + vbNewLine + vbNewLine
         Dim c As New Common.DbCommand(CommandType.StoredProcedure, "PRC_FILL_PATIENT")
         c.HasResult = False

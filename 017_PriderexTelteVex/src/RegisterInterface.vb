@@ -60,7 +60,6 @@ Module RegisterInterface
 
         Try
             Dim RegFile As String = Path.GetTempFileName     ' Datei anlegen
-            Dim Process As New Diagnostics.Process
             Dim RegFiles As String()
             ' Splitting on CR and LF separately leaves empty entries between lines; they are
             ' ignored because only key headers are used below.
