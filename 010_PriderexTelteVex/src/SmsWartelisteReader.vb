@@ -42,8 +42,7 @@ Public Class SmsWartelisteReader
     End Function
 
     Public Overrides Function Open() As Boolean
-        If Not MyBase.Open() Then Return False
-        Return True
+        Return MyBase.Open()
     End Function
 
     Public Overrides Function Read() As Boolean

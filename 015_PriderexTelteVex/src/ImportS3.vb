@@ -279,8 +279,7 @@ Public Class S3PersonReader
     End Sub
 
     Public Overrides Function Open() As Boolean
-        If Not MyBase.Open() Then Return False
-        Return True
+        Return MyBase.Open()
     End Function
 
     Public Overrides Function Read() As Boolean
