@@ -213,7 +213,7 @@ Public Class DbUrlaub
 				& Me.Id & ", " _
 				& cjahr & ", " _
 				& Priderex.Common.DataConvert.ReadInteger(ds.Rows(0).Item("MUR_ANZAHL")) & ", " _
-				& Priderex.Common.DataConvert.WriteDateTime(Me.GetStandardWasteDate(cjahr))
+				& Priderex.Common.DataConvert.WriteDateTime(Me.GetStandardVerfall(cjahr))
 			Return True
 		Else
 			Me.m_HasErrors = True
@@ -231,7 +231,7 @@ Public Class DbUrlaub
 			& Me.Id & ", " _
 			& cjahr & ", " _
 			& "0, " _
-			& Priderex.Common.DataConvert.WriteDateTime(Me.GetStandardWasteDate(cjahr)) & ")"
+			& Priderex.Common.DataConvert.WriteDateTime(Me.GetStandardVerfall(cjahr)) & ")"
 		Me.dbcUrlaub.ExecuteNonQuery()
 		If Me.dbcUrlaub.HasErrors Then
 			Me.m_HasErrors = True
@@ -309,8 +309,8 @@ Public Class DbUrlaub
 		Return (Priderex.Common.DataConvert.ReadDateTime(Me.dbcUrlaub.ExecuteScalar))
 	End Function
 
-	Private Function GetStandardWasteDate() As Date
-		Return Me.GetStandardWasteDate(Today.Year)
+	Private Function GetStandardVerfall() As Date
+		Return Me.GetStandardVerfall(Today.Year)
 	End Function
 
 	''' <summary>
@@ -318,18 +318,18 @@ Public Class DbUrlaub
 	''' ST_AUSWAHL, placed in year cjahr + 1. Example: a stored June 30 with cjahr 2024 gives
 	''' June 30 of 2025, and the stored year is ignored.
 	''' </summary>
-	Private Function GetStandardWasteDate(cjahr As Integer) As Date
+	Private Function GetStandardVerfall(cjahr As Integer) As Date
 		' Ich brauch den Standardverfall
 		Me.dbcUrlaub.CommandText = "select AUS_WERT from ST_AUSWAHL where AUS_GRUPPE = 'Urlaub' and AUS_NAME = 'StdVerfall'"
-		Dim SV As Date = Priderex.Common.DataConvert.ReadDateTime(Me.dbcUrlaub.ExecuteScalar)
+		Dim stdVerfall As Date = Priderex.Common.DataConvert.ReadDateTime(Me.dbcUrlaub.ExecuteScalar)
 		' A missing value reads as Nothing (Date.MinValue) and falls back to March 31 of cjahr
 		' + 1, the same rule as the m_Verfall default.
-		If SV = Nothing Then
-			Dim m_Verfall As Date = New Date(cjahr + 1, 3, 31)
-			Me.dbcUrlaub.CommandText = "insert into ST_AUSWAHL (AUS_GRUPPE, AUS_NAME, AUS_WERT) values ('Urlaub', 'StdVerfall', " & Priderex.Common.DataConvert.WriteDate(m_Verfall) & ")"
-			Return m_Verfall
+		If stdVerfall = Nothing Then
+			Dim verfallDatum As Date = New Date(cjahr + 1, 3, 31)
+			Me.dbcUrlaub.CommandText = "insert into ST_AUSWAHL (AUS_GRUPPE, AUS_NAME, AUS_WERT) values ('Urlaub', 'StdVerfall', " & Priderex.Common.DataConvert.WriteDate(verfallDatum) & ")"
+			Return verfallDatum
 		Else
-			Return New Date(cjahr + 1, SV.Month, SV.Day)
+			Return New Date(cjahr + 1, stdVerfall.Month, stdVerfall.Day)
 		End If
 	End Function
 
@@ -510,7 +510,7 @@ Public Class DbUrlaub
 		Return result
 	End Function
 
-	Private Sub ReadMAData(ByRef vd As Date, ByRef ut As Integer, ByRef ru As Integer, mit_id As Integer, ujahr As Integer)
+	Private Sub ReadMAData(ByRef verfallDatum As Date, ByRef anzahlTage As Integer, ByRef restTage As Integer, mit_id As Integer, ujahr As Integer)
 		' top 1 ordered by MUR_ANZAHL picks the row with the smallest entitlement if a year
 		' has several.
 		Me.dbcUrlaub.CommandText = "select top 1 MUR_MIT_ID, MUR_ANZAHL, MUR_VERFALL, MUR_REST from	ST_MITARBEITER_URLAUB where MUR_MIT_ID = " & mit_id & " and MUR_JAHR = " & ujahr & " order by MUR_ANZAHL ASC"
@@ -519,9 +519,9 @@ Public Class DbUrlaub
 		' The ByRef targets are assigned only on a hit, so on a miss the caller's fields keep
 		' their previous values.
 		If Me.dbcUrlaub.HasErrors = False AndAlso ds.Rows.Count <> 0 Then
-			vd = Priderex.Common.DataConvert.ReadDateTime(ds.Rows(0).Item("MUR_VERFALL"))
-			ut = Priderex.Common.DataConvert.ReadInteger(ds.Rows(0).Item("MUR_ANZAHL"))
-			ru = Priderex.Common.DataConvert.ReadInteger(ds.Rows(0).Item("MUR_REST"))
+			verfallDatum = Priderex.Common.DataConvert.ReadDateTime(ds.Rows(0).Item("MUR_VERFALL"))
+			anzahlTage = Priderex.Common.DataConvert.ReadInteger(ds.Rows(0).Item("MUR_ANZAHL"))
+			restTage = Priderex.Common.DataConvert.ReadInteger(ds.Rows(0).Item("MUR_REST"))
 			Me.m_HasErrors = False
 			Me.m_LastErrorMessage = ""
 			Me.m_IsValid = True
