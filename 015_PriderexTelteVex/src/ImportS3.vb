@@ -324,26 +324,26 @@ Public Class S3PersonReader
 
     ' InsertFromS3 - import record from S3 database
     Public Shared Function InsertFromS3(ByVal dr As S3PersonReader) As Boolean
-        Dim addressText As String = String.Empty
-        Dim anrede As String = String.Empty
+        Dim anredeKurz As String = String.Empty
+        Dim anredeLang As String = String.Empty
         Dim mandant As String
-        Dim p As String
+        Dim newKey As String
         Dim patientXml As String
         Dim personXml As String
         Dim sb As StringBuilder
-        Dim textX As String
+        Dim adressName As String
 
         ' Any value other than M or W leaves both salutations empty.
         Select Case dr.Geschlecht.ToUpper
             Case "M"
-                addressText = "Herrn"
-                anrede = "Sehr geehrter Herr " + dr.Nachname
+                anredeKurz = "Herrn"
+                anredeLang = "Sehr geehrter Herr " + dr.Nachname
             Case "W"
-                addressText = "Frau"
-                anrede = "Sehr geehrte Frau " + dr.Nachname
+                anredeKurz = "Frau"
+                anredeLang = "Sehr geehrte Frau " + dr.Nachname
         End Select
         ' Trim keeps a missing first or last name from leaving a stray space.
-        textX = String.Concat(dr.Vorname, " ", dr.Nachname).Trim
+        adressName = String.Concat(dr.Vorname, " ", dr.Nachname).Trim
         'Fehlerhafte Adressen durchlaufen lassen
         For Each mandant In S3Import.Settings.Mandanten
             ' patientXml holds only the identifying fields. personXml carries the full record
@@ -364,9 +364,9 @@ Public Class S3PersonReader
               "geburtsdatum=" + DataConvert.Quote(dr.Geburtsdatum) + " " + _
               "geschlecht=" + DataConvert.Quote(dr.Geschlecht.ToUpper) + " " + _
               "telefon=" + DataConvert.Quote(dr.Telefon) + " " + _
-              "anredekurz=" + DataConvert.Quote(addressText) + " " + _
-              "anredelang=" + DataConvert.Quote(anrede) + " " + _
-              "adressname=" + DataConvert.Quote(textX) + " " + _
+              "anredekurz=" + DataConvert.Quote(anredeKurz) + " " + _
+              "anredelang=" + DataConvert.Quote(anredeLang) + " " + _
+              "adressname=" + DataConvert.Quote(adressName) + " " + _
               "strasse=" + DataConvert.Quote(dr.StrasseHNr) + " " + _
               "land=" + DataConvert.Quote(dr.Land) + " " + _
               "plz=" + DataConvert.Quote(dr.PLZ) + " " + _
@@ -375,9 +375,9 @@ Public Class S3PersonReader
               "fax=" + DataConvert.Quote(dr.Fax) + " " + _
               "email=" + DataConvert.Quote(dr.Email) + " " + _
               "/>"
-            p = String.Empty
+            newKey = String.Empty
             Try
-                XmlPatient.WriteXml(patientXml, personXml, p, 1000)
+                XmlPatient.WriteXml(patientXml, personXml, newKey, 1000)
                 ' TelteVex notify
                 If XmlInterface.Active AndAlso XmlInterface.SyncPatient(mandant) Then
                     Try
