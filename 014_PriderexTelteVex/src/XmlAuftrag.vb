@@ -777,7 +777,7 @@ Public Class XmlAuftrag
       GetLeistungNummerCommand.GetParameter("@ben_kurz").Value = XmlInterface.UserName
       GetLeistungNummerCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
       GetLeistungNummerCommand.GetParameter("@tar_id").ValueObject = tar_id
-      Dim gfaList As New ArrayList
+      Dim writtenKeys As New ArrayList
       For Each dr As DataRow In dt.Rows
         ' Leistung zu Termin suchen
         dv.Clear()
@@ -792,24 +792,24 @@ Public Class XmlAuftrag
         End If
         GetLeistungNummerCommand.Fill(dv.DataSet)
         If Not GetLeistungNummerCommand.HasErrors AndAlso dv.Rows.Count > 0 Then
-          Dim gfa As String = "<termin" _
+          Dim element As String = "<termin" _
               + " datum=" + DataConvert.Quote(dr("TER_BEGINN")) _
               + " mitarbeiter=" + DataConvert.Quote(dr("TER_MIT_KURZ")) _
               + " hausbesuch=" + DataConvert.Quote(dr("TER_HAUSBESUCH")) _
               + " videobehandlung=" + DataConvert.Quote(dr("TER_VIDEOBEHANDLUNG")) _
               + " leistungen=""" + dv.GetString("NUMMER") + """ />"
-          Dim gfaTest As String = "datum=" + DataConvert.Quote(dr("TER_BEGINN")) _
+          Dim elementKey As String = "datum=" + DataConvert.Quote(dr("TER_BEGINN")) _
               + " leistungen=""" + dv.GetString("NUMMER") + """"
           ' Per-service appointments are always written. Group appointments are written once per
           ' start time and number set, so repeated group rows for the same slot appear once.
           ' Attended and cancelled appointments keep separate lists.
           If dr("TER_LGR_ID") Is System.DBNull.Value Then
-            result = result + ControlChars.CrLf + gfa
+            result = result + ControlChars.CrLf + element
           Else
-            If Not gfaList.Contains(gfaTest) Then
-              result = result + ControlChars.CrLf + gfa
+            If Not writtenKeys.Contains(elementKey) Then
+              result = result + ControlChars.CrLf + element
             End If
-            gfaList.Add(gfaTest)
+            writtenKeys.Add(elementKey)
           End If
         End If
       Next
@@ -827,7 +827,7 @@ Public Class XmlAuftrag
       GetLeistungNummerCommand.GetParameter("@ben_kurz").Value = XmlInterface.UserName
       GetLeistungNummerCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
       GetLeistungNummerCommand.GetParameter("@tar_id").ValueObject = tar_id
-      Dim gfaList As New ArrayList
+      Dim writtenKeys As New ArrayList
       For Each dr As DataRow In dt.Rows
         ' Leistung zu Termin suchen
         dv.Clear()
@@ -842,21 +842,21 @@ Public Class XmlAuftrag
         End If
         GetLeistungNummerCommand.Fill(dv.DataSet)
         If Not GetLeistungNummerCommand.HasErrors AndAlso dv.Rows.Count > 0 Then
-          Dim gfa As String = "<ausfall " _
+          Dim element As String = "<ausfall " _
               + " datum=" + DataConvert.Quote(dr("TER_BEGINN")) _
               + " mitarbeiter=" + DataConvert.Quote(dr("TER_MIT_KURZ")) _
               + " hausbesuch=" + DataConvert.Quote(dr("TER_HAUSBESUCH")) _
               + " videobehandlung=" + DataConvert.Quote(dr("TER_VIDEOBEHANDLUNG")) _
               + " leistungen=""" + dv.GetString("NUMMER") + """ />"
-          Dim gfaTest As String = "datum=" + DataConvert.Quote(dr("TER_BEGINN")) _
+          Dim elementKey As String = "datum=" + DataConvert.Quote(dr("TER_BEGINN")) _
               + " leistungen=""" + dv.GetString("NUMMER") + """"
           If dr("TER_LGR_ID") Is System.DBNull.Value Then
-            result = result + ControlChars.CrLf + gfa
+            result = result + ControlChars.CrLf + element
           Else
-            If Not gfaList.Contains(gfaTest) Then
-              result = result + ControlChars.CrLf + gfa
+            If Not writtenKeys.Contains(elementKey) Then
+              result = result + ControlChars.CrLf + element
             End If
-            gfaList.Add(gfaTest)
+            writtenKeys.Add(elementKey)
           End If
         End If
       Next
@@ -1165,13 +1165,13 @@ Public Class XmlAuftrag
 
     ' Verrechnungssystematik
 
-    Dim slo1 As LeistungSP
+    Dim resolved As LeistungSP
     ' Each pass moves into the insert list the first entry that resolves to an active Leistung
     ' (Typ 1) or, failing that, to an active Leistungsgruppe (Typ 2). The loop ends when the
     ' list is empty or a pass resolves nothing; unresolved entries stay behind in
     ' auftragLeistungList.
     While auftragLeistungList.Count > 0
-      slo1 = Nothing
+      resolved = Nothing
       For Each slt As LeistungSP In auftragLeistungList
         Dim refId As Integer = 0
         ' A seven-character number that starts with "??" is matched on characters 3 to 7 only
@@ -1197,7 +1197,7 @@ Public Class XmlAuftrag
           stl.BlankoExtern = slt.BlankoExtern
           stl.Nummer.AddRange(slt.Nummer)
           auftragLeistungStList.Add(stl)
-          slo1 = slt
+          resolved = slt
           Exit For
         Else
           If slt.DisplayMember.Length = 7 AndAlso slt.DisplayMember.Substring(0, 2) = "??" Then
@@ -1220,15 +1220,15 @@ Public Class XmlAuftrag
             stl.BlankoExtern = slt.BlankoExtern
             stl.Nummer.AddRange(slt.Nummer)
             auftragLeistungStList.Add(stl)
-            slo1 = slt
+            resolved = slt
             Exit For
           End If
         End If
       Next
       ' The entry is removed only after leaving the For Each, so the collection is never changed
       ' while it is being enumerated.
-      If Not slo1 Is Nothing Then
-        auftragLeistungList.Remove(slo1)
+      If Not resolved Is Nothing Then
+        auftragLeistungList.Remove(resolved)
       Else
         Exit While
       End If
@@ -1791,10 +1791,10 @@ Public Class XmlAuftrag
       End If
 
       ' Verrechnungssystematik
-      Dim slo1 As LeistungSP
+      Dim resolved As LeistungSP
       Dim sltList As New ArrayList
       While auftragLeistungSPList.Count > 0
-        slo1 = Nothing
+        resolved = Nothing
         sltList.Clear()
 
         For Each sl As LeistungSP In auftragLeistungSPList
@@ -1829,9 +1829,9 @@ Public Class XmlAuftrag
             ' appointments; incoming Anzahl 12 and Offen 10 give 6 + 2 = 8, cap 12 - 4 = 8,
             ' result 8. If the stored value is not lower, the incoming Offen is kept.
             If auftragOriginalList.Contains(refId) AndAlso CInt(auftragOriginalList(refId)) < slt.Offen Then
-              ' Anzahl der Termine
-              Dim okte As Integer = slt.Anzahl - CInt(auftragLeistungList(refId))
-              slt.Offen = CInt(auftragOriginalList(refId)) + okte
+              ' Änderung der Anzahl
+              Dim anzahlDiff As Integer = slt.Anzahl - CInt(auftragLeistungList(refId))
+              slt.Offen = CInt(auftragOriginalList(refId)) + anzahlDiff
 
               If slt.Offen > 0 Then
                 Dim diff As Integer = slt.Anzahl - CInt(auftragTerminList(refId))
@@ -1846,7 +1846,7 @@ Public Class XmlAuftrag
             End If
             stl.Offen = slt.Offen
             auftragLeistungStList.Add(stl)
-            slo1 = slt
+            resolved = slt
             Exit For
           Else
             If slt.DisplayMember.Length = 7 AndAlso slt.DisplayMember.Substring(0, 2) = "??" Then
@@ -1874,9 +1874,9 @@ Public Class XmlAuftrag
               stl.BlankoExtern = slt.BlankoExtern
               ' Same recalculation as for a single service, here keyed by the group id.
               If auftragOriginalList.Contains(refId) AndAlso CInt(auftragOriginalList(refId)) < slt.Offen Then
-                ' Anzahl der Termine
-                Dim okte As Integer = slt.Anzahl - CInt(auftragLeistungList(refId))
-                slt.Offen = CInt(auftragOriginalList(refId)) + okte
+                ' Änderung der Anzahl
+                Dim anzahlDiff As Integer = slt.Anzahl - CInt(auftragLeistungList(refId))
+                slt.Offen = CInt(auftragOriginalList(refId)) + anzahlDiff
 
                 If slt.Offen > 0 Then
                   Dim diff As Integer = slt.Anzahl - CInt(auftragTerminList(refId))
@@ -1891,13 +1891,13 @@ Public Class XmlAuftrag
               End If
               stl.Offen = slt.Offen
               auftragLeistungStList.Add(stl)
-              slo1 = slt
+              resolved = slt
               Exit For
             End If
           End If
         Next
-        If Not slo1 Is Nothing Then
-          auftragLeistungSPList.Remove(slo1)
+        If Not resolved Is Nothing Then
+          auftragLeistungSPList.Remove(resolved)
         Else
           Exit While
         End If
