@@ -80,10 +80,10 @@ Public Class SmsTerminReader
 
         Dim tertyp As Integer = DataConvert.ReadInteger(DbCommand.ExecuteScalar("SELECT TER_TYP FROM ST_TERMIN WHERE TER_ID = " & terId.ToString(), True))
 
-        Dim smsmax As Integer = 0
+        Dim status As Integer = 0
         Dim smsis As Integer = 0
 
-        ' A patient already sent a text in this pass gets no further request. smsmax stays 0,
+        ' A patient already sent a text in this pass gets no further request. status stays 0,
         ' so this appointment is still set to state 2.
         If m_PatientList.Contains(patId) = False Then
 
@@ -117,10 +117,10 @@ Public Class SmsTerminReader
             xmlDoc.Load(dataStream)
             dataStream.Close()
 
-            ' A missing or non-numeric status leaves smsmax at 0, which is handled like status
+            ' A missing or non-numeric status element leaves status at 0, which is handled like status
             ' 0 below.
             If xmlDoc.SelectSingleNode("/*/status") IsNot Nothing Then
-                Integer.TryParse(xmlDoc.SelectSingleNode("/*/status").InnerText, smsmax)
+                Integer.TryParse(xmlDoc.SelectSingleNode("/*/status").InnerText, status)
             End If
             If xmlDoc.SelectSingleNode("/*/smsis") IsNot Nothing Then
                 Integer.TryParse(xmlDoc.SelectSingleNode("/*/smsis").InnerText, smsis)
@@ -128,12 +128,12 @@ Public Class SmsTerminReader
 
             ' Only status 0 marks the patient, so after any other status a later appointment
             ' of the same patient in this pass is sent again.
-            If smsmax = 0 Then m_PatientList.Add(patId)
+            If status = 0 Then m_PatientList.Add(patId)
 
         End If
         ' 0 sets state 2 and any other value except 10 sets state 3. With 10 the state stays
         ' unchanged, so the row remains in state 0 or 1.
-        Select Case smsmax
+        Select Case status
             Case 0
                 ' Let's say it worked
                 DbCommand.ExecuteNonQuery("PRC_UPDATE_SMSSTATE " & terId.ToString() & "," & patId.ToString() & ",2", True)
