@@ -769,12 +769,12 @@ Public Class DbSerie
             Dim ids As ArrayList = GetIdList()
 
             For Each serId As Integer In ids
-                Dim execEnd As Integer = CInt(DbCommand.ExecuteScalar("Select TOP 1 TER_ID FROM ST_TERMIN WHERE TER_SER_ID = " & serId.ToString & " AND TER_DELETED=0 ORDER BY TER_BEGINN DESC", True))
+                Dim letzterTerminId As Integer = CInt(DbCommand.ExecuteScalar("Select TOP 1 TER_ID FROM ST_TERMIN WHERE TER_SER_ID = " & serId.ToString & " AND TER_DELETED=0 ORDER BY TER_BEGINN DESC", True))
 
                 Dim dbc As New DbCommand(CommandType.StoredProcedure, "PRC_UPDATE_TERMIN_STATUS")
                 dbc.Parameters.Add(New DbParameter("@ben_kurz", DbConnection.UserName))
                 dbc.Parameters.Add(New DbParameter("@anm_zeit", DbConnection.LoginTime))
-                dbc.Parameters.Add(New DbParameter("@id", execEnd))
+                dbc.Parameters.Add(New DbParameter("@id", letzterTerminId))
                 dbc.Parameters.Add(New DbParameter("@status", "ABGESAGT"))
                 dbc.Parameters.Add(New DbParameter("@init", True))
                 dbc.Parameters.Add(New DbParameter("@Multi", False))
