@@ -39,8 +39,8 @@ Public Class ColorListBox
         DrawMode = Windows.Forms.DrawMode.OwnerDrawVariable
         ' With a font height of 13, each item is 15 pixels high.
         ItemHeight = Font.Height + 2
-        Dim deo As System.Reflection.EventInfo = Me.GetType().GetEvent("DrawItem")
-        deo.AddEventHandler(Me, System.Delegate.CreateDelegate(deo.EventHandlerType, Me, "DrawColorItem"))
+        Dim drawItemEvent As System.Reflection.EventInfo = Me.GetType().GetEvent("DrawItem")
+        drawItemEvent.AddEventHandler(Me, System.Delegate.CreateDelegate(drawItemEvent.EventHandlerType, Me, "DrawColorItem"))
 
         Items.AddRange(names)
         EndUpdate()

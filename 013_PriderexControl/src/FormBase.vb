@@ -421,11 +421,11 @@ Public Class FormBase
         End If
 
         If ServerMode Then
-            Dim m_HandbuchLinkDialog As New HandbuchLinkDialog With {
+            Dim dlg As New HandbuchLinkDialog With {
             .StartPosition = FormStartPosition.CenterParent
             }
 
-            m_HandbuchLinkDialog.ShowDialog()
+            dlg.ShowDialog()
             Exit Sub
         End If
 
