@@ -1239,19 +1239,19 @@ Public Class XmlPatient
         Case "exchange"
           ' File name: nachname, "_" and the 32 hex digits of the guid. Each export of the same
           ' patient overwrites its previous file.
-          Dim logName As String = Pat_Nachname & "_" & Pat_Guid.ToString.Replace("-", "")
+          Dim hl7Name As String = Pat_Nachname & "_" & Pat_Guid.ToString.Replace("-", "")
           ' Trailing backslashes are trimmed, so exactly one separates folder and name.
-          Dim logPath As String = XmlPatient.HL7Folder.TrimEnd("\"c) & "\" & HL7FileName(logName) & ".hl7"
-          Dim writer As New StreamWriter(logPath, False, System.Text.Encoding.Default)
-          writer.WriteLine("MSH|^~\&|||||" & Pat_Timestamp.ToString("yyyyMMddHHmmss") & "||ORM^O01|" & logName & "|P|2.3|||||")
+          Dim hl7Path As String = XmlPatient.HL7Folder.TrimEnd("\"c) & "\" & HL7FileName(hl7Name) & ".hl7"
+          Dim writer As New StreamWriter(hl7Path, False, System.Text.Encoding.Default)
+          writer.WriteLine("MSH|^~\&|||||" & Pat_Timestamp.ToString("yyyyMMddHHmmss") & "||ORM^O01|" & hl7Name & "|P|2.3|||||")
           ' Name components are nachname^vorname^^^zusatz^titel. The address is strasse^^ort^^plz,
           ' which puts city and postal code at the third and fifth components.
           writer.WriteLine("PID|1|" & Pat_Nummer & "|" & Pat_Id.ToString & "|" & Pat_Versichertennummer & "|" & Pat_Nachname & "^" & Pat_Vorname & "^^^" & Pat_Zusatz & "^" & Pat_Titel & "||" & Pat_Geburtsdatum.ToString("yyyyMMdd") & "|" & Pat_Geschlecht & "|||" & Adr_Strasse & "^^" & Adr_Ort & "^^" & Adr_Plz & "|||" & Adr_Telefon & "||||||||")
           writer.Close()
         Case "proxos"
-          Dim logName As String = Pat_Nachname & "_" & Pat_Guid.ToString.Replace("-", "")
-          Dim logPath As String = XmlPatient.HL7Folder.TrimEnd("\"c) & "\" & HL7FileName(logName) & ".hl7"
-          Dim writer As New StreamWriter(logPath, False, System.Text.Encoding.Default)
+          Dim hl7Name As String = Pat_Nachname & "_" & Pat_Guid.ToString.Replace("-", "")
+          Dim hl7Path As String = XmlPatient.HL7Folder.TrimEnd("\"c) & "\" & HL7FileName(hl7Name) & ".hl7"
+          Dim writer As New StreamWriter(hl7Path, False, System.Text.Encoding.Default)
           ' "w" in any case becomes "f"; every other value is lower-cased, so "M" gives "m".
           If (Pat_Geschlecht.ToLower = "w") Then
             Pat_Geschlecht = "f"
