@@ -110,7 +110,7 @@ Partial Public Class CalendarForm
                 ' only once.
                 CType(form, TerminDialog).ShowTermine = False
                 If CType(form, TerminDialog).ShowTermineDialog IsNot Nothing Then
-                    CType(CType(form, TerminDialog).ShowTermineDialog, TerminInfoDialog).ShowDialog()
+                    CType(form, TerminDialog).ShowTermineDialog.ShowDialog()
                     CType(form, TerminDialog).ShowTermineDialog = Nothing
                 End If
             End If
@@ -161,7 +161,7 @@ Partial Public Class CalendarForm
             If CType(form, TerminInsertDialog).ShowTermine Then
                 CType(form, TerminInsertDialog).ShowTermine = False
                 If CType(form, TerminInsertDialog).ShowTermineDialog IsNot Nothing Then
-                    CType(CType(form, TerminInsertDialog).ShowTermineDialog, TerminInfoDialog).ShowDialog()
+                    CType(form, TerminInsertDialog).ShowTermineDialog.ShowDialog()
                     CType(form, TerminInsertDialog).ShowTermineDialog = Nothing
                 End If
             End If

@@ -58,7 +58,7 @@ Partial Public Class CalendarForm
                             pat2 = DataConvert.ReadInteger(DbCommand.ExecuteScalar("SELECT AUF_PAT_ID FROM ST_AUFTRAG WHERE AUF_ID = " & DataConvert.Write(aid), True))
 
                             If pat2 <> Patient Then
-                                Dim pname As String = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(CType(Patient, Object)), True))
+                                Dim pname As String = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(Patient), True))
                                 MessageBox.Show(Config.Config.Auftrag.Full1 & " kann nicht in den Kalender von " & Config.Config.Patient.S1 & " " & pname & " terminiert werden.", Config.Config.Auftrag.S1 & " terminieren", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Exit Sub
                             End If
@@ -275,7 +275,7 @@ Partial Public Class CalendarForm
                     ' the drop because nothing follows the Select.
                     Case "Gruppe" ' Gruppe
                         If Patient Then
-                            Dim pname As String = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(CType(Patient, Object)), True))
+                            Dim pname As String = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(Patient), True))
                             MessageBox.Show("Die Gruppe kann nicht in den Kalender von " & Config.Config.Patient.S1 & " " & pname & " terminiert werden.", "Gruppe terminieren", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Select
                         End If
@@ -338,7 +338,7 @@ Partial Public Class CalendarForm
                         Dim pid As Object = Integer.Parse(str)
                         If Patient Then
                             If CInt(pid) <> Patient Then
-                                Dim pname As String = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(CType(Patient, Object)), True))
+                                Dim pname As String = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(Patient), True))
                                 MessageBox.Show(Config.Config.Patient.Full1 & " kann nicht in den Kalender von " & Config.Config.Patient.S1 & " " & pname & " terminiert werden.", Config.Config.Patient.S1 & " terminieren", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Exit Select
                             End If
@@ -415,7 +415,7 @@ Partial Public Class CalendarForm
                                         dbcInsertTerminGruppe.GetParameter("@auf_id").Value = ""
                                         ' MAN_ID is looked up from grp, the part after ";" in the
                                         ' payload.
-                                        dbcInsertTerminGruppe.GetParameter("@man_id").ValueObject = (DbCommand.ExecuteScalar("select MAN_ID from ST_MANDANT where MAN_IK = " & DataConvert.Write(CType(grp, Object)), True))
+                                        dbcInsertTerminGruppe.GetParameter("@man_id").ValueObject = (DbCommand.ExecuteScalar("select MAN_ID from ST_MANDANT where MAN_IK = " & DataConvert.Write(grp), True))
                                         dbcInsertTerminGruppe.Execute()
 
                                         If dbcInsertTerminGruppe.HasErrors Then
@@ -567,7 +567,7 @@ Partial Public Class CalendarForm
                                             ' the new appointment ended up tied to an order
                                             ' (TER_AUF_ID > 0). Otherwise it is rolled back and
                                             ' the patient dialog opens with AutoFillPatient set.
-                                            If aid > 0 OrElse DataConvert.ReadInteger(DbCommand.ExecuteScalar("select TER_AUF_ID from ST_TERMIN where TER_ID = " & DataConvert.Write(CType(id, Object)), True)) > 0 Then
+                                            If aid > 0 OrElse DataConvert.ReadInteger(DbCommand.ExecuteScalar("select TER_AUF_ID from ST_TERMIN where TER_ID = " & DataConvert.Write(id), True)) > 0 Then
                                                 dbcInsertPatientTermin.Commit()
                                                 If DbTermin.CheckHausbesuchAfterInsert(id, True) Then
                                                     If DbTermin.CheckZeitenAfterInsert(id, DBNull.Value, Nothing, Nothing, Nothing, Nothing, Nothing, True, False) Then
@@ -660,7 +660,7 @@ Partial Public Class CalendarForm
                             pat2 = DataConvert.ReadInteger(DbCommand.ExecuteScalar("SELECT AUF_PAT_ID FROM ST_AUFTRAG WHERE AUF_ID = " & DataConvert.Write(pat), True))
 
                             If pat2 <> Patient Then
-                                pat_nr = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(CType(Patient, Object)), True))
+                                pat_nr = DataConvert.ReadString(DbCommand.ExecuteScalar("SELECT PAT_NAME FROM ST_PATIENT WHERE PAT_ID = " & DataConvert.Write(Patient), True))
                                 MessageBox.Show(Config.Config.Auftrag.Full1 & " kann nicht in den Kalender von " & Config.Config.Patient.S1 & " " & pat_nr & " terminiert werden.", Config.Config.Auftrag.S1 & " terminieren", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Exit Select
                             End If

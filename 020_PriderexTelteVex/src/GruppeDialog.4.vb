@@ -90,7 +90,7 @@ Partial Public Class GruppeDialog
                         End If
                     Next
                     If Not blnPresent Then
-                        Dim row As DataRow = CType(dtsGruppePatient.NewRow, DataRow)
+                        Dim row As DataRow = dtsGruppePatient.NewRow()
                         row("MAN_IK") = dtsPatient.GetValue("MAN_IK")
                         row("GRP_PAT_ID") = dtsPatient.GetValue("PAT_ID")
                         ' With several clients, the index member carries the client, for example

@@ -253,7 +253,7 @@ Partial Public Class PatientDialog
     ''' </summary>
     Private Sub MandantChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboMandant.ValueChanged
         Dim kat_name As String
-        If cboMandant.Value.ToString <> CStr(m_SaveMandant.ToString) Then
+        If cboMandant.Value.ToString <> m_SaveMandant.ToString Then
 
             ' The current category name is captured before the list is refilled. A new patient
             ' then gets the new practice's category with the same name, while an existing patient
@@ -343,7 +343,7 @@ Partial Public Class PatientDialog
     End Sub
 
     Private Sub GeschlechtChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboGeschlecht.ValueChanged
-        If cboGeschlecht.Value.ToString <> CStr(m_SaveGeschlecht) Then
+        If cboGeschlecht.Value.ToString <> m_SaveGeschlecht Then
 
             Dim anredeKurz As String = ""
 

@@ -394,7 +394,7 @@ Public Class SerieGrid
                 ' once.
                 CType(form, TerminInsertDialog).ShowTermine = False
                 If CType(form, TerminInsertDialog).ShowTermineDialog IsNot Nothing Then
-                    CType(CType(form, TerminInsertDialog).ShowTermineDialog, TerminInfoDialog).ShowDialog()
+                    CType(form, TerminInsertDialog).ShowTermineDialog.ShowDialog()
                     CType(form, TerminInsertDialog).ShowTermineDialog = Nothing
                 End If
             End If
