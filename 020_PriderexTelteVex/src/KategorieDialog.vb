@@ -42,15 +42,13 @@ Public Partial Class KategorieDialog
 
         ' If the load fails or finds no row, nothing is deleted.
         If dbcLoad.HasErrors OrElse dtsKategorie.Rows.Count = 0 Then
-            Delete = False
-            Return Delete
+            Return False
         End If
 
         ' A row with status D counts as already deleted: Delete reports success without checking,
         ' asking or executing anything.
         If dtsKategorie.GetString("KAT_STATUS") = "D" Then
-            Delete = True
-            Return Delete
+            Return True
         End If
 
         ' Name and client IK are read before deletion so the interface key can still be built
@@ -77,8 +75,7 @@ Public Partial Class KategorieDialog
         ' Button2 makes No the default, so pressing Enter does not delete.
         rc = MessageBox.Show("Wollen Sie " & Config.Kategorie.A4 & " " & Config.Kategorie.S4 & " """ & strKatName & """ löschen?", Database.License.Kurz & " löschen", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
         If rc <> DialogResult.Yes Then
-            Delete = False
-            Return Delete
+            Return False
         End If
 
         dbcDelete.GetParameter("@ben_kurz").Value = Common.DbConnection.UserName

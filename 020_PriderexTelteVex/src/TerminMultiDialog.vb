@@ -223,11 +223,9 @@ Public Class TerminMultiDialog
     End Sub
 
     Private Function CalculateTimeVector(ByVal base As DateTime, ByVal target As DateTime) As Double
-        Dim Result As Double
         ' Minutes from base to target, negative when target is earlier. Example: base 09:00,
         ' target 10:30 gives 90.
-        Result = base.Subtract(target).TotalMinutes * -1
-        Return Result
+        Return base.Subtract(target).TotalMinutes * -1
     End Function
 
     Private Sub CheckConstellationAvailability()   ' Konflikt-Check für Ressourcen durchführen
