@@ -273,15 +273,15 @@ Partial Public Class EinstellungenDialog
     End Sub
 
     Private Sub radGeoeffnet_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radGeoeffnet.CheckedChanged
-        grdPlan.NewValue = 101
+        grdPlan.NewValue = Database.MandantPlanStatus.GEOEFFNET
     End Sub
 
     Private Sub radGeschlossen_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radGeschlossen.CheckedChanged
-        grdPlan.NewValue = 102
+        grdPlan.NewValue = Database.MandantPlanStatus.GESCHLOSSEN
     End Sub
 
     Private Sub radReserve_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radReserve.CheckedChanged
-        grdPlan.NewValue = 103
+        grdPlan.NewValue = Database.MandantPlanStatus.RESERVE
     End Sub
 
     ''' <summary>

@@ -161,7 +161,7 @@ LoadMandantPlan:
 			dtsMandantPlan.Clear()
 			dbcMandantPlan.GetParameter("@ben_kurz").Value = DbConnection.UserName
 			dbcMandantPlan.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-			dbcMandantPlan.GetParameter("@wert").ValueObject = 101
+			dbcMandantPlan.GetParameter("@wert").ValueObject = CInt(MandantPlanStatus.GEOEFFNET)
 			dbcMandantPlan.Fill(dtsMandantPlan.DataSet)
 			If dbcMandantPlan.HasErrors OrElse dtsMandantPlan.Rows.Count = 0 Then
 				If MessageBox.Show("Es sind noch keine Öffnungszeiten festgelegt. Klicken Sie auf OK, um jetzt die Öffnungszeiten einzugeben.", "Öffnungszeiten prüfen", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.OK Then

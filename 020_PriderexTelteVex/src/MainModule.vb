@@ -1106,7 +1106,7 @@ Public Module MainModule
             ' Only the employee, value, status and GUID are replaced here, and one GUID is
             ' shared by all five weekday rows of this employee.
             cmdPlan.GetParameter("@mit_id").ValueObject = mit_id
-            cmdPlan.GetParameter("@wert").ValueObject = 201
+            cmdPlan.GetParameter("@wert").ValueObject = CInt(MitarbeiterPlanStatus.ARBEITSZEIT)
             cmdPlan.GetParameter("@status").Value = "ARBEITSZEIT"
             cmdPlan.GetParameter("@guid").ValueObject = System.Guid.NewGuid()
 
@@ -1176,7 +1176,7 @@ Public Module MainModule
         cmdPlan.Parameters.Add(New DbParameter("@rau_id", GetType(Integer)))
         cmdPlan.Parameters.Add(New DbParameter("@ger_id", GetType(Integer)))
         cmdPlan.Parameters.Add(New DbParameter("@pat_id", GetType(Integer)))
-        cmdPlan.Parameters.Add(New DbParameter("@wert", 101))
+        cmdPlan.Parameters.Add(New DbParameter("@wert", CInt(MandantPlanStatus.GEOEFFNET)))
         cmdPlan.Parameters.Add(New DbParameter("@status", "GEOEFFNET"))
         cmdPlan.Parameters.Add(New DbParameter("@guid", System.Guid.NewGuid().ToString()))
         ' The timestamp is the first day of the current year at midnight.

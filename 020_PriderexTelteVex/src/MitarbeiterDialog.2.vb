@@ -88,15 +88,15 @@ Partial Public Class MitarbeiterDialog
         btnPause.BackColor = setPauseColor.GetColor()
         btnBereitschaft.BackColor = setBereitschaftColor.GetColor()
         btnAbwesend.BackColor = setAbwesendColor.GetColor()
-        grdPlan.DefaultValue = 204
-        grdPlan.BlockedValue = 102
-        grdPlan.AddValue(102, setGeschlossenColor.GetColor(), "Geschlossen")
+        grdPlan.DefaultValue = MitarbeiterPlanStatus.ABWESEND
+        grdPlan.BlockedValue = MitarbeiterPlanStatus.GESCHLOSSEN
+        grdPlan.AddValue(MitarbeiterPlanStatus.GESCHLOSSEN, setGeschlossenColor.GetColor(), "Geschlossen")
         ' These entries read the button colours set just above, so the four button assignments
         ' must stay before them.
-        grdPlan.AddValue(201, btnArbeitszeit.BackColor, radArbeitszeit.Text)
-        grdPlan.AddValue(202, btnPause.BackColor, radPause.Text)
-        grdPlan.AddValue(203, btnBereitschaft.BackColor, radBereitschaft.Text)
-        grdPlan.AddValue(204, btnAbwesend.BackColor, radAbwesend.Text)
+        grdPlan.AddValue(MitarbeiterPlanStatus.ARBEITSZEIT, btnArbeitszeit.BackColor, radArbeitszeit.Text)
+        grdPlan.AddValue(MitarbeiterPlanStatus.PAUSE, btnPause.BackColor, radPause.Text)
+        grdPlan.AddValue(MitarbeiterPlanStatus.BEREITSCHAFT, btnBereitschaft.BackColor, radBereitschaft.Text)
+        grdPlan.AddValue(MitarbeiterPlanStatus.ABWESEND, btnAbwesend.BackColor, radAbwesend.Text)
         ' Professional groups and qualifications can only be edited in place, never added as new
         ' grid rows.
         grdBerufsgruppe.AllowAddNew = InheritableBoolean.False

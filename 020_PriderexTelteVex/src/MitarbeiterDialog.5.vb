@@ -46,7 +46,7 @@ Partial Public Class MitarbeiterDialog
 
         If Not dbcMandantPlan.HasErrors() Then
             grdPlan.SetBlockedTimes(dts)
-            grdPlan.ReplaceNotValues(102, 204)
+            grdPlan.ReplaceNotValues(MitarbeiterPlanStatus.GESCHLOSSEN, MitarbeiterPlanStatus.ABWESEND)
             ' The same rule as on saving applies: a start of 00:00 leaves the grid's start time
             ' unchanged.
             If calBeginn.Value.Hour > 0 OrElse calBeginn.Value.Minute > 0 Then
@@ -68,7 +68,7 @@ Partial Public Class MitarbeiterDialog
     ''' more show three digits.
     ''' </summary>
     Private Sub SetPlanZeit()
-        Dim iMinutes As Integer = grdPlan.GetValueMinutes(201)
+        Dim iMinutes As Integer = grdPlan.GetValueMinutes(MitarbeiterPlanStatus.ARBEITSZEIT)
         Dim iHours As Integer = iMinutes \ 60
         iMinutes = iMinutes - (iHours * 60)
         txtStunden.Text = iHours.ToString("00") & ":" & iMinutes.ToString("00")

@@ -401,7 +401,7 @@ Partial Public Class MitarbeiterDialog
       btnBereitschaft.BackColor = dstDlg.SelectedColor
       ' 203 is the plan value paired with radBereitschaft. The grid receives the new colour
       ' together with the label for that value.
-      grdPlan.SetValue(203, btnBereitschaft.BackColor, radBereitschaft.Text)
+      grdPlan.SetValue(Database.MitarbeiterPlanStatus.BEREITSCHAFT, btnBereitschaft.BackColor, radBereitschaft.Text)
       m_Refill = True
     End If
   End Sub
@@ -416,7 +416,7 @@ Partial Public Class MitarbeiterDialog
       Dirty = True
       btnPause.BackColor = dstDlg.SelectedColor
       ' 202 is the value paired with radPause.
-      grdPlan.SetValue(202, btnPause.BackColor, radPause.Text)
+      grdPlan.SetValue(Database.MitarbeiterPlanStatus.PAUSE, btnPause.BackColor, radPause.Text)
       m_Refill = True
     End If
   End Sub
@@ -430,7 +430,7 @@ Partial Public Class MitarbeiterDialog
     If dstDlg.ShowDialog() = DialogResult.OK Then
       Dirty = True
       btnArbeitszeit.BackColor = dstDlg.SelectedColor
-      grdPlan.SetValue(201, btnArbeitszeit.BackColor, radArbeitszeit.Text)
+      grdPlan.SetValue(Database.MitarbeiterPlanStatus.ARBEITSZEIT, btnArbeitszeit.BackColor, radArbeitszeit.Text)
       m_Refill = True
     End If
   End Sub
@@ -444,7 +444,7 @@ Partial Public Class MitarbeiterDialog
     If dstDlg.ShowDialog() = DialogResult.OK Then
       Dirty = True
       btnAbwesend.BackColor = dstDlg.SelectedColor
-      grdPlan.SetValue(204, btnAbwesend.BackColor, radAbwesend.Text)
+      grdPlan.SetValue(Database.MitarbeiterPlanStatus.ABWESEND, btnAbwesend.BackColor, radAbwesend.Text)
       m_Refill = True
     End If
   End Sub
@@ -492,11 +492,11 @@ Partial Public Class MitarbeiterDialog
 
   Private Sub radAbwesend_CheckedChanged(sender As Object, e As EventArgs) Handles radAbwesend.CheckedChanged
     ' New cells painted in the plan get the absence value.
-    grdPlan.NewValue = 204
+    grdPlan.NewValue = Database.MitarbeiterPlanStatus.ABWESEND
   End Sub
 
   Private Sub radArbeitszeit_CheckedChanged(sender As Object, e As EventArgs) Handles radArbeitszeit.CheckedChanged
-    grdPlan.NewValue = 201
+    grdPlan.NewValue = Database.MitarbeiterPlanStatus.ARBEITSZEIT
   End Sub
 
   Protected Overrides Function ProcessDialogChar(ByVal charCode As Char) As Boolean

@@ -119,13 +119,13 @@ Partial Public Class MitarbeiterDialog
 
     Private Sub radBereitschaft_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radBereitschaft.CheckedChanged
 
-        grdPlan.NewValue = 203
+        grdPlan.NewValue = MitarbeiterPlanStatus.BEREITSCHAFT
 
     End Sub
 
     Private Sub radPause_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radPause.CheckedChanged
 
-        grdPlan.NewValue = 202
+        grdPlan.NewValue = MitarbeiterPlanStatus.PAUSE
 
     End Sub
 

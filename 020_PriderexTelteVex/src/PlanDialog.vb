@@ -97,13 +97,13 @@ Public Class PlanDialog
             ' The value codes must stay in step with the radio handlers, ResetPlan,
             ' PlanChangedHandler and GeraetPlanStatus: 401/402 for a device, 102 for closed
             ' practice time.
-            grdPlan.NewValue = 401
-            grdPlan.DefaultValue = 402
-            grdPlan.BlockedValue = 102
+            grdPlan.NewValue = GeraetPlanStatus.VERFUEGBAR
+            grdPlan.DefaultValue = GeraetPlanStatus.NICHTVERFUEGBAR
+            grdPlan.BlockedValue = GeraetPlanStatus.GESCHLOSSEN
 
-            grdPlan.AddValue(102, setGeschlossenColor.GetColor, "Geschlossen")
-            grdPlan.AddValue(401, btnVerfuegbar.BackColor, radVerfuegbar.Text)
-            grdPlan.AddValue(402, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
+            grdPlan.AddValue(GeraetPlanStatus.GESCHLOSSEN, setGeschlossenColor.GetColor, "Geschlossen")
+            grdPlan.AddValue(GeraetPlanStatus.VERFUEGBAR, btnVerfuegbar.BackColor, radVerfuegbar.Text)
+            grdPlan.AddValue(GeraetPlanStatus.NICHTVERFUEGBAR, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
 
             ' Geraet an Datenkomponenten übergeben
             dbcClearPlan.GetParameter("@ger_id").ValueObject = Geraet
@@ -146,15 +146,15 @@ Public Class PlanDialog
 
                 ' Employee codes are 201 to 204. The grid colours come from the buttons, which the
                 ' constructor has already coloured from the settings.
-                grdPlan.NewValue = 201
-                grdPlan.DefaultValue = 204
-                grdPlan.BlockedValue = 102
+                grdPlan.NewValue = MitarbeiterPlanStatus.ARBEITSZEIT
+                grdPlan.DefaultValue = MitarbeiterPlanStatus.ABWESEND
+                grdPlan.BlockedValue = MitarbeiterPlanStatus.GESCHLOSSEN
 
-                grdPlan.AddValue(102, setGeschlossenColor.GetColor, "Geschlossen")
-                grdPlan.AddValue(201, btnArbeitszeit.BackColor, radArbeitszeit.Text)
-                grdPlan.AddValue(202, btnPause.BackColor, radPause.Text)
-                grdPlan.AddValue(203, btnBereitschaft.BackColor, radBereitschaft.Text)
-                grdPlan.AddValue(204, btnAbwesend.BackColor, radAbwesend.Text)
+                grdPlan.AddValue(MitarbeiterPlanStatus.GESCHLOSSEN, setGeschlossenColor.GetColor, "Geschlossen")
+                grdPlan.AddValue(MitarbeiterPlanStatus.ARBEITSZEIT, btnArbeitszeit.BackColor, radArbeitszeit.Text)
+                grdPlan.AddValue(MitarbeiterPlanStatus.PAUSE, btnPause.BackColor, radPause.Text)
+                grdPlan.AddValue(MitarbeiterPlanStatus.BEREITSCHAFT, btnBereitschaft.BackColor, radBereitschaft.Text)
+                grdPlan.AddValue(MitarbeiterPlanStatus.ABWESEND, btnAbwesend.BackColor, radAbwesend.Text)
 
                 ' Mitarbeiter an Datenkomponenten übergeben
                 dbcClearPlan.GetParameter("@mit_id").ValueObject = Mitarbeiter
@@ -186,13 +186,13 @@ Public Class PlanDialog
 
             ' Room codes are 301 and 302. The buttons are recoloured first so that AddValue picks
             ' up the room colours rather than the device colours.
-            grdPlan.NewValue = 301
-            grdPlan.DefaultValue = 302
-            grdPlan.BlockedValue = 102
+            grdPlan.NewValue = RaumPlanStatus.VERFUEGBAR
+            grdPlan.DefaultValue = RaumPlanStatus.NICHTVERFUEGBAR
+            grdPlan.BlockedValue = RaumPlanStatus.GESCHLOSSEN
 
-            grdPlan.AddValue(102, setGeschlossenColor.GetColor, "Geschlossen")
-            grdPlan.AddValue(301, btnVerfuegbar.BackColor, radVerfuegbar.Text)
-            grdPlan.AddValue(302, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
+            grdPlan.AddValue(RaumPlanStatus.GESCHLOSSEN, setGeschlossenColor.GetColor, "Geschlossen")
+            grdPlan.AddValue(RaumPlanStatus.VERFUEGBAR, btnVerfuegbar.BackColor, radVerfuegbar.Text)
+            grdPlan.AddValue(RaumPlanStatus.NICHTVERFUEGBAR, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
 
             ' Raum an Datenkomponenten übergeben
             dbcClearPlan.GetParameter("@rau_id").ValueObject = Raum
@@ -453,9 +453,9 @@ Public Class PlanDialog
         grdPlan.SetBlockedTimes(PlanDts)
 
         ' The second value matches the DefaultValue set by the corresponding resource setter.
-        If Mitarbeiter IsNot DBNull.Value Then grdPlan.ReplaceNotValues(102, 204)
-        If Raum IsNot DBNull.Value Then grdPlan.ReplaceNotValues(102, 302)
-        If Geraet IsNot DBNull.Value Then grdPlan.ReplaceNotValues(102, 402)
+        If Mitarbeiter IsNot DBNull.Value Then grdPlan.ReplaceNotValues(MitarbeiterPlanStatus.GESCHLOSSEN, MitarbeiterPlanStatus.ABWESEND)
+        If Raum IsNot DBNull.Value Then grdPlan.ReplaceNotValues(RaumPlanStatus.GESCHLOSSEN, RaumPlanStatus.NICHTVERFUEGBAR)
+        If Geraet IsNot DBNull.Value Then grdPlan.ReplaceNotValues(GeraetPlanStatus.GESCHLOSSEN, GeraetPlanStatus.NICHTVERFUEGBAR)
 
         Return True
 
@@ -676,13 +676,13 @@ Public Class PlanDialog
 
         Dim Minutes As Integer
         If Mitarbeiter IsNot DBNull.Value Then
-            Minutes = grdPlan.GetValueMinutes(201)
+            Minutes = grdPlan.GetValueMinutes(MitarbeiterPlanStatus.ARBEITSZEIT)
         End If
         If Raum IsNot DBNull.Value Then
-            Minutes = grdPlan.GetValueMinutes(301)
+            Minutes = grdPlan.GetValueMinutes(RaumPlanStatus.VERFUEGBAR)
         End If
         If Geraet IsNot DBNull.Value Then
-            Minutes = grdPlan.GetValueMinutes(401)
+            Minutes = grdPlan.GetValueMinutes(GeraetPlanStatus.VERFUEGBAR)
         End If
 
         ' The minutes are shown as hours:minutes, for example 510 becomes 08:30. With no resource
@@ -695,7 +695,7 @@ Public Class PlanDialog
 
     Private Sub radArbeitszeit_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radArbeitszeit.CheckedChanged
 
-        grdPlan.NewValue = 201
+        grdPlan.NewValue = MitarbeiterPlanStatus.ARBEITSZEIT
 
     End Sub
 
@@ -710,7 +710,7 @@ Public Class PlanDialog
         If dialog.ShowDialog = DialogResult.OK Then
             Me.Dirty = True
             btnArbeitszeit.BackColor = dialog.SelectedColor
-            grdPlan.SetValue(201, btnArbeitszeit.BackColor, radArbeitszeit.Text)
+            grdPlan.SetValue(MitarbeiterPlanStatus.ARBEITSZEIT, btnArbeitszeit.BackColor, radArbeitszeit.Text)
             ' The colour is only saved by Update. m_Refill tells the calendar to refill after
             ' saving.
             m_Refill = True
@@ -720,7 +720,7 @@ Public Class PlanDialog
 
     Private Sub radPause_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radPause.CheckedChanged
 
-        grdPlan.NewValue = 202
+        grdPlan.NewValue = MitarbeiterPlanStatus.PAUSE
 
     End Sub
 
@@ -735,7 +735,7 @@ Public Class PlanDialog
         If dialog.ShowDialog = DialogResult.OK Then
             Me.Dirty = True
             btnPause.BackColor = dialog.SelectedColor
-            grdPlan.SetValue(202, btnPause.BackColor, radPause.Text)
+            grdPlan.SetValue(MitarbeiterPlanStatus.PAUSE, btnPause.BackColor, radPause.Text)
             m_Refill = True
         End If
 
@@ -743,7 +743,7 @@ Public Class PlanDialog
 
     Private Sub radBereitschaft_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radBereitschaft.CheckedChanged
 
-        grdPlan.NewValue = 203
+        grdPlan.NewValue = MitarbeiterPlanStatus.BEREITSCHAFT
 
     End Sub
 
@@ -758,7 +758,7 @@ Public Class PlanDialog
         If dialog.ShowDialog = DialogResult.OK Then
             Me.Dirty = True
             btnBereitschaft.BackColor = dialog.SelectedColor
-            grdPlan.SetValue(203, btnBereitschaft.BackColor, radBereitschaft.Text)
+            grdPlan.SetValue(MitarbeiterPlanStatus.BEREITSCHAFT, btnBereitschaft.BackColor, radBereitschaft.Text)
             m_Refill = True
         End If
 
@@ -766,7 +766,7 @@ Public Class PlanDialog
 
     Private Sub radAbwesend_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radAbwesend.CheckedChanged
 
-        grdPlan.NewValue = 204
+        grdPlan.NewValue = MitarbeiterPlanStatus.ABWESEND
 
     End Sub
 
@@ -781,7 +781,7 @@ Public Class PlanDialog
         If dialog.ShowDialog = DialogResult.OK Then
             Me.Dirty = True
             btnAbwesend.BackColor = dialog.SelectedColor
-            grdPlan.SetValue(204, btnAbwesend.BackColor, radAbwesend.Text)
+            grdPlan.SetValue(MitarbeiterPlanStatus.ABWESEND, btnAbwesend.BackColor, radAbwesend.Text)
             m_Refill = True
         End If
 
@@ -794,8 +794,8 @@ Public Class PlanDialog
     Private Sub radVerfuegbar_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radVerfuegbar.CheckedChanged
 
         ' The same radio button paints 301 for a room or 401 for a device.
-        If Raum IsNot DBNull.Value Then grdPlan.NewValue = 301
-        If Geraet IsNot DBNull.Value Then grdPlan.NewValue = 401
+        If Raum IsNot DBNull.Value Then grdPlan.NewValue = RaumPlanStatus.VERFUEGBAR
+        If Geraet IsNot DBNull.Value Then grdPlan.NewValue = GeraetPlanStatus.VERFUEGBAR
 
     End Sub
 
@@ -811,10 +811,10 @@ Public Class PlanDialog
             Me.Dirty = True
             btnVerfuegbar.BackColor = dialog.SelectedColor
             If Raum IsNot DBNull.Value Then
-                grdPlan.SetValue(301, btnVerfuegbar.BackColor, radVerfuegbar.Text)
+                grdPlan.SetValue(RaumPlanStatus.VERFUEGBAR, btnVerfuegbar.BackColor, radVerfuegbar.Text)
             End If
             If Geraet IsNot DBNull.Value Then
-                grdPlan.SetValue(401, btnVerfuegbar.BackColor, radVerfuegbar.Text)
+                grdPlan.SetValue(GeraetPlanStatus.VERFUEGBAR, btnVerfuegbar.BackColor, radVerfuegbar.Text)
             End If
             m_Refill = True
         End If
@@ -823,8 +823,8 @@ Public Class PlanDialog
 
     Private Sub radNichtVerfuegbar_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radNichtVerfuegbar.CheckedChanged
 
-        If Raum IsNot DBNull.Value Then grdPlan.NewValue = 302
-        If Geraet IsNot DBNull.Value Then grdPlan.NewValue = 402
+        If Raum IsNot DBNull.Value Then grdPlan.NewValue = RaumPlanStatus.NICHTVERFUEGBAR
+        If Geraet IsNot DBNull.Value Then grdPlan.NewValue = GeraetPlanStatus.NICHTVERFUEGBAR
 
     End Sub
 
@@ -840,10 +840,10 @@ Public Class PlanDialog
             Me.Dirty = True
             btnNichtVerfuegbar.BackColor = dialog.SelectedColor
             If Raum IsNot DBNull.Value Then
-                grdPlan.SetValue(302, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
+                grdPlan.SetValue(RaumPlanStatus.NICHTVERFUEGBAR, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
             End If
             If Geraet IsNot DBNull.Value Then
-                grdPlan.SetValue(402, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
+                grdPlan.SetValue(GeraetPlanStatus.NICHTVERFUEGBAR, btnNichtVerfuegbar.BackColor, radNichtVerfuegbar.Text)
             End If
             m_Refill = True
         End If
