@@ -273,7 +273,7 @@ Partial Public Class CalendarForm
                             ' Error 102 is rejected outright only when setCheckHoliday is on.
                             ' Otherwise it falls through to the yes/no question like any other
                             ' conflict.
-                            If lError.Error = 102 AndAlso setCheckHoliday.GetBoolean Then
+                            If lError.Error = Fehler.ConflictHolidayWarning AndAlso setCheckHoliday.GetBoolean Then
                                 MessageBox.Show(lError.Text, _
                                                 "Terminkonflikt", _
                                                 MessageBoxButtons.OK, _
@@ -313,7 +313,7 @@ Partial Public Class CalendarForm
                             Refresh()
                             Exit Sub
                         Else
-                            If (lError.Error = 102 AndAlso setCheckHoliday.GetBoolean) Then
+                            If (lError.Error = Fehler.ConflictHolidayWarning AndAlso setCheckHoliday.GetBoolean) Then
                                 MessageBox.Show(lError.Text, _
                                                 "Terminkonflikt", _
                                                 MessageBoxButtons.OK, _

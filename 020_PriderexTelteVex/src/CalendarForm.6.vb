@@ -122,7 +122,7 @@ Partial Public Class CalendarForm
                     Select Case dbError.Error
                         ' Only errors 14, 15 and 16 can be overridden by the user. Any other
                         ' error ends the move with False and no prompt here.
-                        Case 14, 15, 16
+                        Case Database.Fehler.AppointmentNoEmployeeNeededWarning, Database.Fehler.AppointmentNoRoomNeededWarning, Database.Fehler.AppointmentNoDeviceNeededWarning
                             If MessageBox.Show(String.Concat(dbError.Text, vbNewLine, "Wollen Sie den Termin dennoch speichern?"), dbError.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
                                 Move = False
                                 Exit Function
@@ -241,7 +241,7 @@ Partial Public Class CalendarForm
                     Move = False
                     Exit Function
                 Else
-                    If dbError.Error = 102 Then
+                    If dbError.Error = Database.Fehler.ConflictHolidayWarning Then
                         If setCheckHoliday.GetBoolean Then
                             MessageBox.Show(dbError.Text, "Terminkonflikt", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Move = False
@@ -298,7 +298,7 @@ Partial Public Class CalendarForm
                             Move = False
                             Exit Function
                         Else
-                            If dbError.Error = 102 Then
+                            If dbError.Error = Database.Fehler.ConflictHolidayWarning Then
                                 If setCheckHoliday.GetBoolean Then
                                     MessageBox.Show(dbError.Text, "Terminkonflikt", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     Move = False
@@ -310,7 +310,7 @@ Partial Public Class CalendarForm
                         ' to a service (TER_LEI_ID > 0).
                         If dts.GetInteger("TER_LEI_ID") > 0 Then
                             Select Case dbError.Error
-                                Case 105 ' Raumkonflikt
+                                Case Database.Fehler.ConflictRoomBusyWarning ' Raumkonflikt
                                     ' The automatic move applies only when the drop did not
                                     ' itself pick a new room and the setting is on. Otherwise
                                     ' an explicit room choice would be replaced by 0.
@@ -322,18 +322,18 @@ Partial Public Class CalendarForm
                                         ' = 0 is then also written by the update. If room 0
                                         ' still gives 105, the user is asked with the first
                                         ' error text.
-                                        If Not dbcKonflikt.HasErrors OrElse dbcKonflikt.GetLastError().Error <> 105 Then
+                                        If Not dbcKonflikt.HasErrors OrElse dbcKonflikt.GetLastError().Error <> Database.Fehler.ConflictRoomBusyWarning Then
                                             rau_id = 0
                                             Continue Do
                                         End If
 
                                     End If
 
-                                Case 106 ' Gerätekonflikt
+                                Case Database.Fehler.ConflictDeviceBusyWarning ' Gerätekonflikt
                                     If Not deviceChanged AndAlso setAutomoveDevice.GetBoolean Then
                                         dbcKonflikt.GetParameter("@ger_id").ValueObject = 0
                                         dbcKonflikt.Execute()
-                                        If Not dbcKonflikt.HasErrors OrElse dbcKonflikt.GetLastError().Error <> 106 Then
+                                        If Not dbcKonflikt.HasErrors OrElse dbcKonflikt.GetLastError().Error <> Database.Fehler.ConflictDeviceBusyWarning Then
                                             ger_id = 0
                                             Continue Do
                                         End If

@@ -132,7 +132,7 @@ Partial Public Class GruppeDialog
                                 dbcInsertTerminPatient.GetParameter("@man_id").ValueObject = dtsPatient.GetInteger("MAN_ID")
                                 dbcInsertTerminPatient.Execute()
                                 If dbcInsertTerminPatient.HasErrors Then
-                                    If dbcInsertTerminPatient.GetLastError.Error = 41 Then
+                                    If dbcInsertTerminPatient.GetLastError.Error = Fehler.AppointmentGroupFullError Then
                                         ' Fehler 41 = Maximale Teilnehmerzahls für Termin überschritten
                                         MessageBox.Show("Die maximale Teilnehmerzahl für einen oder mehrere Gruppentermine war bereits erreicht, " & Config.Config.Patient.A1 & " " & Config.Config.Patient.S1 & " wurde in diese Termine nicht eingetragen.", Config.Config.Patient.S1 & " hinzufügen", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     Else

@@ -178,7 +178,7 @@ Partial Public Class PatientTerminSearchDialog
                             If dbcInsert.HasErrors Then
                                 Dim Err As DbError = dbcInsert.GetLastError
                                 Select Case Err.Error
-                                    Case 124, 132
+                                    Case Fehler.AppointmentBeginTooLateWarning, Fehler.AppointmentUrgentBeginTooLateWarning
                                         blnFristueberschreitung = True
                                         Dim strWarning As String = DbTermin.GetWarningMessage(Err)
                                         ' Codes 124, 132 and 125 can be overridden by the user,
@@ -191,7 +191,7 @@ Partial Public Class PatientTerminSearchDialog
                                         Else
                                             blnFrist = True
                                         End If
-                                    Case 125
+                                    Case Fehler.AppointmentBeginAfterDateWarning
                                         blnFristueberschreitung = True
                                         If Not blnFrist AndAlso MessageBox.Show(Err.Text & vbCrLf & "Wollen Sie den Termin dennoch speichern?", Err.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
                                             dbcInsert.Rollback()
@@ -230,7 +230,7 @@ Partial Public Class PatientTerminSearchDialog
                             If dbcInsert.HasErrors Then
                                 Dim Err As DbError = dbcInsert.GetLastError
                                 Select Case Err.Error
-                                    Case 124, 132
+                                    Case Fehler.AppointmentBeginTooLateWarning, Fehler.AppointmentUrgentBeginTooLateWarning
                                         blnFristueberschreitung = True
                                         Dim strWarning As String = DbTermin.GetWarningMessage(Err)
                                         If Not blnFrist AndAlso MessageBox.Show(strWarning, "Frist überschritten", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
@@ -239,7 +239,7 @@ Partial Public Class PatientTerminSearchDialog
                                         Else
                                             blnFrist = True
                                         End If
-                                    Case 125
+                                    Case Fehler.AppointmentBeginAfterDateWarning
                                         blnFristueberschreitung = True
                                         If Not blnFrist AndAlso MessageBox.Show(Err.Text & vbCrLf & "Wollen Sie den Termin dennoch speichern?", Err.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
                                             dbcInsert.Rollback()

@@ -152,7 +152,7 @@ Public Class TerminDialog
         If Not dbcKonflikt.HasErrors Then Return True
 
         Dim lError As DbError = dbcKonflikt.GetLastError
-        If setCheckStrict.GetBoolean OrElse (lError.Error = 102 AndAlso setCheckHoliday.GetBoolean) Then
+        If setCheckStrict.GetBoolean OrElse (lError.Error = Fehler.ConflictHolidayWarning AndAlso setCheckHoliday.GetBoolean) Then
             MessageBox.Show(lError.Text, "Terminkonflikt", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return False
         End If

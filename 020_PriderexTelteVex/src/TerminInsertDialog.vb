@@ -335,9 +335,9 @@ Public Class TerminInsertDialog
             Dim err As DbError = dbcInsert.GetLastError
             Dim keep As Boolean = False
             Select Case err.Error
-                Case 124, 132
+                Case Fehler.AppointmentBeginTooLateWarning, Fehler.AppointmentUrgentBeginTooLateWarning
                     keep = MessageBox.Show(DbTermin.GetWarningMessage(err), "Frist überschritten", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes
-                Case 125
+                Case Fehler.AppointmentBeginAfterDateWarning
                     keep = MessageBox.Show(err.Text & vbCrLf & "Wollen Sie den Termin dennoch speichern?", err.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes
                 Case Else
                     dbcInsert.ShowError(True)
