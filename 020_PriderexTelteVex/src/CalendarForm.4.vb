@@ -297,7 +297,7 @@ Partial Public Class CalendarForm
                         ' no errors, the Azure flag is 1, group SMS is on and that session's
                         ' TER_SMS is set.
                         If Not Me.dbcInsertTerminGruppe.HasErrors AndAlso Database.Database.AzureFlag = 1 AndAlso DbSms.Gruppentermin AndAlso DataConvert.ReadBoolean(row("TER_SMS")) Then
-                            DbSms.UpdateTerminAsync(4, tid, Nothing)
+                            DbSms.UpdateTerminAsync(TerminTyp.GRUPPE, tid, Nothing)
                         End If
                     Next row
                 End If
@@ -346,7 +346,7 @@ Partial Public Class CalendarForm
             ' 1440 minutes is 24 × 60, a whole day. Such entries get a date-only caption, and type
             ' 6 is labelled as leave.
             If info.Dauer = 1440 Then
-                If info.Typ = 6 Then
+                If info.Typ = TerminTyp.URLAUB Then
                     caption = "Urlaub " & info.Beginn.ToShortDateString
                 Else
                     caption = "Ganztägiges Ereignis"
@@ -359,20 +359,20 @@ Partial Public Class CalendarForm
             Me.dbcStatus.GetParameter("@multi").ValueObject = False
             If DbTermin.IsMulti(info.IndexValue) Then
                 Dim text As String
-                If info.Typ = 5 Then
+                If info.Typ = TerminTyp.BESPRECHUNG Then
                     text = "Die Besprechung ist bei mehreren Teilnehmern eingetragen. Wollen Sie die gesamte Besprechung löschen?"
                 Else
                     text = "Der Termin besteht aus mehreren Leistungen. Wollen Sie alle Leistungen "
                 End If
                 Dim ret = DialogResult.No
                 Select Case info.Typ
-                    Case 4
+                    Case TerminTyp.GRUPPE
                         If info.Gruppe <> "Gruppe" Then
                             ret = MessageBox.Show(text & "des Termins für die Gruppe """ & info.Gruppe & """ löschen?", caption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                         Else
                             ret = MessageBox.Show(text & "des Gruppentermins löschen?", caption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                         End If
-                    Case 5
+                    Case TerminTyp.BESPRECHUNG
                         ret = MessageBox.Show(text, caption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                     Case Else
                         ret = MessageBox.Show(text & "des Termins für """ & info.Patient & """ löschen?", caption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
@@ -389,17 +389,17 @@ Partial Public Class CalendarForm
                 End Select
             Else
                 Select Case info.Typ
-                    Case 5
+                    Case TerminTyp.BESPRECHUNG
                         If MessageBox.Show("Wollen Sie den Teilnehmer aus der Besprechung """ & info.Betreff & """ entfernen?", caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
-                    Case 4
+                    Case TerminTyp.GRUPPE
                         If info.Gruppe <> "Gruppe" Then
                             If MessageBox.Show("Wollen Sie den Termin für die Gruppe """ & info.Gruppe & """ löschen?", caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
                         Else
                             If MessageBox.Show("Wollen Sie den Gruppentermin löschen?", caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
                         End If
-                    Case 3
+                    Case TerminTyp.VERWALTUNG
                         If MessageBox.Show("Wollen Sie den Verwaltungstermin """ & info.Betreff & """ löschen?", caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
-                    Case 6
+                    Case TerminTyp.URLAUB
                         Dim row = info.GetCellInfo(info.IndexValue)
                         If MessageBox.Show("Wollen Sie den Termin """ & info.Betreff & """ für " & DataConvert.ReadString(row(info.EmployeeNameMember)) & " löschen?", caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
                     Case Else
@@ -418,7 +418,7 @@ Partial Public Class CalendarForm
                 If Database.Database.TerminprotokollActive Then
                     DbTermin.InsertProtokollStatus(info.IndexValue, "GELOESCHT")
                 End If
-                If info.Typ = 6 Then
+                If info.Typ = TerminTyp.URLAUB Then
                     ' Leave entries are booked per employee, so the remaining leave for that
                     ' employee id is recalculated after deletion.
                     Dim urlaub = New DbUrlaub() With {.Id = DataConvert.ReadInteger(info.Mitarbeiter)}
@@ -449,7 +449,7 @@ Partial Public Class CalendarForm
 
                 'Sync auslösen
                 Select Case info.Typ
-                    Case 2
+                    Case TerminTyp.AUFTRAG
                         'Einzeltermine
                         Try
                             Dim listId = DataConvert.ReadInteger(DbCommand.ExecuteScalar("SELECT TER_AUF_ID FROM ST_TERMIN WHERE TER_ID = " & DataConvert.Write(info.IndexValue), True))
@@ -459,7 +459,7 @@ Partial Public Class CalendarForm
                         Catch ex As Exception
                         End Try
 
-                    Case 4
+                    Case TerminTyp.GRUPPE
                         'Gruppentermine
                         Try
                             Dim ds As DataSet = New DataSet()

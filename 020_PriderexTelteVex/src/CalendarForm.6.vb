@@ -70,14 +70,14 @@ Partial Public Class CalendarForm
         End If
 
         Dim question = "Wollen Sie den ausgewählten Termin"
-        If dts.GetInteger("TER_TYP") = 5 Then
+        If dts.GetInteger("TER_TYP") = Database.TerminTyp.BESPRECHUNG Then
             question = "Der ausgewählte Termin ist eine Besprechung. Wollen Sie die Termine aller Teilnehmer"
         End If
 
         ' Types 3, 5, 6 and 7 skip this resource check and also CheckZeitenAfterInsert further
         ' down.
         Select Case dts.GetInteger("TER_TYP")
-            Case 3, 5, 6, 7
+            Case Database.TerminTyp.VERWALTUNG, Database.TerminTyp.BESPRECHUNG, Database.TerminTyp.URLAUB, Database.TerminTyp.FEIERTAG
                 ' no action here
             Case Else
                 dbcCheckRessourceTermin.GetParameter("@ben_kurz").Value = DbConnection.UserName
@@ -160,7 +160,7 @@ Partial Public Class CalendarForm
                 question = question.Substring(i)
             End If
 
-            If dts.GetInteger("TER_TYP") = 5 Then
+            If dts.GetInteger("TER_TYP") = Database.TerminTyp.BESPRECHUNG Then
                 question = "Die Besprechung ist bei mehreren Teilnehmern eingetragen. Wollen Sie die gesamte Besprechung verschieben?"
             Else
                 question = String.Concat("Der Termin besteht aus mehreren Leistungen. Wollen Sie alle Leistungen", question)
@@ -224,7 +224,7 @@ Partial Public Class CalendarForm
             End If
         End If
 
-        If dts.GetInteger("TER_TYP") = 5 Then
+        If dts.GetInteger("TER_TYP") = Database.TerminTyp.BESPRECHUNG Then
 
             dbcKonfliktBesprechung.GetParameter("@anm_id").ValueObject = DbConnection.LoginKey
             dbcKonfliktBesprechung.GetParameter("@id").ValueObject = index
@@ -355,7 +355,7 @@ Partial Public Class CalendarForm
         End If
 
         Select Case dts.GetInteger("TER_TYP")
-            Case 3, 5, 6, 7
+            Case Database.TerminTyp.VERWALTUNG, Database.TerminTyp.BESPRECHUNG, Database.TerminTyp.URLAUB, Database.TerminTyp.FEIERTAG
                 ' no action here
             Case Else
                 If Not Database.DbTermin.CheckZeitenAfterInsert(dts.GetInteger("TER_ID"), dbcUpdateTermin.GetParameter("@multi").ValueObject, dbcKonflikt.GetParameter("@beginn").ValueObject, dbcKonflikt.GetParameter("@ende").ValueObject, dbcKonflikt.GetParameter("@mit_id").ValueObject, dbcKonflikt.GetParameter("@rau_id").ValueObject, dbcKonflikt.GetParameter("@ger_id").ValueObject, False, hausbesuchBeachten) Then

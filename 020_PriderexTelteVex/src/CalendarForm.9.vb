@@ -131,7 +131,7 @@ Partial Public Class CalendarForm
                                     ' appointments.
                                     If Database.Database.AzureFlag = 1 Then
                                         If DbSms.Gruppentermin Then
-                                            DbSms.UpdateTerminAsync(4, info.Cell.IndexValue, Nothing)
+                                            DbSms.UpdateTerminAsync(TerminTyp.GRUPPE, info.Cell.IndexValue, Nothing)
                                         End If
                                     End If
 
@@ -250,7 +250,7 @@ Partial Public Class CalendarForm
                                                         DbTermin.ConfirmTermin(id, Nothing)
                                                         If Database.Database.AzureFlag = 1 Then
                                                             If DbSms.IsActive Then
-                                                                DbSms.UpdateTerminAsync(2, id, Nothing)
+                                                                DbSms.UpdateTerminAsync(TerminTyp.AUFTRAG, id, Nothing)
                                                             End If
                                                         End If
 
@@ -440,7 +440,7 @@ Partial Public Class CalendarForm
                                         ' set, one per appointment in ids.
                                         If dtsPatient.GetBoolean("PAT_SMSGRUPPE") Then
                                             For Each tid In ids
-                                                DbSms.UpdateTerminAsync(4, tid, Nothing)
+                                                DbSms.UpdateTerminAsync(TerminTyp.GRUPPE, tid, Nothing)
                                             Next
                                         End If
                                     End If
@@ -575,7 +575,7 @@ Partial Public Class CalendarForm
                                                             DbTermin.ConfirmTermin(id, Nothing)
                                                             If Database.Database.AzureFlag = 1 Then
                                                                 If DbSms.IsActive Then
-                                                                    DbSms.UpdateTerminAsync(1, id, Nothing)
+                                                                    DbSms.UpdateTerminAsync(TerminTyp.PATIENT, id, Nothing)
                                                                 End If
                                                             End If
 
