@@ -34,8 +34,8 @@ Partial Public Class AuftragDialog
         ' key below.
         If XmlInterface.Active("default") AndAlso XmlInterface.SyncAuftrag(Mandant) Then
             If Not Config.Config.Express OrElse Config.Config.Schnittstelle Then
-                Dim nurmmer As Integer = GetNextNummer(Mandant, True)
-                txtNummer.Text = nurmmer.ToString
+                Dim nummer As Integer = GetNextNummer(Mandant, True)
+                txtNummer.Text = nummer.ToString
 
                 If chkKarte.Checked Then
                     txtNummer.Text = "K" & txtNummer.Text

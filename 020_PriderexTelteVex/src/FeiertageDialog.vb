@@ -82,10 +82,10 @@ Public Class FeiertageDialog
 
         If Not IsNothing(cboBundesland.SelectedItem) AndAlso CStr(cboBundesland.SelectedItem) > "" Then
             Try
-                Dim Enumbunde As BUNDESLAND
+                Dim land As BUNDESLAND
                 ' The combo shows the keys of m_Regionhash, so the selected text must match a key
                 ' exactly. The number it maps to is cast to BUNDESLAND.
-                Enumbunde = CInt(m_Regionhash.Item(cboBundesland.SelectedItem))
+                land = CInt(m_Regionhash.Item(cboBundesland.SelectedItem))
 
                 dictFeiertage.Add("Neujahr", New Date(Jahr, 1, 1))
                 dictFeiertage.Add("Maifeiertag", New Date(Jahr, 5, 1))
@@ -93,22 +93,22 @@ Public Class FeiertageDialog
                 dictFeiertage.Add("1. Weihnachtstag", New Date(Jahr, 12, 25))
                 dictFeiertage.Add("2. Weihnachtstag", New Date(Jahr, 12, 26))
 
-                If Enumbunde = BUNDESLAND.BadenWuerttemberg OrElse Enumbunde = BUNDESLAND.Bayern OrElse Enumbunde = BUNDESLAND.SachsenAnhalt Then
+                If land = BUNDESLAND.BadenWuerttemberg OrElse land = BUNDESLAND.Bayern OrElse land = BUNDESLAND.SachsenAnhalt Then
                     dictFeiertage.Add("Heilige Drei Könige", New Date(Jahr, 1, 6))
                 End If
 
-                If Enumbunde = BUNDESLAND.Bayern OrElse Enumbunde = BUNDESLAND.Saarland Then
+                If land = BUNDESLAND.Bayern OrElse land = BUNDESLAND.Saarland Then
                     dictFeiertage.Add("Mariä Himmelfahrt", New Date(Jahr, 8, 15))
                 End If
 
-                Select Case Enumbunde
+                Select Case land
                     Case BUNDESLAND.Brandenburg, BUNDESLAND.Hamburg, BUNDESLAND.Niedersachsen, _
                             BUNDESLAND.MecklenburgVorpommern, BUNDESLAND.Sachsen, BUNDESLAND.SachsenAnhalt, _
                             BUNDESLAND.Thueringen, BUNDESLAND.SchleswigHolstein
                         dictFeiertage.Add("Reformationstag", New Date(Jahr, 10, 31))
                 End Select
 
-                Select Case Enumbunde
+                Select Case land
                     Case BUNDESLAND.NordrheinWestfalen, BUNDESLAND.RheinlandPfalz, _
                          BUNDESLAND.BadenWuerttemberg, BUNDESLAND.Bayern, BUNDESLAND.Saarland, BUNDESLAND.Thueringen
                         dictFeiertage.Add("Allerheiligen", New Date(Jahr, 11, 1))
@@ -136,13 +136,13 @@ Public Class FeiertageDialog
                 dictFeiertage.Add("Christi Himmelfahrt", ostern.AddDays(39))
                 dictFeiertage.Add("Pfingstmontag", ostern.AddDays(50))
 
-                Select Case Enumbunde
+                Select Case land
                     Case BUNDESLAND.NordrheinWestfalen, BUNDESLAND.Hessen, BUNDESLAND.RheinlandPfalz, _
                          BUNDESLAND.BadenWuerttemberg, BUNDESLAND.Bayern, BUNDESLAND.Saarland
                         dictFeiertage.Add("Fronleichnam", ostern.AddDays(60))
                 End Select
 
-                If Enumbunde = BUNDESLAND.Sachsen Then
+                If land = BUNDESLAND.Sachsen Then
                     ' Finds the last Sunday on or before 24 December, which is the fourth Advent
                     ' Sunday. A Sunday always occurs within seven days, so the loop never runs
                     ' out. Minus 21 days gives the first Advent Sunday, and minus 11 more gives
@@ -159,11 +159,11 @@ Public Class FeiertageDialog
                     dictFeiertage.Add("Buß- und Bettag", buss)
                 End If
 
-                If Enumbunde = BUNDESLAND.Berlin Then
+                If land = BUNDESLAND.Berlin Then
                     dictFeiertage.Add("Weltfrauentag", New Date(Jahr, 3, 8))
                 End If
 
-                If Enumbunde = BUNDESLAND.Thueringen Then
+                If land = BUNDESLAND.Thueringen Then
                     dictFeiertage.Add("Weltkindertag", New Date(Jahr, 9, 20))
                 End If
 

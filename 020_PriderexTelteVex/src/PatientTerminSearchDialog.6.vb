@@ -40,8 +40,8 @@ Partial Public Class PatientTerminSearchDialog
 
             Dim blnVorbereitung As Boolean = False
             Dim intTerVorbereitung As Integer = -1
-            Dim aryVorberiungen As New ArrayList
-            Dim intTerIDs As New ArrayList
+            Dim aryVorbereitungen As New ArrayList
+            Dim terIds As New ArrayList
             Dim dtsResult As New DbDataSet
             Dim guidSerieID As Guid = Guid.NewGuid
             ' These values are shared by every insert in this run. The order and type parameters
@@ -84,8 +84,8 @@ Partial Public Class PatientTerminSearchDialog
                 ' together.
                 guidSerieID = Guid.NewGuid
 
-                aryVorberiungen.Clear()
-                intTerIDs.Clear()
+                aryVorbereitungen.Clear()
+                terIds.Clear()
 
 
                 ' One transaction per hit. A rollback discards only the current hit, and hits
@@ -166,7 +166,7 @@ Partial Public Class PatientTerminSearchDialog
                         dbcInsert.GetParameter("@nachbereitung").ValueObject = False
 
                         ' Rows with no staff member, room or device need no resource booking. They
-                        ' are stored as preparation slots, collected in aryVorberiungen and linked
+                        ' are stored as preparation slots, collected in aryVorbereitungen and linked
                         ' into a series with the next slot that has a resource. Example with row
                         ' order A (resource), B (none), C (resource): A is flagged as having a
                         ' follow-up when B is stored, and that flag is cleared again when C is
@@ -213,7 +213,7 @@ Partial Public Class PatientTerminSearchDialog
                                 DbCommand.ExecuteNonQuery("UPDATE ST_TERMIN SET TER_NACHBEREITUNG = 1 WHERE TER_ID = " & DataConvert.Write(intTerVorbereitung), True)
                             End If
                             ' Serienid in Korrekturnachbereitungstermin eintragen
-                            aryVorberiungen.Add(intErloed)
+                            aryVorbereitungen.Add(intErloed)
                             blnVorbereitung = True
 
                         Else
@@ -262,8 +262,8 @@ Partial Public Class PatientTerminSearchDialog
                             ' depend on it.
                             intTerVorbereitung = intErloed
                             ' Serienid in Korrekturnachbereitungstermin eintragen
-                            If blnVorbereitung AndAlso aryVorberiungen.Count > 0 Then
-                                For Each intTerID As Integer In aryVorberiungen
+                            If blnVorbereitung AndAlso aryVorbereitungen.Count > 0 Then
+                                For Each intTerID As Integer In aryVorbereitungen
                                     DbCommand.ExecuteNonQuery("UPDATE ST_TERMIN SET TER_GUID = " & DataConvert.Write(guidSerieID) &
                                                               ", Modified = 2, TER_SYNC_STATUS = 0, TER_SYNC_SENT = null, " &
                                                               "TER_SYNC_RECEIVED = null WHERE TER_ID = " & DataConvert.Write(intTerID), True)
@@ -271,12 +271,12 @@ Partial Public Class PatientTerminSearchDialog
                                 DbCommand.ExecuteNonQuery("UPDATE ST_TERMIN SET TER_GUID = " & DataConvert.Write(guidSerieID) &
                                                           ", Modified = 2, TER_SYNC_STATUS = 0, TER_SYNC_SENT = null, " &
                                                           "TER_SYNC_RECEIVED = null WHERE TER_ID = " & DataConvert.Write(intErloed), True)
-                                aryVorberiungen.Clear()
+                                aryVorbereitungen.Clear()
                             End If
                             ' Vor- und Nachbereitung neu eintragen
                             blnVorbereitung = False
                         End If
-                        intTerIDs.Add(intErloed)
+                        terIds.Add(intErloed)
                     End If
                 Next
 
@@ -289,9 +289,9 @@ Partial Public Class PatientTerminSearchDialog
                     ' Resourceless slots left over at the end of a hit were never followed by a
                     ' resource slot. They are linked here with the last resource slot. These
                     ' updates run after the commit, outside the transaction.
-                    If aryVorberiungen.Count > 0 Then
+                    If aryVorbereitungen.Count > 0 Then
 
-                        For Each intTerID As Integer In aryVorberiungen
+                        For Each intTerID As Integer In aryVorbereitungen
                             DbCommand.ExecuteNonQuery("UPDATE ST_TERMIN SET TER_GUID = " & DataConvert.Write(guidSerieID) &
                                               ", Modified = 2, TER_SYNC_STATUS = 0, TER_SYNC_SENT = null, " &
                                               "TER_SYNC_RECEIVED = null WHERE TER_ID = " & DataConvert.Write(intTerID), True)
@@ -301,8 +301,8 @@ Partial Public Class PatientTerminSearchDialog
                                               ", Modified = 2, TER_SYNC_STATUS = 0, TER_SYNC_SENT = null, " &
                                               "TER_SYNC_RECEIVED = null WHERE TER_ID = " & DataConvert.Write(intTerVorbereitung), True)
 
-                    ElseIf intTerIDs.Count > 1 Then
-                        For Each TERID As Integer In intTerIDs
+                    ElseIf terIds.Count > 1 Then
+                        For Each TERID As Integer In terIds
 
                             DbCommand.ExecuteNonQuery("UPDATE ST_TERMIN SET TER_GUID = " & DataConvert.Write(guidSerieID) &
                                                   ", Modified = 2, TER_SYNC_STATUS = 0, TER_SYNC_SENT = null, " &
@@ -416,16 +416,16 @@ Partial Public Class PatientTerminSearchDialog
             ' after filtering.
             Dim objSelectedIndex As Object = grdTermin.SelectedIndex
             Dim intTrefferID As Integer = CInt(CType(sender, GridExBase).GetValue("TREFFER"))
-            ' blnSelected is an Integer used as a condition, so any nonzero value counts as
+            ' selected is an Integer used as a condition, so any nonzero value counts as
             ' selected.
-            Dim blnSelected As Integer = CInt(CType(sender, GridExBase).GetValue("Selected"))
+            Dim selected As Integer = CInt(CType(sender, GridExBase).GetValue("Selected"))
             Dim datDatum As Date = CDate(CType(sender, GridExBase).GetValue("TER_DATUM"))
 
             ' Checking a row selects its hit for that date (1) and marks every other hit on the
             ' same date as 2. The filter below then hides the rows marked 2, so at most one hit
             ' per date stays visible. Unchecking sets all rows of that date back to 0 and shows
             ' them again.
-            If blnSelected Then
+            If selected Then
                 With dtsTermin.DataSet.Tables(0)
                     For i As Integer = .Rows.Count - 1 To 0 Step -1
                         If CDate(.Rows(i)("TER_DATUM")) = datDatum Then
