@@ -17,7 +17,7 @@ Partial Public Class CalendarForm
 			If DataConvert.ReadInteger(cell.SyncStatus) >= 2 AndAlso cell.Status.ToUpper = "GELOESCHT" Then
 				Dim indexObject As Object
 				indexObject = CalendarGrid.SelectedIndex
-				OnFill() 'v3.1.4
+				OnFill()
 				CalendarGrid.SelectedIndex = indexObject
 			Else
 				cell.Draw()
@@ -31,7 +31,7 @@ Partial Public Class CalendarForm
 		dtsGrid.ClearTable(dbcLoadPlan.TableName)
 		dbcLoadPlan.GetParameter("@ben_kurz").Value = DbConnection.UserName
 		dbcLoadPlan.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
-		'EDIT v3.0.0 Jahrensprung
+		' Jahrensprung
 		For Each row As DataRow In dtsGrid.DataSet.Tables("ST_KALENDERSPALTE").Rows
 			' Begin and end are the same date, so each column loads exactly one day for its staff,
 			' room and device IDs.
@@ -150,7 +150,7 @@ Partial Public Class CalendarForm
 		If CInt(dbs.GetValue(0)) > 0 Then
 			Dim indexObject As Object
 			indexObject = CalendarGrid.SelectedIndex
-			OnFill() 'v3.1.4
+			OnFill()
 			CalendarGrid.SelectedIndex = indexObject
 		End If
 	End Sub
@@ -172,8 +172,8 @@ Partial Public Class CalendarForm
 		If dlg.Beginn < Now() Then
 			dlg.Beginn = Today.Date.AddHours(DateAndTime.Now.Hour + 1)
 		End If
-		AddHandler dlg.Accepting, AddressOf RefreshAfterInsertHandler 'v3.1.0070 Neutermin
-		AddHandler dlg.Closing, AddressOf FormClosingHandler 'v3.1.0070 Neutermin
+		AddHandler dlg.Accepting, AddressOf RefreshAfterInsertHandler ' Neutermin
+		AddHandler dlg.Closing, AddressOf FormClosingHandler ' Neutermin
 		dlg.ShowDialog()
 		AutoFillPatient = False
 	End Sub
@@ -293,7 +293,7 @@ Partial Public Class CalendarForm
 			If Database.Database.TerminprotokollActive Then
 				DbTermin.InsertProtokollStatus(SelectedCalendar.SelectedIndex, status)
 			End If
-			tertyp = 0 'v3.1.12551
+			tertyp = 0
 			' The series GUID is looked up only in the multi case. In the loop, tertyp keeps the
 			' type of the last row read, and that type is what the SMS call below receives.
 			If multi Then
@@ -315,22 +315,20 @@ Partial Public Class CalendarForm
 			Else
 				cell = SelectedCalendar.SelectedCells.Item(0)
 				SetCellStatus(status, SelectedCalendar.SelectedIndex, cell.Typ, cell.Serie, cell.Gruppe)
-				tertyp = cell.Typ 'v3.1.12551
+				tertyp = cell.Typ
 			End If
 
 			' SMS reminders are touched only when AzureFlag is 1 and SMS is active. TERMINIERT
 			' updates the reminder, and every other status deletes it.
 			If Database.Database.AzureFlag = 1 AndAlso DbSms.IsActive Then
-				'v2.5.7254
 				'nur im Neuzustand aktualisieren
 				If status = TerminStatus.TERMINIERT.ToString Then
-					DbSms.UpdateTerminAsync(tertyp, ter_id, terGuid) 'v2.5.7556
+					DbSms.UpdateTerminAsync(tertyp, ter_id, terGuid)
 				Else
-					DbSms.DeleteTerminAsync(tertyp, ter_id, terGuid) 'v2.7.8672
+					DbSms.DeleteTerminAsync(tertyp, ter_id, terGuid)
 				End If
 			End If
 
-			'v2.5.7943
 			If cell.Zuzahlung > 0 AndAlso cell.ZuzahlungStatus < 3 AndAlso setIconZuzahlung.GetBoolean Then
 				If status = TerminStatus.Wahrgenommen.ToString Then
 					If DataConvert.ReadInteger(SelectedCalendar.GetCellInfo(ter_id)(cell.OrderCountMember)) = 2 Then
@@ -350,8 +348,8 @@ Partial Public Class CalendarForm
 
 			' Order and group tasks are refreshed only when the change came from the main grid.
 			If TypeOf SelectedCalendar Is Priderex.Control.CalendarGrid Then
-				AuftragTask.Refresh() 'v2.7.9470
-				GruppeTask.Refresh() 'v2.7.9470
+				AuftragTask.Refresh()
+				GruppeTask.Refresh()
 			End If
 			TerminTask.Refresh()
 		End If
@@ -373,7 +371,7 @@ Partial Public Class CalendarForm
 
 		Select Case status
 			Case TerminStatus.Abgesagt.ToString, TerminStatus.Ausgefallen.ToString
-				'v2.7.8233 wird Serie vervollständigt?
+				' wird Serie vervollständigt?
 				If DataConvert.ReadInteger(ser_id) > 0 Then
 					Dim serie As New DbSerie()
 					serie.Id = DataConvert.ReadInteger(ser_id)
@@ -382,14 +380,13 @@ Partial Public Class CalendarForm
 					If serie.HasData AndAlso serie.DauerTyp = DbSerie.DauerTypEnum.Anzahl AndAlso serie.AnzahlFehlendeTermine < serie.AnzahlTermine AndAlso serie.AnzahlFehlendeTermine > 0 Then
 						If MessageBox.Show(serie.Message, "Serie vervollständigen", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
 							Dim serienDlg As New SerieInfoDialog()
-							serienDlg.TopMost = Me.TopMost 'v3.1.0.16422
+							serienDlg.TopMost = Me.TopMost
 							serienDlg.SerienDaten = serie.Complete
 							serienDlg.ShowDialog()
 						End If
 					End If
 				End If
 
-				'v2.17.14392
 				Select Case typ
 					Case CalendarCell.EnumZeitart.Termin
 						' Order sync errors are swallowed, so the status change still goes on to
@@ -403,7 +400,6 @@ Partial Public Class CalendarForm
 						Catch ex As Exception
 						End Try
 					Case CalendarCell.EnumZeitart.Gruppe
-						'v2.16.14163
 						Try
 							Dim auftraege As New DataSet
 							' A group appointment can carry several orders, one per participant,
@@ -425,7 +421,7 @@ Partial Public Class CalendarForm
 					MessageBox.Show("Die Änderung wurde nicht in Starke Praxis übertragen. Bitte überprüfen Sie den Termin in Starke Praxis.", "Termin ausgefallen", MessageBoxButtons.OK, MessageBoxIcon.Information)
 				End If
 			Case TerminStatus.Wahrgenommen.ToString
-				If XmlPatient.GdtActive Then 'v2.5.7830
+				If XmlPatient.GdtActive Then
 					Dim cells As ArrayList
 					cells = SelectedCalendar.SelectedCells
 					If cells.Count > 0 Then
@@ -439,20 +435,17 @@ Partial Public Class CalendarForm
 						End If
 					End If
 				End If
-				If gru_name > "" Then 'v2.12.11584
+				If gru_name > "" Then
 					Dim dlg As New TerminGruppeWahrnehmenDialog()
 					dlg.IndexValue = ter_id
 					dlg.ShowDialog()
 				End If
-				'v2.14.12220
 				If Not DbTermin.Update(ter_id, Nothing) Then
 					MessageBox.Show("Der Termin wurde nicht in Starke Praxis übertragen. Bitte überprüfen Sie, ob der Termin weiterhin als ""Wahrgenommen"" gekennzeichnet sein soll.", "Termin wahrnehmen", MessageBoxButtons.OK, MessageBoxIcon.Information)
 				End If
-				'v2.17.14478
 				DbAuftrag.CheckAuftragCount(ter_id)
 			Case Else
 				DbTermin.Update(ter_id, Nothing)
-				'v2.17.14478
 				DbAuftrag.CheckAuftragCount(ter_id)
 		End Select
 	End Sub

@@ -68,7 +68,7 @@ Public Class FeiertageDialog
     Public Sub New()
         MyBase.New()
         m_Regionhash = New Hashtable()
-        '#4 Ansicht für die Einstellung Feiertag initialisieren 
+        ' Ansicht für die Einstellung Feiertag initialisieren 
         '-------------------------------------------------------
         InitializeComponent()
     End Sub
@@ -205,7 +205,7 @@ Public Class FeiertageDialog
     ''' Sorting comes last because the key order is arbitrary.
     ''' </summary>
     Private Sub FillBundeslaender()
-        '#4 Ansicht für die Einstellung Feiertag initialisieren 
+        ' Ansicht für die Einstellung Feiertag initialisieren 
         '-------------------------------------------------------
         m_Regionhash.Add("Schleswig-Holstein", BUNDESLAND.SchleswigHolstein)
         m_Regionhash.Add("Hamburg", BUNDESLAND.Hamburg)

@@ -15,7 +15,6 @@ Partial Public Class PatientValnotiaDialog
 	''' errors.
 	''' </summary>
 	Private Function Update() As Boolean
-		'	geändert 10.06.2016
 		If Not Me.Validate(True) Then Return False
 		If Not ValidatePaket() Then Return False
 		Dim VonMin, bisMin As Integer
@@ -89,7 +88,7 @@ Partial Public Class PatientValnotiaDialog
 		If calEssen.Value > Date.MinValue Then
 			Vones = calEssen.Value.Hour * 60 + calEssen.Value.Minute
 			' The meal always counts as 30 minutes.
-			Bises = Vones + 30 ' geändert 29.04.2017
+			Bises = Vones + 30
 			' A meal at exactly 00:00 skips the slot check but is still tested for overlaps.
 			If Vones > 0 Then
 				If (Vones < VonMin Or Bises > bisMin) Then
@@ -147,7 +146,6 @@ Partial Public Class PatientValnotiaDialog
 				Return False
 			End If
 		End If
-		' geändert 29.04.2017
 		Dim Preis As Decimal = CalcPreis()
 		' An empty, unparsable or zero price is replaced by the calculated one. Parsing uses the
 		' current culture.
@@ -175,10 +173,8 @@ Partial Public Class PatientValnotiaDialog
 		dbcUpdate.GetParameter("@ben_kurz").Value = DbConnection.UserName
 		dbcUpdate.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
 		dbcUpdate.GetParameter("@pat_id").ValueObject = Patient
-		' geändert 17.05.2017
 		dbcUpdate.GetParameter("@vorname").Value = txtVorname.Text
 
-		'	geändert 04.01.2016
 		dbcUpdate.GetParameter("@geburtsdatum").ValueObject = New Date((calGeburtstag.Value.Year - numAlter.Value), calGeburtstag.Value.Month, calGeburtstag.Value.Day)
 		dbcUpdate.GetParameter("@datum").ValueObject = calDatum.Value
 		dbcUpdate.GetParameter("@kinder").ValueObject = numKinder.Value
@@ -242,7 +238,6 @@ Partial Public Class PatientValnotiaDialog
 	End Function
 
 	Private Function ValidatePaket() As Boolean
-		' geändert 21.04.2016
 		Dim klettern As Boolean = False
 		Dim hochseil As Boolean = False
 		Dim fussball As Boolean = False
@@ -269,7 +264,7 @@ Partial Public Class PatientValnotiaDialog
 			MessageBox.Show("Fußball ist für dieses Paket nicht möglich.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Return False
 		End If
-		'	Anzahl Bogenschießen darf nicht größer sein als Anzahl Kinder geändert 01.07.2017
+		'	Anzahl Bogenschießen darf nicht größer sein als Anzahl Kinder
 		If numBogenschiessen.Value > numKinder.Value Then
 			MessageBox.Show("Die Anzahl der Personen für Bogenschießen ist größer als die Anzahl der Kinder.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Return False
@@ -309,7 +304,6 @@ Partial Public Class PatientValnotiaDialog
 	End Sub
 
 	Private Sub calDatum_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles calDatum.ValueChanged
-		' geändert 15.04.2016
 		If BeginnPartybox.Date <> CDate(calDatum.Value).Date Then
 			If cboZeitwunsch.SelectedIndex = 1 Then
 				BeginnPartybox = CDate(calDatum.Value).Date.AddHours(10)
@@ -323,7 +317,6 @@ Partial Public Class PatientValnotiaDialog
 	End Sub
 
 	Private Sub cboZeitwunsch_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZeitwunsch.SelectedIndexChanged
-		' geändert 15.04.2016
 		If cboZeitwunsch.SelectedIndex = 1 Then
 			BeginnPartybox = CDate(calDatum.Value).Date.AddHours(10)
 		Else

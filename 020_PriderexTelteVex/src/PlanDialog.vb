@@ -531,9 +531,8 @@ Public Class PlanDialog
             If m_Refill Then
                 MainWindow.RefillKalender()
             Else
-                ' CHG 20121109: TEP-136 Verschieben von Termin führt zu Fehlern
+                ' Verschieben von Termin führt zu Fehlern
                 MainWindow.ReloadKalender()
-                ' END CHG 20121109
             End If
             Return True
         Else

@@ -23,7 +23,7 @@ Public Class TerminPrintDialog
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        ' Standard Button "Print" entfernen (Bug 2895)
+        ' Standard Button "Print" entfernen
         ' an der Postion 2 war "Print" in der Dialogbox  
 
         Viewer1.Toolbar.Tools.RemoveAt(2)
@@ -142,7 +142,7 @@ Public Class TerminPrintDialog
 
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
 
-        ' Zuletzt benutzte Größe wiederherstellen (Bug 2900)
+        ' Zuletzt benutzte Größe wiederherstellen
         If setWidth.GetValue IsNot DBNull.Value Then Width = setWidth.GetInteger
         If setHeight.GetValue IsNot DBNull.Value Then Height = setHeight.GetInteger
 
