@@ -23,7 +23,7 @@ Public Class Akte
 
             Dim exe As String = "StarkeAkte.exe"
 
-            Dim akteProcess As New Process()
+            Using akteProcess As New Process()
 
             Dim parameter As String = String.Empty
 
@@ -45,6 +45,7 @@ Public Class Akte
 
             result = True
             akteProcess.Start()
+            End Using
 
         End If
 
