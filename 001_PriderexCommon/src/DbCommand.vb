@@ -269,11 +269,13 @@ Public NotInheritable Class DbCommand
             If Not Value Is Nothing Then
                 If TypeOf Value Is DbConnection Then
                     m_Command.Connection = CType(Value, DbConnection).GetNativeConnection(Provider)
+                    m_Connection = CType(Value, DbConnection)
                 Else
                     Throw New Exception("Invalid argument.")
                 End If
             Else
                 m_Command.Connection = Nothing
+                m_Connection = Nothing
             End If
         End Set
     End Property
@@ -847,6 +849,7 @@ Public NotInheritable Class DbCommand
             End If
             If doClose Then
                 DbConnection.CloseConnection(cmd.Connection)
+                doClose = False
             End If
             Return recsAffected
         Catch e1 As OleDbException
@@ -872,6 +875,10 @@ Public NotInheritable Class DbCommand
 
             ex3 = e3
             Throw ex3
+        Finally
+            If doClose Then
+                DbConnection.CloseConnection(cmd.Connection)
+            End If
         End Try
     End Function
 
@@ -1010,10 +1017,14 @@ Public NotInheritable Class DbCommand
 
             Dim cmd As System.Data.IDbCommand = GetNativeCommand()
             Dim doClose As Boolean = DbConnection.OpenConnection(cmd.Connection)
-            Dim recordsAffected As Integer = cmd.ExecuteNonQuery()
-            If doClose Then
-                DbConnection.CloseConnection(cmd.Connection)
-            End If
+            Dim recordsAffected As Integer
+            Try
+                recordsAffected = cmd.ExecuteNonQuery()
+            Finally
+                If doClose Then
+                    DbConnection.CloseConnection(cmd.Connection)
+                End If
+            End Try
 
             m_RetryCount = -1
             Return recordsAffected
@@ -1090,10 +1101,14 @@ Public NotInheritable Class DbCommand
 
             Dim cmd As System.Data.IDbCommand = GetNativeCommand()
             Dim doClose As Boolean = DbConnection.OpenConnection(cmd.Connection)
-            Dim returnValue As Object = cmd.ExecuteScalar()
-            If doClose Then
-                DbConnection.CloseConnection(cmd.Connection)
-            End If
+            Dim returnValue As Object
+            Try
+                returnValue = cmd.ExecuteScalar()
+            Finally
+                If doClose Then
+                    DbConnection.CloseConnection(cmd.Connection)
+                End If
+            End Try
 
             m_RetryCount = -1
             Return returnValue
@@ -1267,9 +1282,12 @@ Public NotInheritable Class DbCommand
                         ' message are kept so the result-record step can report them. Errors from
                         ' text commands are rethrown.
                         If cmd.CommandType = CommandType.StoredProcedure Then
-                            errorCode = dbException.ErrorCode
+                            errorCode = dbException.Errors(0).NativeError
                             procError = dbException.Message
                         Else
+                            If doClose Then
+                                DbConnection.CloseConnection(cmd.Connection)
+                            End If
                             Throw dbException
                         End If
                     End If
@@ -1290,6 +1308,9 @@ Public NotInheritable Class DbCommand
                             errorCode = sqlEx.Number
                             procError = sqlEx.Message
                         Else
+                            If doClose Then
+                                DbConnection.CloseConnection(cmd.Connection)
+                            End If
                             Throw sqlEx
                         End If
                     End If
@@ -1792,7 +1813,14 @@ Public NotInheritable Class DbCommand
                     Else
                         oleDbCmd.Connection = Connection.GetOleDbConnection()
                     End If
-                    oleDbCmd.ExecuteNonQuery()
+                    ' The failed statement may have closed the connection it opened, so the log
+                    ' insert opens it again for itself.
+                    Dim doClose As Boolean = DbConnection.OpenConnection(oleDbCmd.Connection)
+                    Try
+                        oleDbCmd.ExecuteNonQuery()
+                    Finally
+                        If doClose Then DbConnection.CloseConnection(oleDbCmd.Connection)
+                    End Try
                 Case DataProvider.SqlClient
                     Dim sqlCmd As New SqlCommand(msg)
 
@@ -1803,7 +1831,12 @@ Public NotInheritable Class DbCommand
                     Else
                         sqlCmd.Connection = Connection.GetSqlConnection()
                     End If
-                    sqlCmd.ExecuteNonQuery()
+                    Dim doClose As Boolean = DbConnection.OpenConnection(sqlCmd.Connection)
+                    Try
+                        sqlCmd.ExecuteNonQuery()
+                    Finally
+                        If doClose Then DbConnection.CloseConnection(sqlCmd.Connection)
+                    End Try
             End Select
         Catch ex As Exception
             'Ignore error.
@@ -1941,6 +1974,7 @@ Public NotInheritable Class DbCommand
                     End Select
                     If doClose Then
                         DbConnection.CloseConnection(cmd.Connection)
+                        doClose = False
                     End If
 
                     If errors.Tables.Count > 0 AndAlso
@@ -1967,6 +2001,9 @@ Public NotInheritable Class DbCommand
                     End If
                 Catch
                     'Ignore error.
+                    If doClose Then
+                        DbConnection.CloseConnection(cmd.Connection)
+                    End If
                 End Try
             End If
 
