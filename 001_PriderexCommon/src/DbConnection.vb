@@ -176,9 +176,12 @@ Public NotInheritable Class DbConnection
         Case DataProvider.OleDb
           Dim oc As New OleDbCommand("select schemadate from sysservers", New OleDbConnection(GetMasterConnectionString(DataProvider.OleDb)))
           oc.Connection.Open()
-          Dim dt As DateTime = DataConvert.ReadDateTime(oc.ExecuteScalar)
-          oc.Connection.Close()
-          Return dt
+          Try
+            Dim dt As DateTime = DataConvert.ReadDateTime(oc.ExecuteScalar)
+            Return dt
+          Finally
+            oc.Connection.Close()
+          End Try
         Case DataProvider.SqlClient
           Dim sc As New SqlCommand("select schemadate from sysservers", New SqlConnection(GetMasterConnectionString(DataProvider.SqlClient)))
           sc.Connection.Open()
@@ -602,8 +605,11 @@ Public NotInheritable Class DbConnection
             .CommandText = "CREATE DATABASE [" & Replace(Me.InitialCatalog, "]", "]]") & "];"
             .Connection = c
             c.Open()
-            .ExecuteNonQuery()
-            c.Close()
+            Try
+              .ExecuteNonQuery()
+            Finally
+              c.Close()
+            End Try
           End With
         Case DataProvider.SqlClient
           Dim c As New SqlConnection
@@ -646,6 +652,7 @@ Public NotInheritable Class DbConnection
       c.ConnectionString = GetMasterConnectionString(Provider)
       c.Open()
       Dim ds As New DataSet
+      Try
       Select Case Provider
         Case DataProvider.OleDb
           With DirectCast(c, OleDb.OleDbConnection)
@@ -674,21 +681,28 @@ Public NotInheritable Class DbConnection
             da.Fill(ds)
           End With
       End Select
-      c.Close()
-      ' Any row means the database exists. If status has bit 4096 set, the database is switched
+      Finally
+        c.Close()
+      End Try
+      ' Any row means the database exists. If status has bit 4096 set, or user_access is 1 where
+      ' sys.databases is read, the database is switched
       ' to multi-user through the same master connection, which is reopened for this. Failures
       ' there are ignored and still return True.
       If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
         Try
-          If (CType(ds.Tables(0).Rows(0)("status"), Integer) And 4096) > 0 Then
+          Dim row As DataRow = ds.Tables(0).Rows(0)
+          If If(row.Table.Columns.Contains("status"), (CType(row("status"), Integer) And 4096) > 0, CType(row("user_access"), Integer) = 1) Then
             Select Case Provider
               Case DataProvider.OleDb
                 With New OleDbCommand
                   .CommandText = "alter database [" & Replace(Me.InitialCatalog, "]", "]]") & "] set multi_user with rollback immediate"
                   .Connection = DirectCast(c, OleDb.OleDbConnection)
                   c.Open()
-                  .ExecuteNonQuery()
-                  c.Close()
+                  Try
+                    .ExecuteNonQuery()
+                  Finally
+                    c.Close()
+                  End Try
                 End With
               Case DataProvider.SqlClient
                 With New SqlCommand
@@ -715,6 +729,8 @@ Public NotInheritable Class DbConnection
     If provider = DataProvider.None OrElse provider = DbConnection.Provider Then
       If Not m_Connection Is Nothing Then
         Select Case provider
+          Case DataProvider.None
+            Return m_Connection
           Case DataProvider.OleDb
             If TypeOf m_Connection Is OleDbConnection Then
               Return m_Connection
