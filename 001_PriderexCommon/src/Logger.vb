@@ -8,6 +8,7 @@ Imports System.Text
 ''' Appends timestamped lines to a file. Every write does nothing while Active is False.
 ''' </summary>
 Public Class Logger
+    Implements IDisposable
 
 #Region " Variablen "
 
@@ -145,6 +146,15 @@ Public Class Logger
         If Not Active Then Return
         BeginWrite(eventName, id)
         m_Writer.WriteLine(s)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the file; a later write opens it again while Active is True.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_Writer IsNot Nothing Then m_Writer.Dispose()
+        m_Writer = Nothing
+        m_Initialized = False
     End Sub
 
 #End Region
