@@ -72,14 +72,16 @@ Namespace OnlineUpdate
 
         Public Async Function DownloadData(url As Uri, ct As CancellationToken, progress As IProgress(Of Integer)) As Task(Of Byte())
             Dim bytes As Byte()
-            Dim response As HttpResponseMessage = Await httpClient.GetAsync(url, HttpCompletionOption.ResponseHeadersRead, ct)
-            If response.StatusCode <> HttpStatusCode.OK Then
-                Throw New InvalidOperationException($"Server responded with statusCode: {response.StatusCode}")
-            End If
-            Dim httpStream As Stream = Await response.Content.ReadAsStreamAsync()
-            Using memoryStream As New MemoryStream()
-                Await httpStream.CopyToAsync(memoryStream, BufferSize, ct, CreateProgress(progress, response))
-                bytes = memoryStream.ToArray()
+            Using response As HttpResponseMessage = Await httpClient.GetAsync(url, HttpCompletionOption.ResponseHeadersRead, ct)
+                If response.StatusCode <> HttpStatusCode.OK Then
+                    Throw New InvalidOperationException($"Server responded with statusCode: {response.StatusCode}")
+                End If
+                Using httpStream As Stream = Await response.Content.ReadAsStreamAsync()
+                    Using memoryStream As New MemoryStream()
+                        Await httpStream.CopyToAsync(memoryStream, BufferSize, ct, CreateProgress(progress, response))
+                        bytes = memoryStream.ToArray()
+                    End Using
+                End Using
             End Using
             Return bytes
         End Function
