@@ -112,6 +112,9 @@ Namespace OnlineUpdate
         ''' <param name="progress">Progress in percent</param>
         ''' <returns>Setup file as a byte array</returns>
         Public Async Function DownloadSetup(url As String, progress As IProgress(Of Integer)) As Task(Of SetupFile)
+            If _CancellationTokenSource.IsCancellationRequested Then
+                _CancellationTokenSource = New Threading.CancellationTokenSource
+            End If
             Return Await New UpdateCheck().DownloadSetupFile(New Uri(url), _CancellationTokenSource.Token, progress)
         End Function
 
