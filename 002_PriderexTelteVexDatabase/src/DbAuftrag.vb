@@ -113,8 +113,8 @@ Public Class DbAuftrag
 
                     GetAuftragCommand.GetParameter("@man_ik").Value = ik
 
-                    For Each dr As DataRow In dt.Select("MAN_IK = " &
-                        DataConvert.ReadString(ch_dr("MAN_IK")))
+                    For Each dr As DataRow In dt.Select("MAN_IK = '" &
+                        DataConvert.ReadString(ch_dr("MAN_IK")).Replace("'", "''") & "'")
 
                         Dim nummer As String = DataConvert.ReadString(dr("AUF_NUMMER"))
 
@@ -163,7 +163,7 @@ Public Class DbAuftrag
                                     "TER_AUF_ID = " & DataConvert.Write(au_dr("AUF_ID")), True))
 
                                 If anz = 0 Then
-                                    Dim r As MsgBoxResult = MsgBox(Config.Config.Auftrag.Full1 & " " & ch_ds.GetString("MAN_ID") & "-" & nummer &
+                                    Dim r As MsgBoxResult = MsgBox(Config.Config.Auftrag.Full1 & " " & DataConvert.ReadString(ch_dr("MAN_ID")) & "-" & nummer &
                                         " für """ & name & """ vom " & date_ & " konnte in Starke Praxis nicht gefunden werden." & vbCrLf &
                                         "Wollen Sie " & Config.Config.Auftrag.A4 & " " & Config.Config.Auftrag.S4 & " löschen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, Config.Config.Auftrag.P1 & " prüfen")
 
@@ -336,6 +336,7 @@ Public Class DbAuftrag
 
                     xfile = IO.Path.GetTempFileName
 
+                    Try
                     If XmlInterface.XmlDll.FillXml(xstr, xfile) > 0 Then
                         Dim xdoc As XmlDocument = New XmlDocument
 
@@ -415,9 +416,10 @@ Public Class DbAuftrag
                                 End If
                             End If
                         Next
-
-                        IO.File.Delete(xfile)
                     End If
+                    Finally
+                        IO.File.Delete(xfile)
+                    End Try
                 End If
             Next
 
