@@ -604,7 +604,7 @@ Public Class DbImport
                 Dim dlg As New OpenFileDialog
                 dlg.CheckFileExists = True
                 dlg.CheckPathExists = True
-                dlg.DefaultExt = "ico"
+                dlg.DefaultExt = "txt"
                 dlg.Filter = "Textdateien|*.txt|Alle Dateien(*.*)|*.*"
                 dlg.InitialDirectory = Application.StartupPath
                 dlg.Multiselect = False
@@ -637,7 +637,7 @@ Public Class DbImport
         dbcInsertTermin.GetParameter("@ben_kurz").Value = DbConnection.UserName
         dbcInsertTermin.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
 
-        Dim reader As New System.IO.StreamReader(path, System.Text.Encoding.UTF7)
+        Dim reader As New System.IO.StreamReader(path, System.Text.Encoding.Default)
         Dim line As String
         Dim MitId As Integer = 0
         Dim mitName As String = ""
@@ -651,11 +651,12 @@ Public Class DbImport
                 If line.Substring(0, 9).ToUpper = "KURZNAME=" Then
                     ds = New DbDataSet
                     mitName = line.Substring(9).Trim
+                    MitId = 0
                     dbcGetMitarbeiter.GetParameter("@kurz").Value = mitName
                     dbcGetMitarbeiter.Fill(ds.DataSet)
                     If Not dbcGetMitarbeiter.HasErrors AndAlso ds.Rows.Count > 0 Then
-                        ' MitId and @mit_id carry over to every following row until another header
-                        ' matches a staff row.
+                        ' MitId and @mit_id carry over to every following row until the next
+                        ' staff header.
                         MitId = ds.GetInteger("MIT_ID")
                         dbcInsertTermin.GetParameter("@mit_id").ValueObject = MitId
                     End If
@@ -839,9 +840,9 @@ Public Class DbImport
                     End If
                 End If
 
-                ' Appointments are written only after a staff header has matched (MitId > 0) and
-                ' when both times are present.
-                If (MitId > 0) AndAlso (zeit_von <> "--:--") AndAlso (zeit_bis <> "--:--") Then
+                ' Appointments are written only after a staff header has matched (MitId > 0), when
+                ' both times are present and when the row names a patient or an admin entry.
+                If (MitId > 0) AndAlso (zeit_von <> "--:--") AndAlso (zeit_bis <> "--:--") AndAlso (patientenNummer > 0 OrElse verwaltungName > "") Then
                     Dim terminBeginn As DateTime = datum.Add(DateTime.Parse(zeit_von).TimeOfDay)
                     Dim terminEnde As DateTime = datum.Add(DateTime.Parse(zeit_bis).TimeOfDay)
                     If Database.Splash IsNot Nothing Then Database.Splash.InfoText = "Termin: " & terminBeginn.ToShortDateString
@@ -884,7 +885,7 @@ LoopStart:
         End While
         reader.Close()
 
-        Return False
+        Return True
 
     End Function
 #End Region

@@ -27,4 +27,25 @@ Public Class DbImportTests
         Assert.Equal({#3/2/2009 8:30:00 AM#, #3/2/2015 10:00:00 AM#}, termine.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CDate(r(0))))
     End Sub
 
+    ''' <summary>
+    ''' A phone number with a plus sign is taken over as written, and the rows under a header
+    ''' naming no staff member are not booked to the staff member of the header before.
+    ''' </summary>
+    <Fact>
+    Public Sub OspPhoneKeepsItsPlusAndUnknownStaffTakesNoAppointments()
+        TelteVexDatabase.Open()
+        Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "OP", "@nachname", "Osp", "@vorname", "Paul")
+        Dim path As String = IO.Path.GetTempFileName()
+        File.WriteAllLines(path, {"KURZNAME=OP", "2016-05-02;0800;0830;Plusmann,Piet,,+49 30 1234567;", "KURZNAME=NIEMAND", "2016-05-02;0900;0930;Team Besprechung Praxis,Planung;"})
+        Try
+            Using import As New DbImport(DbImport.ImportFormat.OSP)
+                GetType(DbImport).GetMethod("ImportOSP", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(import, {path})
+            End Using
+        Finally
+            File.Delete(path)
+        End Try
+        Assert.Equal("+49 30 1234567", DataConvert.ReadString(DbCommand.ExecuteScalar("select PAT_TELEFON from ST_PATIENT where PAT_NACHNAME = 'Plusmann'", False)))
+        Assert.Equal(1, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_TERMIN where TER_MIT_ID = " & mitId, False)))
+    End Sub
+
 End Class
