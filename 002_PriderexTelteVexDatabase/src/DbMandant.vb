@@ -121,11 +121,12 @@ Public Class DbMandant
                         XmlInterface.Active() = False
                     End If
 
-                    IO.File.Delete(strFilename)
                 End If
             Catch ex As DllNotFoundException
                 'dll will not be found on systems that do not use the optional direct
                 'kailas interface.
+            Finally
+                IO.File.Delete(strFilename)
             End Try
 
             If Not importZuzahlungDone Then
