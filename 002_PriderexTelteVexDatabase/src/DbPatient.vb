@@ -259,6 +259,7 @@ Public Class DbPatient
                         For Each mandanten_row As DataRow In mandanten_dts.Rows
                             Dim mandant As String = DataConvert.ReadString(mandanten_row("MAN_IK"))
                             Dim fileName As String = Path.GetTempFileName()
+                            Try
                             ' Only a positive FillXml result leads to loading the temp file.
                             If XmlInterface.XmlDll.FillXml("<patient mandant=" & DataConvert.Quote(mandant) & " />", fileName) > 0 Then
                                 Dim patientenXml As New XmlDocument()
@@ -383,8 +384,10 @@ Public Class DbPatient
                                         End If
                                     End If
                                 Next
-                                File.Delete(fileName)
                             End If
+                            Finally
+                                File.Delete(fileName)
+                            End Try
                         Next
                     End If
                 End If
