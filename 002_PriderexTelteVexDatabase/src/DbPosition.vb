@@ -72,9 +72,10 @@ Public Class DbPosition
                             End If
                         End If
                     Next
-                    File.Delete(tempFile)
                 End If
             Catch ex As DllNotFoundException
+            Finally
+                File.Delete(tempFile)
             End Try
         End If
     End Sub
