@@ -132,7 +132,7 @@ Public Class DbSerie
 
                     Dim timeValue As String = dbds.GetString("AUS_WERT")
                     If Not String.IsNullOrEmpty(timeValue) Then
-                        lockTime = Date.Parse(timeValue)
+                        lockTime = Date.ParseExact(timeValue, "dd.MM.yyyy HH:mm", System.Globalization.CultureInfo.InvariantCulture)
                     End If
 
                     If lockTime <> Date.MinValue Then
@@ -146,7 +146,7 @@ Public Class DbSerie
                     End If
                 Catch ex As Exception
                     ResetLockCommand.ExecuteNonQuery()
-                    Return True
+                    expired = True
                 End Try
 
                 If lockGuid <> System.Guid.Empty AndAlso Not expired Then
@@ -174,13 +174,20 @@ Public Class DbSerie
                 ' The row is checked again just before writing. If another process filled it since
                 ' the first read, this call gives up with False instead of overwriting that claim.
                 If dbds.GetString("AUS_NAME") = "" AndAlso dbds.GetString("AUS_WERT") = "" Then
-                    ' The time is stored as dd.MM.yyyy HH:mm. Date.Parse in the block above must
+                    ' The time is stored as dd.MM.yyyy HH:mm. Date.ParseExact in the block above must
                     ' read that form back, and a value it cannot read ends in the catch.
-                    DbCommand.ExecuteNonQuery("UPDATE ST_AUSWAHL SET AUS_NAME = " & DataConvert.WriteGuid(guid) & ", AUS_WERT = '" & Date.Now.ToString("dd.MM.yyyy HH:mm") & "' WHERE AUS_GRUPPE = 'SerieLock'", False)
+                    ' No row changed means another process claimed it first, or the update failed.
+                    If DbCommand.ExecuteNonQuery("UPDATE ST_AUSWAHL SET AUS_NAME = " & DataConvert.WriteGuid(guid) & ", AUS_WERT = '" & Date.Now.ToString("dd.MM.yyyy HH:mm", System.Globalization.CultureInfo.InvariantCulture) & "' WHERE AUS_GRUPPE = 'SerieLock' AND AUS_NAME = '' AND AUS_WERT = ''", False) = 0 Then
+                        Return False
+                    End If
                 Else
                     Return False
                 End If
+            Else
+                Return False
             End If
+        Else
+            Return False
         End If
 
         ' The recursive call re-reads the row, so True comes back only once the stored guid
@@ -727,7 +734,7 @@ Public Class DbSerie
                             status_Message = GetStatus(terminId)
                         Else
                             ReverseAll(reverseList)
-                            status_Message = GetLastError()
+                            status_Message = "Buchung fehlgeschlagen"
                             success = False
                             Exit For
                         End If
