@@ -323,6 +323,7 @@ Public Class DbSetting
         UpdateCommand.GetParameter("@name").Value = Me.SettingName
         ' Writes the default, not the cached value. m_Value stays as it is.
         UpdateCommand.GetParameter("@wert").Value = Me.DefaultValue
+        UpdateCommand.GetParameter("@text").Value = ""
         UpdateCommand.Execute()
     End Sub
 
