@@ -296,7 +296,7 @@ Public Class DbSms
             If ShouldRecover Then
                 Try
                     Dim settings As New DbShortMessageSettings
-                    Await UpdateKunde(New SmsDb.DataAccess.Entities.Kunde With {.SMSBenutzer = settings.Benutzer, .SMSPasswort = settings.Passwort, .SMSKundennummer = settings.Kundennummer, .SMSEinzeltermin = settings.Einzeltermin, .SMSGruppentermin = settings.Gruppentermin, .SMSAbsender = settings.Absender, .SMSInhalt = settings.Inhalt, .SMSVorlauf = settings.Vorlauf + 1})
+                    Await UpdateKunde(New SmsDb.DataAccess.Entities.Kunde With {.SMSBenutzer = settings.Benutzer, .SMSPasswort = settings.Passwort, .SMSKundennummer = settings.Kundennummer, .SMSEinzeltermin = settings.Einzeltermin, .SMSGruppentermin = settings.Gruppentermin, .SMSAbsender = settings.Absender, .SMSInhalt = settings.Inhalt, .SMSVorlauf = settings.Vorlauf + 1}, True)
                 Catch
                     Exit Function
                 End Try
@@ -348,7 +348,7 @@ Public Class DbSms
     End Function
 
     <CLSCompliant(False)>
-    Public Shared Async Function UpdateKunde(kunde As SmsDb.DataAccess.Entities.Kunde) As Task
+    Public Shared Async Function UpdateKunde(kunde As SmsDb.DataAccess.Entities.Kunde, Optional recovering As Boolean = False) As Task
         If Database.AzureFlag <> 0 Then
             ApiInitialize()
             ' Clearing the cache makes the next read of IsActive, Einzeltermin, Gruppentermin
@@ -402,9 +402,10 @@ Public Class DbSms
                 Try
                     Await Service.UpdateKundeAsync(kunde)
                     If sendEinzelTermin.HasValue OrElse sendGruppenTermin.HasValue Then
-                        Await UpdateKundeAsync(sendEinzelTermin, sendGruppenTermin)
+                        Await UpdateKundeAsync(sendEinzelTermin, sendGruppenTermin, recovering)
                     End If
                 Catch ex As Exception
+                    If recovering Then Throw
                     LogException("UpdateKunde", ex)
                 End Try
             Else
@@ -414,6 +415,7 @@ Public Class DbSms
                     End If
                     Await Service.UpdateKundeAsync(kunde)
                 Catch ex As Exception
+                    If recovering Then Throw
                     LogException("UpdateKunde", ex)
                 End Try
             End If
@@ -437,7 +439,7 @@ Public Class DbSms
     ''' that category on the service, and Nothing leaves it alone. A failed delete exits before
     ''' anything is uploaded.
     ''' </summary>
-    Public Shared Async Function UpdateKundeAsync(einzeltermin As Boolean?, gruppentermin As Boolean?) As Task
+    Public Shared Async Function UpdateKundeAsync(einzeltermin As Boolean?, gruppentermin As Boolean?, Optional recovering As Boolean = False) As Task
         If Database.AzureFlag <> 0 Then
             ApiInitialize()
             Dim termine As New List(Of SmsDb.DataAccess.Entities.Termin)
@@ -508,6 +510,7 @@ Public Class DbSms
                 Try
                     Await Service.UpdateTermineAsync(termine)
                 Catch ex As Exception
+                    If recovering Then Throw
                     LogException("UpdateKundeAsync", ex)
                     Exit Function
                 End Try
