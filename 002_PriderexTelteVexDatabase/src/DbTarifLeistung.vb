@@ -82,6 +82,7 @@ Public Class DbTarifLeistung
                 For Each l_MandantRow As DataRow In l_MandantDataSet.Rows
                     Dim l_MandantIk = DataConvert.ReadString(l_MandantRow("MAN_IK"))
                     Dim l_TempFile As String = System.IO.Path.GetTempFileName()
+                    Try
                     Dim l_Count As Integer = XmlInterface.XmlDll.FillXml("<leistung mandant=" & DataConvert.Quote(l_MandantIk) & " kurz=" & DataConvert.Quote(kurz) & " />", l_TempFile)
 
                     ' With no elements returned, no rates are looked up and this client adds
@@ -122,8 +123,10 @@ Public Class DbTarifLeistung
                             End If
                         Next
 
-                        System.IO.File.Delete(l_TempFile)
                     End If
+                    Finally
+                        System.IO.File.Delete(l_TempFile)
+                    End Try
                 Next
             End If
         Catch ex As System.DllNotFoundException
