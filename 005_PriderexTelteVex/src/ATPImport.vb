@@ -11,6 +11,7 @@ Public Class ATPImport
 	Public Shared Settings As New ATPSettings
 
 	Private ActiveFlag As Boolean
+	Private ReadOnly ActiveLock As New Object
 	Private PersonReader As ATPPersonReader = Nothing
 	Private ImportTimer As Timers.Timer
 	Private Log As Windows.Forms.Control = Nothing
@@ -52,6 +53,7 @@ Public Class ATPImport
 
 	Private Sub DoImport()
 		PersonReader.Open()
+		Try
 		While PersonReader.Read()
 			' Read clears Nachname for rows older than the stored change time. This test therefore
 			' skips unchanged rows as well as rows with no surname.
@@ -61,7 +63,9 @@ Public Class ATPImport
 				End If
 			End If
 		End While
-		PersonReader.Close()
+		Finally
+			PersonReader.Close()
+		End Try
 	End Sub
 
 	Sub Import()
@@ -69,10 +73,19 @@ Public Class ATPImport
 			' Timers.Timer raises Elapsed on pool threads, so a tick can arrive while the previous
 			' pass is still running. The flag makes that tick return instead of sharing the
 			' reader.
-			If (Not ActiveFlag) Then
-				ActiveFlag = True
-				DoImport()
-				ActiveFlag = False
+			Dim runPass As Boolean = False
+			SyncLock ActiveLock
+				If (Not ActiveFlag) Then
+					ActiveFlag = True
+					runPass = True
+				End If
+			End SyncLock
+			If runPass Then
+				Try
+					DoImport()
+				Finally
+					ActiveFlag = False
+				End Try
 			End If
 		Else
 			' Without a started reader, one pass runs with a temporary reader, and the reader is
