@@ -34,7 +34,7 @@ Public Class ATPReader
 	End Property
 
 	Overridable Function Open() As Boolean
-		Dim cnn As SqlClient.SqlConnection, cmd As SqlCommand
+		Dim cnn As SqlClient.SqlConnection = Nothing, cmd As SqlCommand
 
 		Try
 			cnn = ATPConnection.GetNativeConnection(DataProvider.SqlClient)
@@ -44,6 +44,7 @@ Public Class ATPReader
 			dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 		Catch ex As Exception
 			' On failure the reader keeps its previous dr.
+			If cnn IsNot Nothing Then cnn.Dispose()
 			LastError = ex.Message
 			Return False
 		End Try
