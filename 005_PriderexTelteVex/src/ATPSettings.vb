@@ -20,6 +20,7 @@ Public Class ATPSettings
 		IniFileName = Windows.Forms.Application.StartupPath.TrimEnd("\"c) + "\config.ini"
 		Try
 			Dim ini As IniReader = New IniReader(IniFileName)
+			Try
 			While ini.Read
 				Select Case ini.Section.ToLower
 					Case "connection"
@@ -60,7 +61,9 @@ Public Class ATPSettings
 						End Select
 				End Select
 			End While
-			ini.Close()
+			Finally
+				ini.Close()
+			End Try
 		Catch ex As IO.FileNotFoundException
 			MessageBox.Show("Datei " + IniFileName + " nicht gefunden.", "ATPImport", MessageBoxButtons.OK, MessageBoxIcon.Information)
 		End Try
