@@ -46,6 +46,7 @@ Partial Public Class SmsTestForm
         If LoginKey > 0 Then
             AutoStart = SmsWatcher.Settings.Autostart
             WaitTimer = New Timers.Timer(1000)
+            WaitTimer.SynchronizingObject = Me
             AddHandler WaitTimer.Elapsed, AddressOf WaitTimer_Elapsed
             WaitTimer.Start()
         End If
