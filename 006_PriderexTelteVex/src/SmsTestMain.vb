@@ -30,7 +30,9 @@ Public Module SmsTestMain
             End If
         End Try
 
-        Application.Run(MainWindow)
+        If MainWindow IsNot Nothing Then
+            Application.Run(MainWindow)
+        End If
 
     End Sub
 
