@@ -24,6 +24,7 @@ Public Class SPImport
             Dim iniReader As New Common.IniReader(fileName)
             Dim successful As Boolean = False
 
+            Try
             While iniReader.Read()
 
                 Dim section As String = iniReader.Section.ToLower()
@@ -74,8 +75,7 @@ Public Class SPImport
                                 strKey = iniReader.Line.Substring(4)
                             Case "data"
                                 strData = iniReader.Line.Substring(5)
-                                XmlInterface.InsertXml(strKey, strData, errormsg, 1000)
-                                successful = True
+                                successful = XmlInterface.InsertXml(strKey, strData, errormsg, 1000) >= 0
                         End Select
 
                     Case "updatexml"
@@ -86,13 +86,14 @@ Public Class SPImport
                                 strKey = iniReader.Line.Substring(4)
                             Case "data"
                                 strData = iniReader.Line.Substring(5)
-                                XmlInterface.UpdateXml(strKey, strData, errormsg, 1000)
-                                successful = True
+                                successful = XmlInterface.UpdateXml(strKey, strData, errormsg, 1000) >= 0
                         End Select
                 End Select
 
             End While
-            iniReader.Close()
+            Finally
+                iniReader.Close()
+            End Try
 
             If successful Then
                 ' Datei löschen!
@@ -102,6 +103,7 @@ Public Class SPImport
                 Dim newName As String = Left(fileName, InStrRev(fileName, ".")) & "err"
                 System.IO.File.Move(fileName, newName)
             End If
+            Return successful
         Catch ex As Exception
             MsgBox(ex.Message & vbCrLf & vbCrLf & ex.StackTrace)
             Return False
