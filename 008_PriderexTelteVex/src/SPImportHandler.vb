@@ -17,22 +17,35 @@ Public Class SPImportHandler
         lstFiles = New ArrayList
         FileCheckTimer = New System.Timers.Timer
         FileCheckTimer.Interval = 3000
-        FileCheckTimer.Enabled = True
+        FileCheckTimer.Enabled = False
         AddHandler FileCheckTimer.Elapsed, AddressOf CheckQueue
     End Sub
 
 
     Public Sub ImportFile(ByVal fileName As String) Implements IImport.ImportFile
+        Dim startNow As Boolean = False
         Try
-            If ActiveFlag Then
-                lstFiles.Add(fileName)
-            Else
-                ActiveFlag = True
+            SyncLock lstFiles
+                If ActiveFlag Then
+                    lstFiles.Add(fileName)
+                    FileCheckTimer.Enabled = True
+                Else
+                    ActiveFlag = True
+                    startNow = True
+                End If
+            End SyncLock
+            If startNow Then
                 importClass.Import(fileName)
-                ActiveFlag = False
+                SyncLock lstFiles
+                    ActiveFlag = False
+                End SyncLock
             End If
         Catch ex As Exception
-            ActiveFlag = False
+            If startNow Then
+                SyncLock lstFiles
+                    ActiveFlag = False
+                End SyncLock
+            End If
             MsgBox("Es ist ein Fehler beim Importieren von " & fileName & " aufgetreten: " & vbCrLf & vbCrLf & ex.ToString)
         End Try
     End Sub
@@ -46,17 +59,28 @@ Public Class SPImportHandler
 
     Private Sub CheckQueue(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
 
-        If lstFiles.Count > 0 Then
+        Dim nextFile As String = Nothing
+        SyncLock lstFiles
+            If lstFiles.Count > 0 Then
 
-            If Not ActiveFlag Then
+                If Not ActiveFlag Then
 
-                ActiveFlag = True
-                importClass.Import(lstFiles(0).ToString)
+                    ActiveFlag = True
+                    nextFile = lstFiles(0).ToString
+
+                End If
+
+            Else
+                FileCheckTimer.Enabled = False
+            End If
+        End SyncLock
+
+        If nextFile IsNot Nothing Then
+            importClass.Import(nextFile)
+            SyncLock lstFiles
                 lstFiles.RemoveAt(0)
                 ActiveFlag = False
-
-            End If
-
+            End SyncLock
         End If
 
     End Sub
