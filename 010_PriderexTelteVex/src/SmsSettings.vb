@@ -37,8 +37,9 @@ Public Class SmsSettings
         IniFileName = Application.StartupPath.TrimEnd("\"c) & "\connect.ini"
         ' Any read or parse error ends reading silently, for example a non-numeric limit.
         ' Values read before that point stay set, and later keys keep their defaults.
+        Dim iniReader As IniReader = Nothing
         Try
-            Dim iniReader As New IniReader(IniFileName)
+            iniReader = New IniReader(IniFileName)
             While iniReader.Read()
                 ' Section and key names match case-insensitively. Unknown sections and keys
                 ' are ignored.
@@ -72,8 +73,9 @@ Public Class SmsSettings
 
                 End Select
             End While
-            iniReader.Close()
         Catch exc As Exception
+        Finally
+            If iniReader IsNot Nothing Then iniReader.Close()
         End Try
         ' The default connection is always replaced, even if the file could not be read.
         ' Values that were not read are empty strings.
