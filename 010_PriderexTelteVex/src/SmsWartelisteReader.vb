@@ -68,12 +68,12 @@ Public Class SmsWartelisteReader
         End If
 
         Dim url As String = SmsWatcher.Settings.Command & "?"
-        Dim recipient As String = Mobil
+        Dim recipient As String = WebUtility.UrlEncode(Mobil)
         Dim message As String = SmsWatcher.Settings.Text
         message = message.Replace("%DATUM%", Beginn.ToString("dd.MM.yyyy HH:mm"))
         message = message.Replace("%GRUPPE%", """" & Gruppe & """")
-        ' Only spaces are encoded, as "+".
-        message = message.Replace(" ", "+")
+        ' The text is URL-encoded; spaces become "+".
+        message = WebUtility.UrlEncode(message)
         url += "handynr=" & recipient &
                "&user=" & SmsWatcher.Settings.User &
                "&pwd=" & SmsWatcher.Settings.Pwd &
