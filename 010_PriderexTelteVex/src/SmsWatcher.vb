@@ -67,16 +67,19 @@ Public Class SmsWatcher
         End If
 
         WartelisteReader.Open()
-        While WartelisteReader.Read()
-            ' An entry with a Nothing or empty mobile number cannot be texted and is removed
-            ' instead.
-            If WartelisteReader.Mobil > "" Then
-                WartelisteReader.SendSms()
-            Else
-                SmsWartelisteReader.RemoveFromWaitlist(UserName, LoginTime, WartelisteReader.TerminId, WartelisteReader.PatientId)
-            End If
-        End While
-        WartelisteReader.Close()
+        Try
+            While WartelisteReader.Read()
+                ' An entry with a Nothing or empty mobile number cannot be texted and is removed
+                ' instead.
+                If WartelisteReader.Mobil > "" Then
+                    WartelisteReader.SendSms()
+                Else
+                    SmsWartelisteReader.RemoveFromWaitlist(UserName, LoginTime, WartelisteReader.TerminId, WartelisteReader.PatientId)
+                End If
+            End While
+        Finally
+            WartelisteReader.Close()
+        End Try
     End Sub
 
     Public Sub Import()
@@ -85,8 +88,11 @@ Public Class SmsWatcher
         If WartelisteReader IsNot Nothing Then
             If Not ActiveFlag Then
                 ActiveFlag = True
-                DoImport()
-                ActiveFlag = False
+                Try
+                    DoImport()
+                Finally
+                    ActiveFlag = False
+                End Try
             End If
         Else
             ' Without a started reader, a temporary one serves a single pass and is dropped,
@@ -117,13 +123,19 @@ Public Class SmsWatcher
     Private Sub ImportHandler(obj As Object, e As ElapsedEventArgs)
         Try
             If Status IsNot Nothing Then
-                Status.Text = "Schnittstelle aktiv"
+                Dim statusText As String = "Schnittstelle aktiv"
                 If e IsNot Nothing Then
                     ' Adds one to three dots from the seconds of SignalTime mod 3. Second 14
                     ' gives 2 and so three dots, which makes the status change between ticks.
                     For i As Integer = 0 To e.SignalTime.Second Mod 3
-                        Status.Text &= "."
+                        statusText &= "."
                     Next
+                End If
+                Dim statusControl As Windows.Forms.Control = Status
+                If statusControl.InvokeRequired Then
+                    statusControl.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() statusControl.Text = statusText))
+                Else
+                    statusControl.Text = statusText
                 End If
             End If
             ' Import exceptions are swallowed so that the reminder check below still runs.
