@@ -114,7 +114,7 @@ Public Class Patient_6100
         Try
             Dim dest As String = String.empty
             Dim sio As New XmlInterface
-            sio.InsertXml(xml, xml2, dest, 1000)
+            If sio.InsertXml(xml, xml2, dest, 1000) < 0 Then Throw New Exception("Der Patient konnte nicht gespeichert werden.")
 
             'Bei aktivierter Synchronisation: anstossen
             If XmlInterface.active("default") AndAlso XmlInterface.SyncPatient() Then
@@ -127,8 +127,9 @@ Public Class Patient_6100
             End If
 
         Catch ex As Exception
-            ' Any other failure is shown to the user and not rethrown.
+            ' Any other failure is shown to the user and then rethrown.
             MsgBox("Es ist ein Fehler beim Import aufgetreten: " + ex.ToString)
+            Throw
         End Try
 
 
