@@ -59,11 +59,11 @@ Public Class Patient_6103
             Case FieldTypeEnum.PAT_TELEFON
                 _telefon = field.Value
             Case FieldTypeEnum.PAT_PLZ_ORT
-                ' The value is "postcode place" split at spaces, so "61348 Ort" gives "61348" and
+                ' The value is "postcode place" split at the first space, so "61348 Ort" gives "61348" and
                 ' "Ort". Without a space the place keeps its previous value.
                 _postleitzahl = field.Value.Split(" ")(0)
                 If field.Value.Split(" ").Length > 1 Then
-                    _Ort = field.Value.Split(" ")(1)
+                    _Ort = field.Value.Split(New Char() {" "c}, 2)(1)
                 End If
             ' Code 3105 is recognised but not stored.
             Case FieldTypeEnum.PAT_VNR
