@@ -138,6 +138,7 @@ Public Class TurboImportService
 
  
     Private Shared Sub CreateGdt()
+        System.IO.Directory.SetCurrentDirectory(System.IO.Directory.GetParent(System.Reflection.Assembly.GetExecutingAssembly.Location).FullName)
         ' The default connection has to be set before TurboExport runs. It is built from the INI
         ' values.
         Priderex.Common.DbCommand.DefaultConnection = New Priderex.Common.DbConnection With {.DataSource = Settings.Server,
