@@ -77,7 +77,7 @@ Public Class CardTerminal_ct8751
     Public Sub WriteIni(ByVal pfad As String)
         Dim inidatei As New INIDatei
         inidatei.Pfad = pfad
-        inidatei.WertSchreiben("Versichertenkarte", Me.Fehler, Me.Fehler.GetGetMethod.Invoke(Me, Reflection.BindingFlags.GetProperty, Nothing, Nothing, Nothing).ToString)
+        inidatei.WertSchreiben("Versichertenkarte", Me.Fehler, Me.Fehler.ToString)
     End Sub
 
     Public Sub InitReader()
@@ -97,7 +97,9 @@ Public Class CardTerminal_ct8751
         ' A close failure is only recorded in Fehler and is not rethrown, so callers must check
         ' Fehler.
         Try
-            CT_close(Me._ctn)
+            If CT_close(Me._ctn) <> 0 Then
+                _Fehler = CLOSE_ERROR
+            End If
 
         Catch eError As Exception
             _Fehler = CLOSE_ERROR
