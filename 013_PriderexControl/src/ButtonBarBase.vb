@@ -1,16 +1,10 @@
 Option Strict On
 Public Class ButtonBarBase
-	'wird für Größe des Buttons benötigt!
-	Private Shared g As System.Drawing.Graphics = Nothing
 
 	Public Sub New()
 		MyBase.New()
 		InitializeComponent()
 		ContextMenu = Me.menContext
-		' The Graphics is shared by all bars; only the first bar created supplies it.
-		If g Is Nothing Then
-			g = CreateGraphics()
-		End If
 	End Sub
 
 	Private WithEvents m_TextBox As ButtonBarTextBox
@@ -86,7 +80,13 @@ Public Class ButtonBarBase
 	Private Sub ContextMenuRenameHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles menRename.Click
 		If Not m_MouseButton Is Nothing Then
 			Dim r As New System.Drawing.SizeF(Width - 2, 100)
-			Dim s As System.Drawing.SizeF = g.MeasureString(m_MouseButton.Text, Font, r)
+			Dim s As System.Drawing.SizeF
+			Using gr As System.Drawing.Graphics = CreateGraphics()
+				s = gr.MeasureString(m_MouseButton.Text, Font, r)
+			End Using
+			If Not m_TextBox Is Nothing Then
+				m_TextBox.Dispose()
+			End If
 			m_TextBox = New ButtonBarTextBox(m_MouseButton.Text)
 			m_TextBox.MaxLength = MaxTextLength
 			m_TextBox.SetParent(Handle)
