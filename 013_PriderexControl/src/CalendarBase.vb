@@ -22,13 +22,14 @@ Public Class CalendarBase
     ''' Cells are removed and disposed first. Setting DataSource to Nothing skips Fill but still
     ''' calls Refresh before the base dispose runs.
     ''' </summary>
-    Overloads Sub Dispose(disposing As Boolean)
+    Protected Overrides Sub Dispose(disposing As Boolean)
         If disposing Then
             Me.Clear()
             m_LastChange = Date.MinValue
             m_ColumnDataTable = Nothing
             Me.DataSource = Nothing
             Me.ClearCategoryIcons()
+            Me.m_CursorBrush.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub
@@ -105,6 +106,7 @@ Public Class CalendarBase
         Set
             ' CursorBrush is replaced on every set, so it always reflects CursorColor.
             Me.m_CursorColor = value
+            Me.m_CursorBrush.Dispose()
             Me.m_CursorBrush = New SolidBrush(Me.m_CursorColor)
         End Set
     End Property
@@ -787,7 +789,7 @@ Public Class CalendarBase
                     If WeekDay = 0 Then
                         WeekDay = m_ColumnInfo(Index).WeekDay
                     Else
-                        If m_ColumnInfo(Index).WeekDay <> WeekDay Then
+                        If m_ColumnInfo(Index).WeekDay <> 0 AndAlso m_ColumnInfo(Index).WeekDay <> WeekDay Then
                             Me.IsWeek = True
                         End If
                     End If

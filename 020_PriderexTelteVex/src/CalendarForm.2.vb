@@ -72,7 +72,7 @@ Partial Public Class CalendarForm
         ' runs in both cases.
         If disposing Then
             If CalendarHeader IsNot Nothing Then
-                CalendarHeader.Dispose(disposing)
+                CalendarHeader.Dispose()
             End If
             If CalendarGrid IsNot Nothing Then
                 CalendarGrid.Dispose(disposing)
@@ -86,7 +86,7 @@ Partial Public Class CalendarForm
             GruppeTask = Nothing
             TerminTask = Nothing
 
-            CalendarHeader.Dispose(disposing)
+            CalendarHeader.Dispose()
             CalendarGrid.Dispose(disposing)
 
             dtsAuftrag.Dispose()
