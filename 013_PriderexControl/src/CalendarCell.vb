@@ -1342,7 +1342,7 @@ Public Class CalendarCell
 				If Text > "" Then
 					val += ControlChars.NewLine + Text
 				End If
-				If CObj(Serie) IsNot DBNull.Value Then
+				If CObj(Serie) IsNot DBNull.Value AndAlso dr IsNot Nothing Then
 					Dim serText As String = DataConvert.ReadString(dr(SerieTextMember))
 					' The series text is shown only when it is non-empty and differs from the
 					' appointment's own text, so identical text is not printed twice.
