@@ -106,9 +106,11 @@ Public Class CalendarCellPanel
         If Label3 > "" Then m_Graphics.DrawString(Label3, F2, Brushes.Black, 0, 30.0F)
         If Label4 > "" Then m_Graphics.DrawString(Label4, F2, Brushes.Black, 0, 52.0F)
         If ShowImage Then
+            F2.Dispose()
             F2 = New Font(FontFamily.GenericSansSerif, 6.5F, FontStyle.Regular)
             ' No badge is drawn for zero or negative numbers.
             If Number > 0 Then
+                If m_BackgroundBrusch IsNot Nothing Then m_BackgroundBrusch.Dispose()
                 ' The checks run from the top down, so reaching Total wins over the lower
                 ' cases. With Total 5, a count of 5 or more is red, 4 is orange, 2 and 3 are
                 ' gray with black text, and 1 is green. With Total 2, a count of 1 is orange,
@@ -135,7 +137,9 @@ Public Class CalendarCellPanel
                 Dim x As Integer = Width - 14
                 Dim y As Integer = Height - 14
                 Me.m_Graphics.FillRectangle(m_BackgroundBrusch, New Rectangle(x, y, 14, 14))
-                Me.m_Graphics.DrawRectangle(New Pen(Color.FromArgb(100, 100, 100)), New Rectangle(x, y, 14, 14))
+                Using P As New Pen(Color.FromArgb(100, 100, 100))
+                    Me.m_Graphics.DrawRectangle(P, New Rectangle(x, y, 14, 14))
+                End Using
                 ' Single digits start 3 pixels further right so they sit roughly centered in
                 ' the square.
                 If Number >= 10 Then
@@ -145,6 +149,7 @@ Public Class CalendarCellPanel
                 End If
             End If
         End If
+        F2.Dispose()
     End Sub
 
 End Class
