@@ -80,7 +80,7 @@ Public Class CalendarComboBase
 
             Dim strName As String = MyBase.Name
             Dim i As Integer = 0
-            Do While Char.IsLower(strName(i))
+            Do While i < strName.Length AndAlso Char.IsLower(strName(i))
                 i += 1
             Loop
             strName = strName.Substring(i)
