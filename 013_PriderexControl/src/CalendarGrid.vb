@@ -75,6 +75,21 @@ Public Class CalendarGrid
 		MyBase.Dispose(disposing)
 	End Sub
 
+	Private Sub DisposeGripBrushes()
+		If m_GripBrush IsNot Nothing Then
+			For Each OldBrush As SolidBrush In m_GripBrush
+				If OldBrush IsNot Nothing Then OldBrush.Dispose()
+			Next
+		End If
+	End Sub
+
+	Private Sub CalendarGrid_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+		m_PlanDataTable = Nothing
+		DisposeGripBrushes()
+		If m_SmallFont IsNot Nothing Then m_SmallFont.Dispose()
+		If m_ToolTip IsNot Nothing Then m_ToolTip.Dispose()
+	End Sub
+
 	<System.ComponentModel.DefaultValue(GetType(Integer), "5")> Public Property CellRightBorder As Integer
 		Get
 			Return m_CellRightBorder
@@ -442,7 +457,10 @@ Public Class CalendarGrid
 			Dim iRows As New ArrayList
 			Dim hRows As New Hashtable
 			Dim iCells As New ArrayList
-			For Each Row As DataRow In DataTable.Rows
+			Dim SortedRows(DataTable.Rows.Count - 1) As DataRow
+			DataTable.Rows.CopyTo(SortedRows, 0)
+			Array.Sort(SortedRows, Function(a As DataRow, b As DataRow) DataConvert.ReadDateTime(a.Item(StartTimeMember)).CompareTo(DataConvert.ReadDateTime(b.Item(StartTimeMember))))
+			For Each Row As DataRow In SortedRows
 				Dim dBeginn As DateTime
 				Dim dEnde As DateTime
 				Dim iDauer As Integer
@@ -533,8 +551,8 @@ Public Class CalendarGrid
 						Next
 						' Greedy lane assignment: a cell takes the first lane whose stored last
 						' row lies before its first row. A stored end only ever grows, so two
-						' cells in one lane never overlap. The order of DataTable rows still
-						' decides how tightly the lanes are packed.
+						' cells in one lane never overlap. Rows are taken in order of start
+						' time, so no more lanes are used than the greatest overlap.
 						For i As Integer = 0 To iRows.Count - 1
 							If Cell.Beginn > CInt(iRows.Item(i)) Then
 								Cell.Position = i
@@ -650,6 +668,7 @@ Public Class CalendarGrid
 		' Arrays are indexed by column. With zero columns, ReDim to -1 leaves them empty.
 		ReDim m_FirstRow(Columns - 1)
 		ReDim m_LastRow(Columns - 1)
+		DisposeGripBrushes()
 		ReDim m_GripBrush(Columns - 1)
 		Dim iTimeScale As Integer
 		Dim GripBrush As New SolidBrush(GripColor)
@@ -702,6 +721,7 @@ Public Class CalendarGrid
 			Next
 		Else
 			' Without columns, 15-minute rows are laid out starting at StartTime.
+			GripBrush.Dispose()
 			iTimeScale = 15
 			m_ColumnRowHeight = (HourHeight * iTimeScale) \ 60
 			Grid.Add(New CalendarRowCollection(m_ColumnRowHeight, iTimeScale, False, StartTime, CInt(StartTime.TimeOfDay.TotalMinutes), 0))
@@ -956,6 +976,14 @@ Public Class CalendarGrid
 		' visible band.
 		Dim iTop As Integer = 0 - CType(Parent, Panel).AutoScrollPosition.Y
 		Dim iBottom As Integer = iTop + iPanelHeight
+		' Example: width 1000, scroll bar 17, one label of 50 and 6 columns give (1000 - 17 - 50 -
+		' 4) / 6 = 154.8, rounded to 155. Assigning through the property marks the grid invalid
+		' when the width changes.
+		ColumnWidth = CInt((Width - m_ScrollWidth - (TimeColumns * LabelWidth) - (Columns \ 2 + 1)) / Columns)  'MidLine is ColumnWidth, every second
+		' A width of at least 1 keeps the integer divisions by ColumnWidth below from failing.
+		If ColumnWidth <= 0 Then
+			ColumnWidth = 1
+		End If
 		If Cells.Count = 0 Then
 			m_Invalid = True
 		End If
@@ -979,14 +1007,6 @@ Public Class CalendarGrid
 		Dim ForePen As New Pen(ForeColor)
 		Dim LightPen As New Pen(Color.LightGray)
 		Dim DarkPen As New Pen(Color.Gray)
-		' Example: width 1000, scroll bar 17, one label of 50 and 6 columns give (1000 - 17 - 50 -
-		' 4) / 6 = 154.8, rounded to 155. Assigning through the property marks the grid invalid
-		' when the width changes.
-		ColumnWidth = CInt((Width - m_ScrollWidth - (TimeColumns * LabelWidth) - (Columns \ 2 + 1)) / Columns)  'MidLine is ColumnWidth, every second
-		' A width of at least 1 keeps the integer divisions by ColumnWidth below from failing.
-		If ColumnWidth <= 0 Then
-			ColumnWidth = 1
-		End If
 		If Header IsNot Nothing Then
 			Header.ColumnWidth = ColumnWidth
 			Header.ScrollWidth = m_ScrollWidth
@@ -1237,6 +1257,8 @@ Public Class CalendarGrid
 		For Each Cell As CalendarCell In SelectedCells
 			Cell.BringToFront()
 		Next
+		LightPen.Dispose()
+		DarkPen.Dispose()
 		ForePen.Dispose()
 		ForePen = Nothing
 	End Sub
@@ -1315,6 +1337,7 @@ Public Class CalendarGrid
 						Else
 							g.FillRectangle(BackBrush, iX + ForePen.Width, iY, iWidth - ForePen.Width, iHeight)
 						End If
+						BackBrush.Dispose()
 						g.FillRectangle(currBrush, iX + GripWidth, iY, ColumnWidth - GripWidth, iHeight)
 						g.DrawRectangle(ForePen, iX + GripWidth, iY, ColumnWidth - GripWidth, iHeight)
 					Next												'iCell
