@@ -47,6 +47,7 @@ Public Class CalendarHeader
         End Get
         Set(ByVal value As Color)
             m_HeaderColor = value
+            m_HeaderBrush.Dispose()
             m_HeaderBrush = New SolidBrush(m_HeaderColor)
         End Set
     End Property
@@ -142,6 +143,12 @@ Public Class CalendarHeader
         ' Refresh forces the cells to be rebuilt on the next paint, not just repainted.
         m_Invalid = True
         MyBase.Refresh()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The base dispose still paints through Refresh, so the brush goes after it.
+        MyBase.Dispose(disposing)
+        If disposing Then m_HeaderBrush.Dispose()
     End Sub
 
     Public Event AppointmentContextMenu(ByVal cell As CalendarCell, ByVal e As MouseEventArgs)
@@ -306,6 +313,7 @@ Public Class CalendarHeader
                         ' neighbours keep a gap.
                         rect = New Rectangle(r.Location, r.Size)
                         rect.Inflate(-2, -3)
+                        If m_Invalid Then
                         For Each dRow As DataRow In drList
                             Dim index As Object = dRow(IndexMember)
 
@@ -325,6 +333,7 @@ Public Class CalendarHeader
                             Cells.Add(cell)
                             currEmp += 1
                         Next
+                        End If
                 End Select
             Next
         Next
