@@ -225,23 +225,26 @@ Public Class CalendarPrinterDialog
         ' restores the unconverted values.
         Dim sPrinter As String = PrinterSettings.ToString
         Dim sPage As String = PageSettings.ToString
+        Dim page As System.Drawing.Printing.PageSettings = PageSettings
 
         If System.Globalization.RegionInfo.CurrentRegion.IsMetric Then
             ' In metric regions the PageSetupDialog reads margins as tenths of a millimetre, while
             ' PageSettings holds hundredths of an inch. Without this conversion, each opening of
             ' the dialog would shrink the margins.
-            PageSettings.Margins = System.Drawing.Printing.PrinterUnitConvert.Convert(PageSettings.Margins, System.Drawing.Printing.PrinterUnit.Display, System.Drawing.Printing.PrinterUnit.TenthsOfAMillimeter)
+            page.Margins = System.Drawing.Printing.PrinterUnitConvert.Convert(page.Margins, System.Drawing.Printing.PrinterUnit.Display, System.Drawing.Printing.PrinterUnit.TenthsOfAMillimeter)
         End If
 
         ' Seiteneinstellungen anzeigen.
         Dim psdSetup As New System.Windows.Forms.PageSetupDialog
         psdSetup.PrinterSettings = PrinterSettings
-        psdSetup.PageSettings = PageSettings
+        psdSetup.PageSettings = page
         If psdSetup.ShowDialog() <> Windows.Forms.DialogResult.OK Then
             ' On cancel, the settings saved as text replace any changes made before or inside the
             ' dialog.
             PrintSettings.ParsePrinterSettings(sPrinter, False, True)
             PrintSettings.ParsePageSettings(sPage)
+        Else
+            PrintSettings.ParsePageSettings(page.ToString)
         End If
     End Sub
 End Class
