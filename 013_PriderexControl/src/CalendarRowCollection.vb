@@ -30,6 +30,7 @@ Public Class CalendarRowCollection
         Dim lastMinute As Integer = 0
         Dim minute As Integer = firstMinute
         Dim min5in2 As Integer = 0
+        Dim firstCounter As Integer = 0
 
         ' Walks back from startMinute to find the earliest slot start that is not negative, so the
         ' grid lines up with startMinute. It stops once minute is at or below -timeDiff, and the
@@ -37,6 +38,7 @@ Public Class CalendarRowCollection
         Do While minute > -timeDiff
             If minute >= 0 AndAlso minute < firstvalue Then
                 firstvalue = minute
+                firstCounter = min5in2
             End If
             ' Five-in-two pattern: one step in five is 20 minutes and the rest are 25, so five
             ' slots span 20 + 4 * 25 = 120 minutes.
@@ -54,6 +56,7 @@ Public Class CalendarRowCollection
 
         If minute >= 0 AndAlso minute < firstvalue Then
             firstvalue = minute
+            firstCounter = min5in2
         End If
         ' If the grid misses midnight, an extra row at minute 0 covers the gap. Example: scale 30
         ' and start 425 give firstvalue 5, so the first row lasts 5 minutes and the others start
@@ -69,6 +72,7 @@ Public Class CalendarRowCollection
             End If
         End If
         minute = firstvalue
+        min5in2 = firstCounter
         Do While minute < 24 * 60
             Add(New CalendarRow(0, 0, minute))
             If minute > lastMinute Then
@@ -76,7 +80,7 @@ Public Class CalendarRowCollection
             End If
             If check5in2 Then
                 min5in2 += 1
-                ' The counter goes on from where the backward walk left it and may still be
+                ' The counter goes on from its value at firstvalue in the backward walk and may still be
                 ' negative. VB Mod keeps the sign of the dividend, so -4 Mod 5 = -4 stands for 1.
                 If min5in2 >= 0 AndAlso min5in2 Mod 5 = 1 OrElse min5in2 < 0 AndAlso min5in2 Mod 5 = -4 Then
                     minute += 20
