@@ -34,8 +34,12 @@ Public Class ColorComboBox
             End If
         End Get
         Set(ByVal Value As Color)
-            ' Items hold KnownColor names. A missing name is added first so the selection always
-            ' takes.
+            ' Items hold KnownColor names. A colour without a known name clears the selection;
+            ' a missing name is added first so the selection takes.
+            If Not Value.IsKnownColor Then
+                SelectedIndex = -1
+                Return
+            End If
             If Not Items.Contains(Value.ToKnownColor.ToString) Then
                 Items.Add(Value.ToKnownColor.ToString)
             End If
@@ -79,21 +83,17 @@ Public Class ColorComboBox
     End Property
 
     ''' <summary>
-    ''' Assumes KnownColor lists the system colors first, one per SystemColors property. System
-    ''' takes that many leading names and Web takes the rest.
+    ''' System takes the known colors that are system colors and Web takes the rest.
     ''' </summary>
     Public Sub Fill()
-        Dim sysCount As Integer = GetType(SystemColors).GetProperties.Length
         Dim source As String() = Nothing
         Select Case Me.ColorSet
             Case Priderex.Control.ColorSet.All
                 source = [Enum].GetNames(GetType(KnownColor))
             Case Priderex.Control.ColorSet.System
-                ReDim source(sysCount - 1)
-                Array.Copy([Enum].GetNames(GetType(KnownColor)), source, sysCount)
+                source = KnownColorNames(True)
             Case Priderex.Control.ColorSet.Web
-                ReDim source([Enum].GetNames(GetType(KnownColor)).Length - sysCount - 1)
-                Array.Copy([Enum].GetNames(GetType(KnownColor)), sysCount, source, 0, source.Length)
+                source = KnownColorNames(False)
         End Select
         BeginUpdate() : Items.Clear()
         DrawMode = DrawMode.OwnerDrawVariable : ItemHeight = Font.Height + 2
@@ -104,6 +104,14 @@ Public Class ColorComboBox
         ' is missing.
         EndUpdate() : SelectedColor = Color.Transparent
     End Sub
+
+    Private Function KnownColorNames(ByVal wantSystem As Boolean) As String()
+        Dim names As New ArrayList
+        For Each kc As KnownColor In [Enum].GetValues(GetType(KnownColor))
+            If Color.FromKnownColor(kc).IsSystemColor = wantSystem Then names.Add(kc.ToString)
+        Next
+        Return CType(names.ToArray(GetType(String)), String())
+    End Function
 
     Public Overloads Function Focus() As Boolean
         ControlBase.ActivateTabPage(Me)
