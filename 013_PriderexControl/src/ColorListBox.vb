@@ -17,20 +17,17 @@ Public Class ColorListBox
 
     Public Sub Fill()
         Dim names() As String = Nothing
-        ' Fill treats the first N KnownColor names as system colours, where N is the number of
-        ' SystemColors properties.
-        Dim iSysColorCount As Int32 = GetType(SystemColors).GetProperties().Length
+        ' Fill splits the KnownColor names by whether each colour is a system colour.
         Select Case ColorSet
             Case ColorSet.All
                 names = [Enum].GetNames(GetType(KnownColor))
-            Case ColorSet.System
-                ReDim names(iSysColorCount - 1)
-                Array.Copy([Enum].GetNames(GetType(KnownColor)), names, iSysColorCount)
-            Case ColorSet.Web
-                ' ReDim sets the upper bound, so the array holds total minus N names, copied from
-                ' index N onward.
-                ReDim names([Enum].GetNames(GetType(KnownColor)).Length - iSysColorCount - 1)
-                Array.Copy([Enum].GetNames(GetType(KnownColor)), iSysColorCount, names, 0, names.Length)
+            Case ColorSet.System, ColorSet.Web
+                ' System takes the system colours; Web takes every other KnownColor.
+                Dim list As New System.Collections.Generic.List(Of String)
+                For Each kc As KnownColor In [Enum].GetValues(GetType(KnownColor))
+                    If Color.FromKnownColor(kc).IsSystemColor = (ColorSet = ColorSet.System) Then list.Add(kc.ToString())
+                Next
+                names = list.ToArray()
         End Select
 
         BeginUpdate()
