@@ -49,6 +49,7 @@ Public Class DbMultiColumnCombo : Inherits MultiColumnComboBase
   Protected Overrides Sub Dispose(disposing As Boolean)
     If disposing Then
       MyBase.DataSource = Nothing
+      If m_ImageList IsNot Nothing Then m_ImageList.Dispose()
     End If
     MyBase.Dispose(disposing)
   End Sub
@@ -210,7 +211,7 @@ Public Class DbMultiColumnCombo : Inherits MultiColumnComboBase
     Dim Table As New DataTable
 
     'Wertfeld festlegen
-    If Me.DataMember <= "" AndAlso Command.TableName > "" Then Me.DataMember = Command.TableName
+    If Me.DataMember <= "" AndAlso Command IsNot Nothing AndAlso Command.TableName > "" Then Me.DataMember = Command.TableName
 
     If Me.DataMember > "" Then
       Table = New DataTable(Me.DataMember)
@@ -306,8 +307,8 @@ Public Class DbMultiColumnCombo : Inherits MultiColumnComboBase
     If Me.Nullable OrElse DataTable.Rows.Count = 0 Then
 
       ' Rows.Contains searches the primary key, so this guard against a second empty row on a
-      ' repeated Fill needs the table to have one.
-      If Not DataTable.Rows.Contains(Me.NullValue) Then
+      ' repeated Fill only applies when the table has one.
+      If DataTable.PrimaryKey.Length = 0 OrElse Not DataTable.Rows.Contains(Me.NullValue) Then
         Dim row As DataRow = DataTable.NewRow
         row.Item(Me.ValueMember) = Me.NullValue
         row.Item(Me.DisplayMember) = EmptyText
@@ -319,6 +320,7 @@ Public Class DbMultiColumnCombo : Inherits MultiColumnComboBase
     'Bilder zuordnen
     Try
       ' The image list is rebuilt on every Fill.
+      If m_ImageList IsNot Nothing Then m_ImageList.Dispose()
       m_ImageList = Nothing
       'Bildspalten finden
       Dim ImageKeys As New ArrayList
@@ -346,6 +348,7 @@ Public Class DbMultiColumnCombo : Inherits MultiColumnComboBase
         Next
 
         'Ereignis anhängen
+        RemoveHandler Me.DropDownList.LoadingRow, New RowLoadEventHandler(AddressOf Me.LoadingRowHandler)
         AddHandler Me.DropDownList.LoadingRow, New RowLoadEventHandler(AddressOf Me.LoadingRowHandler)
 
       End If
