@@ -282,7 +282,7 @@ Public Class DialogBase
 					Case 2
 						OnHelp()
 				End Select
-			Catch ex As System.InvalidCastException
+			Catch ex As System.InvalidCastException When Not TypeOf e.Button Is DotNetWidgets.DotNetToolbarButtonItem
 			End Try
 		End If
 	End Sub
