@@ -377,10 +377,10 @@ Public Class GermanPreviewLocalizer
                 Return "&Excel"
 
             Case DevExpress.XtraPrinting.Localization.PreviewStringId.Toolbar_ActualSize
-                Return "Seitenbreite"
+                Return "Originalgröße"
 
             Case DevExpress.XtraPrinting.Localization.PreviewStringId.Toolbar_PageWidth
-                Return "Textbreite"
+                Return "Seitenbreite"
 
             Case DevExpress.XtraPrinting.Localization.PreviewStringId.Toolbar_Magnifier_Double
                 Return "Zwei Seiten"
@@ -437,7 +437,7 @@ Public Class GermanPreviewLocalizer
                 Return "Excel"
 
             Case DevExpress.XtraPrinting.Localization.PreviewStringId.DialogFilter_PDF
-                Return "Speichern unter"
+                Return "PDF-Dokument (*.pdf)|*.pdf"
 
             Case DevExpress.XtraPrinting.Localization.PreviewStringId.PageOfPages_PageLabel
                 Return "Seite:"
