@@ -105,7 +105,7 @@ Public Class GridBase
             m_Caller = Value
             ' A picker opened from a topmost form must be topmost too, or it would open behind its
             ' caller.
-            If TypeOf m_Caller Is Form Then TopMost = CType(m_Caller, Form).TopMost
+            If Not m_Caller Is Nothing AndAlso Not m_Caller.FindForm() Is Nothing Then TopMost = m_Caller.FindForm().TopMost
             ' A caller switches the window to select mode: the toolbar and the Select item are
             ' shown, and the Print button is hidden.
             panBar.Visible = Not m_Caller Is Nothing
@@ -777,13 +777,13 @@ Public Class GridBase
         If ModifierKeys = Keys.Alt Then
             Select Case charCode
                 Case "n"c
-                    CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnInsert))
+                    If HasDialog Then CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnInsert))
                     Return True
                 Case "b"c
-                    CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnChange))
+                    If HasDialog Then CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnChange))
                     Return True
                 Case "l"c
-                    CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnDelete))
+                    If HasDialog Then CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnDelete))
                     Return True
                 Case "d"c
                     CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnPrint))
@@ -810,7 +810,7 @@ Public Class GridBase
                 Else
                     If Not Caller Is Nothing Then
                         OnSelect()
-                    Else
+                    ElseIf HasDialog Then
                         OnChange()
                     End If
                     ' Returning True marks Enter as processed, so the base key processing does not
