@@ -42,6 +42,7 @@ Public Class GridExBase
         MyBase.New()
 
         m_AutoDirty = True
+        _CollapseCheckEnabled = True
         m_CollapsedRows = New ArrayList
         m_DataSourceChanging = False
 
@@ -512,7 +513,10 @@ Public Class GridExBase
                 Dim document As Printing.PrintDocument = .Document
                 AddHandler bar.ButtonClick, Sub(sender, e) If e.Button Is bar.Buttons(0) AndAlso Print(document) Then bar.FindForm().DialogResult = DialogResult.OK
             Next
-            Return .ShowDialog
+            Dim result As DialogResult = .ShowDialog
+            .Document.Dispose()
+            .Dispose()
+            Return result
         End With
     End Function
 
@@ -566,6 +570,7 @@ Public Class GridExBase
                 Dim intValue As Integer
                 Try
                     intValue = Integer.Parse(CType(value, String))
+                    value = intValue
                 Catch
                 End Try
             Else
@@ -578,6 +583,7 @@ Public Class GridExBase
                 Dim longValue As Long
                 Try
                     longValue = Long.Parse(CType(value, String))
+                    value = longValue
                 Catch
                 End Try
             Else
@@ -654,7 +660,7 @@ Public Class GridExBase
         If MouseIsDown Then
             If selectedNotNull Then
                 Dim splitter As Char() = {";"c}
-                Dim columNames = IndexMember.Split(splitter)
+                Dim columNames = If(IndexMember, String.Empty).Split(splitter)
                 If columNames.GetLength(0) > 1 Then
                     Dim values As Object() = CType(selected, Object())
                     Dim dragText As String = String.Empty
