@@ -87,7 +87,7 @@ Public Class HtmlTemplateParser
         Dim idxEndWdh As Integer = text.IndexOf("%%%REPEAT_END")
         Dim idxEndTable As Integer = text.IndexOf("%%%", idxEndWdh + 3)
 
-        If idxWdh > 0 AndAlso idxEndWdh > idxWdh Then
+        If idxWdh >= 0 AndAlso idxEndWdh > idxWdh Then
 
             ' Hier beginnt die kleine sonderbehandlung für die wdh_block.
             Dim strWdhblock As String = text.Substring(idxWdh, idxEndTable - idxWdh + 3)
@@ -166,7 +166,7 @@ Public Class HtmlTemplateParser
                 Value = h(m.Value).ToString()
             End If
 
-            s = Regex.Replace(s, key, Value)
+            s = s.Replace(key, Value)
 
         Next
 
