@@ -290,7 +290,7 @@ Public Class LinkList
     ''' <summary>
     ''' In link mode, all links of the saved related value are deleted and one is inserted per
     ''' checked row. In check-column mode, a single update statement runs. The change flag is
-    ''' cleared afterwards in every case except a failed delete.
+    ''' cleared afterwards in every case except a failed delete or insert.
     ''' </summary>
     Public Sub Update()
         Dim CommandText As String = ""
@@ -318,6 +318,7 @@ Public Class LinkList
             ' The rows are read by moving the grid's current row, so the selection is saved here
             ' and restored after the walk.
             Dim savedSelectedIndex As Object = LinkGridEx.SelectedIndex
+            Dim insertFailed As Boolean = False
 
             'hinzufügen
             LinkGridEx.MoveFirst()
@@ -334,13 +335,18 @@ Public Class LinkList
                         CommandText &= Common.DataConvert.Write(m_SaveRelatedValue)
                     End If
                     CommandText &= ")"
-                    Common.DbCommand.ExecuteNonQuery(CommandText, True)
+                    If Common.DbCommand.ExecuteNonQuery(CommandText, True) < 0 Then
+                        insertFailed = True
+                    End If
                 End If
                 LinkGridEx.MoveNext()
             Next
 
             'Reselect
             LinkGridEx.SelectedIndex = savedSelectedIndex
+            If insertFailed Then
+                Exit Sub
+            End If
         ElseIf DataCheckMember > "" Then
             ' Sets DataCheckMember to DataCheckValue, or to 1 when none is set, on every row
             ' matched by WhereClause. With no WhereClause, it applies to all rows.
