@@ -159,7 +159,7 @@ Public Class Mail
     End Function
 
     Private Sub SendSmtpMail()
-        Dim msg As New MailMessage
+        Using msg As New MailMessage
         With msg
             ' Address strings are passed whole to Add, which accepts several addresses separated
             ' by commas.
@@ -177,7 +177,7 @@ Public Class Mail
             .To.Add(Me.To)
         End With
 
-        Dim client As New SmtpClient(Me.Server, Me.Port)
+        Using client As New SmtpClient(Me.Server, Me.Port)
         client.EnableSsl = Me.SSL
         ' Credentials are only set when a user name is given.
         If (Me.Benutzer <> String.Empty) Then
@@ -185,6 +185,8 @@ Public Class Mail
             client.Credentials = New System.Net.NetworkCredential(Me.Benutzer, Me.Passwort)
         End If
         client.Send(msg)
+        End Using
+        End Using
     End Sub
 
 
@@ -204,7 +206,7 @@ ByVal userName As String, _
 ByVal password As String, _
 Optional ByVal cc As String = "", _
 Optional ByVal bcc As String = "") As Boolean
-        Dim msg As New MailMessage()
+        Using msg As New MailMessage()
         msg.From = New MailAddress(from)
         With msg
             .To.Add([to])
@@ -219,7 +221,7 @@ Optional ByVal bcc As String = "") As Boolean
             .BodyEncoding = System.Text.Encoding.UTF8
             .IsBodyHtml = True
         End With
-        Dim client As New SmtpClient(server, Port)
+        Using client As New SmtpClient(server, Port)
         client.EnableSsl = useSSL
         If (userName <> String.Empty) Then
             client.UseDefaultCredentials = True
@@ -232,6 +234,8 @@ Optional ByVal bcc As String = "") As Boolean
         Else
             Return False
         End If
+        End Using
+        End Using
         Return True
     End Function
 End Class
