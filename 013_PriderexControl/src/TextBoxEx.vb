@@ -96,6 +96,8 @@ Public Class TextBoxEx
                 winGraphic.DrawRectangle(BG_Pen, DestRect.Left, DestRect.Top, DestRect.Width - 1, DestRect.Height - 1)
         End Select
 
+        BG_Pen.Dispose()
+        winGraphic.Dispose()
         ReleaseDC(Handle, winHdc)
     End Sub
 
