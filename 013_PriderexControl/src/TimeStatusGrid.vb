@@ -737,7 +737,7 @@ Public Class TimeStatusGrid
                     ' mode every fifth column is labelled.
                     If rowIndex = 0 Then
                         ' Spaltenkopf
-                        If (Not Check5In2 AndAlso (colIndex Mod (60 \ TimeScale) = 1 OrElse TimeScale > 30 And colIndex Mod 2 = 1)) OrElse (Check5In2 AndAlso colIndex Mod 5 = 1) Then
+                        If (Not Check5In2 AndAlso ((TimeScale > 30 AndAlso colIndex Mod 2 = 1) OrElse (TimeScale <= 30 AndAlso colIndex Mod (60 \ TimeScale) = 1))) OrElse (Check5In2 AndAlso colIndex Mod 5 = 1) Then
                             ' Nur zur vollen Stunde die Uhrzeit ausgeben
                             Dim minutes As Integer
                             If Check5In2 Then
@@ -761,6 +761,7 @@ Public Class TimeStatusGrid
                         ' Wert
                         Dim brush As New SolidBrush(GetValueColor(Values(rowIndex - 1, colIndex - 1)))
                         gra.FillRectangle(brush, LabelWidth + (colIndex - 1) * ColumnWidth, LabelHeight + (rowIndex - 1) * RowHeight, ColumnWidth, RowHeight)
+                        brush.Dispose()
                         gra.DrawRectangle(pen, LabelWidth + (colIndex - 1) * ColumnWidth, LabelHeight + (rowIndex - 1) * m_RowHeight, ColumnWidth, RowHeight)
                     End If
                 End If
@@ -774,6 +775,8 @@ Public Class TimeStatusGrid
             pen.Width = SelectionFrameWidth
             gra.DrawRectangle(pen, m_SelectionRect)
         End If
+        pen.Dispose()
+        greyBrush.Dispose()
     End Sub 'OnPaint
 
     Private Sub ProcessDraw(ByVal mea As MouseEventArgs, ByVal setValue As Boolean)
