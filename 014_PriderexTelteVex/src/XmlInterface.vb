@@ -87,7 +87,7 @@ Public Class XmlInterface
     If XmlPatient.HL7Active Then
       ' Both the [exchange] and [proxos] sections set HL7Folder, so the one that comes later in
       ' the file wins. HL7Section keeps the name of the last section read.
-      With New IniReader("HL7.ini")
+      With New IniReader(HL7)
         Do While .Read
           If .Section IsNot Nothing Then
             XmlPatient.HL7Section = .Section.ToLower
@@ -178,6 +178,7 @@ Public Class XmlInterface
     Set(ByVal Value As Boolean)
       ' The descriptor is a Structure, so the copy is changed and written back to the cache;
       ' setting Active on the returned value alone would not persist.
+      If mandant = "" Then mandant = "default"
       Dim SyncDescriptor As SyncDescriptor = GetSyncDescriptor(mandant)
       SyncDescriptor.Active = Value
       m_Status(mandant) = SyncDescriptor
