@@ -174,6 +174,7 @@ Public Class XmlKategorie
 
             Return 0
         Else
+            MsgBox("Die Kategorie """ & name & """ konnte nicht gefunden werden.", MsgBoxStyle.Information, "Kategorie " & name & " löschen")
             Return -1
         End If
     End Function
@@ -222,6 +223,9 @@ Public Class XmlKategorie
         FillCommand.GetParameter("@ben_kurz").Value = XmlInterface.UserName
         FillCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
         Call FillCommand.Fill(resultSet.DataSet)
+        If FillCommand.HasErrors Then
+            Return -1
+        End If
 
         Dim writer As New StreamWriter(path, False, System.Text.Encoding.Default)
         writer.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" + vbNewLine + "<keys>" + vbNewLine)
