@@ -198,6 +198,9 @@ Public Class XmlMandant
     Public Shared Function FillXml(path As String) As Long
         Dim resultSet As New DbDataSet
         Call FillCommand.Fill(resultSet.DataSet)
+        If FillCommand.HasErrors Then
+            Return -1
+        End If
 
         Dim writer As New StreamWriter(path, False, System.Text.Encoding.Default)
         writer.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" & vbNewLine & "<keys>" & vbNewLine)
@@ -334,7 +337,10 @@ Public Class XmlMandant
         Call SelectCommand.Fill(resultSet.DataSet)
         ' The row is found by the ik in key, while newKey is built from the ik in data, so an
         ' update can change the ik and the caller gets the new key back. A select that reports
-        ' errors also leads to the insert branch.
+        ' errors returns -1 without writing.
+        If SelectCommand.HasErrors Then
+            Return -1
+        End If
         If SelectCommand.HasErrors = False AndAlso resultSet.Rows.Count > 0 Then
             ' row found and no error: update xml data
             ParseData(data, UpdateCommand, newKey)
