@@ -360,6 +360,7 @@ Public Class XmlPatient
     FillPatientMandantCommand.Connection = cn
     GetCommand.Connection = cn
     GetPatientAdresseCommand.Connection = cn
+    AnonymizeCommand.Connection = cn
     InsertAdresseCommand.Connection = cn
     InsertCommand.Connection = cn
     InsertPatientAdresseCommand.Connection = cn
@@ -989,11 +990,12 @@ Public Class XmlPatient
       SelectCommand.GetParameter("@nachname").Value = nachname
       SelectCommand.GetParameter("@vorname").Value = vorname
       SelectCommand.GetParameter("@geburtsdatum").ValueObject = geburtsdatum
-      ' Nothing resets this value, and CheckXml, DeleteXml and ReadXml do not set @deleted
-      ' themselves. Later searches through this shared command therefore run with the value last
-      ' set.
+      ' CheckXml, DeleteXml and ReadXml do not set @deleted themselves, so the previous value is
+      ' put back right after this search.
+      Dim prevDeleted As Object = SelectCommand.GetParameter("@deleted").ValueObject
       SelectCommand.GetParameter("@deleted").ValueObject = True
       SelectCommand.Fill(ds.DataSet)
+      SelectCommand.GetParameter("@deleted").ValueObject = prevDeleted
       findError = SelectCommand.HasErrors
       If Not findError AndAlso ds.Rows.Count > 0 Then
         Dim stat As String = ds.GetString("PAT_STATUS")
@@ -1049,6 +1051,7 @@ Public Class XmlPatient
             End If
           End If
         Else
+          ParseData(data, UpdateCommand, newKey, anonym)
           UpdateCommand.GetParameter("@nachname").Value = newNachname
           UpdateCommand.GetParameter("@vorname").Value = newVorname
           UpdateCommand.GetParameter("@geburtsdatum").ValueObject = newGeburtsdatum
@@ -1259,7 +1262,7 @@ Public Class XmlPatient
             Pat_Geschlecht = Pat_Geschlecht.ToLower
           End If
           writer.WriteLine("MSH|^~\&|STARKE|TERMINE|PROXOMED|PROXOMED|" & Pat_Timestamp.ToString("yyyyMMddHHmmss") & "||ADT^a01|" & Pat_Timestamp.ToString("yyyyMMddHHmmss") & "||2.5|||AL|NE|||||")
-          writer.WriteLine("EVN|a01|20161214061251|||||")
+          writer.WriteLine("EVN|a01|" & Pat_Timestamp.ToString("yyyyMMddHHmmss") & "|||||")
           ' The guid goes, in braces, into all three patient identifier fields.
           writer.WriteLine("PID||{" & Pat_Guid.ToString & "}|{" + Pat_Guid.ToString & "}|{" + Pat_Guid.ToString & "}|" & Pat_Nachname & "^" & Pat_Vorname & "^^^" & Pat_Zusatz & "^" + Pat_Titel & "||" + Pat_Geburtsdatum.ToString("yyyyMMdd") + "|" + Pat_Geschlecht + "|||" + Adr_Strasse + "^^" + Adr_Ort + "^^" + Adr_Plz + "|||" + Adr_Telefon + "||||||||")
           writer.WriteLine("PV1|1|C|||||||||||||||||" + Pat_Id.ToString)
