@@ -57,8 +57,8 @@ Public Class XmlPosition
 		FillCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
 		FillCommand.Fill([set].DataSet)
 
-		' The header below declares iso8859-1, while this writer uses the system default encoding.
-		Dim writer As New StreamWriter(path, False, Encoding.Default)
+		' The header below declares iso8859-1, and this writer uses the same encoding.
+		Dim writer As New StreamWriter(path, False, Encoding.GetEncoding("iso-8859-1"))
 
 		writer.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" & vbCrLf)
 		writer.Write("<keys>" & vbCrLf)
