@@ -121,6 +121,10 @@ Public Class S3Import
     Private CurrentLoginTime As DateTime
     Private StatusControl As Windows.Forms.Control = Nothing
     Private WaitTimer As System.Timers.Timer
+    Private ImportLock As New Object
+    Private StopRequested As Boolean = False
+
+    Private Delegate Sub SetTextDelegate(ByVal ctl As Windows.Forms.Control, ByVal text As String, ByVal append As Boolean)
 
     Private LoginUserName As String = "XML"
     Private LoginPassword As String = ""
@@ -154,18 +158,31 @@ Public Class S3Import
         cmd.Execute()
     End Sub
 
+    Private Sub SetControlText(ByVal ctl As Windows.Forms.Control, ByVal text As String, ByVal append As Boolean)
+        If ctl.InvokeRequired Then
+            ctl.BeginInvoke(New SetTextDelegate(AddressOf SetControlText), New Object() {ctl, text, append})
+        ElseIf append Then
+            ctl.Text += text
+        Else
+            ctl.Text = text
+        End If
+    End Sub
+
     Private Sub DoImport()
-        PersonReader.Open()
-        While PersonReader.Read
-            If PersonReader.Nachname > "" Then
-                If S3PersonReader.InsertFromS3(PersonReader) Then
-                    If Not LogControl Is Nothing Then
-                        LogControl.Text += PersonReader.Nachname + ", " + PersonReader.Vorname + vbCrLf
+        If Not PersonReader.Open() Then Return
+        Try
+            While Not StopRequested AndAlso PersonReader.Read
+                If PersonReader.Nachname > "" Then
+                    If S3PersonReader.InsertFromS3(PersonReader) Then
+                        If Not LogControl Is Nothing Then
+                            SetControlText(LogControl, PersonReader.Nachname + ", " + PersonReader.Vorname + vbCrLf, True)
+                        End If
                     End If
                 End If
-            End If
-        End While
-        PersonReader.Close()
+            End While
+        Finally
+            PersonReader.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -175,34 +192,44 @@ Public Class S3Import
     ''' </summary>
     Public Sub Import()
         If Not PersonReader Is Nothing Then
-            If ActiveFlag = False Then
+            SyncLock ImportLock
+                If ActiveFlag Then Return
                 ActiveFlag = True
+                StopRequested = False
+            End SyncLock
+            Try
                 DoImport()
+            Finally
                 ActiveFlag = False
-            End If
+            End Try
         Else
             PersonReader = New S3PersonReader
-            XmlInterface.IniFileName = Settings.IniFileName
-            XmlInterface.Login(LoginUserName)
-            DoImport()
-            PersonReader = Nothing
+            Try
+                XmlInterface.IniFileName = Settings.IniFileName
+                XmlInterface.Login(LoginUserName)
+                DoImport()
+            Finally
+                PersonReader = Nothing
+            End Try
         End If
     End Sub
 
     Private Sub ImportHandler(ByVal obj As Object, ByVal e As ElapsedEventArgs)
         Dim count As Integer
         Dim i As Integer
+        Dim statusText As String
 
         If Not StatusControl Is Nothing Then
-            StatusControl.Text = "Schnittstelle aktiv"
+            statusText = "Schnittstelle aktiv"
             If Not e Is Nothing Then
                 ' Adds 1 to 3 dots because the loop includes count. Second 44 gives 44 Mod 3 =
                 ' 2, so three dots. The initial call passes Nothing and shows no dots.
                 count = e.SignalTime.Second Mod 3
                 For i = 0 To count
-                    StatusControl.Text += "."
+                    statusText += "."
                 Next
             End If
+            SetControlText(StatusControl, statusText, False)
         End If
         Call Import()
     End Sub
@@ -225,9 +252,16 @@ Public Class S3Import
     End Sub
 
     Protected Sub OnStop()
-        ' Closing during an active run also saves the validity times reached so far.
-        If ActiveFlag Then
-            PersonReader.Close()
+        ' Stopping during an active run ends it after the current row, and its Close also saves
+        ' the validity times reached so far.
+        SyncLock ImportLock
+            If ActiveFlag Then
+                StopRequested = True
+            End If
+        End SyncLock
+        If CurrentLoginKey <> 0 Then
+            S3Import.Logout(CurrentLoginKey)
+            CurrentLoginKey = 0
         End If
         If Not WaitTimer Is Nothing Then
             WaitTimer.Stop()
@@ -298,6 +332,7 @@ Public Class S3PersonReader
                 PersonNr = DataConvert.ReadString(dr.Item("T00801PersonNr"))
                 Vorname = DataConvert.ReadString(dr.Item("T00801Vorname"))
                 Nachname = DataConvert.ReadString(dr.Item("T00801Nachname"))
+                Geburtsdatum = DateTime.MinValue
                 Try
                     Geburtsdatum = DateTime.FromOADate(DataConvert.ReadInteger(dr.Item("T00801Geburtsdatum")))
                 Catch
