@@ -104,8 +104,11 @@ Module RegisterInterface
             regwriter.Write(StrReg)
             regwriter.Close()
 
-            ' Not awaited, so 0 means the import was started, not that it finished.
-            Diagnostics.Process.Start("regedit.exe", "/s """ & RegFile & """")
+            ' Awaited so the temp file can be removed afterwards; 0 means the import finished.
+            Using ImportProcess As Diagnostics.Process = Diagnostics.Process.Start("regedit.exe", "/s """ & RegFile & """")
+                If ImportProcess IsNot Nothing Then ImportProcess.WaitForExit()
+            End Using
+            File.Delete(RegFile)
 
             Return 0 ' kein Fehler
         Catch ex As Exception

@@ -28,7 +28,7 @@ Public Class RegisterInterfaceTests
                 If Not program.WaitForExit(30000) Then program.Kill()
                 Assert.Equal(0, program.ExitCode)
             End Using
-            ' The second regedit is not awaited.
+            ' Both regedit runs are awaited before the program ends.
             Dim handed As String() = {}
             For i As Integer = 1 To 50
                 If File.Exists(log) Then handed = File.ReadAllText(log).Split({"<end>"}, StringSplitOptions.RemoveEmptyEntries)
@@ -40,9 +40,9 @@ Public Class RegisterInterfaceTests
             Assert.Contains("REGEDIT4", handed(0))
             Assert.Contains("[-HKEY_CLASSES_ROOT\CLSID\{618FEE16-55BD-44CE-9D44-952EB5860588}]", handed(0))
             Assert.Contains("[-HKEY_CLASSES_ROOT\Priderex.TelteVex.XmlInterface]", handed(0))
-            ' The import file stays in %TEMP%.
-            Dim written As String = File.ReadAllText(Directory.GetFiles(Path.Combine(folder, "tmp")).Single())
-            Assert.Equal(written, handed(1).TrimStart(ChrW(&HFEFF)))
+            ' The temp file is removed afterwards.
+            Assert.Empty(Directory.GetFiles(Path.Combine(folder, "tmp")))
+            Dim written As String = handed(1).TrimStart(ChrW(&HFEFF))
             Assert.StartsWith("REGEDIT4", written)
             Assert.Contains("[HKEY_CLASSES_ROOT\Priderex.TelteVex.XmlInterface\CLSID]" & vbCrLf & "@=""{618FEE16-55BD-44CE-9D44-952EB5860588}""", written)
             Assert.Contains("[HKEY_CLASSES_ROOT\CLSID\{618FEE16-55BD-44CE-9D44-952EB5860588}\InprocServer32]" & vbCrLf & "@=""mscoree.dll""" & vbCrLf &
