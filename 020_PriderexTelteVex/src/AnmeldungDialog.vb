@@ -50,10 +50,6 @@ Public Class AnmeldungDialog
                 End If
                 dbcLogin.GetParameter("@kurz").Value = dtsBenutzer.GetString("BEN_KURZ")
                 dtsLogin.DataSet = dbcLogin.Execute
-                If dbcLogin.HasErrors Then
-                    dbcLogin.GetParameter("@passwort").Value = txtPasswort.Text
-                    dtsLogin.DataSet = dbcLogin.Execute
-                End If
                 If Not dbcLogin.HasErrors Then
                     DbConnection.LoginKey = DataConvert.ReadInteger(dbcLogin.GetParameter("@id").ValueObject)
                     DbConnection.UserName = dbcLogin.GetParameter("@ben_kurz").Value
