@@ -382,6 +382,8 @@ Partial Public Class AuftragDialog
                 RecalcAuftragCommand.GetParameter("@anm_id").ValueObject = DbConnection.LoginKey
                 RecalcAuftragCommand.GetParameter("@id").ValueObject = Ac_Id
                 RecalcAuftragCommand.Execute()
+            Else
+                If MessageBox.Show("Wollen Sie die Verordnung " & Nummer & " vom " & dtsAuftrag.GetDateString("AUF_DATUM") & " löschen?", "Verordnung " & Nachname & ", " & Vorname & " löschen", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return False
             End If
         Else
             If MessageBox.Show("Wollen Sie die Verordnung " & Nummer & " vom " & dtsAuftrag.GetDateString("AUF_DATUM") & " löschen?", "Verordnung " & Nachname & ", " & Vorname & " löschen", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return False
