@@ -134,7 +134,7 @@ Partial Public Class AuftragDialog
     End Sub
     Private Sub TerminChangeHandler(ByVal sender As Object, ByVal e As EventArgs) Handles grdTermin.DoubleClick, btnTerminChange.Click, menTerminChange.Click
         If Not grdTermin.SelectedIndex Is Nothing AndAlso CheckTerminRights(grdTermin.SelectedIndex, True) Then
-            Dim dialog As New TerminDialog
+            Using dialog As New TerminDialog
             dialog.TopMost = TopMost
             dialog.StartPosition = FormStartPosition.Manual
             dialog.Location = GetCenter()
@@ -142,14 +142,21 @@ Partial Public Class AuftragDialog
             If dialog.ShowDialog = DialogResult.OK Then
                 ' For an appointment in a series, the series dialog must also be confirmed.
                 ' Otherwise the grid is not refilled.
-                If dialog.Serie Is DBNull.Value OrElse (New SerieDialog With {.IndexValue = dialog.Serie}).ShowDialog = DialogResult.OK Then
+                If dialog.Serie Is DBNull.Value OrElse ShowSerieDialog(dialog.Serie) Then
                     FillTermine()
                     ' Refilling loses the selection, so the edited appointment is selected again.
                     grdTermin.SelectedIndex = dialog.IndexValue
                 End If
             End If
+            End Using
         End If
     End Sub
+    Private Function ShowSerieDialog(ByVal serie As Object) As Boolean
+        Using serieDialog As New SerieDialog
+            serieDialog.IndexValue = serie
+            Return serieDialog.ShowDialog = DialogResult.OK
+        End Using
+    End Function
     Private Sub TerminDeleteHandler(ByVal sender As Object, ByVal e As EventArgs) Handles btnTerminDelete.Click, menTerminDelete.Click
         If Not grdTermin.SelectedIndex Is Nothing AndAlso CheckTerminRights(grdTermin.SelectedIndex, True) Then
             Dim blnGroup As Boolean
