@@ -74,6 +74,7 @@ Public Class AuftragGrid
                     m_refresh = True
                 End If
             Next
+            m_auftragDeleted = m_refresh
             ' Relocate only when at least one delete succeeded.
             If m_refresh Then
                 Relocate(S, R)
