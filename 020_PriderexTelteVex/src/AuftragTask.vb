@@ -112,12 +112,12 @@ Partial Public Class AuftragTask
         dbcSelect.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
         dbcSelect.Fill(set0)
 
-        ' The relation name must match the child table "AUFTRAG_LEISTUNG" in the grid layout.
-        ' ST_AUFTRAG1 is the second result table of PRC_FILL_AUFTRAG.
-        Dim rel As New DataRelation("AUFTRAG_LEISTUNG", set0.Tables("ST_AUFTRAG").Columns("AUF_ID"), set0.Tables("ST_AUFTRAG1").Columns("AUF_ID"))
-        set0.Relations.Add(rel)
-
         If Not dbcSelect.HasErrors Then
+            ' The relation name must match the child table "AUFTRAG_LEISTUNG" in the grid layout.
+            ' ST_AUFTRAG1 is the second result table of PRC_FILL_AUFTRAG.
+            Dim rel As New DataRelation("AUFTRAG_LEISTUNG", set0.Tables("ST_AUFTRAG").Columns("AUF_ID"), set0.Tables("ST_AUFTRAG1").Columns("AUF_ID"))
+            set0.Relations.Add(rel)
+
             ' Keeps the scroll position while the data source is replaced.
             Dim iLoc As Integer = grdAuftrag.FirstRow
             grdAuftrag.DataSource = set0
