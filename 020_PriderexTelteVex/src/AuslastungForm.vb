@@ -159,12 +159,12 @@ Public Class AuslastungForm
 
    Private Sub grdAuslastung_CustomCellDisplayText(ByVal sender As Object, ByVal e As DevExpress.XtraPivotGrid.PivotCellDisplayTextEventArgs) Handles grdAuslastung.CustomCellDisplayText
       If e.DataField Is grdAuslastung.Fields("AUSLASTUNG") Then
-         Dim intPlan As Integer = DataConvert.ReadInteger(e.GetFieldValue(grdAuslastung.Fields("PLAN")))
+         Dim intPlan As Integer = DataConvert.ReadInteger(e.GetCellValue(grdAuslastung.Fields("PLAN")))
          If intPlan > 0 Then
             ' Actual as a percentage of planned time. With IST 90 and PLAN 120 the cell shows
             ' 75,00%. A PLAN of zero or less leaves the cell empty, so there is no division by
             ' zero.
-            Dim decFaktor As Decimal = CDec(DataConvert.ReadInteger(e.GetFieldValue(grdAuslastung.Fields("IST")))) * 100 / intPlan
+            Dim decFaktor As Decimal = CDec(DataConvert.ReadInteger(e.GetCellValue(grdAuslastung.Fields("IST")))) * 100 / intPlan
             ' The Replace forces a comma as the decimal separator, whatever the culture.
             e.DisplayText = decFaktor.ToString("0.00").Replace(".", ",") & "%"
          Else

@@ -387,9 +387,13 @@ namespace DevExpress.XtraPivotGrid
             if (i >= 0) return i < cell.RowKey.Length ? cell.RowKey[i] : null;
             i = m_ColFields.IndexOf(field);
             if (i >= 0) return cell.ColKey != null ? cell.ColKey[i] : null;
-            i = m_DataFields.IndexOf(field);
-            if (i >= 0) return Sum(cell.RowKey, cell.ColKey, i);
             return null;
+        }
+
+        internal object GetCellValue(CellInfo cell, PivotGridField dataField)
+        {
+            int i = m_DataFields.IndexOf(dataField);
+            return i >= 0 ? Sum(cell.RowKey, cell.ColKey, i) : null;
         }
 
         /// <summary>The text a cell shows: its own text, or for a total the field's cell format

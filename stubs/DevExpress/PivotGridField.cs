@@ -157,10 +157,16 @@ namespace DevExpress.XtraPivotGrid
         public string DisplayText { get; set; }
 
         /// <summary>For a row or column field, its value in this cell's row or column (null in a
-        /// total); for a data field, that field's total for the same row and column.</summary>
+        /// total, and for a data field).</summary>
         public object GetFieldValue(PivotGridField field)
         {
             return m_Cell.Grid.GetFieldValue(m_Cell, field);
+        }
+
+        /// <summary>A data field's total for this cell's row and column.</summary>
+        public object GetCellValue(PivotGridField dataField)
+        {
+            return m_Cell.Grid.GetCellValue(m_Cell, dataField);
         }
     }
 
