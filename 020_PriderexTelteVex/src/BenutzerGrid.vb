@@ -31,7 +31,11 @@ Public Class BenutzerGrid
 		' refused.
 		dlgBenutzer.Restricted = Not CheckRights( False)
 
-		Return dlgBenutzer.ShowDialog
+		Try
+			Return dlgBenutzer.ShowDialog
+		Finally
+			dlgBenutzer.Dispose()
+		End Try
 	End Function
 
 	Public Overrides Sub Fill()
@@ -75,11 +79,15 @@ Public Class BenutzerGrid
 		dlgBenutzer.Location = Me.GetCenter()
 		dlgBenutzer.InsertMode = True
 
-		If dlgBenutzer.ShowDialog = Windows.Forms.DialogResult.OK Then
-      Return dlgBenutzer.IndexValue
-		Else
-			Return Nothing
-		End If
+		Try
+			If dlgBenutzer.ShowDialog = Windows.Forms.DialogResult.OK Then
+				Return dlgBenutzer.IndexValue
+			Else
+				Return Nothing
+			End If
+		Finally
+			dlgBenutzer.Dispose()
+		End Try
   End Function
 
   Protected Overrides Function LoadLayout() As String
@@ -91,9 +99,13 @@ Public Class BenutzerGrid
 
     dlgReport.ReportBereich = "Benutzer"
     dlgReport.Caller = Me
-    If dlgReport.ShowDialog = Windows.Forms.DialogResult.OK Then
-      Me.Print(dlgReport.ReportName)
-    End If
+    Try
+      If dlgReport.ShowDialog = Windows.Forms.DialogResult.OK Then
+        Me.Print(dlgReport.ReportName)
+      End If
+    Finally
+      dlgReport.Dispose()
+    End Try
   End Sub
 
 	Public Overrides Sub Print(Optional ByVal reportName As String = "")
