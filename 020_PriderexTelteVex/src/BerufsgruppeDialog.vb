@@ -10,6 +10,7 @@ Public Class BerufsgruppeDialog
     ''' </summary>
     Public Overrides Function Delete() As Boolean
 
+        dtsBerufsgruppe.Clear()
         dbcLoad.GetParameter("@id").ValueObject = IndexValue
         dbcLoad.Fill(dtsBerufsgruppe.DataSet)
         If dbcLoad.HasErrors OrElse dtsBerufsgruppe.Rows.Count = 0 Then
