@@ -91,14 +91,15 @@ Partial Public Class CalendarForm
             ' A series appointment opens the series dialog. Cancelling it returns Error and skips
             ' the payment check and the reselection.
             If CType(form, TerminDialog).Serie IsNot DBNull.Value Then
-                Dim lDialog As New SerieDialog
-                lDialog.TopMost = form.TopMost
-                lDialog.IndexValue = CType(form, TerminDialog).Serie
-                lDialog.Sms = CType(form, TerminDialog).chkSMS.Checked
-                If lDialog.ShowDialog() = DialogResult.Cancel Then
-                    result = DialogBaseResult.Error
-                    Exit Sub
-                End If
+                Using lDialog As New SerieDialog
+                    lDialog.TopMost = form.TopMost
+                    lDialog.IndexValue = CType(form, TerminDialog).Serie
+                    lDialog.Sms = CType(form, TerminDialog).chkSMS.Checked
+                    If lDialog.ShowDialog() = DialogResult.Cancel Then
+                        result = DialogBaseResult.Error
+                        Exit Sub
+                    End If
+                End Using
                 Refresh()
                 AuftragTask.Refresh()
                 GruppeTask.Refresh()
