@@ -37,7 +37,7 @@ Partial Public Class CalendarForm
         If grid.ShowDialog = Windows.Forms.DialogResult.OK Then
             strReportId = grid.ReportName
             viewer = New ReportViewer()
-            grid.Text &= " - Termin"
+            viewer.Text &= " - Termin"
             viewer.ReportName = strReportId
 
             ' Set standard parameters.
@@ -388,7 +388,9 @@ Partial Public Class CalendarForm
                 End If
             Next
         Catch ex As Exception
-            ' Nix.
+            ' Log the error and inform the user.
+            Log.Error(ex, "Drucken aus dem Kontextmenü fehlgeschlagen")
+            MessageBox.Show(ex.Message, "Drucken", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
