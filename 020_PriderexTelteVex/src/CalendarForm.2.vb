@@ -38,8 +38,11 @@ Partial Public Class CalendarForm
         m_Patient = 0
         InitializeComponent()
         InitializeForm()
-        Dim zuzahlungIcon As New Icon(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("Priderex.TelteVex.Zuzahlung.ico"))
-        icoZuzahlung.Icon = zuzahlungIcon.ToBitmap()
+        Using iconStream As IO.Stream = Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("Priderex.TelteVex.Zuzahlung.ico")
+            Using zuzahlungIcon As New Icon(iconStream)
+                icoZuzahlung.Icon = zuzahlungIcon.ToBitmap()
+            End Using
+        End Using
         CalendarGrid.CellRightBorder = setCellRightBorder.GetInteger()
         ' With isPatient the value must convert to an integer patient id, or CInt throws;
         ' otherwise the value is taken as the calendar entry index and the patient is reset to 0.
