@@ -289,6 +289,8 @@ Partial Public Class CalendarForm
                     Me.dbcInsertTerminGruppe.GetParameter("@auf_id").ValueObject = auf_id
                     Me.dbcInsertTerminGruppe.GetParameter("@man_id").Value = ""
                     For Each row As DataRow In ds.Rows
+                        If count <= 0 Then Exit For
+                        count -= 1
                         Dim tid = row("TER_ID")
                         Me.dbcInsertTerminGruppe.GetParameter("@ter_id").ValueObject = tid
                         Me.dbcInsertTerminGruppe.Execute()
