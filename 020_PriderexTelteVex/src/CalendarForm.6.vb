@@ -437,7 +437,7 @@ Partial Public Class CalendarForm
         ' distinct.
         Dim colors As New Hashtable()
         colors.Add(staTerminAbgesagt.Text, New SolidBrush(staTerminAbgesagt.Color))
-        colors.Add(staTerminArchivierbar.Text, New SolidBrush(staTerminTerminiert.Color))
+        colors.Add(staTerminArchivierbar.Text, New SolidBrush(staTerminArchivierbar.Color))
         colors.Add(staTerminAusgefallen.Text, New SolidBrush(staTerminAusgefallen.Color))
         colors.Add(staTerminFrei.Text, New SolidBrush(staTerminFrei.Color))
         colors.Add(staTerminGeloescht.Text, New SolidBrush(staTerminGeloescht.Color))
@@ -508,6 +508,10 @@ Partial Public Class CalendarForm
             End If
 
         End If
+
+        For Each brush As Object In colors.Values
+            DirectCast(brush, Brush).Dispose()
+        Next
 
     End Sub
 
