@@ -428,9 +428,9 @@ Partial Public Class CalendarForm
 						Dim cell As CalendarCell
 						cell = cells.Item(0)
 						' This check reads the first selected cell, not the row for ter_id, so in
-						' the multi loop every pass checks the same cell. The export runs only
-						' while that cell is not yet "Wahrgenommen".
-						If cell.Status.ToUpper <> TerminStatus.Wahrgenommen.ToString.ToUpper Then
+						' the multi loop the export runs only on the pass for the selected entry,
+						' and only while that cell is not yet "Wahrgenommen".
+						If cell.Status.ToUpper <> TerminStatus.Wahrgenommen.ToString.ToUpper AndAlso DataConvert.ReadInteger(ter_id) = DataConvert.ReadInteger(SelectedCalendar.SelectedIndex) Then
 							DoGdtExport(cell, 6310)
 						End If
 					End If
