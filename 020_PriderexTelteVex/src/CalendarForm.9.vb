@@ -434,7 +434,7 @@ Partial Public Class CalendarForm
                                     dbcInsertTerminGruppe.Commit()
                                 End If
 
-                                If Database.Database.AzureFlag = 1 Then
+                                If Not add_error AndAlso Database.Database.AzureFlag = 1 Then
                                     If DbSms.IsActive Then
                                         ' Group SMS are sent only for patients with PAT_SMSGRUPPE
                                         ' set, one per appointment in ids.
@@ -516,11 +516,13 @@ Partial Public Class CalendarForm
                                             Case Fehler.FehlerFrist, Fehler.FehlerHausbesuchFrist
                                                 If MessageBox.Show(DbTermin.GetWarningMessage(err), "Frist überschritten", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                                                     dbcInsertPatientTermin.GetParameter("@recalc").ValueObject = False
+                                                    dbcInsertPatientTermin.BeginTransaction()
                                                     Continue Do
                                                 End If
                                             Case Fehler.WarningTermin
                                                 If MessageBox.Show(err.Text & vbNewLine & "Wollen Sie den Termin dennoch speichern?", err.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                                                     dbcInsertPatientTermin.GetParameter("@recalc").ValueObject = False
+                                                    dbcInsertPatientTermin.BeginTransaction()
                                                     Continue Do
                                                 End If
                                         End Select
@@ -635,7 +637,7 @@ Partial Public Class CalendarForm
 
                             ' The confirmation dialog appears only when Move succeeded and the
                             ' begin time changed. It is shown again until it is closed with OK.
-                            If cell.Beginn <> info.DateTime AndAlso moved Then
+                            If cell IsNot Nothing AndAlso cell.Beginn <> info.DateTime AndAlso moved Then
                                 Dim dlg As New TerminConfirmUpdateDialog
                                 Do
                                     dlg.IdValue = cell.IndexValue
