@@ -161,7 +161,7 @@ Partial Public Class EinstellungenDialog
             pfad = ofdVorlage.FileName
             ' The config file must sit next to the template with the same name, e.g.
             ' "C:\Vorlagen\termin.txt" gives "C:\Vorlagen\termin.cfg".
-            cfg = pfad.Substring(0, pfad.LastIndexOf("."c)) & ".cfg"
+            cfg = Path.ChangeExtension(pfad, ".cfg")
             If File.Exists(pfad) Then
                 If File.Exists(cfg) Then
                     Dim sb As New StringBuilder
