@@ -73,12 +73,13 @@ Public Class FeiertageDialog
         InitializeComponent()
     End Sub
 
-    Public Sub CalculateHolidays()
+    Public Function CalculateHolidays() As Boolean
         ' Holiday names are the keys, so each name may be added only once. A duplicate throws
         ' before any save, and then nothing is stored. Saving follows key order, not the order of
         ' adding.
         Dim dictFeiertage As New Hashtable()
         Dim Jahr As Integer = numJahr.Value
+        Dim result As Boolean = True
 
         If Not IsNothing(cboBundesland.SelectedItem) AndAlso CStr(cboBundesland.SelectedItem) > "" Then
             Try
@@ -102,7 +103,7 @@ Public Class FeiertageDialog
                 End If
 
                 Select Case land
-                    Case BUNDESLAND.Brandenburg, BUNDESLAND.Hamburg, BUNDESLAND.Niedersachsen, _
+                    Case BUNDESLAND.Brandenburg, BUNDESLAND.Bremen, BUNDESLAND.Hamburg, BUNDESLAND.Niedersachsen, _
                             BUNDESLAND.MecklenburgVorpommern, BUNDESLAND.Sachsen, BUNDESLAND.SachsenAnhalt, _
                             BUNDESLAND.Thueringen, BUNDESLAND.SchleswigHolstein
                         dictFeiertage.Add("Reformationstag", New Date(Jahr, 10, 31))
@@ -110,7 +111,7 @@ Public Class FeiertageDialog
 
                 Select Case land
                     Case BUNDESLAND.NordrheinWestfalen, BUNDESLAND.RheinlandPfalz, _
-                         BUNDESLAND.BadenWuerttemberg, BUNDESLAND.Bayern, BUNDESLAND.Saarland, BUNDESLAND.Thueringen
+                         BUNDESLAND.BadenWuerttemberg, BUNDESLAND.Bayern, BUNDESLAND.Saarland
                         dictFeiertage.Add("Allerheiligen", New Date(Jahr, 11, 1))
                 End Select
 
@@ -172,13 +173,15 @@ Public Class FeiertageDialog
                 enumhol = dictFeiertage.Keys.GetEnumerator
                 While enumhol.MoveNext
                     s = CType(enumhol.Current, String)
-                    SaveHoliday(CType(dictFeiertage(s), Date), s)
+                    If Not SaveHoliday(CType(dictFeiertage(s), Date), s) Then result = False
                 End While
 
             Catch ex As Exception
+                Throw
             End Try
         End If
-    End Sub
+        Return result
+    End Function
 
     Public Overrides Sub Create()
         LoadDialog()
@@ -309,14 +312,13 @@ Public Class FeiertageDialog
 
         Select Case FeiertageDialogMode
             Case DIALOGMODE.AutomatischeBerechnung
-                CalculateHolidays()
+                result = CalculateHolidays()
             Case DIALOGMODE.NeuerFeiertag
                 result = SaveHoliday(calDatum.Value, txtBezeichnung.Text)
             Case DIALOGMODE.XMLImport
                 result = XMLImport(txtImportdatei.Text)
         End Select
-        ' Runs after every mode, so vacation entries are checked against the changed holidays. For
-        ' the calculation, result stays True because CalculateHolidays returns nothing.
+        ' Runs after every mode, so vacation entries are checked against the changed holidays.
         dbcCheckUrlaubFeiertag.GetParameter("@ben_kurz").ValueObject = DbConnection.UserName
         dbcCheckUrlaubFeiertag.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
         dbcCheckUrlaubFeiertag.Execute()
@@ -327,9 +329,12 @@ Public Class FeiertageDialog
         Dim tempxml As Xml.XmlTextReader
         Dim datum As DateTime
         Dim Text As String
+        Dim result As Boolean = False
 
         If IO.File.Exists(filepath) Then
+            result = True
             tempxml = New Xml.XmlTextReader(IO.File.OpenRead(filepath))
+            Try
             ' Stops the reader from fetching external resources the file refers to.
             tempxml.XmlResolver = Nothing
 
@@ -340,12 +345,14 @@ Public Class FeiertageDialog
                     datum = DataConvert.ReadDateTime(tempxml.GetAttribute("Datum"))
                     Text = tempxml.GetAttribute("Name")
 
-                    SaveHoliday(datum, Text)
+                    If Not SaveHoliday(datum, Text) Then result = False
                 End If
             End While
-            tempxml.Close()
+            Finally
+                tempxml.Close()
+            End Try
         End If
-        Return True
+        Return result
     End Function
 
     Private Sub btnBrowseFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnImportdatei.Click
