@@ -125,10 +125,10 @@ Public Class FolderForm : Inherits FormBase
                     Dim nodeOrdner As String = DataConvert.ReadString(dtr.Item("KAL_ORDNER"))
                     Dim nodeKalender As New TreeNode(CStr(dtr.Item("KAL_NAME")), 19, 19)
                     nodeKalender.Tag = dtr.Item("KAL_ID")
-                    If nodeOrdner > "" Then
-                        ' Every folder a calendar names must be among the rows loaded above,
-                        ' because lst returns Nothing for an unknown key. If the folder query
-                        ' failed, lst is empty.
+                    If nodeOrdner > "" AndAlso lst.ContainsKey(nodeOrdner) Then
+                        ' A calendar whose folder is not among the rows loaded above goes
+                        ' directly under the Kalender node, because lst returns Nothing for an
+                        ' unknown key. If the folder query failed, lst is empty.
                         CType(lst(nodeOrdner), TreeNode).Nodes.Add(nodeKalender)
                     Else
                         Me.m_NodeKalender.Nodes.Add(nodeKalender)
