@@ -585,7 +585,7 @@ Public Class GeraetDialog
             ' caught and ignored.
             Select Case CType(e.Button, DotNetWidgets.DotNetToolbarButtonItem).ImageIndex
                 Case 3 ' Schichtwechsel
-                    Dim dialog As New PlanSchichtwechselDialog()
+                    Using dialog As New PlanSchichtwechselDialog()
                     dialog.TopMost = Me.TopMost
                     dialog.Text = Me.Text & " (Schichtwechsel)"
                     dialog.StartPosition = FormStartPosition.Manual
@@ -598,6 +598,7 @@ Public Class GeraetDialog
                         InitPlan()
                         m_Reinit = False
                     End If
+                    End Using
             End Select
         Catch ex As InvalidCastException
         End Try
