@@ -95,6 +95,7 @@ Public Class GeraetGrid
     If GridReport.ShowDialog = Windows.Forms.DialogResult.OK Then
       Me.Print(GridReport.ReportName)
     End If
+    GridReport.Dispose()
   End Sub
 
   Public Overrides Sub Print(Optional reportName As String = "")
