@@ -248,7 +248,7 @@ Partial Public Class GruppeDialog
     Me.numMaximum.Size = New System.Drawing.Size(60, 20)
     Me.numMaximum.TabIndex = 4
     Me.numMaximum.TextAlignment = Janus.Windows.GridEX.TextAlignment.Far
-    Me.numMaximum.ValidateName = "Minimum"
+    Me.numMaximum.ValidateName = "Maximum"
     Me.numMaximum.Value = 1
     '
     'chkMinimum
