@@ -52,8 +52,8 @@ Partial Public Class GruppeDialog
 
     Private Sub AddPatient()
         ' Only a bounded maximum is enforced. A checked "unlimited" box disables numMaximum and
-        ' skips this check. The test is for equality with the current row count.
-        If numMaximum.Enabled AndAlso grdPatient.RowCount = numMaximum.Value Then
+        ' skips this check. The test is whether the current row count has reached the maximum.
+        If numMaximum.Enabled AndAlso grdPatient.RowCount >= numMaximum.Value Then
             MessageBox.Show("Das Maximum an Teilnehmern ist erreicht. Bitte erhöhen Sie das Maximum, um weitere Teilnehmer hinzuzufügen.", "Teilnehmermaximum erreicht", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
