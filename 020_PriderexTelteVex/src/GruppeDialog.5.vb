@@ -194,9 +194,11 @@ Partial Public Class GruppeDialog
         End If
         Return False
       ElseIf numMaximum.Enabled AndAlso grdPatient.RowCount > numMaximum.Value Then
-        MessageBox.Show("Die Anzahl der " & Config.Config.Patient.P1 & " übersteigt das Maximum für diese Gruppe. Erhöhen sie das Maximum oder entfernen sie " & Config.Config.Patient.P1 & ".", _
-            "Teilnehmermaximum überschritten", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        numMaximum.Focus()
+        If showMessage Then
+          MessageBox.Show("Die Anzahl der " & Config.Config.Patient.P1 & " übersteigt das Maximum für diese Gruppe. Erhöhen sie das Maximum oder entfernen sie " & Config.Config.Patient.P1 & ".", _
+              "Teilnehmermaximum überschritten", MessageBoxButtons.OK, MessageBoxIcon.Information)
+          numMaximum.Focus()
+        End If
         Return False
       End If
       Return True
