@@ -79,6 +79,7 @@ Public Class GruppeGrid
     If dlgReport.ShowDialog() = Windows.Forms.DialogResult.OK Then
       Print(dlgReport.ReportName)
     End If
+    dlgReport.Dispose()
 
   End Sub
 
