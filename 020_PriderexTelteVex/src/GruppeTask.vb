@@ -92,11 +92,14 @@ Public Class GruppeTask
 
             ' Daten für GruppeUnique einlesen
             da = New DataSet()
-            ' Closed groups are added for the GruppeUnique set. @deleted keeps whatever value the
-            ' steps above left.
+            ' Closed groups are added for the GruppeUnique set. @deleted follows the ShowDeleted
+            ' setting.
+            dbcSelect.GetParameter("@deleted").ValueObject = setShowDeleted.GetBoolean
             dbcSelect.GetParameter("@closed").ValueObject = True
             dbcSelect.Fill(da)
-            DataSetFactory.Set("GruppeUnique", Me.Name, da)
+            If Not dbcSelect.HasErrors Then
+                DataSetFactory.Set("GruppeUnique", Me.Name, da)
+            End If
         End If
 
     End Sub
