@@ -485,6 +485,7 @@ Public Class GruppeTerminSearchDialog
         ' loop.
         If dbcInsert.HasErrors Then
             MessageBox.Show("Der Termin konnte nicht gespeichert werden.", "Termin speichern", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Me.cboPatient.Required = False
             Exit Sub
         End If
 
