@@ -247,7 +247,7 @@ Public Partial Class KategorieDialog
 
     Private Sub SelectIconHandler(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelectIcon.Click
         Dim dlg As New System.Windows.Forms.OpenFileDialog
-        dlg.CheckFileExists = False
+        dlg.CheckFileExists = True
         dlg.CheckPathExists = True
         dlg.DefaultExt = "ico"
         dlg.Filter = "Symboldateien|*.ico|Alle Dateien(*.*)|*.*"
@@ -264,10 +264,11 @@ Public Partial Class KategorieDialog
             Me.boxIcon.Image = Drawing.Image.FromFile(dlg.FileName)
             Me.barCommand.Enabled = True
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub RemoveIconHandler(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemoveIcon.Click
-        Me.boxIcon.Image = Nothing
+        DisposeImage()
     End Sub
 
 End Class
