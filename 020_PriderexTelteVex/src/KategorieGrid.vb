@@ -30,13 +30,16 @@ Public Class KategorieGrid
         End Get
         Set(ByVal Value As Object)
             m_Mandant = Value
-            ' Each non-null assignment appends ": " and the IK to the current caption. Until a
+            ' Each non-null assignment shows ": " and the IK after the base caption. While no
             ' non-null client is set, m_MandantIK stays Nothing and is passed to @ik as such.
             If m_Mandant IsNot DBNull.Value Then
                 m_MandantIK = ReadString(
                     DbCommand.ExecuteScalar("select MAN_IK from ST_MANDANT where MAN_ID = " &
                         Write(m_Mandant), True))
-                Me.Text &= ": " + m_MandantIK
+                Me.Text = Config.Config.Kategorie.S1 & " auswählen" & ": " + m_MandantIK
+            Else
+                m_MandantIK = Nothing
+                Me.Text = Config.Config.Kategorie.S1 & " auswählen"
             End If
         End Set
     End Property
