@@ -70,6 +70,7 @@ Public Class LeistungGrid
                 Exit Sub
             Else
                 imported = True
+                setImport.Read()
                 If setImport.GetBoolean Then
                     Dim dlgImport As New LeistungImportDialog
                     dlgImport.TopMost = Me.TopMost
