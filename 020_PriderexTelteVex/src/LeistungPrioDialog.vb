@@ -357,21 +357,21 @@ Public Class LeistungPrioDialog
     End Sub
 
     Private Sub UpdateSortGeraet(row As DataRow)
-        ' The prefix is 9999 minus the rank, formatted to at least two digits, so a higher rank
-        ' sorts first: rank 9999 gives "00", 9998 gives "01", and 0 gives "9999". Rows with the
+        ' The prefix is 9999 minus the rank, formatted to four digits, so a higher rank
+        ' sorts first: rank 9999 gives "0000", 9998 gives "0001", and 0 gives "9999". Rows with the
         ' same prefix then sort by short name.
         Dim sortPrefix As Integer = 9999 - DataConvert.ReadInteger(row.Item("LGE_PRIO"))
-        row.Item("SORT") = sortPrefix.ToString("00") & DataConvert.ReadString(row.Item("LGE_GER_KURZ"))
+        row.Item("SORT") = sortPrefix.ToString("0000") & DataConvert.ReadString(row.Item("LGE_GER_KURZ"))
     End Sub
 
     Private Sub UpdateSortMitarbeiter(row As DataRow)
         Dim sortPrefix As Integer = 9999 - DataConvert.ReadInteger(row.Item("LMI_PRIO"))
-        row.Item("SORT") = sortPrefix.ToString("00") & DataConvert.ReadString(row.Item("LMI_MIT_KURZ"))
+        row.Item("SORT") = sortPrefix.ToString("0000") & DataConvert.ReadString(row.Item("LMI_MIT_KURZ"))
     End Sub
 
     Private Sub UpdateSortRaum(row As DataRow)
         Dim sortPrefix As Integer = 9999 - DataConvert.ReadInteger(row.Item("LRA_PRIO"))
-        row.Item("SORT") = sortPrefix.ToString("00") & DataConvert.ReadString(row.Item("LRA_RAU_KURZ"))
+        row.Item("SORT") = sortPrefix.ToString("0000") & DataConvert.ReadString(row.Item("LRA_RAU_KURZ"))
     End Sub
 
     Private Sub btnDownGeraet_Click(sender As Object, e As EventArgs) Handles btnDownGeraet.Click
