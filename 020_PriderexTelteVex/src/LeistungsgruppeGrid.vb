@@ -55,12 +55,13 @@ Public Class LeistungsgruppeGrid
     End Function
 
     Public Overrides Sub OnPrintReport()
-        Dim dlg As New ReportGrid()
-        dlg.ReportBereich = "Leistungsgruppen"
-        dlg.Caller = Me
-        If dlg.ShowDialog() = DialogResult.OK Then
-            Print(dlg.ReportName)
-        End If
+        Using dlg As New ReportGrid()
+            dlg.ReportBereich = "Leistungsgruppen"
+            dlg.Caller = Me
+            If dlg.ShowDialog() = DialogResult.OK Then
+                Print(dlg.ReportName)
+            End If
+        End Using
     End Sub
 
     Public Overrides Sub Print(Optional ByVal reportName As String = "")
