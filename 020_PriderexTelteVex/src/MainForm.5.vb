@@ -109,6 +109,7 @@ Partial Public Class MainForm
         ' Without a CT-API library, CardRead.exe is not started and no patient is stored.
         If Not _hasLib Then
             MessageBox.Show("Das Lesegerät für die Versichertenkarte ist noch nicht konfiguriert." + vbNewLine + "Bitte geben Sie in den Einstellungen die CT-API-Bibliothek an.", "Karte lesen", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            File.Delete(_fileName)
             Return
         End If
 
@@ -211,6 +212,7 @@ Partial Public Class MainForm
         FillKalenderMenu()
         ' Heute and Patientenkalender may not be open yet, hence the null checks.
         If Not Heute Is Nothing Then Heute.Fill()
+        If Not Patientenkalender Is Nothing Then Patientenkalender.Fill()
         For Each _form As CalendarForm In m_Kalender.Values
             _form.Fill()
         Next
@@ -313,11 +315,11 @@ Partial Public Class MainForm
                 Try
                     Dim _icon As New CalendarIcon
                     _icon.Value = DataConvert.ReadInteger(_row.Item("KAT_ID"))
-                    Dim _image As Image = DataConvert.StringToImage(DataConvert.ReadString(_row.Item("KAT_ICON")))
+                    Using _image As Image = DataConvert.StringToImage(DataConvert.ReadString(_row.Item("KAT_ICON")))
                     ' Every icon is scaled to 14 x 14 pixels. An indexed source pixel format makes
                     ' Graphics.FromImage throw, and that icon lands in the Catch.
                     Dim _smallImage As New Bitmap(14, 14, _image.PixelFormat)
-                    Dim _graphics As Graphics = Graphics.FromImage(_smallImage)
+                    Using _graphics As Graphics = Graphics.FromImage(_smallImage)
                     _graphics.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
                     _graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                     _graphics.InterpolationMode = Drawing2D.InterpolationMode.Bicubic
@@ -326,8 +328,9 @@ Partial Public Class MainForm
                     _graphics.Clear(Color.Transparent)
                     Dim _stretchDest As New Rectangle(0, 0, 14, 14)
                     _graphics.DrawImage(_image, _stretchDest)
+                    End Using
                     _icon.Icon = _smallImage
-                    _image.Dispose()
+                    End Using
                     m_CategoryIcons.Add(_icon)
                 Catch
                     'Error reading Icon
