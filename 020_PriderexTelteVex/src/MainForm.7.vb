@@ -154,6 +154,7 @@ Partial Public Class MainForm
       ' The payload is "KEY=id;rest", for example "termin=42;x" gives 42. The key is compared
       ' case-insensitively, and anything after ';' is dropped.
       Dim data As String = CStr(e.Data.GetData(GetType(String)))
+      If data Is Nothing Then Exit Sub
       Dim index As Integer = data.IndexOf("=")
       If index >= 0 Then
         If data.Substring(0, index).ToUpper = "TERMIN" Then
