@@ -523,12 +523,15 @@ Public Module MainModule
                                     ConnectionFileName = value
                                     AutoCreateFlag = True
                                 Case "/INTERVAL"
-                                    ' TryParse failing short-circuits OrElse, so CInt is never
-                                    ' reached with a non-number.
-                                    If Not Integer.TryParse(value, TestInterval) OrElse CInt(value) < 1000 Then
+                                    ' TryParse failing short-circuits OrElse, so the range is
+                                    ' only checked for a number.
+                                    Dim interval As Integer
+                                    If Not Integer.TryParse(value, interval) OrElse interval < 1000 Then
                                         MessageBox.Show(
                                             "Der Wert für /INTERVAL muss eine Zahl und mindestens 1000 sein! Interval für WebApiSync bleibt unverändert.",
                                             "WebApiSync", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    Else
+                                        TestInterval = interval
                                     End If
                             End Select
                         End If
@@ -1025,9 +1028,8 @@ Public Module MainModule
                     AutomapAuftrag = dbSetAutomapAuftrag.GetBoolean()
 
                     InitSyncWorker()
-                    ' Runs on a thread pool thread. The worker's events call into MainWindow,
-                    ' which is created further below.
-                    ThreadPool.QueueUserWorkItem(AddressOf StartSyncWorker)
+                    ' Runs on a thread pool thread once MainWindow is shown, because the
+                    ' worker's events call into MainWindow, which is created further below.
                 End If
             End If
 
@@ -1042,13 +1044,16 @@ Public Module MainModule
             SplashWindow.StatusText = "Anwendung starten..."
             MainWindow = New MainForm()
             MainWindow.LogoutVisible = loginDialog
+            If SyncWorker IsNot Nothing Then
+                AddHandler MainWindow.Shown, Sub(sender As Object, e As EventArgs) ThreadPool.QueueUserWorkItem(AddressOf StartSyncWorker)
+            End If
 
             SplashWindow.Close()
 
         Catch ex As Exception
             ExceptionDialog.Exception = ex
-            ' Ignore continues to Application.Run with whatever MainWindow holds.
-            If ExceptionDialog.ShowDialog() <> DialogResult.Ignore Then
+            ' Ignore continues to Application.Run only if MainWindow exists.
+            If ExceptionDialog.ShowDialog() <> DialogResult.Ignore OrElse MainWindow Is Nothing Then
                 Application.Exit()
                 Return 4
             End If
@@ -1125,7 +1130,7 @@ Public Module MainModule
                 cmdBer.Parameters.Add(New DbParameter("@anm_zeit", DbConnection.LoginTime))
 
                 cmdBer.Parameters.Add(New DbParameter("@mit_id", mit_id))
-                cmdBer.Parameters.Add(New DbParameter("@mit_id", ber_id))
+                cmdBer.Parameters.Add(New DbParameter("@ber_id", ber_id))
 
                 cmdBer.Execute()
             End If
@@ -1378,22 +1383,40 @@ Public Module MainModule
     End Sub
 
     Private Sub RefreshAuftragTask()
+        If MainWindow.InvokeRequired Then
+            MainWindow.BeginInvoke(New MethodInvoker(AddressOf RefreshAuftragTask))
+            Return
+        End If
         If MainWindow.AuftragTask IsNot Nothing Then
             MainWindow.AuftragTask.Refresh()
         End If
     End Sub
 
     Private Sub RefreshCell(id As Integer, timestamp As Date, syncStatus As Integer, syncSent As DateTime)
+        If MainWindow.InvokeRequired Then
+            MainWindow.BeginInvoke(New Action(Of Integer, Date, Integer, DateTime)(AddressOf RefreshCell),
+                                   id, timestamp, syncStatus, syncSent)
+            Return
+        End If
         If MainWindow.Calendar IsNot Nothing Then
             MainWindow.Calendar.RefreshCell(id, timestamp, syncStatus, syncSent)
         End If
     End Sub
 
     Private Sub RefreshSyncProgressBar(count As Integer, total As Integer, syncStep As String)
+        If MainWindow.InvokeRequired Then
+            MainWindow.BeginInvoke(New Action(Of Integer, Integer, String)(AddressOf RefreshSyncProgressBar),
+                                   count, total, syncStep)
+            Return
+        End If
         MainWindow.ToolBarForm.SyncProgressBar.Refresh(count, total, syncStep)
     End Sub
 
     Private Sub InitializingDone()
+        If MainWindow.InvokeRequired Then
+            MainWindow.BeginInvoke(New MethodInvoker(AddressOf InitializingDone))
+            Return
+        End If
         MainWindow.ToolBarForm.SyncProgressBar.Done = True
     End Sub
 
