@@ -75,7 +75,7 @@ Partial Public Class MitarbeiterDialog
                 Return True
             End If
         End If
-        Return CheckRights("M", True)
+        Return CheckRights("M", showMessage)
     End Function
 
 #End Region
