@@ -330,7 +330,7 @@ Partial Public Class MitarbeiterDialog
                           "AND t1.PLA_STATUS != t2.PLA_STATUS " & _
                           "AND t2.PLA_STATUS IN ('ARBEITSZEIT', 'PAUSE','BEREITSCHAFT', 'ABWESEND') " & _
                           "AND t2.PLA_MIT_ID = " & CInt(IndexValue) & " " & _
-                          "AND t2.PLA_BEGINN >= '" & calTimestamp.Value & "'", True))
+                          "AND t2.PLA_BEGINN >= '" & CDate(calTimestamp.Value).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", True))
 
             If erg > 0 Then
 
@@ -345,7 +345,7 @@ Partial Public Class MitarbeiterDialog
                 Dim iRet As DialogResult = MessageBox.Show(strMessage, "Plan bearbeiten", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
                 If iRet = DialogResult.Yes Then
-                    DbCommand.ExecuteNonQuery("DELETE FROM ST_PLAN WHERE PLA_TYP = 2 And PLA_MIT_ID = " & CInt(IndexValue) & " AND PLA_BEGINN >= '" & calTimestamp.Value & "'", True)
+                    DbCommand.ExecuteNonQuery("DELETE FROM ST_PLAN WHERE PLA_TYP = 2 And PLA_MIT_ID = " & CInt(IndexValue) & " AND PLA_BEGINN >= '" & CDate(calTimestamp.Value).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", True)
                 End If
 
             End If
