@@ -430,7 +430,7 @@ Partial Public Class PatientDialog
         Me.UpdateInterface()
         Return True
       Else
-        Return True
+        Return dtsPatient.GetString("PAT_STATUS") = "D"
       End If
     End If
     Return False
