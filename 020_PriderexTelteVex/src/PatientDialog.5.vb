@@ -24,7 +24,9 @@ Partial Public Class PatientDialog
 
                 Next
             End If
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
 
         If XmlInterface.Active("default") Then
@@ -345,7 +347,7 @@ Partial Public Class PatientDialog
     Private Sub GeschlechtChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboGeschlecht.ValueChanged
         If cboGeschlecht.Value.ToString <> m_SaveGeschlecht Then
 
-            Dim anredeKurz As String = ""
+            Dim anredeKurz As String = cboAnredeKurz.Text
 
             If cboAnredeKurz.Text = "" OrElse cboAnredeKurz.Text = Database.Format.AnredeKurz(m_SaveGeschlecht, m_SaveGeburtsdatum) Then
                 anredeKurz = Database.Format.AnredeKurz(cboGeschlecht.Value.ToString, m_SaveGeburtsdatum)
