@@ -119,7 +119,7 @@ Public Class PatientGrid
 		End If
 		' A list that includes deleted rows is never cached, so other views reading the cache keep
 		' getting active rows only.
-		If Not setShowDeleted.GetBoolean Then
+		If DataConvert.ReadInteger(Me.Gruppe) = 0 AndAlso Not setShowDeleted.GetBoolean Then
 			DataSetFactory.Set(TableName, Name, Data)
 		End If
 		grdPatient.DataSource = Data
@@ -280,7 +280,7 @@ Public Class PatientGrid
 				Dim image As Image = MainWindow.GetCategoryIcons().GetIcon(categoryId)
 
 				If image IsNot Nothing Then
-					e.Row.Cells("PAT_KAT_NAME").Image = New Bitmap(image)
+					e.Row.Cells("PAT_KAT_NAME").Image = image
 				End If
 			End If
 		End If
