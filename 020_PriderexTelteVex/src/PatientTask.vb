@@ -459,9 +459,8 @@ Public Class PatientTask
                     If katId > 0 Then
                         Dim img As Image = MainModule.MainWindow.GetCategoryIcons.GetIcon(katId)
                         If img IsNot Nothing Then
-                            ' A new Bitmap is made for each row instead of handing out the shared
-                            ' icon image.
-                            e.Row.Cells("PAT_KAT_NAME").Image = New Bitmap(img)
+                            ' The shared icon image is handed out to each row.
+                            e.Row.Cells("PAT_KAT_NAME").Image = img
                         End If
                     End If
                 End If
