@@ -138,7 +138,7 @@ Partial Public Class PatientTerminSearchDialog
       ' used.
       Dim intWegezeit As Integer = 0
 
-      Dim dbcAdress As New DbCommand
+      Using dbcAdress As New DbCommand
 
       If Not Me.cboAuftrag.Value Is DBNull.Value Then
         dbcAdress.CommandText = "select AUF_WEGEZEIT from ST_AUFTRAG where AUF_ID = ?"
@@ -146,6 +146,7 @@ Partial Public Class PatientTerminSearchDialog
 
         intWegezeit = DataConvert.ReadInteger(dbcAdress.Execute)
       End If
+      End Using
 
       ' -> Wegezeit vom Auftrag vorhanden?
       If intWegezeit = 0 Then
@@ -163,6 +164,8 @@ Partial Public Class PatientTerminSearchDialog
     ' The staff filter is passed only when a staff member is chosen.
     If Not Me.cboMitarbeiter.Value Is DBNull.Value Then
       Me.dbcFind.GetParameter("@mit_id").ValueObject = Me.cboMitarbeiter.Value
+    Else
+      Me.dbcFind.GetParameter("@mit_id").ValueObject = DBNull.Value
     End If
 
     frm = New WaitForm(Me.dbcFind, "Termine werden gesucht, bitte haben Sie einen Moment Geduld.")
@@ -206,6 +209,7 @@ Partial Public Class PatientTerminSearchDialog
       Dim gr As GridEXGroup = Me.grdTermin.RootTable.Groups(0)
 
       If gr.HeaderCaption = "Datum" Then
+        ' Starts at row 1: the first date stays open, so SelectFirst below selects the first hit.
         For i As Integer = 1 To Me.grdTermin.RowCount - 1
           Try
             Dim row As GridEXRow = Me.grdTermin.GetRow(i)
