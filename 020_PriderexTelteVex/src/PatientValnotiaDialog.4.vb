@@ -400,6 +400,9 @@ Partial Public Class PatientValnotiaDialog
                         Me.Close()
                         Exit Sub
                     End If
+                Else
+                    Me.Close()
+                    Exit Sub
                 End If
             End If
 
