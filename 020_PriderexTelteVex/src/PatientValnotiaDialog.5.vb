@@ -175,7 +175,7 @@ Partial Public Class PatientValnotiaDialog
 		dbcUpdate.GetParameter("@pat_id").ValueObject = Patient
 		dbcUpdate.GetParameter("@vorname").Value = txtVorname.Text
 
-		dbcUpdate.GetParameter("@geburtsdatum").ValueObject = New Date((calGeburtstag.Value.Year - numAlter.Value), calGeburtstag.Value.Month, calGeburtstag.Value.Day)
+		dbcUpdate.GetParameter("@geburtsdatum").ValueObject = calGeburtstag.Value.Date.AddYears(-CInt(numAlter.Value))
 		dbcUpdate.GetParameter("@datum").ValueObject = calDatum.Value
 		dbcUpdate.GetParameter("@kinder").ValueObject = numKinder.Value
 		dbcUpdate.GetParameter("@erwachsene").ValueObject = numErwachsene.Value
