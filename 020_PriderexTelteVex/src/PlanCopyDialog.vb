@@ -29,7 +29,7 @@ Public Class PlanCopyDialog
         End Get
         Set(ByVal Value As Date)
             ' Woche auf Montag normalisieren
-            m_Datum = Value.AddDays(1 - Value.DayOfWeek)
+            m_Datum = Value.AddDays(-((CInt(Value.DayOfWeek) + 6) Mod 7))
 
             Dim ds As New DataSet
             Dim dt As New DataTable("KW")
@@ -41,6 +41,7 @@ Public Class PlanCopyDialog
             ds.Tables.Add(dt)
 
             Dim Woche As Integer
+            Dim Jahr As Integer
             ' Seeded with the plan's own week, so if the range starts in that week, it gets no
             ' row.
             Dim KwAlt As Integer = DatePart(DateInterval.WeekOfYear, m_Datum, FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays)
@@ -59,6 +60,7 @@ Public Class PlanCopyDialog
             KwDatumEnde = KwDatum.AddYears(1).AddDays(-1)
             While KwDatumEnde.Subtract(KwDatum).TotalDays > 0
                 Woche = DatePart(DateInterval.WeekOfYear, KwDatum, FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays)
+                Jahr = KwDatum.Year
 
                 ' For late-December days this can return 53. If that week's Monday and Thursday
                 ' fall in different years, the Thursday's year owns the week, so it is relabelled
@@ -66,6 +68,7 @@ Public Class PlanCopyDialog
                 If Woche = 53 Then
                     If KwDatum.AddDays(1 - KwDatum.DayOfWeek).Year <> KwDatum.AddDays(4 - KwDatum.DayOfWeek).Year Then
                         Woche = 1
+                        Jahr = KwDatum.AddDays(4 - KwDatum.DayOfWeek).Year
                     End If
                 End If
 
@@ -75,7 +78,7 @@ Public Class PlanCopyDialog
                     dr = dt.NewRow
                     dr("Selected") = False
                     dr("KW_NUMMER") = Woche
-                    dr("KW_JAHR") = KwDatum.Year
+                    dr("KW_JAHR") = Jahr
                     dr("KW_BEGINN") = KwDatum
                     dr("KW_ENDE") = KwDatum.AddDays(6)
                     dt.Rows.Add(dr)
