@@ -57,12 +57,13 @@ Public Class PositionGrid
     Return Database.DbLayout.LoadLayout(Me.Name)
   End Function
   Public Overrides Sub OnPrintReport()
-    Dim dlg = New ReportGrid
-    dlg.ReportBereich = "Positionen"
-    dlg.Caller = Me
-    If (dlg.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-      Print(dlg.ReportName)
-    End If
+    Using dlg = New ReportGrid
+      dlg.ReportBereich = "Positionen"
+      dlg.Caller = Me
+      If (dlg.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+        Print(dlg.ReportName)
+      End If
+    End Using
   End Sub
   Public Overrides Sub Print(Optional reportName As String = "")
     MyBase.Print(reportName)
