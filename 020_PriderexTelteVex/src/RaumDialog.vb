@@ -584,9 +584,11 @@ Public Class RaumDialog
         If System.Windows.Forms.Control.ModifierKeys = System.Windows.Forms.Keys.Alt Then
             Select Case charCode
                 Case "w"c
-                    Dim ce As New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnSchichtwechsel)
-                    CommandButtonClickHandler(Me, ce)
-                    Return True
+                    If setSchichtwechsel.GetBoolean AndAlso btnSchichtwechsel.Enabled Then
+                        Dim ce As New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnSchichtwechsel)
+                        CommandButtonClickHandler(Me, ce)
+                        Return True
+                    End If
             End Select
         End If
         Return MyBase.ProcessDialogChar(charCode)
