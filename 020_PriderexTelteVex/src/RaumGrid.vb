@@ -118,6 +118,7 @@ Partial Public Class RaumGrid
         If dlgReportGrid.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Me.Print(dlgReportGrid.ReportName)
         End If
+        dlgReportGrid.Dispose()
     End Sub
 
     Public Overrides Sub Print(Optional reportName As String = "")
