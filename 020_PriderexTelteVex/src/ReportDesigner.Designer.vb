@@ -956,6 +956,7 @@ Partial Class ReportDesigner
         Me.dbcInsert.Parameters.Add(Me.dbpInsertText)
         Me.dbcInsert.Parameters.Add(Me.dbpInsertDatum)
         Me.dbcInsert.Parameters.Add(Me.dbpInsertKommentar)
+        Me.dbcInsert.Parameters.Add(Me.dbpInsertBereich)
         Me.dbcInsert.UpdatedRowSource = System.Data.UpdateRowSource.None
         '
         'dbpInsertBenKurz
