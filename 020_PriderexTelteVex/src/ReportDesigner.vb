@@ -179,6 +179,7 @@ Public Class ReportDesigner
 				dbcInsert.GetParameter("@bereich").Value = ReportBereich
 				dbcInsert.Execute()
 			End If
+			ReportText = rep_text
 		End If
 
 		Save = True
@@ -554,6 +555,10 @@ Public Class ReportDesigner
 				cmbClassName.Enabled = True
 			End If
 		Next
+		' A box whose text did not change raises no event, so every flag is re-armed here.
+		ExecuteCboClassName = True
+		ExecuteCboFontName = True
+		ExecuteCboFontSize = True
 	End Sub
 
 	''' <summary>
@@ -726,7 +731,6 @@ Public Class ReportDesigner
 		Dim fn As String
 		Dim rep As ActiveReports.ActiveReport
 		Dim ds As Object
-		Dim cs As String
 		Dim ui As System.Collections.Hashtable
 		Dim pv As String
 		Dim iPos As Integer
@@ -839,24 +843,16 @@ Public Class ReportDesigner
 			End Select
 		End If
 		' Set ConnectionString
-		cs = "Password=""" & DbCommand.DefaultConnection.Password & """"
-		' The password is appended only when the connection string has no "password=" of its own;
-		' the check ignores case. For example, "Data Source=db;Initial Catalog=st;" has its
-		' trailing semicolon trimmed and then gets ";Password=" plus the quoted password.
+		' The password is not put into the designer's report, so the saved layout does not hold
+		' it. ReportViewer adds it when it runs the report, the preview included.
 		Select Case DbConnection.Provider
 			Case DataProvider.OleDb
 				CType(ds, ActiveReports.DataSources.OleDBDataSource).ConnectionString = DbCommand.DefaultConnection.ConnectionString
-				If CType(ds, ActiveReports.DataSources.OleDBDataSource).ConnectionString.ToLower().IndexOf("password=") < 0 Then
-					CType(ds, ActiveReports.DataSources.OleDBDataSource).ConnectionString = CType(ds, ActiveReports.DataSources.OleDBDataSource).ConnectionString.TrimEnd(";"c) & ";" & cs
-				End If
 				' Only the OleDb source gets a command timeout of zero; the SqlClient source keeps
 				' its default.
 				CType(ds, ActiveReports.DataSources.OleDBDataSource).CommandTimeout = 0
 			Case DataProvider.SqlClient
 				CType(ds, ActiveReports.DataSources.SqlDBDataSource).ConnectionString = DbCommand.DefaultConnection.ConnectionString
-				If CType(ds, ActiveReports.DataSources.SqlDBDataSource).ConnectionString.ToLower().IndexOf("password=") < 0 Then
-					CType(ds, ActiveReports.DataSources.SqlDBDataSource).ConnectionString = CType(ds, ActiveReports.DataSources.SqlDBDataSource).ConnectionString.TrimEnd(";"c) & ";" & cs
-				End If
 		End Select
 		rep.DataSource = CType(ds, Object)
 		' Initialize report user data
@@ -1046,6 +1042,7 @@ Public Class ReportDesigner
 					repView.PreviewMode = True
 					repView.Report = rep
 					repView.ShowDialog()
+					repView.Dispose()
 			End Select
 		Catch exc As InvalidCastException
 		End Try
@@ -1087,7 +1084,7 @@ Public Class ReportDesigner
 			End If
 		Else
 			' A suppressed event only re-arms the flag, so the next change is applied. The flag
-			' stays False until one change event consumes it.
+			' stays False until one change event consumes it or the toolbar refresh ends.
 			ExecuteCboClassName = True
 		End If
 	End Sub
