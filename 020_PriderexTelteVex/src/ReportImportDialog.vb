@@ -91,10 +91,20 @@ Public Class ReportImportDialog
                         ' The existing row is set to status 'I' before the new row is stored as
                         ' 'A'.
                         DbCommand.ExecuteNonQuery("update ST_REPORT set REP_STATUS = 'I' where REP_ID = " & DataConvert.Write(dst.GetInteger("REP_ID")), True)
-                        InsertReport(reportName, reportText, reportDate, "A", reportKommentar, reportBereich)
+                        If Not InsertReport(reportName, reportText, reportDate, "A", reportKommentar, reportBereich) Then
+                            Dim restore As New DbCommand(CommandType.Text, "update ST_REPORT set REP_STATUS = 'A' where REP_ID = @id")
+                            restore.Parameters.Add(New DbParameter("@id", GetType(Integer), dst.GetInteger("REP_ID")))
+                            restore.Execute()
+                            MessageBox.Show("Fehler beim Einlesen von """ & fileName & """.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        End If
                     Else
                         DbCommand.ExecuteNonQuery("update ST_REPORT set REP_STATUS = 'I' where REP_ID = " & DataConvert.Write(dst.GetInteger("REP_ID")), True)
-                        InsertReport(reportName, reportText, reportDate, "A", reportKommentar, reportBereich)
+                        If Not InsertReport(reportName, reportText, reportDate, "A", reportKommentar, reportBereich) Then
+                            Dim restore As New DbCommand(CommandType.Text, "update ST_REPORT set REP_STATUS = 'A' where REP_ID = @id")
+                            restore.Parameters.Add(New DbParameter("@id", GetType(Integer), dst.GetInteger("REP_ID")))
+                            restore.Execute()
+                            MessageBox.Show("Fehler beim Einlesen von """ & fileName & """.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        End If
                     End If
                 End If
             End If
@@ -197,6 +207,7 @@ Public Class ReportImportDialog
                 End If
             Else
                 MessageBox.Show("Es können nur ActiveReports-Druckvorlagen (*.rpx) importiert werden.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                m_FileName = ""
                 Exit Sub
             End If
         Else
