@@ -125,6 +125,7 @@ Public Class ReportViewer
           Catch ex As Exception
             MessageBox.Show("Die Druckvorlage """ + ReportName + """ konnte nicht geöffnet werden.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Close()
+            Exit Sub
           End Try
         End If
       End With
@@ -193,7 +194,7 @@ Public Class ReportViewer
         Case DataProvider.SqlClient
           With CType(tDS, DataDynamics.ActiveReports.DataSources.SqlDBDataSource)
             .ConnectionString = DbCommand.DefaultConnection.ConnectionString
-            If .ConnectionString.IndexOf("password=") < 0 Then
+            If .ConnectionString.ToLower.IndexOf("password=") < 0 Then
               .ConnectionString = .ConnectionString.TrimEnd(";"c) + ";" + tPasswordText
             End If
             ' 60 * 60 = 3600 seconds, so SQL Server queries may run for one hour.
