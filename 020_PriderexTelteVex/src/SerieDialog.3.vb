@@ -459,6 +459,7 @@ Partial Public Class SerieDialog
                     selected = tabBesprechung
                 End If
             Case TerminTyp.Gruppe
+                tabBottom.TabPages.Add(tabPatienten)
                 tabBottom.TabPages.Add(tabLeistungen)
                 tabBottom.TabPages.Add(tabRessourcen)
             Case TerminTyp.Abwesenheit, TerminTyp.Urlaub, TerminTyp.Privat
