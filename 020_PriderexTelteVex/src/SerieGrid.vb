@@ -44,7 +44,7 @@ Public Class SerieGrid
         EditRights = "S"
 
         ' Default-Werte für die Filter
-        m_SaveBeginn = Date.Today.AddDays(1 - Today.DayOfWeek)
+        m_SaveBeginn = Date.Today.AddDays(-((CInt(Today.DayOfWeek) + 6) Mod 7))
         ' The default range is TerminHorizont days long, by default 42. Monday plus 42 is the
         ' Monday six weeks later.
         m_SaveEnde = m_SaveBeginn.AddDays(setHorizont.GetInteger())
