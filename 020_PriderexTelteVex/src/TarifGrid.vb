@@ -10,10 +10,15 @@ Public Class TarifGrid
             Return m_Mandant
         End Get
         Set
+            If m_MandantIK IsNot Nothing AndAlso Me.Text.EndsWith(": " & m_MandantIK) Then
+                Me.Text = Me.Text.Substring(0, Me.Text.Length - m_MandantIK.Length - 2)
+            End If
             m_Mandant = Value
             If m_Mandant IsNot DBNull.Value Then
                 m_MandantIK = DataConvert.ReadString(DbCommand.ExecuteScalar("select MAN_IK from ST_MANDANT where MAN_ID = " & DataConvert.Write(m_Mandant), True))
                 Me.Text = Me.Text & ": " & m_MandantIK
+            Else
+                m_MandantIK = Nothing
             End If
         End Set
     End Property
@@ -45,6 +50,9 @@ Public Class TarifGrid
                 grdTarif.RootTable.Groups.Add(gridEXGroup1)
             End If
         Else
+            For i As Integer = grdTarif.RootTable.Groups.Count - 1 To 0 Step -1
+                If grdTarif.RootTable.Groups(i).Column Is col Then grdTarif.RootTable.Groups.RemoveAt(i)
+            Next
             col.Visible = False
         End If
 
