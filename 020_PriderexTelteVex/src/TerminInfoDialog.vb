@@ -32,11 +32,13 @@ Public Class TerminInfoDialog
     Public Overloads Overrides Sub Fill()
         ' Cleared first so a repeated Fill does not add to the rows of an earlier load.
         dtsTermin.Clear()
-        ' Guid takes precedence over Id. Only one of the two parameters is assigned here.
+        ' Guid takes precedence over Id. The parameter not used is reset to Nothing.
         If Guid Is Nothing Then
             dbcTermin.GetParameter("@ter_id").ValueObject = Id
+            dbcTermin.GetParameter("@ter_guid").ValueObject = Nothing
         Else
             dbcTermin.GetParameter("@ter_guid").ValueObject = Guid
+            dbcTermin.GetParameter("@ter_id").ValueObject = Nothing
         End If
         dbcTermin.Fill(dtsTermin.DataSet)
         ' On errors the grid stays unbound.
