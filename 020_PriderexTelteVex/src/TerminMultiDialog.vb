@@ -106,7 +106,7 @@ Public Class TerminMultiDialog
         Dim Vector As Double = 0
         ' If the selected booking is not in the loaded group, OriginalBegin stays at MinValue and
         ' the shift is 0, so times stay unchanged.
-        If OriginalBegin > DateTime.MinValue Then Vector = CalculateTimeVector(OriginalBegin, Me.NeueZeit)
+        If OriginalBegin > DateTime.MinValue AndAlso Me.NeueZeit > DateTime.MinValue Then Vector = CalculateTimeVector(OriginalBegin, Me.NeueZeit)
         ' Alle neuen Termine in MultiDialog berechnen
         For Each Row In dtsZiel.Tables(0).Rows
             ' Every booking of the group gets the same shift, so the gaps between bookings and
@@ -256,6 +256,7 @@ Public Class TerminMultiDialog
                     Filter &= " or TER_GER_ID = " & GeraetId
                     Filter &= " )"
                     If dtsZiel.Tables("ST_TERMIN").Select(Filter).Length > 0 Then
+                        IsMitarbeiter = False : IsRaum = False : IsGeraet = False
                         c = Drawing.Color.Goldenrod
                         m_HasConflict = True
                     Else
@@ -438,6 +439,7 @@ Public Class TerminMultiDialog
             Me.dbcUpdateTermin.GetParameter("@multi").ValueObject = False
 
             Me.dbcUpdateTermin.Execute()
+            If Me.dbcUpdateTermin.HasErrors Then Return False
         Next
 
         Return True
