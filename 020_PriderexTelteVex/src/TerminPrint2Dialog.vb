@@ -384,6 +384,8 @@ Public Class TerminPrint2Dialog
               e.Graphics.DrawString(ctl.Text, printFont, textBrush, rectF)
             End If
           End If
+          printFont.Dispose()
+          stringF.Dispose()
         ElseIf TypeOf (ctl) Is RichTextBoxEx Then
           CType(ctl, RichTextBoxEx).DrawText(e,
                 CInt(m_Ratio * dx) - m_Margin.Left,
@@ -421,6 +423,7 @@ Public Class TerminPrint2Dialog
       .Location = MyBase.GetCenter
     }
     f.ShowDialog()
+    f.Dispose()
   End Sub
 
 End Class
