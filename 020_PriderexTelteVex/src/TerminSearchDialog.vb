@@ -505,6 +505,9 @@ Public Class TerminSearchDialog
                     _guid = Guid.NewGuid
                     _serId.Clear()
                     _all.Clear()
+                    _terId = -1
+                    _vorbereitung = False
+                    _nachbereitung = False
                     .BeginTransaction()
                     For Each _row As DataRow In Me.dtsTermin.Rows
                         If DataConvert.ReadInteger(_row("TREFFER")) = treffer Then
@@ -529,8 +532,8 @@ Public Class TerminSearchDialog
                                     Exit For
                                 End If
                                 terminId = _data.GetInteger("ResultId")
+                                _serId.Add(terminId)
                                 If _nachbereitung Then
-                                    _serId.Add(terminId)
                                     If _terId > 0 Then
                                         Common.DbCommand.ExecuteNonQuery("UPDATE ST_TERMIN SET TER_NACHBEREITUNG = 1 WHERE TER_ID = " & DataConvert.Write(_terId), True)
                                     End If
@@ -551,6 +554,7 @@ Public Class TerminSearchDialog
                                 End If
                                 terminId = _data.GetInteger("ResultId")
                                 _terId = terminId
+                                _nachbereitung = True
                                 If _vorbereitung AndAlso _serId.Count > 0 Then
                                     For Each id As Integer In _serId
                                         Common.DbCommand.ExecuteNonQuery("UPDATE ST_TERMIN SET TER_GUID = " & DataConvert.Write(_guid) & ", Modified = 2, TER_SYNC_STATUS = 0, TER_SYNC_SENT = null, TER_SYNC_RECEIVED = null WHERE TER_ID = " & DataConvert.Write(id), True)
