@@ -191,14 +191,12 @@ Public Class TerminTask
 
         ' The date is set first so the calendar shows the appointment's day.
         MainWindow.Datum = terBeginn
-        If MainWindow.Calendar IsNot Nothing Then
-            ' If the cell is not in the current calendar, the calendar for the employee, room and
-            ' device is opened. Calendar is checked again because it may still be Nothing.
-            If Not MainWindow.Calendar.SelectCell(terId) Then
-                MainWindow.ShowKalender(terMitId, terRauId, terGerId)
-                If MainWindow.Calendar IsNot Nothing Then
-                    MainWindow.Calendar.SelectCell(terId)
-                End If
+        ' If no calendar is open or the cell is not in the current calendar, the calendar for the
+        ' employee, room and device is opened. Calendar is checked again because it may still be Nothing.
+        If MainWindow.Calendar Is Nothing OrElse Not MainWindow.Calendar.SelectCell(terId) Then
+            MainWindow.ShowKalender(terMitId, terRauId, terGerId)
+            If MainWindow.Calendar IsNot Nothing Then
+                MainWindow.Calendar.SelectCell(terId)
             End If
         End If
     End Sub
