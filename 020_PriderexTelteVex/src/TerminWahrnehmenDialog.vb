@@ -243,7 +243,7 @@ Public Class TerminWahrnehmenDialog
 
             ' A failed transfer does not stop the loop. It is only collected and reported once at
             ' the end.
-            If Not Database.DbTermin.Update(tid, Nothing) Then conflict = True
+            If Not Database.DbTermin.Update(dr("TER_ID"), Nothing) Then conflict = True
           Next
 
         End If
