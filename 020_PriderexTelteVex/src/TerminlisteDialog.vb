@@ -207,6 +207,7 @@ Public Class TerminlisteDialog
         Ansicht.Parameters.Add("@BEN_KURZ", DbConnection.UserName)
         Ansicht.Parameters.Add("@ANM_ZEIT", DbConnection.LoginTime.ToString())
         Ansicht.ShowDialog()
+        Ansicht.Dispose()
 
     End Sub
 
