@@ -300,7 +300,7 @@ Public Class ToolBarForm
                     RaiseEvent DeactivateClicked()
                     Exit Select
             End Select
-        Catch ex As InvalidCastException
+        Catch ex As InvalidCastException When Not TypeOf e.Button Is DotNetToolbarButtonItem
         End Try
     End Sub
 
