@@ -117,8 +117,9 @@ Public Class PrintTests
     ''' </summary>
     <Fact>
     Public Sub AppointmentListPrintsFromItsPreview()
+        ' On the Wednesday of the week that the list opens on (Monday to Friday).
         Dim patId As Integer = TelteVexDatabase.Insert("PRC_INSERT_PATIENT", "@nachname", "Gitterdruck", "@vorname", "Greta")
-        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", Today.AddDays(2).AddHours(8), "@ende", Today.AddDays(2).AddHours(9), "@pat_id", patId, "@status", "TERMINIERT")
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", Today.AddDays(3 - Today.DayOfWeek).AddHours(8), "@ende", Today.AddDays(3 - Today.DayOfWeek).AddHours(9), "@pat_id", patId, "@status", "TERMINIERT")
         Dim since As Date = Date.Now
         Using boxes As New MessageBoxes, printouts As New Printouts, liste As New TerminGrid
             liste.Show()
