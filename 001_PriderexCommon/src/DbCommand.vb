@@ -762,10 +762,13 @@ Public NotInheritable Class DbCommand
         If pos >= 0 Then
             doClose = DbConnection.OpenConnection(cmd.Connection)
             cmd.CommandText = cmdText.Substring(0, pos)
-            recsAffected = cmd.ExecuteNonQuery
-            If doClose Then
-                DbConnection.CloseConnection(cmd.Connection)
-            End If
+            Try
+                recsAffected = cmd.ExecuteNonQuery
+            Finally
+                If doClose Then
+                    DbConnection.CloseConnection(cmd.Connection)
+                End If
+            End Try
         End If
         Return recsAffected
     End Function

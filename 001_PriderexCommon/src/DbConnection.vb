@@ -185,9 +185,12 @@ Public NotInheritable Class DbConnection
         Case DataProvider.SqlClient
           Dim sc As New SqlCommand("select schemadate from sysservers", New SqlConnection(GetMasterConnectionString(DataProvider.SqlClient)))
           sc.Connection.Open()
-          Dim dt As DateTime = DataConvert.ReadDateTime(sc.ExecuteScalar)
-          sc.Connection.Close()
-          Return dt
+          Try
+            Dim dt As DateTime = DataConvert.ReadDateTime(sc.ExecuteScalar)
+            Return dt
+          Finally
+            sc.Connection.Close()
+          End Try
       End Select
     End Get
   End Property
@@ -618,8 +621,11 @@ Public NotInheritable Class DbConnection
             .CommandText = "CREATE DATABASE [" & Replace(Me.InitialCatalog, "]", "]]") & "];"
             .Connection = c
             c.Open()
-            .ExecuteNonQuery()
-            c.Close()
+            Try
+              .ExecuteNonQuery()
+            Finally
+              c.Close()
+            End Try
           End With
       End Select
       Return True
@@ -709,8 +715,11 @@ Public NotInheritable Class DbConnection
                   .CommandText = "alter database [" & Replace(Me.InitialCatalog, "]", "]]") & "] set multi_user with rollback immediate"
                   .Connection = DirectCast(c, SqlClient.SqlConnection)
                   c.Open()
-                  .ExecuteNonQuery()
-                  c.Close()
+                  Try
+                    .ExecuteNonQuery()
+                  Finally
+                    c.Close()
+                  End Try
                 End With
             End Select
           End If
