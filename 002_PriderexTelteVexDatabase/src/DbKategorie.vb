@@ -57,6 +57,7 @@ Public Class DbKategorie
                         Dim strMandantIk As String = DataConvert.ReadString(dr("MAN_IK"))
                         Dim strFilename As String = IO.Path.GetTempFileName
 
+                        Try
                         If XmlDll.FillXml("<kategorie mandant=" & DataConvert.Quote(strMandantIk) & " />", strFilename) > 0 Then
                             Dim doc As New XmlDocument
                             Try
@@ -106,8 +107,10 @@ Public Class DbKategorie
                                     End If
                                 End If
                             Next
-                            IO.File.Delete(strFilename)
                         End If
+                        Finally
+                            IO.File.Delete(strFilename)
+                        End Try
                     Next
                 End If
             Catch ex As DllNotFoundException

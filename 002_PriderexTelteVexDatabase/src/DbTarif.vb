@@ -56,6 +56,7 @@ Public Class DbTarif
                     For Each l_MandantRow As DataRow In l_MandantDataSet.Rows
                         Dim l_MandantIk = DataConvert.ReadString(l_MandantRow("MAN_IK"))
                         Dim l_TempFile As String = System.IO.Path.GetTempFileName()
+                        Try
                         Dim l_Count As Integer = XmlInterface.XmlDll.FillXml("<tarif mandant=" & DataConvert.Quote(l_MandantIk) & " />", l_TempFile)
                         If l_Count > 0 Then
                             Dim l_Document As New System.Xml.XmlDocument
@@ -105,8 +106,10 @@ Public Class DbTarif
 
                                 End If
                             Next
-                            System.IO.File.Delete(l_TempFile)
                         End If
+                        Finally
+                            System.IO.File.Delete(l_TempFile)
+                        End Try
                     Next
                 End If
             Catch ex As System.DllNotFoundException
