@@ -115,8 +115,11 @@ Public Class SmsWatcher
         ' pass is marked active.
         If Not ActiveFlag Then
             ActiveFlag = True
-            TerminReader.CheckAppointments()
-            ActiveFlag = False
+            Try
+                TerminReader.CheckAppointments()
+            Finally
+                ActiveFlag = False
+            End Try
         End If
     End Sub
 
