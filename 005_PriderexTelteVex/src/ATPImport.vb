@@ -59,7 +59,7 @@ Public Class ATPImport
 			' skips unchanged rows as well as rows with no surname.
 			If PersonReader.Nachname > "" Then
 				If ATPPersonReader.InsertFromATP(PersonReader) Then
-					If Log IsNot Nothing Then Log.Text += PersonReader.Nachname & ", " & PersonReader.Vorname & vbNewLine
+					If Log IsNot Nothing Then ShowText(Log, PersonReader.Nachname & ", " & PersonReader.Vorname & vbNewLine, True)
 				End If
 			End If
 		End While
@@ -98,16 +98,28 @@ Public Class ATPImport
 		End If
 	End Sub
 
+	' Elapsed runs on a pool thread, so the text is set on the control's own thread.
+	Private Shared Sub ShowText(control As Windows.Forms.Control, text As String, append As Boolean)
+		If control.InvokeRequired Then
+			control.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() ShowText(control, text, append)))
+		ElseIf append Then
+			control.Text += text
+		Else
+			control.Text = text
+		End If
+	End Sub
+
 	Private Sub ImportHandler(ByVal obj As Object, e As Timers.ElapsedEventArgs)
 		If Status IsNot Nothing Then
-			Status.Text = "Schnittstelle aktiv"
+			Dim statusText As String = "Schnittstelle aktiv"
 			If e IsNot Nothing Then
 				' Gives 1 to 3 dots as a running indicator. For example, second 7 gives 7 Mod 3 =
 				' 1, so the loop runs twice.
 				For i As Integer = 0 To e.SignalTime.Second Mod 3
-					Status.Text += "."
+					statusText += "."
 				Next
 			End If
+			ShowText(Status, statusText, False)
 		End If
 		Import()
 	End Sub
