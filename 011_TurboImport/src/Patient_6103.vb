@@ -118,7 +118,7 @@ Public Class Patient_6103
         Try
             Dim dest As String = String.empty
             Dim sio As New XmlInterface
-            sio.InsertXml(xml, xml2, dest, 1000)
+            If sio.InsertXml(xml, xml2, dest, 1000) < 0 Then Throw New Exception("Der Patient konnte nicht gespeichert werden.")
 
             'Bei aktivierter Synchronisation: anstossen
             If XmlInterface.Active("default") AndAlso XmlInterface.SyncPatient() Then
@@ -131,8 +131,9 @@ Public Class Patient_6103
             End If
 
         Catch ex As Exception
-            ' Any other failure is shown to the user and not rethrown.
+            ' Any other failure is shown to the user and then rethrown.
             MsgBox("Es ist ein Fehler beim Import aufgetreten: " + ex.ToString)
+            Throw
         End Try
     End Sub
 

@@ -132,7 +132,7 @@ Public Class Patient_6301
         Try
             Dim dest As String = String.empty
             Dim sio As New XmlInterface
-            sio.InsertXml(xml, xml2, dest, 1000)
+            If sio.InsertXml(xml, xml2, dest, 1000) < 0 Then Throw New Exception("Der Patient konnte nicht gespeichert werden.")
 
             'Bei aktivierter Synchronisation: anstossen
             If XmlInterface.Active("default") AndAlso XmlInterface.SyncPatient() Then
@@ -145,8 +145,9 @@ Public Class Patient_6301
             End If
 
         Catch ex As Exception
-            ' Any failure other than a missing sync library is shown to the user and not rethrown.
+            ' Any failure other than a missing sync library is shown to the user and then rethrown.
             MsgBox("Es ist ein Fehler beim Import aufgetreten: " + ex.ToString)
+            Throw
         End Try
 
     End Sub

@@ -107,7 +107,7 @@ Public Class Request_6302
 		Try
             Dim errorString = String.Empty
             Dim xi As New XmlInterface
-            xi.InsertXml(inbox, export, errorString, 1000)
+            If xi.InsertXml(inbox, export, errorString, 1000) < 0 Then Throw New Exception("Der Patient konnte nicht gespeichert werden.")
             If XmlInterface.Active("default") Then
                 If XmlInterface.SyncPatient("") Then
                     ' Import to TurboMed
@@ -123,9 +123,9 @@ Public Class Request_6302
                 End If
             End If
         Catch ex As Exception
-			' Errors are shown here and not rethrown, so the caller goes on with the next client
-			' and record.
+			' Errors are shown here and rethrown, so the caller keeps the file.
 			MsgBox("Es ist ein Fehler beim Import aufgetreten: " & ex.ToString)
+			Throw
 		End Try
 
 	End Sub
