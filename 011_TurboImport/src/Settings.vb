@@ -1,7 +1,7 @@
 Public Class Settings
     ''' <summary>
-    ''' This path is relative to the current directory. OnStart and ImportFiles set that to the
-    ''' program folder before any setting is read.
+    ''' This path is relative to the current directory. OnStart, ImportFiles and CreateGdt set that
+    ''' to the program folder before any setting is read.
     ''' </summary>
     Public Shared IniFileName As String = "./TurboMed.ini"
     ''' <summary>
