@@ -38,4 +38,28 @@ Public Class InboxFileDatabaseTests
         Assert.Equal({}, Directory.GetFiles(folder, "2.*"))
     End Sub
 
+    <Fact>
+    Public Sub FileWhosePatientIsNotWrittenIsKeptAsErr()
+        TelteVexDatabase.Open()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "spimport_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim ini As String = Path.Combine(folder, "sp.ini")
+        File.WriteAllText(ini, "[TelteVex]" & vbCrLf & "Active=1" & vbCrLf & "Provider=sql" & vbCrLf & "Server=127.0.0.1,1433" & vbCrLf &
+                               "Database=" & DbCommand.DefaultConnection.InitialCatalog & vbCrLf & "User=sa" & vbCrLf & "Pass=sa" & vbCrLf)
+        XmlInterface.IniFileName = ini
+        Dim written As String = Path.Combine(folder, "1.ini")
+        File.WriteAllText(written, "[InsertXml]" & vbCrLf & "Key=<patient nachname=""SpDrei"" vorname=""Ute"" geburtsdatum=""03.04.1985"" />" & vbCrLf &
+                                   "Data=<patient nachname=""SpDrei"" vorname=""Ute"" geburtsdatum=""03.04.1985"" />" & vbCrLf)
+        ' The data's birth date cannot be read, so this patient is not written.
+        Dim failed As String = Path.Combine(folder, "2.ini")
+        File.WriteAllText(failed, "[InsertXml]" & vbCrLf & "Key=<patient nachname=""SpVier"" vorname=""Udo"" geburtsdatum=""01.02.1980"" />" & vbCrLf &
+                                  "Data=<patient nachname=""SpVier"" vorname=""Udo"" geburtsdatum=""31.02.1980"" />" & vbCrLf)
+
+        Call New SPImportHandler().ImportFile(written)
+        Call New SPImportHandler().ImportFile(failed)
+
+        Assert.Equal({}, Directory.GetFiles(folder, "1.*"))
+        Assert.Equal({Path.Combine(folder, "2.err")}, Directory.GetFiles(folder, "2.*"))
+    End Sub
+
 End Class
