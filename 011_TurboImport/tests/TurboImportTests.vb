@@ -58,6 +58,17 @@ Public Class TurboImportTests
     End Sub
 
     <Fact>
+    Public Sub PlaceOfSeveralWordsIsKeptWhole()
+        File.WriteAllText(Path.Combine(m_Folder, "export.gdt"), GdtTests.Record("6103", GdtTests.Line("3000", "303"), GdtTests.Line("3101", "Gdtdrei"), GdtTests.Line("3102", "Gabi"),
+                                                                               GdtTests.Line("3103", "02031970"), GdtTests.Line("3106", "61348 Bad Homburg")), Encoding.Default)
+
+        Assert.Equal(0, Run(""))
+
+        Assert.Equal("Bad Homburg", DbCommand.ExecuteScalar("select ADR_ORT from ST_PATIENT join ST_PATIENT_ADRESSE on PAD_PAT_ID = PAT_ID " &
+                                                            "join ST_ADRESSE on ADR_ID = PAD_ADR_ID where PAT_NACHNAME = 'Gdtdrei'", False))
+    End Sub
+
+    <Fact>
     Public Sub AppointmentIsExportedAsGdt()
         Dim patient As Integer = TelteVexDatabase.Insert("PRC_INSERT_PATIENT", "@nummer", "TM77", "@nachname", "Gdtexport", "@vorname", "Hanna", "@geburtsdatum", #3/4/1981#)
         DbCommand.ExecuteNonQuery("insert into ST_TERMIN (TER_PAT_ID, TER_BEGINN, TER_ENDE, TER_PAT_NACHNAME, TER_PAT_VORNAME, TER_PAT_GEBURTSDATUM, TER_LEI_KURZ) " &
