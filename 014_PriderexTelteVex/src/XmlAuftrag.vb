@@ -1960,6 +1960,9 @@ Public Class XmlAuftrag
     SelectCommand.GetParameter("@ik").Value = mandant
     SelectCommand.GetParameter("@nummer").Value = nummer
     SelectCommand.Fill(ds.DataSet)
+    If SelectCommand.HasErrors Then
+      Return rc
+    End If
     If Not SelectCommand.HasErrors AndAlso ds.Rows.Count > 0 Then
       auf_id = ds.GetInteger("AUF_ID")
 

@@ -368,8 +368,10 @@ Public Class XmlKategorie
         SelectCommand.GetParameter("@name").Value = name
         Call SelectCommand.Fill(resultSet.DataSet)
         ' The row is found by mandant and name from key, while newKey comes from data, so a
-        ' rename returns the new key. A select that reports errors also leads to the insert
-        ' branch.
+        ' rename returns the new key. A select that reports errors returns -1 without writing.
+        If SelectCommand.HasErrors Then
+            Return -1
+        End If
         If SelectCommand.HasErrors = False AndAlso resultSet.Rows.Count > 0 Then
             ' row found and no error: update xml data
             ParseData(data, UpdateCommand, newKey)

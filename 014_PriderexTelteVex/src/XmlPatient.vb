@@ -1016,6 +1016,9 @@ Public Class XmlPatient
       SelectCommand2.Fill(ds.DataSet)
       findError = SelectCommand2.HasErrors
     End If
+    If findError Then
+      Return -1
+    End If
 
     Dim anonym As Boolean = False
     If Not findError AndAlso ds.Rows.Count > 0 Then

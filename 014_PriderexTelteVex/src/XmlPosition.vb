@@ -120,6 +120,7 @@ Public Class XmlPosition
 
 		SelectCommand.GetParameter("@nummer").Value = nummer
 		SelectCommand.Fill([set].DataSet)
+		If SelectCommand.HasErrors Then Return -1
 
 		If SelectCommand.HasErrors = False AndAlso [set].Rows.Count > 0 Then
 			ParseData(data, UpdateCommand, newKey)

@@ -279,6 +279,7 @@ Public Class XmlTarif
     ' length of newKey, or -1.
     Public Shared Function WriteXml(key As String, data As String, ByRef newKey As String, len As Integer) As Integer
         Dim resultSet As DbDataSet = Find(key)
+        If SelectCommand.HasErrors Then Return -1
         If resultSet IsNot Nothing Then
             ParseData(data, UpdateCommand, newKey)
             UpdateCommand.GetParameter("@id").ValueObject = resultSet.GetInteger("TAR_ID")
