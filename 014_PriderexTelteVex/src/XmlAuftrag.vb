@@ -715,6 +715,9 @@ Public Class XmlAuftrag
     FillCommand.GetParameter("@ben_kurz").Value = XmlInterface.UserName
     FillCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
     FillCommand.Fill(ds.DataSet)
+    If FillCommand.HasErrors Then
+      Return -1
+    End If
 
     Dim sr As New IO.StreamWriter(path, False, System.Text.Encoding.Default)
     sr.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" + ControlChars.CrLf)

@@ -502,6 +502,9 @@ Public Class XmlPatient
     FillCommand.GetParameter("@ben_kurz").Value = XmlInterface.UserName
     FillCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
     FillCommand.Fill(ds.DataSet)
+    If FillCommand.HasErrors Then
+      Return -1
+    End If
 
     ' Encoding.Default is the system ANSI code page.
     Dim sw As New StreamWriter(path, False, System.Text.Encoding.Default)

@@ -56,6 +56,7 @@ Public Class XmlPosition
 		FillCommand.GetParameter("@ben_kurz").Value = XmlInterface.UserName
 		FillCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
 		FillCommand.Fill([set].DataSet)
+		If FillCommand.HasErrors Then Return -1
 
 		' The header below declares iso8859-1, and this writer uses the same encoding.
 		Dim writer As New StreamWriter(path, False, Encoding.GetEncoding("iso-8859-1"))

@@ -187,6 +187,7 @@ Public Class XmlTarif
         FillCommand.GetParameter("@ben_kurz").Value = XmlInterface.UserName
         FillCommand.GetParameter("@anm_zeit").ValueObject = XmlInterface.LoginTime
         Call FillCommand.Fill(resultSet.DataSet)
+        If FillCommand.HasErrors Then Return -1
 
         Dim writer As New StreamWriter(path, False, System.Text.Encoding.Default)
         writer.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" + vbNewLine + "<keys>" + vbNewLine)
