@@ -719,7 +719,7 @@ Public Class XmlAuftrag
       Return -1
     End If
 
-    Dim sr As New IO.StreamWriter(path, False, System.Text.Encoding.Default)
+    Dim sr As New IO.StreamWriter(path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
     sr.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" + ControlChars.CrLf)
     sr.Write("<keys>" + ControlChars.CrLf)
     For Each dr As DataRow In ds.Rows

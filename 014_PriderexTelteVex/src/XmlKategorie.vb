@@ -227,7 +227,7 @@ Public Class XmlKategorie
             Return -1
         End If
 
-        Dim writer As New StreamWriter(path, False, System.Text.Encoding.Default)
+        Dim writer As New StreamWriter(path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
         writer.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" + vbNewLine + "<keys>" + vbNewLine)
         For Each row As DataRow In resultSet.Rows
             writer.Write("  " + FormatKey(row) + vbNewLine)
@@ -236,8 +236,8 @@ Public Class XmlKategorie
         writer.Close()
 
         Dim info As New FileInfo(path)
-        ' Length in bytes as written with the system default encoding, including the
-        ' declaration and the keys element.
+        ' Length in bytes as written in iso8859-1, including the declaration and the keys
+        ' element.
         Return info.Length
     End Function
 

@@ -202,7 +202,7 @@ Public Class XmlMandant
             Return -1
         End If
 
-        Dim writer As New StreamWriter(path, False, System.Text.Encoding.Default)
+        Dim writer As New StreamWriter(path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
         writer.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" & vbNewLine & "<keys>" & vbNewLine)
         For Each row As DataRow In resultSet.Rows
             writer.Write("  " + FormatKey(row) + vbNewLine)
@@ -211,8 +211,8 @@ Public Class XmlMandant
         writer.Close()
 
         Dim info As New FileInfo(path)
-        ' The length is in bytes of the file as written with the system default encoding,
-        ' including the declaration and the keys element.
+        ' The length is in bytes of the file as written in iso8859-1, including the declaration
+        ' and the keys element.
         Return info.Length
     End Function
 

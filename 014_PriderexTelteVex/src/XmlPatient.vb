@@ -506,8 +506,7 @@ Public Class XmlPatient
       Return -1
     End If
 
-    ' Encoding.Default is the system ANSI code page.
-    Dim sw As New StreamWriter(path, False, System.Text.Encoding.Default)
+    Dim sw As New StreamWriter(path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
     sw.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" & vbCrLf & "<keys>" & vbCrLf)
     For Each dr As DataRow In ds.Rows
       sw.Write("  " & FormatKey(dr) & vbCrLf)

@@ -189,7 +189,7 @@ Public Class XmlTarif
         Call FillCommand.Fill(resultSet.DataSet)
         If FillCommand.HasErrors Then Return -1
 
-        Dim writer As New StreamWriter(path, False, System.Text.Encoding.Default)
+        Dim writer As New StreamWriter(path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
         writer.Write("<?xml version=""1.0"" encoding=""iso8859-1""?>" + vbNewLine + "<keys>" + vbNewLine)
         For Each row As DataRow In resultSet.Rows
             writer.Write("  " + FormatKey(row) + vbNewLine)
