@@ -45,4 +45,49 @@ Public Class XmlPatientServerTests
         Assert.Equal("PID|1|" & DataConvert.ReadString(row("PAT_NUMMER")) & "|" & row("PAT_ID").ToString & "|A123456789|Albers^Anna^^^von^Dr.||19800305|W|||Hauptstr. 1^^Hamburg^^20095|||040 123||||||||", lines(1))
     End Sub
 
+    <Fact>
+    Public Sub DeletedPatientIsNotReadAfterAWrite()
+        TelteVexDatabase.Open()
+        Dim key As String = XmlPatient.FormatKey("", "Geloescht", "Gerd", #1/2/1950#)
+        Dim other As String = XmlPatient.FormatKey("", "Schreiber", "Sara", #1/2/1960#)
+        Dim newKey As String = ""
+        Assert.True(XmlPatient.WriteXml(key, key, newKey, 0) > 0)
+        Assert.Equal(0, XmlPatient.DeleteXml(key))
+        Assert.True(XmlPatient.WriteXml(other, other, newKey, 0) > 0)
+        Dim data As String = Nothing
+        Assert.Equal(-1, XmlPatient.ReadXml(key, data, 0))
+    End Sub
+
+    <Fact>
+    Public Sub RenamedPatientGetsItsOwnData()
+        TelteVexDatabase.Open()
+        Dim first As String = "<patient nachname=""Erster"" vorname=""Emil"" geburtsdatum=""01.01.1970"""
+        Dim second As String = "<patient nachname=""Zweite"" vorname=""Zora"" geburtsdatum=""02.02.1972"""
+        Dim newKey As String = ""
+        Assert.True(XmlPatient.WriteXml(first & " />", first & " telefon=""111"" />", newKey, 0) > 0)
+        Assert.True(XmlPatient.WriteXml(second & " />", second & " telefon=""222"" />", newKey, 0) > 0)
+        ' An update of the first patient, then the second is renamed to a name no patient has.
+        Assert.True(XmlPatient.WriteXml(first & " />", first & " telefon=""111"" />", newKey, 0) > 0)
+        Assert.True(XmlPatient.WriteXml(second & " newNachname=""Dritte"" newVorname=""Zora"" newGeburtsdatum=""02.02.1972"" />", second & " telefon=""333"" />", newKey, 0) > 0)
+        Assert.Equal("333", DataConvert.ReadString(DbCommand.ExecuteScalar("select PAT_TELEFON from ST_PATIENT where PAT_NACHNAME = 'Dritte'", False)))
+    End Sub
+
+    ''' <summary>The key list that Starke Praxis reads declares iso8859-1, and its names read back as written.</summary>
+    <Fact>
+    Public Sub PatientListKeepsUmlauts()
+        TelteVexDatabase.Open()
+        Dim key As String = XmlPatient.FormatKey("", "Mößner", "Jörg", #3/3/1963#)
+        Dim newKey As String = ""
+        Assert.True(XmlPatient.WriteXml(key, key, newKey, 0) > 0)
+        Dim file As String = Path.GetTempFileName()
+        Try
+            Assert.True(XmlPatient.FillXml(file) > 0)
+            Dim list As New Xml.XmlDocument
+            list.Load(file)
+            Assert.NotNull(list.SelectSingleNode("/keys/patient[@nachname='Mößner' and @vorname='Jörg']"))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class
