@@ -77,4 +77,13 @@ Public Class ImportS3Tests
         Assert.Contains("1=03.05.2024", File.ReadAllText(S3Import.Settings.IniFileName.Replace("\", "/")).Replace(" ", ""))
     End Sub
 
+    ''' <summary>A birth date that is no day number leaves the patient without one, not with the date of the person before.</summary>
+    <Fact>
+    Public Sub UnreadableBirthDateIsLeftEmpty()
+        Run("S3_TESTS", "insert into DBA.T00801Person values (3, 45414, 4714, 'Udo', 'Sdreiohne', 99999999, '', 'D', '', '', '', '', '', '', 'm')")
+        Call New S3Import().Import()
+
+        Assert.Equal(1, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_PATIENT where PAT_NACHNAME = 'Sdreiohne' and PAT_GEBURTSDATUM is null", False)))
+    End Sub
+
 End Class
