@@ -379,9 +379,8 @@ Public Class GridExBase
         Dim capt As String = Me.Name
         Dim i As Integer = 0
         ' Strips the leading lowercase prefix from the control name, e.g. "grdKunden" gives
-        ' "Kunden". Name must contain a character that is not a lowercase letter, otherwise
-        ' Chars runs past the end and throws.
-        While Char.IsLower(capt.Chars(i))
+        ' "Kunden". An all-lowercase name gives "".
+        While i < capt.Length AndAlso Char.IsLower(capt.Chars(i))
             i += 1
         End While
         capt = capt.Substring(i)

@@ -65,7 +65,7 @@ Public Class GroupBoxBase
             Else
                 Dim baseName As String = MyBase.Name
                 Dim i As Integer = 0
-                While Char.IsLower(baseName.Chars(i))
+                While i < baseName.Length AndAlso Char.IsLower(baseName.Chars(i))
                     i += 1
                 End While
                 baseName = baseName.Substring(i)
