@@ -254,7 +254,7 @@ Public Class DbComboBox : Inherits ComboBoxBase
     Dim Table As New DataTable
 
     'Wertfeld festlegen
-    If DataMember <= "" AndAlso Command.TableName > "" Then DataMember = Command.TableName
+    If DataMember <= "" AndAlso Command IsNot Nothing AndAlso Command.TableName > "" Then DataMember = Command.TableName
 
     ' VB string comparison treats Nothing like "", so "> """ means the name is set and not
     ' empty.
