@@ -57,4 +57,37 @@ Public Class CalendarGridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CellsNarrowWithTheColumnsWhenTheScrollBarComes()
+        TelteVexDatabase.Open()
+        Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "KB", "@nachname", "Bildlauf", "@tagesansicht", "1")
+        Dim tag As Date = #5/13/2024#
+        Dim terId As Integer = TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@beginn", tag.AddHours(8), "@ende", tag.AddHours(9), "@mit_id", mitId)
+        Dim kalId As Integer = CInt(DbCommand.ExecuteScalar("select KAL_ID from ST_KALENDER where KAL_SYSTEM = 1", False))
+        Dim data As New DataSet
+        For Each table In {"ST_KALENDERSPALTE", "ST_TERMIN"}
+            With TelteVexDatabase.Procedure("PRC_FILL_KALENDER_" & table.Substring(3), "@kal_id", kalId, "@datum", tag)
+                .TableName = table
+                .Fill(data)
+            End With
+        Next
+        data.Tables.Add("ST_PLAN")
+
+        Using form As New Form With {.Size = New Size(600, 400)}, panel As New Panel With {.Dock = DockStyle.Fill, .AutoScroll = True}, grid As New CalendarGrid With {.PlanDataMember = "ST_PLAN"}
+            panel.Controls.Add(grid)
+            form.Controls.Add(panel)
+            form.Show()
+            grid.DataSource = data
+            ' 24 hours of 12 pixels fit the window without a scroll bar.
+            grid.HourHeight = 12
+            Application.DoEvents()
+            Dim wide As Integer = grid.Cells.Values.Cast(Of CalendarCell).Single(Function(c) CInt(c.IndexValue) = terId).Width
+
+            form.Height = 200
+            grid.Invalidate()
+            Application.DoEvents()
+            Assert.True(grid.Cells.Values.Cast(Of CalendarCell).Single(Function(c) CInt(c.IndexValue) = terId).Width < wide)
+        End Using
+    End Sub
+
 End Class
