@@ -112,6 +112,7 @@ Public Class GeraetDialog
 
     Public Overrides Function Delete() As Boolean
         ' Feststellen, ob der Datensatz gelöscht werden kann.
+        dtsGeraet.Clear()
         dbcLoad.GetParameter("@id").ValueObject = IndexValue
         dbcLoad.Fill(dtsGeraet.DataSet)
         ' If the device row cannot be read, nothing is deleted.
