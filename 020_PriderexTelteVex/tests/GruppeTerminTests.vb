@@ -154,6 +154,28 @@ Public Class GruppeTerminTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A prescription of 2 visits dropped on the first of 3 group appointments: Ja to the further
+    ''' appointments adds the patient to as many more as the prescription has left, 1.
+    ''' </summary>
+    <Fact>
+    Public Sub FurtherGroupAppointmentsTakeOnlyTheOpenVisits()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            Dim gru As Integer = Gruppe("Beckenboden")
+            Dim pat As Integer = Patient("Becken")
+            Dim auf As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@pat_id", pat, "@anzahl", 2, "@datum", Today, "@typ", 1)
+            Dim beginn As Date = Today.AddDays(2).AddHours(9)
+            Dim ids As Integer() = Enumerable.Range(0, 3).Select(Function(woche) -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru,
+                "@beginn", beginn.AddDays(7 * woche), "@ende", beginn.AddDays(7 * woche).AddHours(1), "@dauer", 60, "@checkpast", False)).ToArray()
+            ' As the drop on the calendar does: the patient is added, then asked about the rest.
+            Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", ids(0), "@gru_id", gru, "@pat_id", pat, "@auf_id", auf)
+            Dim form As CalendarForm = CalendarFormTests.Kalender(CalendarFormTests.Tageskalender("GA"), beginn.Date)
+            GetType(CalendarForm).GetMethod("CheckForMoreGAP", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {gru, pat, auf, beginn})
+            Assert.Equal({ids(0), ids(1)}, CalendarFormTests.Werte(Of Integer)("select TER_ID from ST_TERMIN_GRUPPE where TER_PAT_ID = " & pat & " order by TER_BEGINN"))
+            Assert.Contains("Wollen Sie", boxes.ToString())
+        End Using
+    End Sub
+
     Private Shared Function Gruppe(name As String) As Integer
         Return -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", name)
     End Function
