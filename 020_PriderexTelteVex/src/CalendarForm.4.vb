@@ -207,6 +207,7 @@ Partial Public Class CalendarForm
                 dlg.StartEnabled = False
                 dlg.IndexValue = info.Serie
                 Dim result = dlg.ShowDialog
+                dlg.Dispose()
                 ' OK and Abort both refresh the form and all three task lists. Any other result
                 ' leaves the view unchanged.
                 If result = DialogResult.OK OrElse result = DialogResult.Abort Then
