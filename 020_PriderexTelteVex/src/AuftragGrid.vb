@@ -168,6 +168,7 @@ Public Class AuftragGrid
         If frm.ShowDialog() = DialogResult.OK Then
             Print(frm.ReportName)
         End If
+        frm.Dispose()
     End Sub
 
     Public Overrides Sub Print(Optional reportName As String = "")

@@ -188,6 +188,7 @@ Partial Public Class AuftragTask
         If dlg.ShowDialog() = DialogResult.OK Then
             Print(dlg.ReportName)
         End If
+        dlg.Dispose()
     End Sub
 
     Public Overrides Sub Print(Optional ByVal reportName As String = "")

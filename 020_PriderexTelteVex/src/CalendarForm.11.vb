@@ -52,6 +52,7 @@ Partial Public Class CalendarForm
             End If
             viewer.Show()
         End If
+        grid.Dispose()
 
     End Sub
 
