@@ -42,6 +42,16 @@ Public Class EinstellungenDialogTests
         End Using
     End Sub
 
+    ''' <summary>Bremen keeps Reformationstag; Thüringen has no Allerheiligen.</summary>
+    <Fact>
+    Public Sub HolidaysOfBremenAndThueringen()
+        Using boxes As New MessageBoxes
+            Assert.Equal("Reformationstag", Holidays("Bremen")(New Date(2024, 10, 31)))
+            Assert.DoesNotContain("Allerheiligen", Holidays("Thüringen").Values)
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
     Private Shared Function Holidays(land As String) As Dictionary(Of Date, String)
         DbCommand.ExecuteNonQuery("delete from ST_TERMIN_FEIERTAG", False)
         Using dialog As New FeiertageDialog With {.FeiertageDialogMode = FeiertageDialog.DIALOGMODE.AutomatischeBerechnung}
