@@ -96,6 +96,7 @@ Public Class KategorieGrid
         If dlgReport.ShowDialog = DialogResult.OK Then
             Me.Print(dlgReport.ReportName)
         End If
+        dlgReport.Dispose()
     End Sub
 
     Public Overrides Sub Print(Optional ByVal reportName As String = "")

@@ -126,6 +126,7 @@ Public Class LeistungGrid
         If dlgReport.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Print(dlgReport.ReportName)
         End If
+        dlgReport.Dispose()
     End Sub
     Public Overrides Sub Print(Optional ByVal reportName As String = "")
         ' An empty name falls back to the standard list report.

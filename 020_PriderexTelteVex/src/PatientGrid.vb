@@ -183,6 +183,7 @@ Public Class PatientGrid
 		If report.ShowDialog() = DialogResult.OK Then
 			Print(report.ReportName)
 		End If
+		report.Dispose()
 	End Sub
 
 	Public Overrides Sub Print(Optional ByVal reportName As String = "")

@@ -171,6 +171,7 @@ Public Class PatientTask
         rep.ReportBereich = "Patienten"
         rep.Caller = Me
         If rep.ShowDialog = DialogResult.OK Then Print(rep.ReportName)
+        rep.Dispose()
     End Sub
 
     ''' <summary>
