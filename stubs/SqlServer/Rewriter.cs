@@ -449,9 +449,6 @@ namespace SqlServer
           if (dot1 && i + 2 < input.Count && input[i + 2].IsSym(".")) { i += 2; continue; }
           if (dot1 && i + 3 < input.Count && IsDbo(input[i + 2]) && input[i + 3].IsSym(".")) { i += 3; continue; }
         }
-        // a German date literal reaches PostgreSQL as ISO, as a German date parameter does
-        if (k.Kind == TokKind.String && k.Text.StartsWith("'") && GermanDate.IsMatch(k.Text.Trim('\'')))
-        { t.Add(new Tok(TokKind.String, "'" + GermanDate.Replace(k.Text.Trim('\''), "$3-$2-$1$4") + "'")); continue; }
         // "x > ''" compares as text, or as a number with '' read as 0 (Helpers.sql), as T-SQL converts it
         if (k.Kind == TokKind.String && k.Text == "''" && t.LastOrDefault(x => x.Kind != TokKind.Space)?.IsSym(">") == true)
         { t.Add(new Tok(TokKind.String, "''::text")); continue; }

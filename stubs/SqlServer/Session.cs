@@ -185,6 +185,9 @@ namespace SqlServer
       if (name == null) throw new TdsError(4060, "Cannot open database \"" + catalog + "\" requested by the login. The login failed.", 11);
       var pg = new NpgsqlConnection(Program.PgConnectionString(name));
       pg.Open();
+      // A German date literal (dd.MM.yyyy) is read day first where it meets a date column, and a
+      // text column keeps it as written, as SQL Server with language Deutsch does.
+      using (var set = new NpgsqlCommand("SET DateStyle = 'ISO, DMY'", pg)) set.ExecuteNonQuery();
       Program.EnsureHelpers(pg);
       SetHostName(pg);
       if (m_Pg != null)
