@@ -509,8 +509,8 @@ Partial Public Class CalendarForm
 
         End If
 
-        For Each brush As Object In colors.Values
-            DirectCast(brush, Brush).Dispose()
+        For Each brush As Brush In colors.Values
+            brush.Dispose()
         Next
 
     End Sub
