@@ -86,8 +86,11 @@ Public Class AOKImport
     If AOKPersonReader IsNot Nothing Then
       If ActiveFlag = False Then
         ActiveFlag = True
-        DoImportAOK()
-        ActiveFlag = False
+        Try
+          DoImportAOK()
+        Finally
+          ActiveFlag = False
+        End Try
       End If
     Else
       AOKPersonReader = New AOKPersonReader
@@ -100,8 +103,11 @@ Public Class AOKImport
     If STPatientReader IsNot Nothing Then
       If ActiveFlag = False Then
         ActiveFlag = True
-        DoImportST()
-        ActiveFlag = False
+        Try
+          DoImportST()
+        Finally
+          ActiveFlag = False
+        End Try
       End If
     Else
       STPatientReader = New STPatientReader
