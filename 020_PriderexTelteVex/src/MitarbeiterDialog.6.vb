@@ -57,7 +57,7 @@ Partial Public Class MitarbeiterDialog
       ' swallowed below.
       Select Case CType(e.Button, DotNetWidgets.DotNetToolbarButtonItem).ImageIndex
         Case 3 ' Schichtwechsel
-          Dim dstDlg As New PlanSchichtwechselDialog With {
+          Using dstDlg As New PlanSchichtwechselDialog With {
             .TopMost = Me.TopMost
           }
           dstDlg.Text = Me.Text & " (Schichtwechsel)"
@@ -71,6 +71,7 @@ Partial Public Class MitarbeiterDialog
             InitPlan()
             m_Reinit = False
           End If
+          End Using
       End Select
     Catch ex As InvalidCastException
 
