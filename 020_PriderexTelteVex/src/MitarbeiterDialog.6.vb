@@ -506,6 +506,7 @@ Partial Public Class MitarbeiterDialog
     If ModifierKeys = Keys.Alt Then
       Select Case charCode
         Case "w"c
+          If Not (setSchichtwechsel.GetBoolean() AndAlso btnSchichtwechsel.Enabled) Then Exit Select
           Dim e As New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnSchichtwechsel)
           ' This only does something if btnSchichtwechsel carries ImageIndex 3, because the
           ' toolbar handler dispatches on the image index and not on the button itself.
