@@ -189,8 +189,7 @@ Public Class DruckvorlagenTests
                 Assert.Equal(DialogResult.OK, designer.DialogResult)
             End Using
             Assert.Contains("Text=""Kategorienliste""", CStr(DbCommand.ExecuteScalar("select REP_TEXT from ST_REPORT where REP_ID = " & id.ToString, False)))
-            ' Closing after the save still offers to save (the stored text is compared with the one
-            ' loaded); no other message.
+            ' No message, a question to save again on closing aside.
             Assert.Equal("", String.Join(vbLf, boxes.Texts.Where(Function(t) Not t.Contains("Wollen Sie die Änderungen speichern?"))))
         End Using
     End Sub
@@ -210,6 +209,27 @@ Public Class DruckvorlagenTests
                 Assert.Contains("Terminliste", preview)
                 Assert.DoesNotContain("Druckprobe", preview)
             End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A new template saved from the designer is stored with its area, and the designer closes
+    ''' without asking to save it again.
+    ''' </summary>
+    <Fact>
+    Public Sub DesignerSavesANewTemplateWithItsAreaOnce()
+        Using boxes As New MessageBoxes
+            Prepare()
+            Dim text As String = CStr(DbCommand.ExecuteScalar("select REP_TEXT from ST_REPORT where REP_NAME = 'kategorien.rpx' and REP_STATUS = 'A'", False))
+            Using designer As New ReportDesigner With {.ReportName = "kategorienneu.rpx", .ReportText = text, .ReportBereich = "Kategorien"}
+                designer.Show()
+                Control(Of DotNetWidgets.DotNetToolbarButtonItem)(designer, "btnSave").PerformClick()
+            End Using
+            Dim stored As New DataSet
+            DbCommand.Fill(stored, "select REP_BEREICH from ST_REPORT where REP_NAME = 'kategorienneu.rpx'", False)
+            Dim row As DataRow = stored.Tables(0).Rows.Cast(Of DataRow).Single()
+            Assert.Equal("Kategorien", CStr(row("REP_BEREICH")))
             Assert.Equal("", boxes.ToString())
         End Using
     End Sub
