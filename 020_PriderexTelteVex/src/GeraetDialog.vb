@@ -617,8 +617,10 @@ Public Class GeraetDialog
             Select Case charCode
                 Case "w"c
                     ' Alt+W matches the "&w" mnemonic in the button text "Schicht&wechsel".
-                    CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnSchichtwechsel))
-                    Return True
+                    If setSchichtwechsel.GetBoolean AndAlso btnSchichtwechsel.Enabled Then
+                        CommandButtonClickHandler(Me, New DotNetWidgets.DotNetToolbarItemClickEventArgs(btnSchichtwechsel))
+                        Return True
+                    End If
             End Select
         End If
         Return MyBase.ProcessDialogChar(charCode)
