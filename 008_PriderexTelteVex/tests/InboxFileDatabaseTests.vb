@@ -11,13 +11,7 @@ Public Class InboxFileDatabaseTests
 
     <Fact>
     Public Sub InsertedPatientReachesTelteVex()
-        TelteVexDatabase.Open()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "spimport_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(folder)
-        Dim ini As String = Path.Combine(folder, "sp.ini")
-        File.WriteAllText(ini, "[TelteVex]" & vbCrLf & "Active=1" & vbCrLf & "Provider=sql" & vbCrLf & "Server=127.0.0.1,1433" & vbCrLf &
-                               "Database=" & DbCommand.DefaultConnection.InitialCatalog & vbCrLf & "User=sa" & vbCrLf & "Pass=sa" & vbCrLf)
-        XmlInterface.IniFileName = ini
+        Dim folder As String = InboxFolder()
         Dim key As String = "<patient nachname=""SpMuster"" vorname=""Ida"" geburtsdatum=""01.02.1980"" />"
 
         Dim insert As String = Path.Combine(folder, "1.ini")
@@ -40,13 +34,7 @@ Public Class InboxFileDatabaseTests
 
     <Fact>
     Public Sub FileWhosePatientIsNotWrittenIsKeptAsErr()
-        TelteVexDatabase.Open()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "spimport_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(folder)
-        Dim ini As String = Path.Combine(folder, "sp.ini")
-        File.WriteAllText(ini, "[TelteVex]" & vbCrLf & "Active=1" & vbCrLf & "Provider=sql" & vbCrLf & "Server=127.0.0.1,1433" & vbCrLf &
-                               "Database=" & DbCommand.DefaultConnection.InitialCatalog & vbCrLf & "User=sa" & vbCrLf & "Pass=sa" & vbCrLf)
-        XmlInterface.IniFileName = ini
+        Dim folder As String = InboxFolder()
         Dim written As String = Path.Combine(folder, "1.ini")
         File.WriteAllText(written, "[InsertXml]" & vbCrLf & "Key=<patient nachname=""SpDrei"" vorname=""Ute"" geburtsdatum=""03.04.1985"" />" & vbCrLf &
                                    "Data=<patient nachname=""SpDrei"" vorname=""Ute"" geburtsdatum=""03.04.1985"" />" & vbCrLf)
@@ -61,5 +49,17 @@ Public Class InboxFileDatabaseTests
         Assert.Equal({}, Directory.GetFiles(folder, "1.*"))
         Assert.Equal({Path.Combine(folder, "2.err")}, Directory.GetFiles(folder, "2.*"))
     End Sub
+
+    ''' <summary>A new inbox folder whose sp.ini points the interface at the test database.</summary>
+    Private Shared Function InboxFolder() As String
+        TelteVexDatabase.Open()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "spimport_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim ini As String = Path.Combine(folder, "sp.ini")
+        File.WriteAllText(ini, "[TelteVex]" & vbCrLf & "Active=1" & vbCrLf & "Provider=sql" & vbCrLf & "Server=127.0.0.1,1433" & vbCrLf &
+                               "Database=" & DbCommand.DefaultConnection.InitialCatalog & vbCrLf & "User=sa" & vbCrLf & "Pass=sa" & vbCrLf)
+        XmlInterface.IniFileName = ini
+        Return folder
+    End Function
 
 End Class
