@@ -177,8 +177,7 @@ Public NotInheritable Class DbConnection
           Dim oc As New OleDbCommand("select schemadate from sysservers", New OleDbConnection(GetMasterConnectionString(DataProvider.OleDb)))
           oc.Connection.Open()
           Try
-            Dim dt As DateTime = DataConvert.ReadDateTime(oc.ExecuteScalar)
-            Return dt
+            Return DataConvert.ReadDateTime(oc.ExecuteScalar)
           Finally
             oc.Connection.Close()
           End Try
@@ -186,8 +185,7 @@ Public NotInheritable Class DbConnection
           Dim sc As New SqlCommand("select schemadate from sysservers", New SqlConnection(GetMasterConnectionString(DataProvider.SqlClient)))
           sc.Connection.Open()
           Try
-            Dim dt As DateTime = DataConvert.ReadDateTime(sc.ExecuteScalar)
-            Return dt
+            Return DataConvert.ReadDateTime(sc.ExecuteScalar)
           Finally
             sc.Connection.Close()
           End Try
