@@ -105,7 +105,7 @@ Public Class ColorComboBox
         EndUpdate() : SelectedColor = Color.Transparent
     End Sub
 
-    Private Function KnownColorNames(ByVal wantSystem As Boolean) As String()
+    Friend Shared Function KnownColorNames(ByVal wantSystem As Boolean) As String()
         Dim names As New ArrayList
         For Each kc As KnownColor In [Enum].GetValues(GetType(KnownColor))
             If Color.FromKnownColor(kc).IsSystemColor = wantSystem Then names.Add(kc.ToString)

@@ -23,11 +23,7 @@ Public Class ColorListBox
                 names = [Enum].GetNames(GetType(KnownColor))
             Case ColorSet.System, ColorSet.Web
                 ' System takes the system colours; Web takes every other KnownColor.
-                Dim list As New System.Collections.Generic.List(Of String)
-                For Each kc As KnownColor In [Enum].GetValues(GetType(KnownColor))
-                    If Color.FromKnownColor(kc).IsSystemColor = (ColorSet = ColorSet.System) Then list.Add(kc.ToString())
-                Next
-                names = list.ToArray()
+                names = ColorComboBox.KnownColorNames(ColorSet = ColorSet.System)
         End Select
 
         BeginUpdate()
