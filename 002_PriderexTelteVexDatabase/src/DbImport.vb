@@ -1,7 +1,6 @@
 Imports Priderex.Common
 Imports System.Data.SqlClient
 Imports Priderex.TelteVex.Config
-Imports Priderex.TelteVex.Interface
 Imports System.Windows.Forms
 
 ''' <summary>

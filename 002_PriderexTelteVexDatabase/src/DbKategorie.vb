@@ -1,6 +1,5 @@
 Imports System.Xml
 Imports Priderex.Common
-Imports XmlInterface
 
 ''' <summary>
 ''' Imports categories for every active mandant from the interface, writing only those whose name

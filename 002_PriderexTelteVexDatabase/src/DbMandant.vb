@@ -3,7 +3,6 @@ Imports Priderex.Common
 Imports Priderex.TelteVex.Config
 Imports StarkePraxis
 Imports StarkePraxis.Settings
-Imports XmlInterface
 
 Public Class DbMandant
     Private Shared m_ImportFillCommand As DbCommand = Nothing

@@ -5,7 +5,6 @@ Imports System.Text
 Imports System.Windows.Forms
 Imports System.Xml
 Imports Priderex.Common
-Imports Priderex.TelteVex.Interface
 Imports Priderex.TelteVex.Config
 
 

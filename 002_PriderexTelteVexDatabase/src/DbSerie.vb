@@ -1,7 +1,5 @@
 Imports Priderex.Common
-Imports Priderex.TelteVex.Interface
 Imports System.ComponentModel
-Imports Priderex.StarkePraxis
 
 Public Class DbSerie
     Inherits System.ComponentModel.Component

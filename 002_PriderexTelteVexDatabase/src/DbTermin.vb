@@ -4,7 +4,6 @@ Imports System.Windows.Forms
 Imports Priderex.Common
 Imports Priderex.TelteVex.Config
 Imports Priderex.TelteVex.Config.Config
-Imports Priderex.TelteVex.Interface
 Imports Priderex.Control
 
 #Region " Class DbTermin "

@@ -8,7 +8,6 @@ Imports System.Xml
 Imports System.Reflection
 Imports Priderex.Common
 Imports Priderex.Control
-Imports Priderex.TelteVex.Interface
 Imports System.Timers
 
 Public Module S3ReadMain

@@ -1,7 +1,6 @@
 Imports Janus.Windows.EditControls
 Imports Janus.Windows.GridEX.EditControls
 Imports Janus.Windows.CalendarCombo
-Imports Priderex.Enumerations
 Imports Priderex.Common
 Public Class CalendarPrinterDialog
 

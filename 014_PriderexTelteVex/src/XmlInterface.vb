@@ -1,6 +1,5 @@
 Imports System.Data.OleDb
 Imports System.Xml
-Imports Priderex.StarkePraxis
 Imports Priderex.Common
 Imports System.Text
 Imports System.Runtime.InteropServices

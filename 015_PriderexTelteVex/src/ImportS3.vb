@@ -5,7 +5,6 @@ Imports System.Xml
 Imports System.Collections
 Imports System.Windows.Forms
 Imports Priderex.Common
-Imports Priderex.TelteVex.Interface
 
 ''' <summary>
 ''' Reads config.ini once, when S3Import first uses the shared Settings. Only a missing file is

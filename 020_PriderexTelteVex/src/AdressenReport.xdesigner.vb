@@ -1,4 +1,3 @@
-Imports ActiveReports
 Partial Class AdressenReport
   Inherits DataDynamics.ActiveReports.ActiveReport
 

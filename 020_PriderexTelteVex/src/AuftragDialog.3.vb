@@ -4,7 +4,6 @@ Imports Priderex.Control
 Imports Priderex.Common
 Imports Priderex.TelteVex.Database
 Imports Priderex.TelteVex.Config
-Imports Priderex.TelteVex.Interface
 Imports StarkePraxis
 
 Partial Public Class AuftragDialog

@@ -1,6 +1,5 @@
 Imports Priderex.Common
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Properties
 Imports Janus.Windows.GridEX
 Imports System.ComponentModel
 Imports System.Data.SqlTypes

@@ -1,6 +1,5 @@
 Imports Janus.Windows.CalendarCombo
 Imports Janus.Windows.GridEX
-Imports Janus.Windows.UI.Dock
 Imports Janus.Windows.EditControls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class BenutzerGrid

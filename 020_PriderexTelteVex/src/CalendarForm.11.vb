@@ -5,7 +5,6 @@ Imports System.Drawing.Printing
 Imports Janus.Windows.GridEX
 Imports Janus.Windows.CalendarCombo
 Imports Janus.Windows.EditControls
-Imports Janus.Windows.UI.CommandBars
 
 Imports Priderex.Control
 Imports Priderex.Common

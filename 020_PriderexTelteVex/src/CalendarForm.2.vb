@@ -1,7 +1,6 @@
 Imports Priderex.Control
 Imports Janus.Windows.CalendarCombo
 Imports Janus.Windows.GridEX
-Imports Priderex.Common.Utils
 Imports Priderex.TelteVex.Database
 Imports Serilog
 

@@ -1,6 +1,5 @@
 Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraPivotGrid
-Imports DevExpress.XtraPivotGrid.Data
 Imports Priderex.Control.CalendarBase
 Imports Janus.Windows.Schedule
 Imports Priderex.Common

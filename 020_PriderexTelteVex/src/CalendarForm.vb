@@ -3,10 +3,6 @@ Imports DbCommand = Priderex.Common.DbCommand
 Imports DbDataSet = Priderex.Common.DbDataSet
 Imports DbParameter = Priderex.Common.DbParameter
 Imports DbSetting = Priderex.TelteVex.Database.DbSetting
-Imports DbId = Priderex.TelteVex.Database.DbId
-Imports DbJoin = Priderex.TelteVex.Database.DbJoin
-Imports DbSearch = Priderex.TelteVex.Database.DbSearch
-Imports DbOrder = Priderex.TelteVex.Database.DbOrder
 Imports Priderex.Common
 Imports Priderex.Control
 Imports Priderex.TelteVex.Database
@@ -16,8 +12,6 @@ Imports System.ComponentModel
 Imports System.Data.SqlTypes
 Imports System.Drawing.Printing
 Imports DevExpress.XtraPrinting
-Imports PraxisManager
-Imports Priderex.TelteVex.TelteVex
 Imports Serilog
 #End Region
 

@@ -7,16 +7,11 @@ Imports System.ServiceProcess
 Imports System.Management
 
 Imports Priderex.Common
-Imports Priderex.Common.Utils
 Imports Priderex.Control
 
-Imports Priderex.Devices
-Imports Priderex.Devices.CardReader.Types
 
-Imports ActiveReports6
 Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraPivotGrid
-Imports Priderex.TelteVex.Report
 
 
 #End Region ' Imports

@@ -4,8 +4,6 @@ Option Strict On
 Imports System.Drawing.Printing
 Imports Priderex.Common
 Imports Priderex.Control
-Imports Priderex.TelteVex.StarkeConstants
-Imports WebApiSyncClient.WebApiSync.ClientSync
 Imports Janus.Windows.GridEX
 Imports Serilog
 Imports WebApiSyncClient

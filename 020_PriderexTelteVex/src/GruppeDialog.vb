@@ -1,5 +1,4 @@
 Imports Priderex.Common
-Imports Priderex.Common.Functions
 Imports Priderex.TelteVex.Database
 Imports Serilog
 

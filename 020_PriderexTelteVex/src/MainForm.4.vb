@@ -4,7 +4,6 @@ Option Strict On
 Imports Priderex.Common
 Imports Priderex.Control
 Imports Priderex.TelteVex.Config
-Imports Priderex.TelteVex.Config.ConfigExtensions
 
 Partial Public Class MainForm
   Inherits FormBase

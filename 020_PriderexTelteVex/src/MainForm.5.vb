@@ -3,7 +3,6 @@ Imports System
 Imports Priderex.Common
 Imports Priderex.Control
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Interface
 Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.IO

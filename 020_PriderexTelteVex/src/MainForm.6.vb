@@ -4,8 +4,6 @@ Option Explicit On
 Imports Priderex.Common
 Imports Priderex.Control
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Interface
-Imports Culture = Priderex.Common.Resources.Culture
 Imports DotNetWidgets
 Imports SmsDb
 

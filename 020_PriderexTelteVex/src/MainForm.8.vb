@@ -5,7 +5,6 @@ Imports Priderex.TelteVex.Config
 Imports System.Windows.Forms.VisualStyles
 Imports System.ComponentModel
 Imports Serilog
-Imports Serilog.Sinks.Console
 Imports Serilog.Debugging
 
 Partial Public Class MainForm

@@ -5,7 +5,6 @@ Imports Priderex.Common
 Imports Priderex.Control
 Imports Priderex.TelteVex.Config
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Interface
 Imports Serilog
 Partial Public Class MainForm
 	Inherits FormBase

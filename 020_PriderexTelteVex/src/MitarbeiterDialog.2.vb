@@ -2,9 +2,6 @@ Imports Priderex.Common
 Imports Priderex.Control
 Imports Priderex.TelteVex.Config.Config
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Database.DataSet
-Imports Priderex.TelteVex.Database.DataSet.MitarbeiterDataTable
-Imports Priderex.TelteVex.Interface
 Imports Janus.Windows.GridEX
 Imports Serilog
 

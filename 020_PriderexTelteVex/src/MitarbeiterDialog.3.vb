@@ -1,5 +1,4 @@
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Database.VO
 Imports Priderex.Common
 Imports Priderex.Control
 

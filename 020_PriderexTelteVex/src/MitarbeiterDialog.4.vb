@@ -1,7 +1,6 @@
 Imports Priderex.Common
 Imports Priderex.Common.DataConvert
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Controls
 Imports Priderex.TelteVex.Config
 Partial Public Class MitarbeiterDialog
 	Inherits Priderex.Control.DialogBase

@@ -2,7 +2,6 @@ Imports System.Data.SqlClient
 Imports Priderex.Common
 Imports Priderex.TelteVex.Database
 Imports Priderex.Control
-Imports Vevo
 
 Partial Public Class MitarbeiterDialog
     Inherits DialogBase

@@ -1,7 +1,6 @@
 Imports System.Windows.Forms
 Imports Priderex.Common
 Imports Priderex.Control
-Imports Priderex.TelteVex.[Interface]
 Imports Priderex.TelteVex.Database
 Imports Janus.Windows.GridEX.EditControls
 Imports DotNetWidgets

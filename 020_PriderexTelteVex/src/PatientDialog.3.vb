@@ -1,7 +1,6 @@
 Imports Priderex.Common
 Imports Priderex.Control
 Imports Priderex.TelteVex.Database
-Imports Priderex.TelteVex.Interface
 
 Partial Public Class PatientDialog
   Inherits DialogBase

@@ -1,9 +1,6 @@
 Imports DevExpress.XtraPivotGrid
 Imports Priderex.Common
-Imports Priderex.Common.Extensions
-Imports Priderex.Tools
 Imports SmsDb
-Imports Priderex.TelteVex.Interface
 
 Partial Public Class PatientTerminSearchDialog
     Inherits Priderex.Control.DialogBase

@@ -3,8 +3,6 @@ Option Explicit On
 
 
 Imports Janus.Windows.GridEX
-Imports Janus.Windows.UI.Dock
-Imports Janus.Windows.UI.CommandBars
 
 Imports Priderex.Common
 Imports Priderex.TelteVex.config
@@ -12,7 +10,6 @@ Imports Priderex.Control
 
 Imports System.Drawing.Printing
 Imports Janus.Windows.Schedule
-Imports Priderex.TelteVex.Dialog
 
 Partial Public Class PatientValnotiaDialog
     Inherits Priderex.Control.FormBase

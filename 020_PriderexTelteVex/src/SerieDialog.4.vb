@@ -1,6 +1,5 @@
 Imports Priderex.Common
 Imports Priderex.Control
-Imports Priderex.TelteVex.Interface
 Imports Priderex.TelteVex.Database
 
 Partial Public Class SerieDialog

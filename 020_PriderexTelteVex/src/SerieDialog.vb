@@ -2,8 +2,6 @@ Option Infer Off
 
 Imports Priderex.Common
 Imports Priderex.Control
-Imports Priderex.Control.ComponentModel
-Imports Priderex.Convert
 Imports Priderex.TelteVex.Database
 Imports Janus.Windows.CalendarCombo
 Imports Janus.Windows.GridEX

@@ -1,6 +1,4 @@
 Imports DotNetWidgets
-Imports TelteVex.TelteVex
-Imports TelteVex.TelteVex.Forms
 Imports Priderex.Control
 
 ''' <summary>
