@@ -372,8 +372,8 @@ namespace WebApiSyncClient
         }
         /// <summary>
         /// Sends changed contacts in batches, starting at 512. A timeout or content error halves
-        /// the batch and retries the same contacts; a successful batch is removed from the pending
-        /// set.
+        /// the batch and retries the same contacts, and ends the upload with that error once a
+        /// single contact fails; a successful batch is removed from the pending set.
         /// </summary>
         private void UploadPatienten()
         {
@@ -437,11 +437,13 @@ namespace WebApiSyncClient
                         }
                     } catch (TimeoutException)
                     {
-                        // Repeated halving reaches 0; from then on ++j >= max stops after one contact
-                        // per batch, so the loop keeps going one at a time.
+                        // A single contact that still fails cannot be halved: the error goes to the
+                        // caller, and the contacts stay pending for the next pass.
+                        if (set.Count <= 1) throw;
                         max = max / 2;
                     } catch (ContentException)
                     {
+                        if (set.Count <= 1) throw;
                         max = max / 2;
                     } catch (SyncException e)
                     {
