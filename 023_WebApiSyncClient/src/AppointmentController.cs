@@ -935,7 +935,8 @@ namespace WebApiSyncClient
             }
 
             // Halved after a timeout or content error and the same appointments are sent again.
-            // For example 512, then 256, then 128.
+            // For example 512, then 256, then 128. A package of one that still fails ends the
+            // upload with that error.
             int packageChunk = 512;
 
             int count = 0;
@@ -1020,10 +1021,12 @@ namespace WebApiSyncClient
                 }
                 catch (TimeoutException)
                 {
+                    if (models.Count <= 1) throw;
                     packageChunk = packageChunk / 2;
                 }
                 catch (ContentException)
                 {
+                    if (models.Count <= 1) throw;
                     packageChunk = packageChunk / 2;
                 }
                 catch (SyncException se)
