@@ -924,142 +924,147 @@ namespace WebApiSyncClient
         private void UploadAppointments(List<AppointmentModel> modifiedAppointments)
         {
             _isUploadActive = true;
-
-            int i = modifiedAppointments.Count;
-
-            // AppointmentModels nach Appointment Id indizieren
-            Dictionary<Guid, AppointmentModel> modified = new Dictionary<Guid, AppointmentModel>();
-            foreach (var appointment in modifiedAppointments)
+            try
             {
-                modified.Add(appointment.AppointmentId, appointment);
-            }
 
-            // Halved after a timeout or content error and the same appointments are sent again.
-            // For example 512, then 256, then 128. A package of one that still fails ends the
-            // upload with that error.
-            int packageChunk = 512;
+                int i = modifiedAppointments.Count;
 
-            int count = 0;
-            int part = modified.Count / 100;
-
-            int total = modified.Count;
-
-            while (modified.Count > 0)
-            {
-                // The list is rebuilt from the appointments still pending, so a package that
-                // failed is retried.
-                var appointments = modified.Values.ToList();
-                Dictionary<Guid, AppointmentModel> models = new Dictionary<Guid, AppointmentModel>();
-
-                int packageCount = 0;
-
-                while (appointments.Count > 0)
+                // AppointmentModels nach Appointment Id indizieren
+                Dictionary<Guid, AppointmentModel> modified = new Dictionary<Guid, AppointmentModel>();
+                foreach (var appointment in modifiedAppointments)
                 {
-                    if (!_refresher.RefreshActive())
-                    {
-                        throw new InactiveException();
-                    }
-
-                    var appointment = appointments.ElementAt(0);
-                    appointments.RemoveAt(0);
-
-                    Console.WriteLine(appointment.AppointmentId + " wird an Terminheld gesendet, " + i--);
-
-                    if (total >= 100)
-                    {
-                        if (count++ % part == 0)
-                        {
-                            this.SyncProgressChanged(count, total, "Termine synchronisieren...");
-                        }
-                    }
-
-                    // Appointments that have a server id but no tasks are still sent, so the
-                    // server marks them as no longer valid. Appointments with neither are resolved
-                    // and ignored locally.
-                    if (appointment.AppointmentTasks?.Count > 0 || appointment.Id > 0) // Auch Appointments senden, welche nicht mehr gültig sind, damit sie am Server aktualisiert werden
-                    {
-                        models.Add(appointment.AppointmentId, appointment);
-
-                        packageCount++;
-                        // When the package is full the rest stay in modified for the next outer
-                        // pass.
-                        if (packageCount >= packageChunk) break;
-                    }
-                    else
-                    {
-                        _terminService.ResolveTerminError(appointment.AppointmentId);
-                        _terminService.SetAppointmentIgnored(appointment.AppointmentId, false);
-                        modified.Remove(appointment.AppointmentId);
-                    }
+                    modified.Add(appointment.AppointmentId, appointment);
                 }
 
-                try
+                // Halved after a timeout or content error and the same appointments are sent again.
+                // For example 512, then 256, then 128. A package of one that still fails ends the
+                // upload with that error.
+                int packageChunk = 512;
+
+                int count = 0;
+                int part = modified.Count / 100;
+
+                int total = modified.Count;
+
+                while (modified.Count > 0)
                 {
-                    Console.WriteLine(models.Count.ToString() + " Termine senden...");
-                    _syncService.SyncAppointments(models.Values);
-                    foreach (var appointment in models)
+                    // The list is rebuilt from the appointments still pending, so a package that
+                    // failed is retried.
+                    var appointments = modified.Values.ToList();
+                    Dictionary<Guid, AppointmentModel> models = new Dictionary<Guid, AppointmentModel>();
+
+                    int packageCount = 0;
+
+                    while (appointments.Count > 0)
                     {
-                        // After an accepted upload, appointments without tasks are marked ignored
-                        // and the others are marked sent.
-                        if (appointment.Value.AppointmentTasks == null || appointment.Value.AppointmentTasks.Count == 0)
+                        if (!_refresher.RefreshActive())
                         {
-                            _terminService.SetAppointmentIgnored(appointment.Key, true);
+                            throw new InactiveException();
+                        }
+
+                        var appointment = appointments.ElementAt(0);
+                        appointments.RemoveAt(0);
+
+                        Console.WriteLine(appointment.AppointmentId + " wird an Terminheld gesendet, " + i--);
+
+                        if (total >= 100)
+                        {
+                            if (count++ % part == 0)
+                            {
+                                this.SyncProgressChanged(count, total, "Termine synchronisieren...");
+                            }
+                        }
+
+                        // Appointments that have a server id but no tasks are still sent, so the
+                        // server marks them as no longer valid. Appointments with neither are resolved
+                        // and ignored locally.
+                        if (appointment.AppointmentTasks?.Count > 0 || appointment.Id > 0) // Auch Appointments senden, welche nicht mehr gültig sind, damit sie am Server aktualisiert werden
+                        {
+                            models.Add(appointment.AppointmentId, appointment);
+
+                            packageCount++;
+                            // When the package is full the rest stay in modified for the next outer
+                            // pass.
+                            if (packageCount >= packageChunk) break;
                         }
                         else
                         {
-                            // A positive id means the Termin changed again after its Timestamp.
-                            // The id is recorded so the following download skips it.
+                            _terminService.ResolveTerminError(appointment.AppointmentId);
+                            _terminService.SetAppointmentIgnored(appointment.AppointmentId, false);
+                            modified.Remove(appointment.AppointmentId);
+                        }
+                    }
+
+                    try
+                    {
+                        Console.WriteLine(models.Count.ToString() + " Termine senden...");
+                        _syncService.SyncAppointments(models.Values);
+                        foreach (var appointment in models)
+                        {
+                            // After an accepted upload, appointments without tasks are marked ignored
+                            // and the others are marked sent.
+                            if (appointment.Value.AppointmentTasks == null || appointment.Value.AppointmentTasks.Count == 0)
+                            {
+                                _terminService.SetAppointmentIgnored(appointment.Key, true);
+                            }
+                            else
+                            {
+                                // A positive id means the Termin changed again after its Timestamp.
+                                // The id is recorded so the following download skips it.
+                                var id = _terminService.SetAppointmentSent(appointment.Key, appointment.Value.Timestamp);
+                                if (id > 0)
+                                {
+                                    Console.WriteLine("Appointment {0} war geändert und wird erneut übertragen.", id);
+                                    _changedAppointmentIds.Add((int)id);
+                                }
+                            }
+                            modified.Remove(appointment.Key);
+                        }
+                    }
+                    catch (TimeoutException)
+                    {
+                        if (models.Count <= 1) throw;
+                        packageChunk = packageChunk / 2;
+                    }
+                    catch (ContentException)
+                    {
+                        if (models.Count <= 1) throw;
+                        packageChunk = packageChunk / 2;
+                    }
+                    catch (SyncException se)
+                    {
+                        // Appointments the server rejected are logged, resolved and ignored. The rest
+                        // of the package is still marked sent.
+                        se.Errors?.ForEach(error =>
+                        {
+                            var errorLog = new ErrorLog(error.Exception, "SyncWorker.UploadAppointments: " + error.Model);
+                            _errorLogService.Create(errorLog);
+
+                            var incorrectAppointment = Serializer.DeserializeObject<AppointmentModel>(error.Model);
+                            models.Remove(incorrectAppointment.AppointmentId);
+
+                            _terminService.ResolveTerminError(incorrectAppointment.AppointmentId);
+                            _terminService.SetAppointmentIgnored(incorrectAppointment.AppointmentId, false);
+                            modified.Remove(incorrectAppointment.AppointmentId);
+                        });
+
+                        foreach (var appointment in models)
+                        {
                             var id = _terminService.SetAppointmentSent(appointment.Key, appointment.Value.Timestamp);
                             if (id > 0)
                             {
                                 Console.WriteLine("Appointment {0} war geändert und wird erneut übertragen.", id);
                                 _changedAppointmentIds.Add((int)id);
                             }
+                            modified.Remove(appointment.Key);
                         }
-                        modified.Remove(appointment.Key);
-                    }
-                }
-                catch (TimeoutException)
-                {
-                    if (models.Count <= 1) throw;
-                    packageChunk = packageChunk / 2;
-                }
-                catch (ContentException)
-                {
-                    if (models.Count <= 1) throw;
-                    packageChunk = packageChunk / 2;
-                }
-                catch (SyncException se)
-                {
-                    // Appointments the server rejected are logged, resolved and ignored. The rest
-                    // of the package is still marked sent.
-                    se.Errors?.ForEach(error =>
-                    {
-                        var errorLog = new ErrorLog(error.Exception, "SyncWorker.UploadAppointments: " + error.Model);
-                        _errorLogService.Create(errorLog);
-
-                        var incorrectAppointment = Serializer.DeserializeObject<AppointmentModel>(error.Model);
-                        models.Remove(incorrectAppointment.AppointmentId);
-
-                        _terminService.ResolveTerminError(incorrectAppointment.AppointmentId);
-                        _terminService.SetAppointmentIgnored(incorrectAppointment.AppointmentId, false);
-                        modified.Remove(incorrectAppointment.AppointmentId);
-                    });
-
-                    foreach (var appointment in models)
-                    {
-                        var id = _terminService.SetAppointmentSent(appointment.Key, appointment.Value.Timestamp);
-                        if (id > 0)
-                        {
-                            Console.WriteLine("Appointment {0} war geändert und wird erneut übertragen.", id);
-                            _changedAppointmentIds.Add((int)id);
-                        }
-                        modified.Remove(appointment.Key);
                     }
                 }
             }
-
-            _isUploadActive = false;
+            finally
+            {
+                _isUploadActive = false;
+            }
         }
     }
 }
