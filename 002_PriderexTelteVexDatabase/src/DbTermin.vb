@@ -1118,8 +1118,10 @@ Public Class DbTermin
         ' ter_guid is used only when ter_id is Nothing or DBNull.
         If (ter_id Is Nothing = False AndAlso ter_id Is DBNull.Value = False) Then
             dbcContainsRessourcen.GetParameter("@ter_id").ValueObject = ter_id
+            dbcContainsRessourcen.GetParameter("@ter_guid").ValueObject = Nothing
         Else
             dbcContainsRessourcen.GetParameter("@ter_guid").ValueObject = ter_guid
+            dbcContainsRessourcen.GetParameter("@ter_id").ValueObject = Nothing
         End If
         dbcContainsRessourcen.Fill(dtsContainsRessourcen.DataSet)
 
