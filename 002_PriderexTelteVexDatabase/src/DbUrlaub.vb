@@ -213,8 +213,9 @@ Public Class DbUrlaub
 				& Me.Id & ", " _
 				& cjahr & ", " _
 				& Priderex.Common.DataConvert.ReadInteger(ds.Rows(0).Item("MUR_ANZAHL")) & ", " _
-				& Priderex.Common.DataConvert.WriteDateTime(Me.GetStandardVerfall(cjahr))
-			Return True
+				& Priderex.Common.DataConvert.WriteDateTime(Me.GetStandardVerfall(cjahr)) & ")"
+			Me.dbcUrlaub.ExecuteNonQuery()
+			Return Not Me.dbcUrlaub.HasErrors
 		Else
 			Me.m_HasErrors = True
 			Me.m_LastErrorMessage = Me.dbcUrlaub.GetLastError.Text
