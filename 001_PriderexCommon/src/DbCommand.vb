@@ -2002,8 +2002,8 @@ Public NotInheritable Class DbCommand
                         End If
                         Return
                     End If
-                Catch
-                    'Ignore error.
+                Catch ex As Exception When Not TypeOf ex Is UnauthorizedAccessException
+                    'Ignore error; a fatal error (type 3 and higher) passes on.
                     If doClose Then
                         DbConnection.CloseConnection(cmd.Connection)
                     End If

@@ -70,6 +70,19 @@ Public Class DatabaseCreateTests
     End Sub
 
     ''' <summary>
+    ''' A login that no longer exists, in a program that sets no DbCommand.LoginError: error 1 is of
+    ''' type 3 in ST_FEHLER, fatal, and ends the program with its text.
+    ''' </summary>
+    <Fact>
+    Public Sub ALoginThatNoLongerExistsIsFatal()
+        TelteVexDatabase.Open()
+        Dim login As DbCommand = TelteVexDatabase.Procedure("PRC_GET_LOGIN", "@ben_kurz", "SUPER", "@anm_zeit", #1/2/2003#)
+        login.Parameters.Add(New DbParameter("@anm_id", GetType(Integer), ParameterDirection.Output))
+        Dim fatal As Exception = Assert.Throws(Of UnauthorizedAccessException)(Sub() login.Execute())
+        Assert.Equal("Die Anmeldung ist ungültig." & vbCrLf & "Die Anwendung wird jetzt beendet.", fatal.Message)
+    End Sub
+
+    ''' <summary>
     ''' Database.Check on a new catalog named in a connection file, as the program keeps it (the
     ''' scripts go to "database\" beside that file; MONO_IOMAP maps the backslashes). Every message
     ''' box stands for a failure: the timer returned closes each one and adds its text to messages.
