@@ -72,7 +72,7 @@ Public Class DataConvert
 			Dim mstream As New System.IO.MemoryStream
 			mstream.Write(imageBytes, 0, imageBytes.Length)
 			Dim bild As Image = Image.FromStream(mstream)
-			mstream.Close()
+			' The stream stays open: GDI+ reads the image from it for the image's whole life.
 			Return bild
 		Catch ex As Exception
 			Return Nothing
