@@ -93,9 +93,11 @@ Friend Class EGKTools
         Dim sbResults As New StringBuilder()
         While gzInput.Available > 0
             Try
-                sbResults.Append(Chr(gzInput.ReadByte()))
-            Catch
-                Exit While
+                Dim b As Int32 = gzInput.ReadByte()
+                If b < 0 Then Exit While
+                sbResults.Append(Chr(b))
+            Catch ex As Exception
+                Throw New Exception("Fehler beim Einlesen der Kartendaten: " + ex.Message)
             End Try
         End While
         gzInput.Close()

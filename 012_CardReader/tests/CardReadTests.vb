@@ -49,6 +49,14 @@ Public Class CardReadTests
     End Sub
 
     <Fact>
+    Public Sub ReplyWithCorruptGzipDataThrows()
+        Dim data As Byte() = Reply("PD.xml")
+        data(data.Length - 12) = data(data.Length - 12) Xor CByte(1)
+        Dim ex = Assert.Throws(Of Exception)(Sub() CardReader.EGKTools.Fill(New CardReader.Card, data))
+        Assert.Contains("Fehler beim Einlesen der Kartendaten", ex.Message)
+    End Sub
+
+    <Fact>
     Public Sub KvkTemplateFillsTheCard()
         Dim data As New List(Of Byte) From {&H60, 0}
         For Each field In {New KeyValuePair(Of Byte, String)(&H87, "M}ller"), New KeyValuePair(Of Byte, String)(&H85, "J~rg"),
