@@ -268,7 +268,13 @@ Public Class GridExBase
                     Dim splitter As Char() = {";"c}
                     Dim members = IndexMember.Split(splitter)
                     If members.GetLength(0) > 1 Then
-                        SelectRow(members(0), CType(value, Object())(0))
+                        ' Every part of the key must match: the first part alone may repeat.
+                        Dim values As Object() = CType(value, Object())
+                        Dim condition As New GridEX.GridEXFilterCondition(RootTable.Columns(members(0)), GridEX.ConditionOperator.Equal, values(0))
+                        For i = 1 To members.GetLength(0) - 1
+                            condition.AddCondition(GridEX.LogicalOperator.And, New GridEX.GridEXFilterCondition(RootTable.Columns(members(i)), GridEX.ConditionOperator.Equal, values(i)))
+                        Next
+                        If Not m_DataSourceChanging Then FindAll(condition)
                         Exit Property
                     End If
                 End If

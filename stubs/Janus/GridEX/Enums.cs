@@ -5,6 +5,7 @@ namespace Janus.Windows.GridEX
     public enum TriState { Empty, True, False }
     public enum RowType { Record, NewRecord, GroupHeader }
     public enum ConditionOperator { Equal, NotEqual, Like, GreaterThanOrEqualTo }
+    public enum LogicalOperator { And, Or }
     public enum ColumnType { Text, CheckBox, Image }
     public enum EditType { Default, NoEdit, CheckBox, IntegerUpDown }
     public enum SortOrder { Ascending, Descending }

@@ -263,7 +263,7 @@ namespace Janus.Windows.GridEX
         }
     }
 
-    /// <summary>Compares a column's value with Value1: equal, not equal, at least, or Like (prefix).</summary>
+    /// <summary>Compares a column's value with Value1: equal, not equal, at least, or Like (prefix); AddCondition joins more.</summary>
     public class GridEXFilterCondition
     {
         public GridEXFilterCondition() { }
@@ -281,6 +281,22 @@ namespace Janus.Windows.GridEX
 
         /// <summary>Layout conditions may name operators the project never sets (e.g. BeginsWith).</summary>
         internal string OperatorName;
+
+        private readonly List<KeyValuePair<LogicalOperator, GridEXFilterCondition>> conditions = new List<KeyValuePair<LogicalOperator, GridEXFilterCondition>>();
+
+        /// <summary>Joins a condition on another column; they combine from left to right.</summary>
+        public void AddCondition(LogicalOperator logicalOperator, GridEXFilterCondition condition)
+        {
+            conditions.Add(new KeyValuePair<LogicalOperator, GridEXFilterCondition>(logicalOperator, condition));
+        }
+
+        internal bool Matches(GridEXRow row)
+        {
+            bool result = Matches(row.ValueOf(Column));
+            foreach (KeyValuePair<LogicalOperator, GridEXFilterCondition> c in conditions)
+                result = c.Key == LogicalOperator.And ? result && c.Value.Matches(row) : result || c.Value.Matches(row);
+            return result;
+        }
 
         internal bool Matches(object value)
         {
