@@ -289,7 +289,7 @@ Public Class LinkList
 
     ''' <summary>
     ''' In link mode, all links of the saved related value are deleted and one is inserted per
-    ''' checked row. In check-column mode, a single update statement runs. The change flag is
+    ''' checked row. In check-column mode, each listed row is updated by its value. The change flag is
     ''' cleared afterwards in every case except a failed delete or insert.
     ''' </summary>
     Public Sub Update()
@@ -348,18 +348,29 @@ Public Class LinkList
                 Exit Sub
             End If
         ElseIf DataCheckMember > "" Then
-            ' Sets DataCheckMember to DataCheckValue, or to 1 when none is set, on every row
-            ' matched by WhereClause. With no WhereClause, it applies to all rows.
-            CommandText = "update " & DataMember & " set " & DataCheckMember & " = "
-            If DataCheckValue IsNot Nothing Then
-                CommandText &= Common.DataConvert.Write(DataCheckValue)
-            Else
-                CommandText &= "1"
-            End If
-            If WhereClause > "" Then
-                CommandText &= " where " & WhereClause
-            End If
-            Common.DbCommand.ExecuteNonQuery(CommandText, True)
+            ' Writes each listed row's box to its record by ValueMember: a checked row gets
+            ' DataCheckValue, or 1 when none is set; an unchecked one gets 0 when none is set, else
+            ' null, but only while it still holds DataCheckValue.
+            Dim savedSelectedIndex As Object = LinkGridEx.SelectedIndex
+            LinkGridEx.MoveFirst()
+            For i As Integer = 0 To LinkGridEx.RowCount - 1
+                Dim checked As Boolean = Common.DataConvert.ReadBoolean(LinkGridEx.GetValue("Check"))
+                CommandText = "update " & DataMember & " set " & DataCheckMember & " = "
+                If DataCheckValue Is Nothing Then
+                    CommandText &= Common.DataConvert.Write(checked)
+                ElseIf checked Then
+                    CommandText &= Common.DataConvert.Write(DataCheckValue)
+                Else
+                    CommandText &= "null"
+                End If
+                CommandText &= " where " & ValueMember & " = " & Common.DataConvert.Write(LinkGridEx.GetValue("Value"))
+                If Not checked AndAlso DataCheckValue IsNot Nothing Then
+                    CommandText &= " and " & DataCheckMember & " = " & Common.DataConvert.Write(DataCheckValue)
+                End If
+                Common.DbCommand.ExecuteNonQuery(CommandText, True)
+                LinkGridEx.MoveNext()
+            Next
+            LinkGridEx.SelectedIndex = savedSelectedIndex
         End If
         m_HasChanges = False
     End Sub
