@@ -16,7 +16,7 @@ Public Class PrintSettings
     ''' <summary>
     ''' Reads the "&lt;size&gt; pt &lt;name&gt;" text from WriteFont, e.g. "10 pt Arial" gives size
     ''' 10 and name "Arial". An empty or Nothing s uses the default. Text without " pt " is taken as
-    ''' the name, and the size comes from the default, or stays 0.
+    ''' the name, and the size comes from the default, or else from the system's default font.
     ''' </summary>
     Public Shared Function ParseFont(ByVal s As String, Optional ByVal [default] As String = "") As Font
         Dim size As Integer
@@ -37,7 +37,8 @@ Public Class PrintSettings
             name = s
         End If
 
-        Return New Font(name, size, GraphicsUnit.Point)
+        ' Without a size, the system's default font size is taken.
+        Return New Font(name, If(size > 0, size, SystemFonts.DefaultFont.SizeInPoints), GraphicsUnit.Point)
     End Function
 
     ''' <summary>

@@ -21,6 +21,7 @@ Public Class PrintSettingsTests
         Dim name As String = SystemFonts.DefaultFont.Name
         Assert.Equal(9.0F, PrintSettings.ParseFont(name, "9 pt X").SizeInPoints)
         Assert.Equal(name, PrintSettings.ParseFont("", "9 pt " & name).Name)
+        Assert.Equal(SystemFonts.DefaultFont.SizeInPoints, PrintSettings.ParseFont(name).SizeInPoints)
     End Sub
 
 End Class
