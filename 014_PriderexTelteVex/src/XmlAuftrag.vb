@@ -574,8 +574,8 @@ Public Class XmlAuftrag
   ''' <summary>
   ''' Returns 0 when deletion may go ahead: the prescription is not found, CheckCommand reports no
   ''' errors, errors come with no result rows, or the user agrees to unlink appointments. It
-  ''' returns -1 when the lookup fails or the user declines. ShowErrors is off, so CheckCommand
-  ''' shows nothing.
+  ''' returns -1 when the lookup fails, an appointment is attended or the user declines.
+  ''' ShowErrors is off, so CheckCommand shows nothing.
   ''' </summary>
   Public Shared Function CheckXml(ByVal key As String) As Integer
     Dim mandant As String = String.Empty
@@ -613,10 +613,10 @@ Public Class XmlAuftrag
               For Each dr4 As DataRow In ds4.Rows
                 Dim ter_id As Integer = DataConvert.ReadInteger(dr4("TER_ID"))
                 Dim pat_id As Integer = DataConvert.ReadInteger(dr4("TER_PAT_ID"))
-                ' An attended appointment blocks deletion and ends the scan.
+                ' An attended appointment blocks deletion before any appointment is changed.
                 If DataConvert.ReadString(dr4("TER_STATUS")) = "WAHRGENOMMEN" Then
                   MsgBox("Die Verordnung " + nummer + " enthält noch wahrgenommene Termine und kann daher nicht gelöscht werden.", MsgBoxStyle.Information, "Verordnung " + nummer + " löschen")
-                  Exit For
+                  Return -1
                 Else
                   terminpatient.Add(ter_id, pat_id)
                 End If

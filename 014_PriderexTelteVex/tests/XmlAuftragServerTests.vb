@@ -1,0 +1,34 @@
+Imports Priderex.Common
+Imports Xunit
+
+''' <summary>
+''' Runs against a TelteVex database on the SQL Server stand-in (TelteVexDatabase, from 002's tests),
+''' one test of the collection at a time.
+''' </summary>
+<Collection("Database")>
+Public Class XmlAuftragServerTests
+
+    ''' <summary>
+    ''' An attended appointment after unattended ones keeps the prescription from being deleted: the
+    ''' check fails and every appointment stays linked, though each question is answered Yes.
+    ''' </summary>
+    <Fact>
+    Public Sub AttendedAppointmentKeepsThePrescription()
+        TelteVexDatabase.Open()
+        Dim man As Integer = TelteVexDatabase.Insert("PRC_INSERT_MANDANT", "@kurz", "AUFTRAG", "@name", "Praxis Auftrag", "@ik", "260000002")
+        DbCommand.ExecuteNonQuery("insert into ST_AUFTRAG (AUF_MAN_ID, AUF_NUMMER, AUF_STATUS) values (" & man & ", 'W1', 'A')", False)
+        For Each termin As String In {"'TERMINIERT', '2024-03-04 09:00'", "'TERMINIERT', '2024-03-05 09:00'", "'WAHRGENOMMEN', '2024-03-06 09:00'"}
+            DbCommand.ExecuteNonQuery("insert into ST_TERMIN (TER_AUF_ID, TER_STATUS, TER_BEGINN, TER_DELETED) select AUF_ID, " & termin & ", 0 from ST_AUFTRAG where AUF_NUMMER = 'W1'", False)
+        Next
+        Dim yes As New Timer With {.Interval = 200}
+        AddHandler yes.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form).ToArray(), Sub(f) f.DialogResult = DialogResult.Yes)
+        yes.Start()
+        Try
+            Assert.Equal(-1, XmlAuftrag.CheckXml(XmlAuftrag.FormatKey("260000002", "W1")))
+        Finally
+            yes.Stop()
+        End Try
+        Assert.Equal(3, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_TERMIN join ST_AUFTRAG on AUF_ID = TER_AUF_ID where AUF_NUMMER = 'W1'", False)))
+    End Sub
+
+End Class
