@@ -266,9 +266,7 @@ Public Class XmlKategorie
 
     ' Method builds a key string for the specified key.
     Private Shared Function FormatKey(dr As DataRow) As String
-        ' Unlike the public FormatKey, this form carries no mandant attribute, so a key taken
-        ' from the FillXml file gives ParseKey an empty mandant.
-        Return "<kategorie name=" & Quote(dr("KAT_NAME")) & " />"
+        Return "<kategorie mandant=" & Quote(dr("MAN_IK")) & " name=" & Quote(dr("KAT_NAME")) & " />"
     End Function
 
     Public Shared Function FormatKey(mandant As String, name As String) As String

@@ -216,7 +216,7 @@ Public Class XmlTarif
     End Function
 
     Private Shared Function FormatKey(dr As DataRow) As String
-        Return "<tarif name=" & Quote(dr("TAR_KURZ")) & " />"
+        Return "<tarif mandant=" & Quote(dr("MAN_IK")) & " name=" & Quote(dr("TAR_KURZ")) & " />"
     End Function
 
     Public Shared Function FormatKey(mandant As String, kurz As String) As String
