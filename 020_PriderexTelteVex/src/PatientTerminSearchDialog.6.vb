@@ -362,6 +362,7 @@ Partial Public Class PatientTerminSearchDialog
                         If DataConvert.ReadInteger(m_AuftragLeistung) > 0 Then
                             If intGespeichert = m_AleOffen Then
                                 m_AleOffen = 0
+                                aryTermin.Remove(intTrefferID)
                                 Exit For
                             End If
                         End If

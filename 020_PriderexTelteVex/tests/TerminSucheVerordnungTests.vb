@@ -178,4 +178,24 @@ Public Class TerminSucheVerordnungTests
         End Using
     End Function
 
+    ''' <summary>
+    ''' Termin suchen for a service with one visit left: the visit booked leaves the list of hits.
+    ''' </summary>
+    <Fact>
+    Public Sub TheLastOpenVisitBookedLeavesTheHits()
+        Dim mitId As Integer = -Serien.Procedure("PRC_INSERT_MITARBEITER", "@kurz", "LO", "@nachname", "Letzter")
+        Dim leistung As Integer = -Serien.Procedure("PRC_INSERT_LEISTUNG", "@kurz", "KG61", "@name", "Krankengymnastik", "@dauer", 30)
+        Dim patient As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Letzte", "@vorname", "Lea")
+        Using task As New PatientTask
+            task.Fill()
+        End Using
+        Dim auftrag As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "V-61", "@typ", 1, "@pat_id", patient, "@datum", Today, "@anzahl", 1)
+        Dim zeile As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG_LEISTUNG", "@auf_id", auftrag, "@ref_id", leistung, "@anzahl", 1, "@offen", 1, "@folge", 1)
+        Using dialog As New PatientTerminSearchDialog With {.Patient = patient, .AuftragLeistung = zeile}
+            Assert.Equal("Termin speichern: Es wurde ein Termin eingetragen.", Buchen(dialog, mitId, New Date(2032, 3, 1)))
+            Dim treffer As DataTable = CType(Control(Of GridExBase)(dialog, "grdTermin").DataSource, DataSet).Tables("SUCHE")
+            Assert.Equal(0, treffer.Rows.Cast(Of DataRow).Count(Function(row) CInt(row("Selected")) = 1))
+        End Using
+    End Sub
+
 End Class
