@@ -86,15 +86,15 @@ Partial Public Class AuftragDialog
 		dbcUpdate.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
 
 		dbcUpdate.GetParameter("@id").ValueObject = IndexValue
-		' The card checkbox overrides cboTyp. Combo values 2, 3 and 5 map to PRIVAT, Privat and BG,
-		' and every other value maps to KASSE.
+		' The card checkbox overrides cboTyp. Combo values 2, 3 and 5 map to PRIVAT, BARVERKAUF and
+		' BG, and every other value maps to KASSE.
 		If chkKarte.Checked Then
 			dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.KARTE
 		Else
 			If CInt(cboTyp.Value) = 2 Then
 				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.PRIVAT
 			ElseIf CInt(cboTyp.Value) = 3 Then
-				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.Privat
+				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.BARVERKAUF
 			ElseIf CInt(cboTyp.Value) = 5 Then
 				dbcUpdate.GetParameter("@typ").ValueObject = AuftragTyp.BG
 			Else

@@ -1,4 +1,5 @@
 Imports Priderex.Common
+Imports Priderex.Control
 Imports Xunit
 
 <Collection("Database")>
@@ -24,6 +25,24 @@ Public Class VerordnungLoeschenTests
             End Using
             Assert.Equal("A", CStr(DbCommand.ExecuteScalar("select AUF_STATUS from ST_AUFTRAG where AUF_ID = " & auf, False)))
             Assert.Contains("Wollen Sie die Verordnung V-GL", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A Barverkauf prescription opened and saved again with a text is still Barverkauf (AUF_TYP 3).
+    ''' </summary>
+    <Fact>
+    Public Sub CashSaleStaysACashSaleWhenSaved()
+        Using boxes As New MessageBoxes
+            Dim pat As Integer = GruppeTerminTests.Patient("Barkauf")
+            Dim auf As Integer = -Serien.Procedure("PRC_INSERT_AUFTRAG", "@nummer", "V-BV", "@pat_id", pat, "@anzahl", 6, "@datum", Today, "@typ", 3)
+            Using dialog As New AuftragDialog With {.IndexValue = auf}
+                dialog.Show(False)
+                Control(Of TextBoxBase)(dialog, "txtText").Text = "bar bezahlt"
+                Assert.Equal(DialogBaseResult.OK, dialog.Accept())
+            End Using
+            Assert.Equal(3, CInt(DbCommand.ExecuteScalar("select AUF_TYP from ST_AUFTRAG where AUF_ID = " & auf, False)))
+            Assert.Equal("", boxes.ToString())
         End Using
     End Sub
 
