@@ -42,7 +42,7 @@ Partial Public Class PatientDialog
 
     End Class
 
-    Private Sub GridWartelisteDoubleClickHandler(sender As Object, e As EventArgs) Handles grdWarteliste.DoubleClick
+    Private Sub GridWartelisteDoubleClickHandler(sender As Object, e As EventArgs)
         Dim frm As FormBase
         Dim id As Object
 

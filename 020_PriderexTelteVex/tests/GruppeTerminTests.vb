@@ -190,4 +190,28 @@ Public Class GruppeTerminTests
         Return DbCommand.ExecuteScalar("select PAT_NUMMER from ST_PATIENT where PAT_ID = " & pat, False).ToString
     End Function
 
+    ''' <summary>
+    ''' A double click on the waiting list of PatientDialog opens the appointment once.
+    ''' </summary>
+    <Fact>
+    Public Sub WaitingListDoubleClickOpensTheAppointmentOnce()
+        Using boxes As New MessageBoxes
+            Dim gru As Integer = -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", "Zumba", "@warteliste", 1)
+            Dim beginn As Date = Today.AddDays(2).AddHours(15)
+            Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru, "@gru_maximum", 1,
+                                                  "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60, "@checkpast", False)
+            Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", Patient("Drin"))
+            Dim wartend As Integer = Patient("Wartet")
+            Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", wartend)
+            Using dialog As New PatientDialog With {.IndexValue = New Object() {wartend, ""}},
+                  termin As New DialogAnswer(Of TerminDialog)(Sub(d) d.DialogResult = DialogResult.Cancel)
+                dialog.Show(False)
+                Dim liste As GridExBase = Control(Of GridExBase)(dialog, "grdWarteliste")
+                GetType(Windows.Forms.Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(liste, {EventArgs.Empty})
+                Assert.Equal(1, termin.Count)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
 End Class
