@@ -138,7 +138,7 @@ Partial Public Class MitarbeiterDialog
 
   Private Sub GeschlechtChangedHandler(sender As Object, e As EventArgs) Handles cboGeschlecht.ValueChanged
     If cboGeschlecht.Value.ToString() <> m_SaveGeschlecht Then
-      Dim anrede As String = ""
+      Dim anrede As String = cboAnredeKurz.Text
       If cboAnredeKurz.Text = "" OrElse cboAnredeKurz.Text = AnredeKurz(m_SaveGeschlecht, Date.MinValue) Then
         anrede = AnredeKurz(cboGeschlecht.Value.ToString(), Date.MinValue)
       End If

@@ -50,4 +50,20 @@ Public Class AuswahlListenTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A short salutation typed for an employee (MitarbeiterDialog) stays when Geschlecht is chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub TypedSalutationOfAnEmployeeStaysWhenSexIsChosen()
+        Using boxes As New MessageBoxes
+            Using dialog As New MitarbeiterDialog With {.InsertMode = True}
+                dialog.Show(False)
+                Control(Of DbMultiColumnCombo)(dialog, "cboAnredeKurz").Text = "Liebe"
+                Control(Of DbMultiColumnCombo)(dialog, "cboGeschlecht").Value = "W"
+                Assert.Equal("Liebe", Control(Of DbMultiColumnCombo)(dialog, "cboAnredeKurz").Text)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
 End Class
