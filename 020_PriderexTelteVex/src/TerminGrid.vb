@@ -266,11 +266,13 @@ Public Class TerminGrid
         Dim deleted As Boolean = False
 
         ' Group mode means a patient or group filter is set and the current row has a group name
-        ' and a patient. It is evaluated once for the current row and applied to every selected
-        ' row.
+        ' and a patient. It is evaluated for the current row, which picks the question; with
+        ' several rows selected, each of them is then judged by its own group name and patient.
         Dim datenvorhanden As Boolean = ((cboPatient.Value IsNot DBNull.Value) OrElse (cboGruppe.Value IsNot DBNull.Value)) _
         AndAlso DataConvert.ReadString(grdTermin.GetValue("TER_GRU_NAME")) > "" AndAlso DataConvert.ReadInteger(grdTermin.GetValue("TER_PAT_ID")) > 0
         If grdTermin.SelectedItems.Count > 1 Then
+            ' Read once, before the question: a refill while it is open selects other rows.
+            Dim auswahl As GridEXSelectedItem() = grdTermin.SelectedItems.Cast(Of GridEXSelectedItem)().ToArray()
             If datenvorhanden Then
                 ' "No" is the default button, so Enter does not delete.
                 If MessageBox.Show("Wollen Sie die ausgewählten Termine löschen bzw. die Teilnehmer aus den Gruppenterminen entfernen?", "Termine löschen", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
@@ -284,16 +286,20 @@ Public Class TerminGrid
                 End If
             End If
             'Mehrfachselektion
-            For idx As Integer = 0 To grdTermin.SelectedItems.Count - 1
-                Dim SelectedItem As GridEXSelectedItem = grdTermin.SelectedItems(idx)
+            For idx As Integer = 0 To auswahl.Length - 1
+                Dim SelectedItem As GridEXSelectedItem = auswahl(idx)
                 If SelectedItem.RowType = RowType.Record Then
                     Dim terId As Object = CType(SelectedItem.GetRow.DataRow, DataRowView)("TER_ID")
                     Dim terTyp As Int32 = CInt(CType(SelectedItem.GetRow.DataRow, DataRowView)("TER_TYP"))
                     ' Only the last selected row lets the dialog ask about the whole series, so
                     ' the user is asked once.
-                    Dim isLast As Boolean = (idx = grdTermin.SelectedItems.Count - 1)
+                    Dim isLast As Boolean = (idx = auswahl.Length - 1)
+                    ' In group mode each row is judged by its own group name and patient, and a
+                    ' participant's row is named by its key TER_ID;TER_PAT_ID.
+                    Dim patId As Integer = DataConvert.ReadInteger(CType(SelectedItem.GetRow.DataRow, DataRowView)("TER_PAT_ID"))
+                    Dim gruppe As Boolean = datenvorhanden AndAlso DataConvert.ReadString(CType(SelectedItem.GetRow.DataRow, DataRowView)("TER_GRU_NAME")) > "" AndAlso patId > 0
                     ' A False result stops the loop and is returned as the overall result.
-                    If Not Delete(False, datenvorhanden, terId, isLast, terTyp) Then
+                    If Not Delete(False, gruppe, If(gruppe, New Object() {terId, patId}, terId), isLast, terTyp) Then
                         result = False
                         Exit For
                     Else
@@ -348,6 +354,10 @@ Public Class TerminGrid
         If groups Then
             ' Read once, before the question: a refill while it is open selects another row.
             Dim terId As Object = grdTermin.GetValue("TER_ID"), patId As Object = grdTermin.GetValue("TER_PAT_ID")
+            If index IsNot Nothing Then
+                terId = CType(index, Object())(0)
+                patId = CType(index, Object())(1)
+            End If
             If Not prompt OrElse MessageBox.Show(text, "Teilnehmer entfernen", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 dbcDeleteTerminGruppe.GetParameter("@ben_kurz").Value = DbConnection.UserName
                 dbcDeleteTerminGruppe.GetParameter("@anm_zeit").ValueObject = DbConnection.LoginTime
@@ -393,8 +403,9 @@ Public Class TerminGrid
                 If success AndAlso auftragId > 0 Then
                     XmlAuftrag.SyncLeistung(auftragId, "", True, Nothing, MyBase.TopMost)
                 End If
+                Return success
             End If
-            ' The group path always returns False, whether or not the participant was removed.
+            ' The participant stays when the question is answered No.
             Return False
         Else
             Dim promptOnDelete As Boolean = False

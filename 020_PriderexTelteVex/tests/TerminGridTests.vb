@@ -37,7 +37,7 @@ Public Class TerminGridTests
     ''' </summary>
     <Fact>
     Public Sub GroupFilterRemovesTheNamedParticipant()
-        Using boxes As New MessageBoxes(DialogResult.Yes)
+        Using boxes As New MessageBoxes(DialogResult.Yes), window As New MainWindowScope
             Dim gru As Integer = -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", "Yoga")
             Dim erster As Integer = GruppeTerminTests.Patient("Erster"), zweiter As Integer = GruppeTerminTests.Patient("Zweiter")
             Dim beginn As Date = Today.AddDays(2).AddHours(8)
@@ -58,6 +58,38 @@ Public Class TerminGridTests
             End Using
             Assert.StartsWith("Teilnehmer entfernen: Wollen Sie den Teilnehmer ""Zweiter", boxes.ToString())
             Assert.Equal({erster}, CalendarFormTests.Werte(Of Integer)("select TER_PAT_ID from ST_TERMIN_GRUPPE where TER_ID = " & id))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Termine list with the Gruppe filter: the second and third participants' rows, Löschen and
+    ''' Ja while the list refills take out just these two, and the list shows the first one alone.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupFilterRemovesEverySelectedParticipant()
+        Using boxes As New MessageBoxes(DialogResult.Yes), window As New MainWindowScope
+            Dim gru As Integer = -Serien.Procedure("PRC_INSERT_GRUPPE", "@name", "Pilates")
+            Dim teilnehmer As Integer() = {"Anna", "Berta", "Clara"}.Select(Function(name) GruppeTerminTests.Patient(name)).ToArray()
+            Dim beginn As Date = Today.AddDays(3).AddHours(9)
+            Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.GRUPPE), "@gru_id", gru, "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60, "@checkpast", False)
+            For Each pat As Integer In teilnehmer
+                Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", pat)
+            Next
+            Using liste As New TerminGrid
+                liste.Show()
+                Control(Of Priderex.Control.CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
+                Control(Of Priderex.Control.DbMultiColumnCombo)(liste, "cboGruppe").Value = gru
+                Priderex.Control.FormBase.TimerInterval = 1
+                liste.AutoRefresh = True
+                TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.VERWALTUNG), "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60)
+                liste.Fill()
+                liste.GridControl.MoveLast()
+                liste.GridControl.SelectedItems.Add(1)
+                liste.OnDelete()
+                Priderex.Control.FormBase.TimerInterval = 0
+                Assert.Equal(1, liste.GridControl.RowCount)
+            End Using
+            Assert.Equal({teilnehmer(0)}, CalendarFormTests.Werte(Of Integer)("select TER_PAT_ID from ST_TERMIN_GRUPPE where TER_ID = " & id))
         End Using
     End Sub
 
