@@ -166,11 +166,12 @@ Public Class UrlaubTimeLineForm
 
     Private Sub menMitarbeiter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles menMitarbeiter.Click
 
-        Dim x As Integer = MousePosition.X
-        Dim y As Integer = MousePosition.Y
+        Dim x As Integer = timUrlaub.PointToClient(MousePosition).X
+        Dim y As Integer = timUrlaub.PointToClient(MousePosition).Y
 
-        ' MousePosition is read when the menu item is clicked. From there the loop moves up one
-        ' pixel at a time until Hittest reports a group row area, or it stops at y = 0.
+        ' MousePosition is read when the menu item is clicked, in the timeline's own coordinates.
+        ' From there the loop moves up one pixel at a time until Hittest reports a group row
+        ' area, or it stops at y = 0.
         While Not timUrlaub.Hittest(x, y) = Janus.Windows.TimeLine.TimeLineArea.GroupRowArea And y > 0
             y -= 1
         End While
@@ -226,8 +227,8 @@ Public Class UrlaubTimeLineForm
                     dlgInput.InsertMode = True
                     dlgInput.IdValue = DataConvert.ReadInteger(item.GetValue("MIT_ID"))
                     ' The new entry starts at the date under the mouse when the menu item is
-                    ' clicked.
-                    dlgInput.Von = timUrlaub.GetDateTimeAt(MousePosition)
+                    ' clicked; the screen point is taken into the timeline's own coordinates.
+                    dlgInput.Von = timUrlaub.GetDateTimeAt(timUrlaub.PointToClient(MousePosition))
                     dlgInput.ShowDialog()
                     RefreshTimeline()
                 End If

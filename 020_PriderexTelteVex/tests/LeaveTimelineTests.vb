@@ -40,6 +40,31 @@ Public Class LeaveTimelineTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Extras → Urlaub, right-click in an employee's row and Neu: the new leave starts on the day
+    ''' under the mouse.
+    ''' </summary>
+    <Fact>
+    Public Sub NewLeaveStartsOnTheDayUnderTheMouse()
+        Using boxes As New MessageBoxes
+            Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "UN", "@nachname", "Urlaub", "@vorname", "Udo")
+            Call New DbUrlaub With {.Id = mitId, .Jahr = 2030, .Text = "Urlaub"}.Insert(#4/1/2030#, #4/2/2030#)
+            Using form As New UrlaubTimeLineForm With {.StartPosition = FormStartPosition.Manual, .Location = New Point(300, 100)}
+                form.Show()
+                Dim timeline As TimelineBase = Control(Of TimelineBase)(form, "timUrlaub")
+                timeline.SelectedItems.Add(timeline.Items.Cast(Of TimeLineItem).First(Function(i) DataConvert.ReadInteger(i.GetValue("MIT_ID")) = mitId))
+                Dim punkt As New Point(timeline.Width \ 2, timeline.Height \ 2)
+                Cursor.Position = timeline.PointToScreen(punkt)
+                Dim von As Date
+                Using Modal.Answer(Of UrlaubsterminDialog)(Sub(dialog) von = dialog.Von)
+                    Control(Of MenuItem)(form, "menNew").PerformClick()
+                End Using
+                Assert.Equal(timeline.GetDateTimeAt(punkt), von)
+            End Using
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
     Private Shared Function Rest(mitId As Integer) As Integer
         Return CInt(DbCommand.ExecuteScalar("select MUR_REST from ST_MITARBEITER_URLAUB where MUR_JAHR = 2030 and MUR_MIT_ID = " & mitId, False))
     End Function
