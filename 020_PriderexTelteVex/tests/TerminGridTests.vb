@@ -45,14 +45,7 @@ Public Class TerminGridTests
             Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", erster)
             Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", zweiter)
             Using liste As New TerminGrid
-                liste.Show()
-                Control(Of Priderex.Control.CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
-                Control(Of Priderex.Control.DbMultiColumnCombo)(liste, "cboGruppe").Value = gru
-                Priderex.Control.FormBase.TimerInterval = 1
-                liste.AutoRefresh = True
-                TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.VERWALTUNG), "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60)
-                liste.Fill()
-                liste.GridControl.MoveLast()
+                ShowWithGroupFilter(liste, gru, beginn)
                 liste.OnDelete()
                 Priderex.Control.FormBase.TimerInterval = 0
             End Using
@@ -76,14 +69,7 @@ Public Class TerminGridTests
                 Serien.Procedure("PRC_INSERT_TERMIN_GRUPPE", "@ter_id", id, "@gru_id", gru, "@pat_id", pat)
             Next
             Using liste As New TerminGrid
-                liste.Show()
-                Control(Of Priderex.Control.CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
-                Control(Of Priderex.Control.DbMultiColumnCombo)(liste, "cboGruppe").Value = gru
-                Priderex.Control.FormBase.TimerInterval = 1
-                liste.AutoRefresh = True
-                TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.VERWALTUNG), "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60)
-                liste.Fill()
-                liste.GridControl.MoveLast()
+                ShowWithGroupFilter(liste, gru, beginn)
                 liste.GridControl.SelectedItems.Add(1)
                 liste.OnDelete()
                 Priderex.Control.FormBase.TimerInterval = 0
@@ -91,6 +77,21 @@ Public Class TerminGridTests
             End Using
             Assert.Equal({teilnehmer(0)}, CalendarFormTests.Werte(Of Integer)("select TER_PAT_ID from ST_TERMIN_GRUPPE where TER_ID = " & id))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Shows the list with the Gruppe filter on its last row, its AutoRefresh due (the caller sets
+    ''' TimerInterval back to 0) after another workstation has booked at beginn.
+    ''' </summary>
+    Private Shared Sub ShowWithGroupFilter(liste As TerminGrid, gru As Integer, beginn As Date)
+        liste.Show()
+        Control(Of Priderex.Control.CalendarComboBase)(liste, "calEnde").Value = Today.AddDays(7)
+        Control(Of Priderex.Control.DbMultiColumnCombo)(liste, "cboGruppe").Value = gru
+        Priderex.Control.FormBase.TimerInterval = 1
+        liste.AutoRefresh = True
+        TelteVexDatabase.Insert("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.VERWALTUNG), "@beginn", beginn, "@ende", beginn.AddHours(1), "@dauer", 60)
+        liste.Fill()
+        liste.GridControl.MoveLast()
     End Sub
 
 End Class
