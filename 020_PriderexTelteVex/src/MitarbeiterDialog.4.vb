@@ -384,7 +384,7 @@ Partial Public Class MitarbeiterDialog
             grdBerufsgruppe.Enabled = False
             grdQualifikation.Enabled = False
 
-            grdUrlaubstermine.ContextMenu = Nothing
+            grdUrlaubsdaten.ContextMenu = Nothing
             btnUrlaubsdatenNeu.Enabled = False
             btnUrlaubsdatenBearbeiten.Enabled = False
             btnUrlaubsdatenLoeschen.Enabled = False

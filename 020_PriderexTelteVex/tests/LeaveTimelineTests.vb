@@ -65,6 +65,28 @@ Public Class LeaveTimelineTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A user without the staff right (M) opens the own employee record: the leave entitlements
+    ''' offer no context menu, as their buttons are off.
+    ''' </summary>
+    <Fact>
+    Public Sub OwnRecordWithoutStaffRightOffersNoEntitlementMenu()
+        Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "UE", "@nachname", "Urlaub", "@vorname", "Eva")
+        Dim rights As String = DbConnection.UserRights, userAlias As Object = DbConnection.UserAlias
+        Try
+            DbConnection.UserRights = "T"
+            DbConnection.UserAlias = mitId
+            Using boxes As New MessageBoxes, dialog As New MitarbeiterDialog With {.IndexValue = mitId}
+                dialog.Show(False)
+                Assert.Null(Control(Of GridExBase)(dialog, "grdUrlaubsdaten").ContextMenu)
+                Assert.Equal("", boxes.ToString())
+            End Using
+        Finally
+            DbConnection.UserRights = rights
+            DbConnection.UserAlias = userAlias
+        End Try
+    End Sub
+
     Private Shared Function Rest(mitId As Integer) As Integer
         Return CInt(DbCommand.ExecuteScalar("select MUR_REST from ST_MITARBEITER_URLAUB where MUR_JAHR = 2030 and MUR_MIT_ID = " & mitId, False))
     End Function
