@@ -148,7 +148,9 @@ Public Class CardTerminal
 
             'Daten defragmentieren
             If ret <> 0 Then
-                ' When the driver returns nonzero, this pass adds no bytes.
+                ' When the driver returns nonzero, this pass adds no bytes, and a further pass ends
+                ' with the reply so far, whose status word is still 61 00.
+                If result IsNot Nothing Then Exit Do
                 rsp = New Byte() {}
             Else
                 ReDim Preserve rsp(lr - 1)
@@ -174,8 +176,8 @@ Public Class CardTerminal
             ReDim array1(array2.Length - 1)
             counter2 = 0
         Else
-            counter2 = array1.Length + 1
-            ReDim Preserve array1(array1.Length + array2.Length)
+            counter2 = array1.Length
+            ReDim Preserve array1(array1.Length + array2.Length - 1)
         End If
 
         For i As Int32 = 0 To array2.Length - 1

@@ -76,6 +76,13 @@ Public Class CardReadTests
         Assert.Equal(CardReader.Card.CardType.KVK, card.KartenTyp)
     End Sub
 
+    <Fact>
+    Public Sub FragmentsOfAReplyAreJoinedWithoutAGap()
+        Dim terminal As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(CardReader.CardTerminal))
+        Dim merge = GetType(CardReader.CardTerminal).GetMethod("MergeData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.Equal(New Byte() {1, 2, 3, &H90, 0}, merge.Invoke(terminal, {New Byte() {1, 2}, New Byte() {3, &H90, 0}}))
+    End Sub
+
     ''' <summary>Runs CardRead.exe as the main program does, on a request ini, against the stand-in
     ''' terminal with the sample card, until it exits or has written Code.</summary>
     Private Shared Function Run(ByVal ctApi As String) As String
