@@ -140,7 +140,7 @@ Public Class CardTerminal
             ' far, high byte then low byte (300 gives 1 and 44). The array is changed in place,
             ' and CommandCollection hands out shared arrays.
             If result IsNot Nothing Then
-                cmd(2) = result.Length / 256
+                cmd(2) = result.Length \ 256
                 cmd(3) = (result.Length Mod 256)
             End If
             Dim ret As Int32
