@@ -127,14 +127,13 @@ Public Class CardTerminal
     Public Function Request(ByVal cmd As Byte(), ByVal dest As CardReader.CommandCollection.CommandDestination) As Byte()
 
         Dim result() As Byte = Nothing
-        ' lr is set only once. After each call it holds the length the driver returned, and that
-        ' value is what the next pass offers.
-        Dim lr As Int32 = 2048
         Dim lastReturnLength As Int32 = 0
         Do
-            ' VB bounds are inclusive, so this buffer has 2049 elements. A fresh one is made on
-            ' every pass.
+            ' VB bounds are inclusive, so this buffer has 2049 elements, of which lr offers the
+            ' driver 2048. Both are made afresh on every pass, as the driver sets lr to the length
+            ' it returned.
             Dim rsp(2048) As Byte
+            Dim lr As Int32 = 2048
 
             ' From the second pass on, bytes 2 and 3 of cmd get the count of bytes received so
             ' far, high byte then low byte (300 gives 1 and 44). The array is changed in place,
