@@ -136,9 +136,10 @@ Public Class CardTerminal
             Dim lr As Int32 = 2048
 
             ' From the second pass on, bytes 2 and 3 of cmd get the count of bytes received so
-            ' far, high byte then low byte (300 gives 1 and 44). The array is changed in place,
-            ' and CommandCollection hands out shared arrays.
+            ' far, high byte then low byte (300 gives 1 and 44). They are written into a copy, as
+            ' CommandCollection hands out shared arrays.
             If result IsNot Nothing Then
+                cmd = cmd.Clone
                 cmd(2) = result.Length \ 256
                 cmd(3) = (result.Length Mod 256)
             End If

@@ -31,7 +31,7 @@ Public Class CommandCollection
 
     ''' <summary>
     ''' These arrays are shared. Command returns the same instance, not a copy, so
-    ''' CardTerminal.Request writing bytes 2 and 3 changes them for every later caller.
+    ''' CardTerminal.Request writes bytes 2 and 3 into a copy of its own.
     ''' </summary>
     Private Shared cmdReset() As Byte = New Byte() {&H20, &H11, &H0, &H0, &H0}
     Private Shared cmdInsert() As Byte = New Byte() {&H20, &H12, &H1, &H0, &H1, &H1}
