@@ -135,13 +135,13 @@ Public Class CardTerminal
             Dim rsp(2048) As Byte
             Dim lr As Int32 = 2048
 
-            ' From the second pass on, bytes 2 and 3 of cmd get the count of bytes received so
-            ' far, high byte then low byte (300 gives 1 and 44). They are written into a copy, as
-            ' CommandCollection hands out shared arrays.
+            ' From the second pass on, bytes 2 and 3 of cmd get the count of data bytes received
+            ' so far, without the status word 61 00, high byte then low byte (300 gives 1 and 44).
+            ' They are written into a copy, as CommandCollection hands out shared arrays.
             If result IsNot Nothing Then
                 cmd = cmd.Clone
-                cmd(2) = result.Length \ 256
-                cmd(3) = (result.Length Mod 256)
+                cmd(2) = (result.Length - 2) \ 256
+                cmd(3) = ((result.Length - 2) Mod 256)
             End If
             Dim ret As Int32
             ret = CT_data(_ctn, dest, 2, cmd.Length, cmd, lr, rsp)
@@ -154,6 +154,8 @@ Public Class CardTerminal
                 rsp = New Byte() {}
             Else
                 ReDim Preserve rsp(lr - 1)
+                ' The next fragment takes the place of the status word 61 00 of the reply so far.
+                If result IsNot Nothing Then ReDim Preserve result(result.Length - 3)
             End If
             result = MergeData(result, rsp)
 
