@@ -76,22 +76,17 @@ Public Class CardReadTests
         Assert.Equal(CardReader.Card.CardType.KVK, card.KartenTyp)
     End Sub
 
-    <Fact>
-    Public Sub FragmentsOfAReplyAreJoinedWithoutAGap()
-        Dim terminal As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(CardReader.CardTerminal))
-        Dim merge = GetType(CardReader.CardTerminal).GetMethod("MergeData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Assert.Equal(New Byte() {1, 2, 3, &H90, 0}, merge.Invoke(terminal, {New Byte() {1, 2}, New Byte() {3, &H90, 0}}))
-    End Sub
-
     ''' <summary>Runs CardRead.exe as the main program does, on a request ini, against the stand-in
-    ''' terminal with the sample card, until it exits or has written Code.</summary>
-    Private Shared Function Run(ByVal ctApi As String) As String
+    ''' terminal with the sample card, until it exits or has written Code. first > 0 makes the
+    ''' terminal give the first read in fragments.</summary>
+    Private Shared Function Run(ByVal ctApi As String, Optional ByVal first As Integer = 0) As String
         Dim ini As String = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString & ".ini")
         File.WriteAllText(ini, "[Versichertenkarte]" & vbCrLf & "Lesegerät=CT-API-EGK" & vbCrLf & "CT-API=" & ctApi & vbCrLf &
                           "Modus=Stationaer" & vbCrLf & "Schnittstelle=1" & vbCrLf, Encoding.UTF8)
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Program, "CardRead.exe") & """ """ & ini & """")
         start.UseShellExecute = False
         start.EnvironmentVariables("CTAPI_CARD") = Stubs
+        start.EnvironmentVariables("CTAPI_FIRST") = first.ToString
         start.EnvironmentVariables("LANG") = "C.UTF-8"
         Using p As Process = Process.Start(start)
             For i As Integer = 1 To 300
@@ -114,6 +109,13 @@ Public Class CardReadTests
         Assert.Contains("GebDatum=12.08.1964", text)
         Assert.Contains("Geschlecht=männlich", text)
         Assert.Contains("IK=109999999", text)
+        Assert.Contains("Code=0", text)
+    End Sub
+
+    <Fact>
+    Public Sub ReplyInFragmentsGivesThePerson()
+        Dim text As String = Run(Path.Combine(Program, "libctapi.so"), 200)
+        Assert.Contains("Nachname=Mustermann", text)
         Assert.Contains("Code=0", text)
     End Sub
 

@@ -8,7 +8,9 @@
  * CommandCollection: RESET CT, REQUEST ICC, EJECT ICC (to the terminal), SELECT (AID of the eGK
  * or KVK application), READ BINARY (short file id 1 = EF.PD, 2 = EF.VD, or an offset in the
  * file read last) and ERASE BINARY (to the card). An EF is served as on the card: its length in
- * two bytes, the gzip data, then padding.
+ * two bytes, the gzip data, then padding. With CTAPI_FIRST=n, a READ BINARY at offset 0 gives at
+ * most n bytes and the status word 61 00, so the rest is asked for by offset, as a terminal with a
+ * short buffer does.
  *
  * Also the three loader entries that kernel32 gives on Windows (LoadLibrary, GetProcAddress,
  * FreeLibrary): CardRead.exe.config maps "kernel32" to this library, so CardTerminal loads the
@@ -60,9 +62,12 @@ static int load(const char *name, int framed)
 
 static int card_present(void)
 {
-    int present = load("EF.PD", 1) || load("KVK", 0);
-    ef_len = -1;
-    return present;
+    const char *card = getenv("CTAPI_CARD");
+    char pd[1024], kvk[1024];
+    if (!card) return 0;
+    snprintf(pd, sizeof pd, "%s/EF.PD", card);
+    snprintf(kvk, sizeof kvk, "%s/KVK", card);
+    return access(pd, R_OK) == 0 || access(kvk, R_OK) == 0;
 }
 
 signed char CT_init(unsigned short ctn, unsigned short pn)
@@ -112,7 +117,7 @@ static int terminal(const unsigned char *cmd, unsigned short lenc, unsigned char
 static int card(const unsigned char *cmd, unsigned short lenc, unsigned char *resp, int room)
 {
     static const unsigned char aid[] = {0xD2, 0x76, 0x00, 0x00, 0x01};
-    int offset, le, n;
+    int offset, le, n, first, more;
     if (!card_present()) return sw(resp, 0, 0x64, 0x00);
     switch (cmd[1]) {
     case 0xA4:                                  /* SELECT by AID */
@@ -141,8 +146,12 @@ static int card(const unsigned char *cmd, unsigned short lenc, unsigned char *re
         n = ef_len - offset;
         if (lenc == 5 && n > 256) n = 256;
         if (le && le < n) n = le;
+        first = getenv("CTAPI_FIRST") ? atoi(getenv("CTAPI_FIRST")) : 0;
+        more = offset == 0 && first > 0 && n > first;
+        if (more) n = first;
         if (n + 2 > room) return ERR_MEMORY;
         memcpy(resp, ef + offset, n);
+        if (more) return sw(resp, n, 0x61, 0x00);
         return sw(resp, n, (le && n < le) ? 0x62 : 0x90, (le && n < le) ? 0x82 : 0x00);
     case 0x0E:                                  /* ERASE BINARY */
         return sw(resp, 0, 0x90, 0x00);
