@@ -31,4 +31,21 @@ Public Class XmlAuftragServerTests
         Assert.Equal(3, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(*) from ST_TERMIN join ST_AUFTRAG on AUF_ID = TER_AUF_ID where AUF_NUMMER = 'W1'", False)))
     End Sub
 
+    ''' <summary>
+    ''' Two services whose tariff numbers together make a combination service are stored as that one
+    ''' service: UDF_FIND_KOMBI_LEISTUNG finds the last number of the list too.
+    ''' </summary>
+    <Fact>
+    Public Sub ServicesOfACombinationAreStoredAsIt()
+        TelteVexDatabase.Open()
+        TelteVexDatabase.Insert("PRC_INSERT_MANDANT", "@kurz", "KOMBI", "@name", "Praxis Kombi", "@ik", "260000004")
+        Dim newKey As String = Nothing
+        Assert.True(XmlTarif.WriteXml(XmlTarif.FormatKey("260000004", "KOMBI"), "<tarif mandant=""260000004"" name=""KOMBI"" />", newKey, 0) > 0)
+        For Each nummer As String In {"X1501", "X1502"}
+            DbCommand.ExecuteNonQuery("insert into ST_TARIF_LEISTUNG (TLE_TAR_ID, TLE_LEI_ID, TLE_NUMMER) select TAR_ID, 9001, '" & nummer & "' from ST_TARIF where TAR_KURZ = 'KOMBI'", False)
+        Next
+        Assert.True(XmlAuftrag.WriteXml(XmlAuftrag.FormatKey("260000004", "K1"), "<auftrag mandant=""260000004"" nummer=""K1"" datum=""01.03.2024"" tarif=""KOMBI"" anzahl=""6"" /><leistung nummer=""X1501"" anzahl=""6"" /><leistung nummer=""X1502"" anzahl=""6"" />", newKey, 0, True) > 0)
+        Assert.Equal(9001, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select ALE_REF_ID from ST_AUFTRAG_LEISTUNG join ST_AUFTRAG on AUF_ID = ALE_AUF_ID where AUF_NUMMER = 'K1'", False)))
+    End Sub
+
 End Class
