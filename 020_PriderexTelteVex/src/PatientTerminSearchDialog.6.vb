@@ -80,12 +80,14 @@ Partial Public Class PatientTerminSearchDialog
             For Each intTrefferID As Integer In aryTrefferID
                 Dim intErloed As Integer
 
-                ' Each hit gets its own series GUID, so slots from different hits are never linked
-                ' together.
+                ' Each hit gets its own series GUID and starts with no resource slot before it, so
+                ' slots from different hits are never linked together.
                 guidSerieID = Guid.NewGuid
 
                 aryVorbereitungen.Clear()
                 terIds.Clear()
+                intTerVorbereitung = -1
+                blnVorbereitung = False
 
 
                 ' One transaction per hit. A rollback discards only the current hit, and hits
@@ -257,8 +259,8 @@ Partial Public Class PatientTerminSearchDialog
                                 End Select
                             End If
                             intErloed = dtsResult.GetInteger("ResultId")
-                            ' intTerVorbereitung always holds the ID of the most recent slot that
-                            ' has a resource. Both the flag updates and the trailing series link
+                            ' intTerVorbereitung always holds the ID of the hit's most recent slot
+                            ' that has a resource. Both the flag updates and the trailing series link
                             ' depend on it.
                             intTerVorbereitung = intErloed
                             ' Serienid in Korrekturnachbereitungstermin eintragen
