@@ -909,7 +909,7 @@ Public Class TerminGrid
                 array(13) = QuoteCsv(currentRow("TER_PAT_NAME"))
                 array(14) = DataConvert.ReadDateTime(currentRow("TER_PAT_GEBURTSDATUM")).ToString("dd.MM.yyyy")
                 ' Line breaks are flattened so each appointment stays on one CSV line.
-                array(15) = DataConvert.ReadString(currentRow("TER_TEXT")).Replace(vbCrLf, " ")
+                array(15) = QuoteCsv(DataConvert.ReadString(currentRow("TER_TEXT")).Replace(vbCrLf, " "))
 
                 ' Waiting-list appointments are not exported.
                 If DataConvert.ReadInteger(currentRow("TER_TYP")) <> TerminTyp.WARTETERMIN Then
@@ -935,11 +935,11 @@ Public Class TerminGrid
 
     Private Shared Function QuoteCsv(o As Object) As String
         ' Null becomes an empty field. Other values are quoted only when they contain the
-        ' separator ";".
+        ' separator ";", and quotes inside them are doubled.
         If o Is Nothing OrElse o Is DBNull.Value Then Return ""
         If TypeOf (o) Is Date Then Return DataConvert.Write(o)
         If o.ToString.IndexOf(";") < 0 Then Return o.ToString
-        Return """" & o.ToString & """"
+        Return """" & o.ToString.Replace("""", """""") & """"
     End Function
 
 #End Region

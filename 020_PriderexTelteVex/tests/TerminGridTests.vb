@@ -31,6 +31,40 @@ Public Class TerminGridTests
     End Sub
 
     ''' <summary>
+    ''' Termine list, Export to a file chosen in the save dialog: an appointment whose text holds the
+    ''' separator and quotes stays one field of its CSV row, read back as it was written.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportKeepsATextWithTheSeparatorInOneField()
+        Dim beginn As New Date(2031, 2, 6, 9, 0, 0)
+        Dim text As String = "Bitte ""Handtuch""; Socken mitbringen"
+        Dim patId As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Exportmann", "@vorname", "Emil")
+        Dim id As Integer = -Serien.Procedure("PRC_INSERT_TERMIN", "@typ", CInt(TerminTyp.PATIENT), "@pat_id", patId, "@beginn", beginn, "@ende", beginn.AddMinutes(30),
+                                              "@dauer", 30, "@text", text, "@checkpast", False)
+        Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "ExportTermine" & id & ".csv")
+        Using liste As New TerminGrid,
+              speichern As New DialogAnswer(Of Form)(Sub(dialog)
+                                                         If dialog.GetType().Name <> "DialogForm" Then Return
+                                                         dialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = datei
+                                                         CType(dialog.AcceptButton, Button).PerformClick()
+                                                     End Sub)
+            liste.Show()
+            Control(Of Priderex.Control.CalendarComboBase)(liste, "calEnde").Value = beginn.Date
+            Control(Of Priderex.Control.CalendarComboBase)(liste, "calBeginn").Value = beginn.Date
+            liste.Fill()
+            Control(Of Button)(liste, "btnExport").PerformClick()
+        End Using
+        Using csv As New FileIO.TextFieldParser(datei, System.Text.Encoding.Default) With {.Delimiters = {";"}, .HasFieldsEnclosedInQuotes = True}
+            Dim felder As String()
+            Do
+                felder = csv.ReadFields()
+            Loop Until felder(0) = CStr(id)
+            Assert.Equal({"16", text}, {CStr(felder.Length), felder(15)})
+        End Using
+        IO.File.Delete(datei)
+    End Sub
+
+    ''' <summary>
     ''' Termine list with the Gruppe filter, one row for each participant: the second one's row,
     ''' Löschen, and Ja while the list refills (as under Mono; here through its AutoRefresh, another
     ''' workstation having booked) takes out the participant the question names.
