@@ -178,6 +178,8 @@ Public Class ReportDesigner
 				dbcInsert.GetParameter("@kommentar").Value = ReportKommentar
 				dbcInsert.GetParameter("@bereich").Value = ReportBereich
 				dbcInsert.Execute()
+				' The procedure returns the new id negated; later saves update that row.
+				If Not dbcInsert.HasErrors Then ReportId = -dbcInsert.RetValue
 			End If
 			ReportText = rep_text
 		End If

@@ -215,7 +215,8 @@ Public Class DruckvorlagenTests
 
     ''' <summary>
     ''' A new template saved from the designer is stored with its area, and the designer closes
-    ''' without asking to save it again.
+    ''' without asking to save it again. It keeps the new template's id, so that a further save
+    ''' updates that template instead of storing another.
     ''' </summary>
     <Fact>
     Public Sub DesignerSavesANewTemplateWithItsAreaOnce()
@@ -225,6 +226,7 @@ Public Class DruckvorlagenTests
             Using designer As New ReportDesigner With {.ReportName = "kategorienneu.rpx", .ReportText = text, .ReportBereich = "Kategorien"}
                 designer.Show()
                 Control(Of DotNetWidgets.DotNetToolbarButtonItem)(designer, "btnSave").PerformClick()
+                Assert.Equal(CInt(DbCommand.ExecuteScalar("select REP_ID from ST_REPORT where REP_NAME = 'kategorienneu.rpx'", False)), CInt(designer.ReportId))
             End Using
             Dim stored As New DataSet
             DbCommand.Fill(stored, "select REP_BEREICH from ST_REPORT where REP_NAME = 'kategorienneu.rpx'", False)
