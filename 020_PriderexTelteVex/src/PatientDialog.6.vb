@@ -153,6 +153,7 @@ Partial Public Class PatientDialog
                 If cal IsNot Nothing AndAlso cal.SelectCell(iId) Then
                     Me.DialogResult = DialogResult.OK
                     Me.Close()
+                    Exit Sub
                 End If
 
                 ' Second attempt: the today view, then Calendar is read again after the view
@@ -162,6 +163,7 @@ Partial Public Class PatientDialog
                 If cal IsNot Nothing AndAlso cal.SelectCell(iId) Then
                     Me.DialogResult = DialogResult.OK
                     Me.Close()
+                    Exit Sub
                 End If
 
                 ' Third attempt: the calendar for the appointment's own employee, room and device

@@ -168,6 +168,29 @@ Public Class CalendarFormTests
     End Sub
 
     ''' <summary>
+    ''' "In Kalender anzeigen" on a patient's appointment in PatientDialog, while a calendar of its
+    ''' employee is shown on another week: that calendar moves to the appointment's day and keeps it
+    ''' selected.
+    ''' </summary>
+    <Fact>
+    Public Sub GotoFromThePatientSelectsTheAppointmentInTheShownCalendar()
+        Using boxes As New MessageBoxes
+            Dim kal As Integer = Tageskalender("GZ")
+            Dim pat As Integer = -Serien.Procedure("PRC_INSERT_PATIENT", "@nachname", "Sprung", "@vorname", "Sina")
+            Dim id As Integer = Termin(Montag.AddHours(10), 30, "@mit_id", Spalte(kal), "@pat_id", pat)
+            Dim form As CalendarForm = Kalender(kal, Montag.AddDays(-7))
+            Using dialog As New PatientDialog With {.IndexValue = New Object() {pat, ""}}
+                dialog.Show(False)
+                Control(Of MenuItem)(dialog, "menTerminGoto").PerformClick()
+                Assert.Equal(DialogResult.OK, dialog.DialogResult)
+            End Using
+            Assert.Same(form, MainModule.MainWindow.Calendar)
+            Assert.Equal({Montag, CObj(id)}, {form.Datum, Control(Of CalendarGrid)(form, "CalendarGrid").SelectedIndex})
+            Assert.Equal("", boxes.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A weekly series of the employee of calendar kal (and of a further employee, each a part),
     ''' 9:00 for 30 minutes, from a week ahead for anzahl dates, defined and booked; returns its
     ''' first day.
