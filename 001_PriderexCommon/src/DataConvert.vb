@@ -251,8 +251,8 @@ Public Class DataConvert
 
 
 	''' <summary>
-	''' Builds an SQL literal; Nothing and DBNull become null. Other types use ToString in the
-	''' current culture, so numbers follow its decimal separator.
+	''' Builds an SQL literal; Nothing and DBNull become null. Other types are written in the
+	''' invariant culture, so numbers take a point as decimal separator, as SQL wants.
 	''' </summary>
 	Public Shared Function Write(ByVal value As Object) As String
 		Dim result As String
@@ -268,7 +268,7 @@ Public Class DataConvert
 			ElseIf value.GetType() Is GetType(String) Then
 				result = WriteString(CStr(value))
 			Else
-				result = value.ToString()
+				result = Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
 			End If
 		End If
 		Return result

@@ -39,6 +39,19 @@ Public Class DataConvertTests
         Assert.Equal("null", DataConvert.WriteTime(Nothing))
     End Sub
 
+    ''' <summary>The programs run under de_DE, whose decimal separator is a comma.</summary>
+    <Fact>
+    Public Sub WritesNumbersWithAPointUnderAGermanCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal("12.5", DataConvert.Write(12.5D))
+            Assert.Equal("0.25", DataConvert.Write(0.25))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     <Fact>
     Public Sub WriteDateTimeKeepsMillisecondsForStyle126WhateverTheKind()
         Dim expected As String = "CONVERT(datetime, '2024-03-05T10:30:15.123', 126)"
