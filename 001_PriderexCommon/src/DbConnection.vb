@@ -637,6 +637,10 @@ Public NotInheritable Class DbConnection
       ' False.
       MsgBox(ex.Message, MsgBoxStyle.Information, "Datenbank " & Me.InitialCatalog & " anlegen")
     Catch ex As System.Data.SqlClient.SqlException
+      ' 1801: the database exists already, as on the OleDb path.
+      If ex.Number = 1801 Then
+        Return True
+      End If
       MsgBox(ex.Message, MsgBoxStyle.Information, "Datenbank " & Me.InitialCatalog & " anlegen")
     End Try
     Return False

@@ -55,4 +55,24 @@ Public Class DbCommandServerTests
         Assert.Equal("Brandt", rows.Tables("ST_TEST").Rows(1)("TST_NAME"))
     End Sub
 
+    ''' <summary>
+    ''' Create on a catalog that exists already (error 1801) succeeds, as on the OleDb path. A
+    ''' message box stands for a failure: the timer closes it.
+    ''' </summary>
+    <Fact>
+    Public Sub CreateOfAnExistingDatabaseSucceeds()
+        DbConnection.DefaultProvider = DataProvider.SqlClient
+        DbConnection.Provider = DataProvider.SqlClient
+        Dim connection As New DbConnection() With {.DataSource = "127.0.0.1,1433", .InitialCatalog = "common_" & Guid.NewGuid().ToString("N").Substring(0, 8), .UserId = "sa", .Password = "test"}
+        Assert.True(connection.Create())
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form).ToList().ForEach(Sub(form) form.Close())
+        closer.Start()
+        Try
+            Assert.True(connection.Create())
+        Finally
+            closer.Stop()
+        End Try
+    End Sub
+
 End Class
