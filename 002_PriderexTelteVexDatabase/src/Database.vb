@@ -803,8 +803,9 @@ Public Module Database
             Directory.CreateDirectory(strPath)
         End If
 
-        ' Database.zip is opened relative to the current directory, not the program folder.
-        fs = File.OpenRead("Database.zip")
+        ' Database.zip lies beside this assembly, in the program's folder, whatever the current
+        ' directory is.
+        fs = File.OpenRead(Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "Database.zip"))
         zs = New ICSharpCode.SharpZipLib.Zip.ZipInputStream(fs)
         ze = zs.GetNextEntry()
         While ze IsNot Nothing
@@ -841,7 +842,7 @@ Public Module Database
             Splash.StatusText = "Dateien vorbereiten..."
         End If
 
-        fs = File.OpenRead("Database.zip")
+        fs = File.OpenRead(Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "Database.zip"))
 
         Using zs As System.IO.Compression.ZipArchive = New System.IO.Compression.ZipArchive(fs, System.IO.Compression.ZipArchiveMode.Read)
             For Each zi As System.IO.Compression.ZipArchiveEntry In zs.Entries

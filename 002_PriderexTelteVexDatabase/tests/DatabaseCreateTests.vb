@@ -69,6 +69,18 @@ Public Class DatabaseCreateTests
         End Try
     End Sub
 
+    ''' <summary>The program started from another folder than its own (here the root) finds Database.zip beside it.</summary>
+    <Fact>
+    Public Sub CheckCreatesTheDatabaseWhenStartedFromAnotherFolder()
+        Dim current As String = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Path.GetPathRoot(current))
+        Try
+            Check("teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8), New List(Of String)).Stop()
+        Finally
+            Directory.SetCurrentDirectory(current)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' A login that no longer exists, in a program that sets no DbCommand.LoginError: error 1 is of
     ''' type 3 in ST_FEHLER, fatal, and ends the program with its text.
@@ -94,9 +106,10 @@ Public Class DatabaseCreateTests
         File.WriteAllLines(Path.Combine(folder, "connect.ini"), {
             "[Connection]", "Provider=sql", "DataSource=127.0.0.1,1433", "InitialCatalog=" & catalog, "UserId=sa", "Password=test"})
         Database.ConnectionFileName = folder & "\connect.ini"
-        ' Create reads Database.zip from the current folder; 002's build puts it beside its assembly.
-        Dim current As String = Directory.GetCurrentDirectory()
-        Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(DatabaseCreateTests).Assembly.Location), "..", "..", "..", "src", "bin", "Debug"))
+        ' Create reads Database.zip from beside 002's assembly, as from the program's folder; 002's
+        ' build puts it in its own build folder.
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(DatabaseCreateTests).Assembly.Location), "..", "..", "..", "src", "bin", "Debug", "Database.zip"),
+                  Path.Combine(Path.GetDirectoryName(GetType(DbVersion).Assembly.Location), "Database.zip"), True)
 
         Dim closer As New Timer With {.Interval = 200}
         AddHandler closer.Tick, Sub()
@@ -116,7 +129,6 @@ Public Class DatabaseCreateTests
             closer.Stop()
             Throw
         Finally
-            Directory.SetCurrentDirectory(current)
             Directory.Delete(folder, True)
         End Try
         Return closer

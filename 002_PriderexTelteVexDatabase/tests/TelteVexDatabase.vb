@@ -32,24 +32,24 @@ Public Class TelteVexDatabase
             closer.Start()
             Dim catalog As String = "teltevex_" & Guid.NewGuid().ToString("N").Substring(0, 8)
             Dim connection As New DbConnection() With {.DataSource = "127.0.0.1,1433", .InitialCatalog = catalog, .UserId = "sa", .Password = "test"}
-            Dim current As String = Directory.GetCurrentDirectory()
             Try
                 If Not connection.Create() Then Throw New InvalidOperationException("The SQL Server stand-in does not answer: " & message)
                 DbCommand.DefaultConnection = connection
                 ' The scripts go to "database\" beside the connection file (MONO_IOMAP maps the
-                ' backslashes); Database.zip is read from the current folder, beside 002's assembly
-                ' (NNN_Part/tests/bin/Debug → 002_PriderexTelteVexDatabase/src/bin/Debug).
+                ' backslashes); Database.zip is read from beside 002's assembly, as from the program's
+                ' folder, so it is copied there from 002's build folder (NNN_Part/tests/bin/Debug →
+                ' 002_PriderexTelteVexDatabase/src/bin/Debug).
                 Dim folder As String = Path.Combine(Path.GetTempPath(), catalog)
                 Directory.CreateDirectory(folder)
                 File.WriteAllText(Path.Combine(folder, "connect.ini"), "")
                 Priderex.TelteVex.Database.Database.ConnectionFileName = folder & "\connect.ini"
-                Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(GetType(TelteVexDatabase).Assembly.Location), "..", "..", "..", "..", "002_PriderexTelteVexDatabase", "src", "bin", "Debug"))
+                File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TelteVexDatabase).Assembly.Location), "..", "..", "..", "..", "002_PriderexTelteVexDatabase", "src", "bin", "Debug", "Database.zip"),
+                          Path.Combine(Path.GetDirectoryName(GetType(Priderex.TelteVex.Database.DbVersion).Assembly.Location), "Database.zip"), True)
                 Priderex.TelteVex.Database.Database.Create()
                 ' Create leaves the connection open; readers that open it themselves (009's ST reader) expect it closed.
                 connection.Close()
             Finally
                 closer.Stop()
-                Directory.SetCurrentDirectory(current)
             End Try
             ForgetLogin()
             If message > "" Then Throw New InvalidOperationException(message)

@@ -52,7 +52,6 @@ namespace TelteVexCmd.Tests
                 foreach (var f in Application.OpenForms.Cast<Form>().Where(f => f.GetType().DeclaringType == typeof(MessageBox)).ToArray()) { messages += f.Text + ": " + f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(f); f.Close(); }
             };
             closer.Start();
-            string current = Directory.GetCurrentDirectory();
             try
             {
                 Assert.True(connection.Create());
@@ -61,15 +60,15 @@ namespace TelteVexCmd.Tests
                 string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), catalog)).FullName;
                 File.WriteAllText(Path.Combine(folder, "connect.ini"), "");
                 Priderex.TelteVex.Database.Database.ConnectionFileName = Path.Combine(folder, "connect.ini");
-                // Database.zip is read from the current folder: 002's build folder (NNN_Part/tests/bin/Debug → 002_.../src/bin/Debug).
-                Directory.SetCurrentDirectory(Path.Combine(Path.GetDirectoryName(typeof(InterfaceCommandsTests).Assembly.Location),
-                    "..", "..", "..", "..", "002_PriderexTelteVexDatabase", "src", "bin", "Debug"));
+                // Database.zip is read from beside 002's assembly, as from the program's folder: copied there from 002's build folder (NNN_Part/tests/bin/Debug → 002_.../src/bin/Debug).
+                File.Copy(Path.Combine(Path.GetDirectoryName(typeof(InterfaceCommandsTests).Assembly.Location),
+                    "..", "..", "..", "..", "002_PriderexTelteVexDatabase", "src", "bin", "Debug", "Database.zip"),
+                    Path.Combine(Path.GetDirectoryName(typeof(Priderex.TelteVex.Database.DbVersion).Assembly.Location), "Database.zip"), true);
                 Priderex.TelteVex.Database.Database.Create();
             }
             finally
             {
                 closer.Stop();
-                Directory.SetCurrentDirectory(current);
             }
             Assert.Equal("", messages);
             return catalog;
