@@ -543,9 +543,13 @@ Public Class DbUrlaub
 	Private Sub Recalculate()
 		If Me.Id > 0 Then
 			Me.ReadMAData(Me.m_Verfall, Me.m_Anzahl, Me.m_Rest, Me.Id, Me.Jahr)
-			Me.m_IsValid = True
-			Me.m_HasErrors = False
-			Me.m_LastErrorMessage = ""
+			' A year without a row stays valid (its bookings are listed and booked); a failed
+			' read keeps the error that ReadMAData set.
+			If Not Me.dbcUrlaub.HasErrors Then
+				Me.m_IsValid = True
+				Me.m_HasErrors = False
+				Me.m_LastErrorMessage = ""
+			End If
 		Else
 			Me.m_IsValid = False
 			Me.m_HasErrors = True
