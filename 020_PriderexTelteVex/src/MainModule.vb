@@ -367,9 +367,9 @@ Public Module MainModule
 
     Private Sub LoadReports()
         Try
-            ' "reports" is resolved against the current directory. Any exception stops the
-            ' remaining files silently, because of the outer Catch.
-            For Each rptPath As String In Directory.GetFiles("reports", "*.rpx")
+            ' "reports" lies in the program's folder, whatever the current directory. Any exception
+            ' stops the remaining files silently, because of the outer Catch.
+            For Each rptPath As String In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "reports"), "*.rpx")
                 Dim rptName As String = ""
                 Dim pos As Integer = rptPath.LastIndexOfAny("\/".ToCharArray())
                 If (pos >= 0) Then

@@ -265,8 +265,9 @@ Public Class DruckvorlagenTests
     Private Shared Sub Prepare()
         ' The designer works in reports/ beside the program, here beside the test runner.
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "reports"))
+        ' The start stores the templates of reports/ from another current folder too.
         Dim current As String = Directory.GetCurrentDirectory()
-        Directory.SetCurrentDirectory(Folder())
+        Directory.SetCurrentDirectory(Path.GetTempPath())
         Try
             GetType(MainModule).GetMethod("LoadReports", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         Finally
