@@ -814,6 +814,7 @@ Public Class CalendarBase
                     End With
                     With Me.m_ColumnInfo(Index)
                         .TimeScale = DataConvert.ReadInteger(Row(Me.ColumnTimeScaleMember))
+                        If .TimeScale = 0 Then .TimeScale = 15
                     End With
                     With Me.m_ColumnInfo(Index)
                         .Check5In2 = DataConvert.ReadBoolean(Row(Me.Column5In2Member))
@@ -864,9 +865,7 @@ Public Class CalendarBase
                         m_ColumnInfo(Index).TimeDiff = countValue
                     Else
                         ' VB Mod keeps the sign of the dividend, so TimeDiff lies in (-TimeScale,
-                        ' 0]. For StartMinute 430 and TimeScale 15 it is -10. A TimeScale of 0 on
-                        ' a column without 5-in-2 makes this Integer Mod throw
-                        ' DivideByZeroException.
+                        ' 0]. For StartMinute 430 and TimeScale 15 it is -10.
                         m_ColumnInfo(Index).TimeDiff = (0 - m_ColumnInfo(Index).StartMinute) Mod m_ColumnInfo(Index).TimeScale
                     End If
 

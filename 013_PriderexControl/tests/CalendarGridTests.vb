@@ -90,4 +90,26 @@ Public Class CalendarGridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AColumnOfAnEmployeeWithTakt0GetsFifteenMinuteRows()
+        TelteVexDatabase.Open()
+        ' An employee stored with takt 0, alone in a calendar of its own.
+        Dim mitId As Integer = TelteVexDatabase.Insert("PRC_INSERT_MITARBEITER", "@kurz", "KT", "@nachname", "Takt", "@takt", 0)
+        Dim kalId As Integer = TelteVexDatabase.Insert("PRC_INSERT_KALENDER", "@name", "Takt 0")
+        TelteVexDatabase.Insert("PRC_INSERT_KALENDERSPALTE", "@kal_id", kalId, "@mit_id", mitId)
+        Dim data As New DataSet
+        With TelteVexDatabase.Procedure("PRC_FILL_KALENDER_KALENDERSPALTE", "@kal_id", kalId, "@datum", #5/20/2024#)
+            .TableName = "ST_KALENDERSPALTE"
+            .Fill(data)
+        End With
+        data.Tables.Add("ST_TERMIN")
+        data.Tables.Add("ST_PLAN")
+
+        Using panel As New Panel, grid As New CalendarGrid With {.PlanDataMember = "ST_PLAN"}
+            panel.Controls.Add(grid)
+            grid.DataSource = data
+            Assert.Equal(15, grid.GetColumnInfo(0).TimeScale)
+        End Using
+    End Sub
+
 End Class
