@@ -555,10 +555,10 @@ Public Class FormBase
             Dim position As Point = Me.Location
             Dim area As Rectangle = Screen.GetWorkingArea(position)
 
-            If position.X + Me.Width > area.Width Then
+            If position.X + Me.Width > area.Right Then
                 position.X = area.Right - Me.Width
             End If
-            If position.Y + Me.Height > area.Height Then
+            If position.Y + Me.Height > area.Bottom Then
                 position.Y = area.Bottom - Me.Height
             End If
             Me.Location = position
