@@ -51,7 +51,7 @@ Public Class AOKImport
   End Sub
 
   Private Sub DoImportAOK()
-    AOKPersonReader.Open()
+    If Not AOKPersonReader.Open() Then Return
     While AOKPersonReader.Read
       If AOKPersonReader.Name > "" Then
         If AOKPersonReader.InsertFromAOK(AOKPersonReader) Then
@@ -65,7 +65,7 @@ Public Class AOKImport
   End Sub
 
   Private Sub DoImportST()
-    STPatientReader.Open()
+    If Not STPatientReader.Open() Then Return
     While STPatientReader.Read
       If STPatientReader.Nachname > "" Then
         If STPatientReader.InsertFromST(STPatientReader) Then

@@ -112,4 +112,18 @@ Public Class AOKImportTests
         Assert.DoesNotContain("AokZwischen", names)
     End Sub
 
+    ''' <summary>An AOK database that cannot be reached ends the pass quietly; the next one tries again.</summary>
+    <Fact>
+    Public Sub UnreachableAOKDatabaseEndsThePass()
+        Dim catalog As String = AOKImport.Settings.AOKInitialCatalog, st As Date = AOKImport.Settings.STLastChange
+        AOKImport.Settings.AOKInitialCatalog = "AOK_FEHLT"
+        AOKImport.Settings.STLastChange = #1/1/9999#
+        Try
+            Call New AOKImport().Import()
+        Finally
+            AOKImport.Settings.AOKInitialCatalog = catalog
+            AOKImport.Settings.STLastChange = st
+        End Try
+    End Sub
+
 End Class
