@@ -389,13 +389,8 @@ Public Class AOKReader
         ' picks that person up again.
         cmd.CommandText = "CREATE TRIGGER PersonenUpdateTrigger ON DPS2.Personen FOR UPDATE AS " + _
                           "  SET NOCOUNT ON " + _
-                          "  DECLARE @pkey datetime " + _
-                          "  DECLARE @notrigger bit " + _
-                          "  SELECT @pkey = PKey, @notrigger = NoTrigger FROM inserted " + _
-                          "  IF @notrigger = 0 " + _
-                          "      UPDATE Personen SET LastChange = GETDATE() WHERE PKey = @pkey " + _
-                          "  ELSE " + _
-                          "      UPDATE Personen SET NoTrigger = 0 WHERE PKey = @pkey"
+                          "  UPDATE Personen SET LastChange = GETDATE() WHERE PKey IN (SELECT PKey FROM inserted WHERE NoTrigger = 0) " + _
+                          "  UPDATE Personen SET NoTrigger = 0 WHERE PKey IN (SELECT PKey FROM inserted WHERE NoTrigger = 1)"
         cmd.ExecuteNonQuery()
       End If
 

@@ -126,4 +126,15 @@ Public Class AOKImportTests
         End Try
     End Sub
 
+    ''' <summary>One update of several AOK persons stamps each of them, so all come over on the next pass.</summary>
+    <Fact>
+    Public Sub PersonsChangedInOneUpdateAllComeOver()
+        Run(File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(AOKImportTests).Assembly.Location), "..", "..", "..", "..", "stubs", "ImportSources", "aok.sql")))
+        Call New AOKImport().Import()
+        Run("update DPS2.Personen set Strasse = 'Allee 5' where Name in ('Aokmann', 'Aokfrau')")
+        Call New AOKImport().Import()
+        Assert.Equal(2, DataConvert.ReadInteger(DbCommand.ExecuteScalar("select count(distinct PAT_NACHNAME) from ST_PATIENT join ST_PATIENT_ADRESSE on PAD_PAT_ID = PAT_ID " &
+                                                                        "join ST_ADRESSE on ADR_ID = PAD_ADR_ID where ADR_STRASSE = 'Allee 5'", False)))
+    End Sub
+
 End Class
