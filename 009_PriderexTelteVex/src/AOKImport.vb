@@ -516,9 +516,9 @@ Public Class AOKSettings
           Case "lastchange"
             Select Case ini.Name.ToLower
               Case "aok"
-                Me.AOKLastChange = Date.Parse(ini.Value)
+                Me.AOKLastChange = Date.Parse(ini.Value, Globalization.CultureInfo.GetCultureInfo("de-DE"))
               Case "st"
-                Me.STLastChange = Date.Parse(ini.Value)
+                Me.STLastChange = Date.Parse(ini.Value, Globalization.CultureInfo.GetCultureInfo("de-DE"))
             End Select
           Case "teltevex"
             Select Case ini.Name.ToLower
@@ -548,13 +548,13 @@ Public Class AOKSettings
 
   Public Sub SaveAOK()
     ' Date.ToString drops milliseconds, so they are appended. Millisecond 42 becomes ".042".
-    ' Without them, a row in the same second would be re-read after a restart. The text follows
-    ' the current culture, which the AOKReader constructor sets to de-DE.
-    WritePrivateProfileString("LastChange", "AOK", AOKLastChange.ToString & "." & AOKLastChange.Millisecond.ToString("000"), IniFileName)
+    ' Without them, a row in the same second would be re-read after a restart. The text is German
+    ' (de-DE) on every thread, as the constructor reads it.
+    WritePrivateProfileString("LastChange", "AOK", AOKLastChange.ToString(Globalization.CultureInfo.GetCultureInfo("de-DE")) & "." & AOKLastChange.Millisecond.ToString("000"), IniFileName)
   End Sub
 
   Public Sub SaveST()
-    WritePrivateProfileString("LastChange", "ST", STLastChange.ToString & "." & STLastChange.Millisecond.ToString("000"), IniFileName)
+    WritePrivateProfileString("LastChange", "ST", STLastChange.ToString(Globalization.CultureInfo.GetCultureInfo("de-DE")) & "." & STLastChange.Millisecond.ToString("000"), IniFileName)
   End Sub
 
 End Class

@@ -137,4 +137,25 @@ Public Class AOKImportTests
                                                                         "join ST_ADRESSE on ADR_ID = PAD_ADR_ID where ADR_STRASSE = 'Allee 5'", False)))
     End Sub
 
+    ''' <summary>Change times saved on a thread of another culture (a timer's pool thread) read back the same at the next start.</summary>
+    <Fact>
+    Public Sub SavedChangeTimesReadBackAtTheNextStart()
+        Dim aok As Date = AOKImport.Settings.AOKLastChange, st As Date = AOKImport.Settings.STLastChange
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        AOKImport.Settings.AOKLastChange = #5/2/2024 9:15:30 PM#.AddMilliseconds(42)
+        AOKImport.Settings.STLastChange = #11/3/2024 8:05:00 AM#.AddMilliseconds(7)
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("en-US")
+        Try
+            AOKImport.Settings.SaveAOK()
+            AOKImport.Settings.SaveST()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            AOKImport.Settings.AOKLastChange = aok
+            AOKImport.Settings.STLastChange = st
+        End Try
+        Dim again As New AOKSettings
+        Assert.Equal(#5/2/2024 9:15:30 PM#.AddMilliseconds(42), again.AOKLastChange)
+        Assert.Equal(#11/3/2024 8:05:00 AM#.AddMilliseconds(7), again.STLastChange)
+    End Sub
+
 End Class
