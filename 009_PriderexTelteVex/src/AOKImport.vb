@@ -361,8 +361,8 @@ Public Class AOKReader
 
   Public Overridable Function Open() As Boolean
     ' The schema is checked on every Open, and missing columns, the trigger and the procedure are
-    ' created here. The login needs ALTER and CREATE rights on DPS2. Any failure only sets
-    ' LastError and returns False.
+    ' created here. The login needs ALTER and CREATE rights on DPS2. Any failure sets LastError,
+    ' closes the connection for the next Open and returns False.
     Try
       Dim cn As SqlClient.SqlConnection = AOKConnection.GetNativeConnection(DataProvider.SqlClient)
       Dim sql As String = "SELECT COUNT(*) FROM sys.columns c INNER JOIN sys.tables t ON c.object_id = t.object_id " _
@@ -443,6 +443,7 @@ Public Class AOKReader
       dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
     Catch ex As Exception
       LastError = ex.Message
+      AOKConnection.GetNativeConnection(DataProvider.SqlClient).Close()
       Return False
     End Try
     LastError = Nothing

@@ -158,4 +158,15 @@ Public Class AOKImportTests
         Assert.Equal(#11/3/2024 8:05:00 AM#.AddMilliseconds(7), again.STLastChange)
     End Sub
 
+    ''' <summary>An Open that fails after connecting (here: no DPS2.Personen yet) leaves the reader's connection closed, so its next Open works.</summary>
+    <Fact>
+    Public Sub OpenWorksAgainAfterAFailedOpen()
+        Run("drop schema if exists DPS2 cascade")
+        Dim reader As New AOKPersonReader With {.TestFlag = True}
+        Assert.False(reader.Open())
+        Run(File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(AOKImportTests).Assembly.Location), "..", "..", "..", "..", "stubs", "ImportSources", "aok.sql")))
+        Assert.True(reader.Open(), reader.LastError)
+        reader.Close()
+    End Sub
+
 End Class
